@@ -1,0 +1,21 @@
+Option Strict On
+
+Public Module mASQL
+
+    Public Function ASQLSaveDate(ByVal mydate As Date) As Int64
+
+        ' Stored as UTC ticks.
+        Return mydate.ToUniversalTime().Ticks
+
+    End Function
+
+    Public Function ASQLRestoreDate(ByVal value As Int64) As Date
+
+        Dim mydate As New DateTime(value)
+
+        ' Ticks give an Unspecified kind, which is treated as UTC here.
+        Return mydate.ToLocalTime()
+
+    End Function
+
+End Module

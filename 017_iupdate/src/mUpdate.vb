@@ -1,0 +1,166 @@
+Imports solrenor.mStrings
+Imports jalderex
+Imports System.ServiceProcess
+
+Module mUpdate
+    Private Const RECOGNITION As String = "nortevio2202"
+    Private update As New cUpdate
+    Private progressform As fProgress
+    Private Const SERVERINSTALLPATH As String = "C:\NORTEVIO Security\Server"
+    Private Const OBSERVERINSTALLPATH As String = "C:\NORTEVIO Security\Observer"
+
+
+    <STAThread()> _
+    Public Sub Main()
+        Dim commargs As String
+        Dim splittedarg() As String
+        Dim cst As String
+        Dim msipath As String
+        Dim pp As Char
+        Dim servicein As ServiceProcess.ServiceController
+        Dim supdatemutex As System.Threading.Mutex
+        Dim productinstall As String
+        Dim rslt As Integer
+        Dim observerflag As Boolean
+
+        pp = "|"c
+        My.User.InitializeWithWindowsUser()
+        commargs = Command()
+        splittedarg = ASplit(0, commargs)
+        If splittedarg Is Nothing Then
+            Exit Sub
+        End If
+        ' UBound 3 means exactly four arguments: the token, SERVER or OBSERVER, the MSI path and
+        ' the install path.
+        If UBound(splittedarg) <> 3 Then
+            Exit Sub
+        End If
+        If splittedarg(0) <> RECOGNITION Then
+            Exit Sub
+        End If
+
+        cst = splittedarg(1)
+        msipath = splittedarg(2)
+        productinstall = splittedarg(3)
+
+        If (cst <> "SERVER") And (cst <> "OBSERVER") Then
+            Exit Sub
+        End If
+
+        If cst = "OBSERVER" Then
+            observerflag = True
+            ' Only the client gets the progress window; Refresh paints it at once because no
+            ' message loop runs during the update.
+            progressform = New fProgress
+            progressform.Show()
+            progressform.Refresh()
+        End If
+
+        supdatemutex = solrenoron.cCommon.CreateNeutralMutex("Global\NORTEVIO_UPDATE_MUTEX")
+        Try
+            ' The global mutex lets only one update run at a time across all sessions; a failed
+            ' wait ends the run before anything is removed.
+            supdatemutex.WaitOne()
+        Catch ex As Exception
+            If observerflag = True Then
+                ' closeflag must be set first, otherwise FormClosing cancels the Close.
+                progressform.closeflag = True
+                progressform.Close()
+            End If
+            Return
+        End Try
+
+        ' ukončení serveru a observerů
+        update.FinalizeServer()
+        update.FinalizeObservers()
+
+        ' odebrání produktu
+        Select Case cst
+            Case "SERVER"
+                ' The install below runs whatever this removal returns; the result is only logged.
+                rslt = update.RemoveProductByCode("{3C4ED9EA-82A5-4C20-9D7F-D6F516F622FF}")
+                ' Logging is skipped when the source is missing and write errors are swallowed, so
+                ' logging never stops the update.
+                If EventLog.SourceExists("NORTEVIO Server service") Then
+                    Try
+                        EventLog.WriteEntry("NORTEVIO Server service", "Uninstall " & cst & " result: " & rslt, EventLogEntryType.Information)
+                    Catch exr As Exception
+                    End Try
+                End If
+
+            Case "OBSERVER"
+                rslt = update.RemoveProductByCode("{D570C5C4-2A27-4E04-BFA8-260C36F3F08F}")
+                If EventLog.SourceExists("NORTEVIO Observer client") Then
+                    Try
+                        EventLog.WriteEntry("NORTEVIO Observer client", "Uninstall " & cst & " result: " & rslt, EventLogEntryType.Information)
+                    Catch exr As Exception
+                    End Try
+                End If
+        End Select
+
+
+        'zjištění výchozí cesty produktu a případný zápis výchozí cesty produktu
+        If (cst = "SERVER") And (String.Compare(productinstall, SERVERINSTALLPATH, True) <> 0) Then
+            ' Written only when the install path differs, ignoring case, from the default
+            ' location.
+            update.MSIWriteDefaultPath(msipath, productinstall)
+        End If
+        If (cst = "OBSERVER") And (String.Compare(productinstall, OBSERVERINSTALLPATH, True) <> 0) Then
+            update.MSIWriteDefaultPath(msipath, productinstall)
+        End If
+
+        ' instalace produktu
+        rslt = update.InstallProduct(msipath)
+        Select Case cst
+            Case "SERVER"
+                If EventLog.SourceExists("NORTEVIO Server service") Then
+                    Try
+                        EventLog.WriteEntry("NORTEVIO Server service", "Install " & cst & " result: " & rslt, EventLogEntryType.Information)
+                    Catch exr As Exception
+                    End Try
+                End If
+
+            Case "OBSERVER"
+                If EventLog.SourceExists("NORTEVIO Observer client") Then
+                    Try
+                        EventLog.WriteEntry("NORTEVIO Observer client", "Install " & cst & " result: " & rslt, EventLogEntryType.Information)
+                    Catch exr As Exception
+                    End Try
+                End If
+
+        End Select
+        ' uvolnění mutexu
+        supdatemutex.ReleaseMutex()
+
+        ' spuštění serveru
+        servicein = New ServiceProcess.ServiceController()
+        ' The server service is started in both modes; a start failure is ignored.
+        servicein.ServiceName = "NORTEVIO Server"
+        Try
+            servicein.Start()
+        Catch ex As Exception
+        End Try
+        servicein.Close()
+
+        If observerflag = True Then
+            progressform.closeflag = True
+            progressform.Close()
+        End If
+
+
+        ' spuštění observeru
+        If cst = "OBSERVER" Then
+            Dim startarg, startpath As String
+
+            startpath = Reflection.Assembly.GetExecutingAssembly.Location
+            startarg = startpath.Substring(0, startpath.Length - "updatebin\update.exe".Length) & "observer.exe"
+            Try
+                Process.Start(startarg)
+            Catch ex As Exception
+            End Try
+        End If
+
+    End Sub
+
+
+End Module
