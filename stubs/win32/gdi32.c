@@ -46,6 +46,7 @@ typedef struct dc {
 
 typedef struct bitmap {
 	void *handle;
+	int deleted;       /* DeleteObject came while it was selected into a DC */
 	struct bitmap *next;
 } bitmap;
 
@@ -111,6 +112,23 @@ static int is_selected(void *handle)
 		if (d->memory && d->selected == handle)
 			return 1;
 	return 0;
+}
+
+/* Deletes a bitmap that DeleteObject asked for, once no DC holds it any more. */
+static void drop_bitmap(void *handle, int deleting)
+{
+	for (bitmap **p = &bitmaps; *p; p = &(*p)->next) {
+		bitmap *b = *p;
+		if (b->handle != handle)
+			continue;
+		b->deleted |= deleting;
+		if (b->deleted && !is_selected(handle)) {
+			*p = b->next;
+			gdip.dispose_image(handle);
+			free(b);
+		}
+		return;
+	}
 }
 
 static dc *add_dc(void *handle, int memory, void *stock)
@@ -199,11 +217,14 @@ int DeleteDC(void *hdc)
 	pthread_mutex_lock(&lock);
 	dc *d = find_dc(hdc);
 	if (d && d->memory) {
-		/* The selected bitmap stays the caller's; the DC gives back its own before it goes. */
+		/* The DC takes back its own bitmap before it goes; the one selected stays the
+		 * caller's, unless it was deleted while selected. */
+		void *selected = d->selected;
 		((void **)hdc)[gdip.image_slot] = d->stock;
 		gdip.delete_graphics(hdc);
 		gdip.dispose_image(d->stock);
 		remove_dc(d);
+		drop_bitmap(selected, 0);
 		ok = 1;
 	}
 	pthread_mutex_unlock(&lock);
@@ -244,6 +265,7 @@ void *SelectObject(void *hdc, void *object)
 		previous = d->selected;
 		d->selected = object;
 		((void **)hdc)[gdip.image_slot] = object;
+		drop_bitmap(previous, 0);
 	}
 	pthread_mutex_unlock(&lock);
 	return previous;
@@ -254,17 +276,10 @@ int DeleteObject(void *object)
 	int ok = 0;
 
 	pthread_mutex_lock(&lock);
-	/* As on Windows, a bitmap still selected into a DC is not deleted. */
-	if (find_bitmap(object) && !is_selected(object)) {
-		for (bitmap **p = &bitmaps; *p; p = &(*p)->next) {
-			if ((*p)->handle == object) {
-				bitmap *b = *p;
-				*p = b->next;
-				free(b);
-				break;
-			}
-		}
-		gdip.dispose_image(object);
+	/* A bitmap still selected into a DC goes when the DC lets it go (deselected or deleted),
+	 * as Windows does with a selected brush or pen. */
+	if (find_bitmap(object)) {
+		drop_bitmap(object, 1);
 		ok = 1;
 	}
 	pthread_mutex_unlock(&lock);

@@ -32,15 +32,16 @@ Public Class TimerTests
                                     fired.Add(id)
                                 End Sub
         Try
-            Dim alarmdate = Now.AddMilliseconds(1200)
+            ' The timer looks at its alarms once a second.
+            Dim alarmdate = Now.AddMilliseconds(300)
             Assert.True(timer.InstallAlarm(1, alarmdate, 0))
             Assert.True(timer.InstallAlarm(2, alarmdate, 0))
             Assert.True(timer.RemoveAlarm(2))
             Dim id As Integer
             Assert.True(fired.TryTake(id, 4000))
             Assert.Equal(1, id)
-            Assert.True(firedat >= alarmdate)
-            Assert.False(fired.TryTake(id, 1200))
+            Assert.InRange(firedat, alarmdate, alarmdate.AddMilliseconds(1500))
+            Assert.False(fired.TryTake(id, 1100))
         Finally
             timer.Close()
         End Try
