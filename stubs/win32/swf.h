@@ -6,6 +6,9 @@
 #include <stdint.h>
 #include <mono/metadata/object.h>
 
+/* System.Windows.Forms.FormWindowState */
+enum { STATE_NORMAL = 0, STATE_MINIMIZED = 1, STATE_MAXIMIZED = 2 };
+
 /* Calls a static method of System.Windows.Forms.XplatUI (or of another class of that
  * assembly, named "Namespace.Class:Method(signature)"); returns the boxed result, NULL on
  * failure. */
@@ -14,4 +17,10 @@ MonoObject *swf_invoke(const char *cls, const char *desc, void **args, int *ok);
 intptr_t swf_static_intptr(const char *cls, const char *field);
 /* Reads an IntPtr field of an object. */
 intptr_t swf_field_intptr(MonoObject *obj, const char *field);
+/* The X display and the X window (the whole window, frame included) of a window handle. */
+int swf_x11_window(void *hwnd, intptr_t *display, intptr_t *window);
+/* Tells the driver the window's state as the window manager holds it, so that XplatUI's
+ * SetWindowState(target) starts from it (Mono's own reading of _NET_WM_STATE takes the 64-bit
+ * atom list for 32-bit items, and sees a maximized window as normal). */
+void swf_sync_window_state(void *hwnd, int target);
 #endif

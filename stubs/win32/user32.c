@@ -12,9 +12,6 @@
 #define SC_MAXIMIZE 0xF030
 #define SC_RESTORE 0xF120
 
-/* System.Windows.Forms.FormWindowState */
-enum { STATE_NORMAL = 0, STATE_MINIMIZED = 1, STATE_MAXIMIZED = 2 };
-
 typedef struct {
 	int32_t left, top, right, bottom;
 } RECT;
@@ -38,6 +35,7 @@ static void defsyscommand(void *hwnd, intptr_t wparam)
 	default:
 		return;
 	}
+	swf_sync_window_state(hwnd, state);
 	swf_invoke("System.Windows.Forms.XplatUI",
 		":SetWindowState(intptr,System.Windows.Forms.FormWindowState)", args, &ok);
 }
@@ -108,15 +106,11 @@ int GetWindowRect(void *hwnd, RECT *rect)
 
 void *GetWindowDC(void *hwnd)
 {
-	int ok;
-	void *args[1] = { &hwnd };
-	MonoObject *window = swf_invoke("System.Windows.Forms.Hwnd", ":ObjectFromHandle(intptr)", args, &ok);
-	intptr_t drawable = ok ? swf_field_intptr(window, "whole_window") : 0;
-	intptr_t display = swf_static_intptr("System.Windows.Forms.XplatUIX11", "DisplayHandle");
+	intptr_t display, window;
 
-	if (!drawable || !display)
+	if (!swf_x11_window(hwnd, &display, &window))
 		return NULL;
-	return gdi_window_dc(drawable, display);
+	return gdi_window_dc(window, display);
 }
 
 int ReleaseDC(void *hwnd, void *hdc)
