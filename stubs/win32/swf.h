@@ -9,15 +9,16 @@
 /* System.Windows.Forms.FormWindowState */
 enum { STATE_NORMAL = 0, STATE_MINIMIZED = 1, STATE_MAXIMIZED = 2 };
 
-/* Calls a static method of System.Windows.Forms.XplatUI (or of another class of that
- * assembly, named "Namespace.Class:Method(signature)"); returns the boxed result, NULL on
- * failure. */
+/* Calls the static method desc (":Method(signature)") of the class cls ("Namespace.Class")
+ * of System.Windows.Forms; returns the boxed result, NULL on failure (ok = 0 also when it
+ * threw). */
 MonoObject *swf_invoke(const char *cls, const char *desc, void **args, int *ok);
 /* Reads a static IntPtr field of a class of System.Windows.Forms. */
 intptr_t swf_static_intptr(const char *cls, const char *field);
 /* Reads an IntPtr field of an object. */
 intptr_t swf_field_intptr(MonoObject *obj, const char *field);
-/* The X display and the X window (the whole window, frame included) of a window handle. */
+/* The X display and the X window of a window handle (the whole window, with the non-client
+ * area that Mono keeps around the client window). */
 int swf_x11_window(void *hwnd, intptr_t *display, intptr_t *window);
 /* Tells the driver the window's state as the window manager holds it, so that XplatUI's
  * SetWindowState(target) starts from it (Mono's own reading of _NET_WM_STATE takes the 64-bit

@@ -79,8 +79,6 @@ int GetWindowRect(void *hwnd, RECT *rect)
 	void *args[8] = { &hwnd, &toplevel, &x, &y, &w, &h, &cw, &ch };
 	MonoObject *r;
 
-	if (!rect)
-		return 0;
 	r = swf_invoke("System.Windows.Forms.XplatUI", ":GetParent(intptr,bool)", pargs, &ok);
 	if (!ok || !r)
 		return 0;
