@@ -213,7 +213,7 @@ Partial Public Class fObserver
         Me.Controls.Add(Me.Panel1)
         Me.Controls.Add(Me.Panel2)
         Me.Cursor = System.Windows.Forms.Cursors.Default
-        Me.FormBorderStyle2 = telmevia.fSkin.FormStyle.Normal
+        Me.FormBorderStyle2 = telmevia.fSkin.FormStyle.FIXED
         Me.IsDPIAware = True
         Me.MaximizeBox = False
         Me.Name = "fObserver"

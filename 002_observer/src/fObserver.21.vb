@@ -246,7 +246,7 @@ Partial Public Class fObserver
 		' A form must be detached from its parent before it can be made top-level again.
 		mapform.Parent = Nothing
 		mapform.TopLevel = True
-		mapform.UpdateBorderStyle(telmevia.fSkin.FormStyle.VISIBLE_TITLE)
+		mapform.UpdateBorderStyle(telmevia.fSkin.FormStyle.SIZEABLE)
 		mapform.UpdatePin(False)
 		mapform.Size = placeformgetsize(mapform, PlaceModeEnum.ADAPTIVE)
 		mapform.Location = placeformgetlocation(mapform, PlaceModeEnum.ADAPTIVE)
@@ -273,7 +273,7 @@ Partial Public Class fObserver
 		' A top-level form cannot be added as a child control, so TopLevel is cleared before
 		' PinMap.
 		Me.mapform.TopLevel = False
-		Me.mapform.UpdateBorderStyle(telmevia.fSkin.FormStyle.INVISIBLE_TITLE)
+		Me.mapform.UpdateBorderStyle(telmevia.fSkin.FormStyle.NONE)
 		Me.mapform.UpdatePin(True)
 		liveform.PinMap(Me.mapform, index)
 	End Sub

@@ -24,7 +24,7 @@ Partial Class fTest
         '
         Me.BackColor = System.Drawing.Color.DimGray
         Me.ClientSize = New System.Drawing.Size(150, 100)
-        Me.FormBorderStyle2 = telmevia.fSkin.FormStyle.Silver
+        Me.FormBorderStyle2 = telmevia.fSkin.FormStyle.FIXED
         Me.IsDPIAware = True
         Me.MaximizeBox = False
         Me.MinimizeBox = False

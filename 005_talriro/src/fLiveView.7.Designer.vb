@@ -658,7 +658,7 @@ Partial Class fLiveView
         Me.Controls.Add(Me.hotimage)
         Me.Controls.Add(Me.Panel3)
         Me.Controls.Add(Me.Panel1)
-        Me.FormBorderStyle2 = telmevia.fSkin.FormStyle.RESIZE
+        Me.FormBorderStyle2 = telmevia.fSkin.FormStyle.SIZEABLE
         Me.IsDPIAware = True
         Me.KeyPreview = True
         Me.MinimizeBox = False

@@ -827,6 +827,15 @@ Public Class fSkin
 
 #Region "wm_copydata processing"
 
+    ''' <summary>
+    ''' The Win32 COPYDATASTRUCT that the lParam of WM_COPYDATA points to.
+    ''' </summary>
+    <StructLayout(LayoutKind.Sequential)> Private Structure sCopyDataStruct
+        Public dwData As IntPtr
+        Public cbData As Integer
+        Public lpData As IntPtr
+    End Structure
+
     Private Function wmcopydatamessage(ByVal lparam As IntPtr) As Boolean
         ' lpData is only valid while this message is being handled, so the bytes are copied out
         ' before CopyData is raised. Messages whose dwData is not 2202 are ignored.

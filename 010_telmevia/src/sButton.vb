@@ -513,3 +513,10 @@ Public Class sButton
     End Sub
 
 End Class
+
+''' <summary>
+''' Names for the CheckBoxStyle values: Skin is style 0, the plain skinned button.
+''' </summary>
+Public Enum sButtonCheckStyle
+    Skin = 0
+End Enum

@@ -599,7 +599,7 @@ Partial Class fSnapshot
         Me.Controls.Add(Me.SButton2)
         Me.Controls.Add(Me.Label2)
         Me.Controls.Add(Me.IcPanel1)
-        Me.FormBorderStyle2 = telmevia.fSkin.FormStyle.Sizable
+        Me.FormBorderStyle2 = telmevia.fSkin.FormStyle.SIZEABLE
         Me.IsDPIAware = True
         Me.MaximizeBox = False
         Me.MinimizeBox = False

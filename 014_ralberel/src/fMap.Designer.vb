@@ -718,7 +718,7 @@ Partial Class fMap
         Me.Controls.Add(Me.IcImageBox3)
         Me.Controls.Add(Me.IcImageBox4)
         Me.ForeColor = System.Drawing.Color.WhiteSmoke
-        Me.FormBorderStyle2 = telmevia.fSkin.FormStyle.Dialog
+        Me.FormBorderStyle2 = telmevia.fSkin.FormStyle.SIZEABLE
         Me.IsDPIAware = True
         Me.MinimumSize = New System.Drawing.Size(360, 360)
         Me.Name = "fMap"

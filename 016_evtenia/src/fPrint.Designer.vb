@@ -97,7 +97,7 @@ Partial Class fPrint
         Me.Controls.Add(Me.SButton2)
         Me.Controls.Add(Me.SButton1)
         Me.Controls.Add(Me.PrintPreviewControl1)
-        Me.FormBorderStyle2 = telmevia.fSkin.FormStyle.Borders
+        Me.FormBorderStyle2 = telmevia.fSkin.FormStyle.SIZEABLE
         Me.IsDPIAware = True
         Me.MaximizeBox = False
         Me.MinimizeBox = False
