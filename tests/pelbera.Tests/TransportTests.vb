@@ -1,0 +1,166 @@
+Imports System.Collections.Concurrent
+Imports System.Net
+Imports System.Net.Sockets
+Imports System.Threading
+Imports pelbera
+Imports solrenor
+Imports solrenoron
+Imports Xunit
+
+Public Class TransportTests
+
+    Private Shared ReadOnly deskey() As Byte = {1, 2, 3, 4, 5, 6, 7, 8}
+    Private Shared ReadOnly aeskey() As Byte = New Byte(15) {}
+
+    <Fact>
+    Public Sub TCPSamplesReachTheReceiverUnchanged()
+        Dim port = FreePort()
+        Dim manager As New cNetManager
+        manager.Open(Nothing, False)
+        Dim listener As New cMasterListener(port, deskey, deskey, aeskey, aeskey)
+        Dim sender As cMediaSender = Nothing
+        Dim senderready As New ManualResetEvent(False)
+        AddHandler listener.VerifiedConnection, Sub(socket, group)
+                                                    ' The server half answers a verified media connection with its id.
+                                                    socket.Send(BitConverter.GetBytes(77L))
+                                                    sender = manager.CreateTCPSender(socket, True, 77, Nothing)
+                                                    senderready.Set()
+                                                End Sub
+        listener.Listen()
+        WaitListening(port)
+        Dim receiver = manager.CreateTCPReceiver(New IPEndPoint(IPAddress.Loopback, 0), New IPEndPoint(IPAddress.Loopback, port))
+        Dim ids As New BlockingCollection(Of Long)
+        Dim samples As New BlockingCollection(Of cSample)
+        receiver.RegisterEventHandlers(Sub(id, userdata) ids.Add(id), Sub(sample, userdata) samples.Add(sample), Nothing, Nothing)
+        Try
+            receiver.Connect(5)
+            Assert.True(senderready.WaitOne(5000))
+            Dim id As Long
+            Assert.True(ids.TryTake(id, 5000))
+            Assert.Equal(77L, id)
+
+            Dim video = MakeSample(MediaTypeEnum.Video, VideoSubTypeEnum.INTRAFRAMERAW, 40, 70000)
+            Dim audio = MakeSample(MediaTypeEnum.Audio, AudioSubTypeEnum.PCM, 41, 480)
+            Assert.Equal(0, sender.SendSample(video))
+            Assert.Equal(0, sender.SendSample(audio))
+            ' 28 zero bytes end the stream: the receiver reports Nothing.
+            Assert.Equal(0, sender.SendSample(New cSample With {.samplebuffer = New Byte(27) {}}))
+
+            For Each sent In {video, audio}
+                Dim got As cSample = Nothing
+                Assert.True(samples.TryTake(got, 5000))
+                Assert.Equal(sent.samplebuffer, got.samplebuffer)
+                Assert.Equal(sent.mediatype, got.mediatype)
+                Assert.Equal(sent.relativetimestamp, got.relativetimestamp)
+            Next
+            Dim last As cSample = video
+            Assert.True(samples.TryTake(last, 5000))
+            Assert.Null(last)
+        Finally
+            receiver.Close()
+            If sender IsNot Nothing Then sender.Close()
+            listener.Close()
+            manager.Close()
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub ServerReceiverRechunksTheStream()
+        Dim l As New TcpListener(IPAddress.Loopback, 0)
+        l.Start()
+        Dim client As New TcpClient()
+        client.Connect(CType(l.LocalEndpoint, IPEndPoint))
+        Dim accepted = l.AcceptSocket()
+        l.Stop()
+        Dim receiver As New cTCPServerReceiver(3, accepted, 9, Nothing)
+        Dim chunks As New BlockingCollection(Of Tuple(Of Integer, Byte(), Integer))
+        AddHandler receiver.SampleData, Sub(context, data, size) chunks.Add(Tuple.Create(context, data, size))
+        receiver.Setup(100, 28)
+        Try
+            Dim stream(249) As Byte
+            For i = 0 To 249
+                stream(i) = CByte(i)
+            Next
+            client.GetStream().Write(stream, 0, 70)
+            client.GetStream().Write(stream, 70, 180)
+            For n = 0 To 1
+                Dim got As Tuple(Of Integer, Byte(), Integer) = Nothing
+                Assert.True(chunks.TryTake(got, 5000))
+                Assert.Equal(3, got.Item1)
+                Assert.Equal(128, got.Item3)
+                Dim chunk = got.Item2
+                Assert.Equal(New Byte(27) {}, chunk.Take(28).ToArray())
+                Assert.Equal(stream.Skip(n * 100).Take(100).ToArray(), chunk.Skip(28).ToArray())
+            Next
+            ' The last 50 bytes wait for the rest of their chunk.
+            Dim more As Tuple(Of Integer, Byte(), Integer) = Nothing
+            Assert.False(chunks.TryTake(more, 300))
+        Finally
+            receiver.Close()
+            client.Close()
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub PortForwarderRelaysBothWays()
+        Dim backend As New TcpListener(IPAddress.Loopback, 0)
+        backend.Start()
+        Dim port = FreePort()
+        Dim forwarder As New cTCPPortForwarder
+        forwarder.Forward(port, "127.0.0.1", CType(backend.LocalEndpoint, IPEndPoint).Port)
+        Try
+            Using client As New TcpClient()
+                client.Connect(IPAddress.Loopback, port)
+                client.GetStream().Write({1, 2, 3, 4}, 0, 4)
+                Using far = backend.AcceptTcpClient()
+                    Assert.Equal(New Byte() {1, 2, 3, 4}, ReadExactly(far.GetStream(), 4))
+                    far.GetStream().Write({9, 8, 7}, 0, 3)
+                    Assert.Equal(New Byte() {9, 8, 7}, ReadExactly(client.GetStream(), 3))
+                End Using
+            End Using
+        Finally
+            forwarder.Close()
+            backend.Stop()
+        End Try
+    End Sub
+
+    Private Shared Function StartPing(port As Integer, messages As BlockingCollection(Of String)) As cIPPing
+        Dim pinger As New cIPPing("127.0.0.1:" & port, 0, 7)
+        pinger.ProvideMetaData("ping", Sub(context, deviceid, message) messages.Add(context & " " & deviceid & " " & message))
+        pinger.Start()
+        Return pinger
+    End Function
+
+    <Fact>
+    Public Sub PingReportsAListeningPortUp()
+        Dim l As New TcpListener(IPAddress.Loopback, 0)
+        l.Start()
+        Dim messages As New BlockingCollection(Of String)
+        Dim pinger = StartPing(CType(l.LocalEndpoint, IPEndPoint).Port, messages)
+        Try
+            Dim message As String = Nothing
+            Assert.True(messages.TryTake(message, 5000))
+            Assert.Equal("-2 7 " & mStrings.AJoin(1, mStrings.AJoin(0, "ping", "1", "1")), message)
+        Finally
+            pinger.Close()
+            l.Stop()
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub PingReportsAClosedPortDownOnTheSecondFailure()
+        Dim messages As New BlockingCollection(Of String)
+        Dim pinger = StartPing(FreePort(), messages)
+        Try
+            Dim message As String = Nothing
+            ' One failure reports nothing; the second in a row reports the device down.
+            Assert.False(messages.TryTake(message, 500))
+            pinger.Start()
+            Assert.True(messages.TryTake(message, 5000))
+            Assert.Equal("-2 7 " & mStrings.AJoin(1, mStrings.AJoin(0, "ping", "1", "0")), message)
+        Finally
+            pinger.Close()
+        End Try
+    End Sub
+
+End Class
