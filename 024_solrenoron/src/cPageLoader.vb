@@ -50,7 +50,7 @@ Public Class cPageLoader
             Using response As WebResponse = request.GetResponse(), reader As New StreamReader(response.GetResponseStream())
                 data = reader.ReadToEnd()
             End Using
-        Catch ex As Exception When TypeOf ex Is WebException OrElse TypeOf ex Is IOException OrElse TypeOf ex Is UriFormatException OrElse TypeOf ex Is NotSupportedException
+        Catch ex As Exception
             result = -1
             data = String.Empty
         End Try
