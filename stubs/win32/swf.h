@@ -22,6 +22,7 @@ intptr_t swf_field_intptr(MonoObject *obj, const char *field);
 int swf_x11_window(void *hwnd, intptr_t *display, intptr_t *window);
 /* Tells the driver the window's state as the window manager holds it, so that XplatUI's
  * SetWindowState(target) starts from it (Mono's own reading of _NET_WM_STATE takes the 64-bit
- * atom list for 32-bit items, and sees a maximized window as normal). */
+ * atom list for 32-bit items, and sees a maximized window as normal). target is the state
+ * about to be set, or -1. */
 void swf_sync_window_state(void *hwnd, int target);
 #endif

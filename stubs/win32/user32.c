@@ -79,6 +79,9 @@ int GetWindowRect(void *hwnd, RECT *rect)
 	void *args[8] = { &hwnd, &toplevel, &x, &y, &w, &h, &cw, &ch };
 	MonoObject *r;
 
+	/* The frame that a window paints depends on its state, which Mono's Form.WindowState reads
+	 * from the driver: bring that in line with the window manager first. */
+	swf_sync_window_state(hwnd, -1);
 	r = swf_invoke("System.Windows.Forms.XplatUI", ":GetParent(intptr,bool)", pargs, &ok);
 	if (!ok || !r)
 		return 0;
