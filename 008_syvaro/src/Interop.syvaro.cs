@@ -90,6 +90,15 @@ namespace syvaro {
         [DispIdAttribute(14)]
         [MethodImplAttribute(MethodImplOptions.InternalCall, MethodCodeType=MethodCodeType.Runtime)]
         public virtual extern int Restore();
+        
+        public virtual extern void add_OnSnapshot(_ImpegviewerEvents_OnSnapshotEventHandler Handler);
+        public virtual extern void remove_OnSnapshot(_ImpegviewerEvents_OnSnapshotEventHandler Handler);
+        public virtual extern void add_OnDecoded(_ImpegviewerEvents_OnDecodedEventHandler Handler);
+        public virtual extern void remove_OnDecoded(_ImpegviewerEvents_OnDecodedEventHandler Handler);
+        public virtual extern void add_OnDecoded2(_ImpegviewerEvents_OnDecoded2EventHandler Handler);
+        public virtual extern void remove_OnDecoded2(_ImpegviewerEvents_OnDecoded2EventHandler Handler);
+        public virtual extern void add_OnSnapshot2(_ImpegviewerEvents_OnSnapshot2EventHandler Handler);
+        public virtual extern void remove_OnSnapshot2(_ImpegviewerEvents_OnSnapshot2EventHandler Handler);
     }
     /// <summary>
     /// Event delegates are not exposed to COM. Their integer arguments are plain numbers, so no
@@ -245,6 +254,9 @@ namespace syvaro {
         [DispIdAttribute(5)]
         [MethodImplAttribute(MethodImplOptions.InternalCall, MethodCodeType=MethodCodeType.Runtime)]
         public virtual extern void Reset();
+        
+        public virtual extern void add_OnDecoded(_ImpegplayerEvents_OnDecodedEventHandler Handler);
+        public virtual extern void remove_OnDecoded(_ImpegplayerEvents_OnDecodedEventHandler Handler);
     }
     /// <summary>
     /// TypeLibType 4160 is FDispatchable (4096) plus FDual (64). For a ComImport interface,
@@ -610,7 +622,7 @@ namespace syvaro {
         /// running it a second time.
         /// </summary>
         public void Dispose() {
-            this.Finalize();
+            typeof(object).GetMethod("Finalize", System.Reflection.BindingFlags.Instance | System.Reflection.BindingFlags.NonPublic).Invoke(this, null);
             System.GC.SuppressFinalize(this);
         }
     }
@@ -712,7 +724,7 @@ namespace syvaro {
         /// Cleanup runs once here, and the finalizer is then suppressed.
         /// </summary>
         public void Dispose() {
-            this.Finalize();
+            typeof(object).GetMethod("Finalize", System.Reflection.BindingFlags.Instance | System.Reflection.BindingFlags.NonPublic).Invoke(this, null);
             System.GC.SuppressFinalize(this);
         }
     }

@@ -208,5 +208,8 @@ namespace atsaudio {
         [DispId(21)]
         [MethodImpl(MethodImplOptions.InternalCall)]
         public virtual extern void CloseIn();
+        
+        public virtual extern void add_AudioData(_IAudioPlayerEvents_AudioDataEventHandler eventHandler);
+        public virtual extern void remove_AudioData(_IAudioPlayerEvents_AudioDataEventHandler eventHandler);
     }
 }
