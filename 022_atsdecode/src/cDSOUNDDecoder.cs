@@ -16,6 +16,13 @@ namespace atsdecode
         private _ImpegplayerEvents_OnDecodedEventHandler ondecodedeventhandler;
         private byte[] decodedsounddata;
 
+        public cDSOUNDDecoder()
+        {
+            coreplayer = new CmpegplayerClass();
+            ondecodedeventhandler = new _ImpegplayerEvents_OnDecodedEventHandler(ondecodedhandler);
+            coreplayer.OnDecoded += ondecodedeventhandler;
+        }
+
         public void Close()
         {
             coreplayer.OnDecoded -= ondecodedeventhandler;

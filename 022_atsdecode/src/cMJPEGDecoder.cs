@@ -14,6 +14,13 @@ namespace atsdecode
         private _IviewerEvents_OnDecodedEventHandler ondecodedeventhandler;
         private byte[] decodedbitmap;
 
+        public cMJPEGDecoder()
+        {
+            coreviewer = new CviewerClass();
+            ondecodedeventhandler = new _IviewerEvents_OnDecodedEventHandler(ondecodedhandler);
+            coreviewer.OnDecoded += ondecodedeventhandler;
+        }
+
         //For Close
         public void Close()
         {

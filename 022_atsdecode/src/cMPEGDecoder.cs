@@ -29,6 +29,15 @@ namespace atsdecode
         private _ImpegviewerEvents_OnDecodedEventHandler ondecodedeventhandler;
         private byte[] decodedbitmap;
 
+        //videotype: VideoTypeEnum.MPEG2 (2) or VideoTypeEnum.H264 (3)
+        public cMPEGDecoder(int videotype)
+        {
+            actualmediatypeid = (VideoTypeEnum)videotype;
+            coreviewer = new CmpegviewerClass();
+            ondecodedeventhandler = new _ImpegviewerEvents_OnDecodedEventHandler(ondecodedhandler);
+            coreviewer.OnDecoded += ondecodedeventhandler;
+        }
+
         //Closing process
         public void Close()
         {
