@@ -32,20 +32,17 @@ namespace atsjoystick2.Tests
 					Assert.Equal(4, description.numberbuttons);
 
 					// Full right and full up: steps 2 gives pan +2 and tilt +2 (up is positive).
-					stick.Move(GameController.RAWMAX, 0);
-					Assert.True(waitfor(() => moved));
+					Assert.True(waitfor(() => moved, () => stick.Move(GameController.RAWMAX, 0)));
 					Assert.Equal(2, pan);
 					Assert.Equal(2, tilt);
 
 					// A small push stays inside the dead zone and leaves the centre.
 					moved = false;
-					stick.Move(GameController.RAWMAX / 2 + 500, GameController.RAWMAX / 2);
-					Assert.True(waitfor(() => moved));
+					Assert.True(waitfor(() => moved, () => stick.Move(GameController.RAWMAX / 2 + 500, GameController.RAWMAX / 2)));
 					Assert.Equal(0, pan);
 					Assert.Equal(0, tilt);
 
-					stick.Press(2, true);
-					Assert.True(waitfor(() => pressed));
+					Assert.True(waitfor(() => pressed, () => stick.Press(2, true)));
 					Assert.Equal(3, button);
 				}
 				finally
@@ -56,11 +53,21 @@ namespace atsjoystick2.Tests
 			}
 		}
 
-		private static bool waitfor(Func<bool> condition)
+		/// <summary>
+		/// Pumps the form's messages until the condition holds (10 s at most). The action is
+		/// repeated every 500 ms, as the device may still be acquiring when it first runs.
+		/// </summary>
+		private static bool waitfor(Func<bool> condition, Action action = null)
 		{
 			Stopwatch watch = Stopwatch.StartNew();
+			long next = 0;
 			while (!condition() && watch.ElapsedMilliseconds < 10000)
 			{
+				if (action != null && watch.ElapsedMilliseconds >= next)
+				{
+					action();
+					next += 500;
+				}
 				Application.DoEvents();
 				Thread.Sleep(10);
 			}
