@@ -1,0 +1,178 @@
+Imports System.IO
+Imports solrenoron
+
+Partial Public Module ats
+
+    Public administratordataset As New cAdministratorDataSet
+
+    ''' <summary>The name of the server at a server context, "" when there is none.</summary>
+    Public Function GetServerName(ByVal servercontext As Short) As String
+        If servercontext < 0 OrElse servercontext > UBound(servers) OrElse servers(servercontext) Is Nothing Then Return ""
+        Return servers(servercontext).name
+    End Function
+
+    Private Function devicerow(ByVal servercontext As Short, ByVal deviceid As Short) As cServerDataSet.DEVICESRow
+        If servercontext < 0 OrElse servercontext > UBound(servers) OrElse servers(servercontext) Is Nothing Then Return Nothing
+        Dim rows = DirectCast(servers(servercontext).serverdataset.DEVICES.Select("id=" & solrenor.cConvert.ToString(deviceid)), cServerDataSet.DEVICESRow())
+        If rows.Length = 0 Then Return Nothing
+        Return rows(0)
+    End Function
+
+    ''' <summary>The name of a device, "" when it is unknown.</summary>
+    Public Function GetDeviceName(ByVal servercontext As Short, ByVal deviceid As Short) As String
+        Dim row = devicerow(servercontext, deviceid)
+        If row Is Nothing OrElse row.IsnameNull() Then Return ""
+        Return row.name
+    End Function
+
+    ''' <summary>A device as the lists show it: "id - name".</summary>
+    Public Function GetDeviceTextSimple(ByVal servercontext As Short, ByVal deviceid As Short) As String
+        Return solrenor.cConvert.ToString(deviceid) & " - " & GetDeviceName(servercontext, deviceid)
+    End Function
+
+    ''' <summary>The name of a user of the administrator server by id, "" when unknown.</summary>
+    Public Function GetUserName(ByVal userid As Integer) As String
+        Dim rows = DirectCast(administratordataset.USERS.Select("id=" & solrenor.cConvert.ToString(userid)), cAdministratorDataSet.USERSRow())
+        If rows.Length = 0 Then Return ""
+        Return rows(0).username
+    End Function
+
+    ''' <summary>
+    ''' What a device type offers, from the DEVICETYPES table of the server's data (or of the
+    ''' cluster server's); a type the table lacks offers nothing.
+    ''' </summary>
+    Public Function GetDeviceType(ByVal servercontext As Short, ByVal deviceid As Short, ByVal devicetypeid As Integer, ByVal cluster As Boolean) As cDeviceType
+        Dim result As New cDeviceType With {.id = devicetypeid}
+        Dim dataset = restrictiondataset(cluster, servercontext)
+        If dataset Is Nothing OrElse Not dataset.Tables.Contains("DEVICETYPES") Then Return result
+        Dim rows = dataset.Tables("DEVICETYPES").Select("id=" & solrenor.cConvert.ToString(devicetypeid))
+        If rows.Length = 0 Then Return result
+        Dim row = rows(0)
+        result.brandid = column(row, "brandid")
+        result.inputs = column(row, "inputs")
+        result.outputs = column(row, "outputs")
+        result.audiomode = column(row, "audiomode")
+        result.autotracking = column(row, "autotracking")
+        result.patrolling = column(row, "patrolling")
+        Return result
+    End Function
+
+    Private Function column(ByVal row As DataRow, ByVal name As String) As Integer
+        If Not row.Table.Columns.Contains(name) OrElse row.IsNull(name) Then Return 0
+        Return Convert.ToInt32(row(name))
+    End Function
+
+    ''' <summary>
+    ''' The context of the cluster server that stands in for a device of a failed server (from
+    ''' clusterinfo, keyed by the failed server's id), -1 when the device is served by its own server.
+    ''' </summary>
+    Public Function GetClusterContext(ByVal servercontext As Short, ByVal deviceid As Short) As Short
+        Dim info As cClusterInfo = Nothing
+        If Not clusterinfo.TryGetValue(CShort(servercontext + 1), info) OrElse info.clusterservers Is Nothing Then Return -1
+        For Each entry In info.clusterservers
+            If entry.Value IsNot Nothing AndAlso entry.Value.ContainsKey(deviceid) Then Return CShort(entry.Key - 1)
+        Next
+        Return -1
+    End Function
+
+    ''' <summary>The next free id of a table of the local database: the largest value of the column plus one.</summary>
+    Public Function GetNewValue(ByVal table As String, ByVal column As String) As Integer
+        Dim result = observerdata.RunResult("SELECT MAX(" & column & ") FROM " & table)
+        If result.Read Then Return solrenor.cConvert.ToInteger(result.Item(0)) + 1
+        Return 1
+    End Function
+
+    ''' <summary>Fills a combo box with the user's servers as "id - name".</summary>
+    Public Sub LoadServers(ByVal combo As ComboBox)
+        combo.Items.Clear()
+        For Each id In serverids
+            combo.Items.Add(solrenor.cConvert.ToString(id) & " - " & GetServerName(CShort(id - 1)))
+        Next
+    End Sub
+
+    ''' <summary>The id at the start of a list item "id - name"; 0 when there is none.</summary>
+    Public Function ParseID(ByVal item As Object) As Integer
+        If item Is Nothing Then Return 0
+        Dim text As String = item.ToString()
+        Dim separator As Integer = text.IndexOf(" - ", StringComparison.Ordinal)
+        If separator >= 0 Then text = text.Substring(0, separator)
+        Return solrenor.cConvert.ToInteger(text.Trim())
+    End Function
+
+    ''' <summary>Rounds a time span, or a time, to the nearest whole second.</summary>
+    Public Sub RoundSecond(ByRef span As TimeSpan)
+        span = TimeSpan.FromSeconds(Math.Round(span.TotalSeconds, MidpointRounding.AwayFromZero))
+    End Sub
+
+    Public Sub RoundSecond(ByRef time As Date)
+        Dim ticks As Long = (time.Ticks + TimeSpan.TicksPerSecond \ 2) \ TimeSpan.TicksPerSecond * TimeSpan.TicksPerSecond
+        time = New Date(ticks, time.Kind)
+    End Sub
+
+    ''' <summary>The free bytes of the disk that holds a path (a drive letter, a folder or a file).</summary>
+    Public Function atsGetFreeDiskSpace(ByVal disk As String) As Long
+        Try
+            Dim root As String = Path.GetPathRoot(Path.GetFullPath(disk))
+            Dim best As DriveInfo = Nothing
+            Dim full As String = Path.GetFullPath(disk)
+            ' The drive whose mount point is the longest prefix of the path holds it.
+            For Each drive In DriveInfo.GetDrives()
+                If full.StartsWith(drive.Name, StringComparison.OrdinalIgnoreCase) AndAlso (best Is Nothing OrElse drive.Name.Length > best.Name.Length) Then best = drive
+            Next
+            If best Is Nothing Then best = New DriveInfo(root)
+            Return best.AvailableFreeSpace
+        Catch ex As Exception
+            Return 0
+        End Try
+    End Function
+
+    Public Function IsHOME() As Boolean
+        Return admin.edition = "HOME"
+    End Function
+
+    Public Function IsPROFESSIONALLIGHT() As Boolean
+        Return admin.edition = "PROFESSIONALLIGHT"
+    End Function
+
+    ''' <summary>
+    ''' Fills an array with the controls of a container named prefix1, prefix2, ... (the first
+    ''' element gets prefix1), as many as the array holds or the container has.
+    ''' </summary>
+    Public Sub GetControlArray(Of T As Control)(ByVal container As Control, ByRef controls() As T, ByVal prefix As String)
+        Dim found As New List(Of T)
+        Dim index As Integer = 1
+        Do
+            Dim matches = container.Controls.Find(prefix & solrenor.cConvert.ToString(index), True)
+            If matches.Length = 0 OrElse Not TypeOf matches(0) Is T Then Exit Do
+            found.Add(DirectCast(matches(0), T))
+            index += 1
+        Loop
+        If controls IsNot Nothing AndAlso controls.Length > found.Count Then
+            For i As Integer = 0 To found.Count - 1
+                controls(i) = found(i)
+            Next
+        Else
+            controls = found.ToArray()
+        End If
+    End Sub
+
+    ''' <summary>A field of a certificate's distinguished name ("CN=a, O=b" with key CN gives a), "" when it lacks it.</summary>
+    Public Function ExtractCertKey(ByVal name As String, ByVal key As String) As String
+        For Each part In name.Split(","c)
+            Dim pair = part.Trim()
+            If pair.StartsWith(key & "=", StringComparison.OrdinalIgnoreCase) Then Return pair.Substring(key.Length + 1).Trim(""""c)
+        Next
+        Return ""
+    End Function
+
+    Public Function mIfS(ByVal condition As Boolean, ByVal truepart As String, ByVal falsepart As String) As String
+        If condition Then Return truepart
+        Return falsepart
+    End Function
+
+    Public Function mIfI(ByVal condition As Boolean, ByVal truepart As Integer, ByVal falsepart As Integer) As Integer
+        If condition Then Return truepart
+        Return falsepart
+    End Function
+
+End Module
