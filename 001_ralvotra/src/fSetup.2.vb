@@ -1,7 +1,7 @@
 Imports solrenoron
 Imports solrenor
 Imports ixleza
-Imports ixleza.galvefen
+Imports ixleza.ats
 
 Partial Public Class fSetup
     Inherits telmevia.fSkin

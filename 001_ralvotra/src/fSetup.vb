@@ -6,7 +6,7 @@ Imports solrenoron.galvefen
 Imports solrenoron.solrenoron
 Imports ixleza.mdlConstants
 Imports ixleza.ouftnum1
-Imports ixleza.galvefen
+Imports ixleza.ats
 Imports atscontrols.icExtensions
 
 Partial Public Class fSetup

@@ -11,7 +11,7 @@ Public Class fExternalOutput
     End Sub
 
     Private Sub fExternalOutput_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
-        ixleza.galvefen.LoadTexts(Me)
+        ixleza.ats.LoadTexts(Me)
         ''load
         loadexternaldevices()
     End Sub
@@ -19,7 +19,7 @@ Public Class fExternalOutput
     Private Sub loadexternaldevices()
         Dim exdevices() As solrenoron.cAdministratorDataSet.OBJECTELEMENTSRow
         'gather objects with OUTPUTS
-        exdevices = CType(ixleza.galvefen.administratordataset.OBJECTELEMENTS.Select("snmpclass='OUTPUT'", "objectid"), solrenoron.cAdministratorDataSet.OBJECTELEMENTSRow())
+        exdevices = CType(ixleza.ats.administratordataset.OBJECTELEMENTS.Select("snmpclass='OUTPUT'", "objectid"), solrenoron.cAdministratorDataSet.OBJECTELEMENTSRow())
 
         ' The row count is an upper bound on distinct ids; the array is shrunk after the loop.
         ReDim objectids(UBound(exdevices))
@@ -43,7 +43,7 @@ Public Class fExternalOutput
         SListBox1.BeginUpdate()
         Dim objs() As solrenoron.cAdministratorDataSet.OBJECTSRow
         For i As Integer = 0 To UBound(objectids)
-            objs = CType(ixleza.galvefen.administratordataset.OBJECTS.Select("id=" & solrenor.cConvert.ToString(objectids(i))), solrenoron.cAdministratorDataSet.OBJECTSRow())
+            objs = CType(ixleza.ats.administratordataset.OBJECTS.Select("id=" & solrenor.cConvert.ToString(objectids(i))), solrenoron.cAdministratorDataSet.OBJECTSRow())
             ' Items are added in objectids order, so a list index is also an objectids index. Each
             ' id needs a matching OBJECTS row.
             SListBox1.Items.Add(solrenor.cConvert.ToString(objs(0).id) & " - " & objs(0).name)
@@ -58,7 +58,7 @@ Public Class fExternalOutput
         Dim n As New List(Of Integer)
         If SListBox1.SelectedIndex = -1 Then Exit Sub
         objid = objectids(SListBox1.SelectedIndex)
-        exdevices = CType(ixleza.galvefen.administratordataset.OBJECTELEMENTS.Select("objectid=" & solrenor.cConvert.ToString(objid) & " AND snmpclass='OUTPUT'", "snmpnumber"), solrenoron.cAdministratorDataSet.OBJECTELEMENTSRow())
+        exdevices = CType(ixleza.ats.administratordataset.OBJECTELEMENTS.Select("objectid=" & solrenor.cConvert.ToString(objid) & " AND snmpclass='OUTPUT'", "snmpnumber"), solrenoron.cAdministratorDataSet.OBJECTELEMENTSRow())
         'load outputs objects by main number
         For i As Integer = 0 To UBound(exdevices)
             ' Names and numbers are added in pairs, so both arrays stay parallel in snmpnumber
@@ -79,7 +79,7 @@ Public Class fExternalOutput
         t(3) = solrenor.cConvert.ToString(objectids(SListBox1.SelectedIndex))
         t(4) = solrenor.cConvert.ToString(output)
         t(5) = solrenor.cConvert.ToString(pulsetime)
-        ixleza.galvefen.commander.SendCommand(t, 0, False, 0, False)
+        ixleza.ats.commander.SendCommand(t, 0, False, 0, False)
     End Sub
 
     Private Sub SButton2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SButton2.Click

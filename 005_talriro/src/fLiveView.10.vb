@@ -2,7 +2,7 @@ Imports PELBERA.GALVEFEN
 Imports PELBERA.Log
 Imports GALVEFENControls2.Alarms
 Imports PELBERA.Timing
-Imports IxleZa.galvefen
+Imports IxleZa.ats
 Imports solrenoron
 Imports solrenor
 Imports System.Threading

@@ -18,7 +18,7 @@ Imports pelverex.viewer
 Imports pelverex.group
 
 Imports solrenoron
-Imports ixleza.galvefen
+Imports ixleza.ats
 
 #End Region
 

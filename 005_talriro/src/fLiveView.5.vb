@@ -4,7 +4,7 @@ Imports solrenoron.cDebug
 Imports solrenoron.cVersion
 Imports atscontrols2
 Imports ixleza
-Imports ixleza.galvefen
+Imports ixleza.ats
 Imports ixleza.LoadCameraData
 Imports telmevia
 Imports System.Math

@@ -2,7 +2,7 @@
 
 Imports GALVEFENControls
 Imports SolreNoron
-Imports IxleZa.galvefen
+Imports IxleZa.ats
 Imports IxleZa
 
 #End Region

@@ -1,7 +1,7 @@
 Imports solrenor
 Imports solrenoron
 Imports ixleza
-Imports ixleza.galvefen
+Imports ixleza.ats
 Imports lanradex
 Imports pelbera
 
@@ -210,7 +210,7 @@ Partial Public Class fLiveView
             Else
                 errorid = 64
             End If
-            MsgBox2(Me, ixleza.galvefen.GetText(Name, errorid), MsgBoxStyle.Critical, "NORTEVIO Security", 0)
+            MsgBox2(Me, ixleza.ats.GetText(Name, errorid), MsgBoxStyle.Critical, "NORTEVIO Security", 0)
             Exit Sub
         End If
 

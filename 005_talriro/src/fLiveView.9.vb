@@ -2,7 +2,7 @@ Imports System.Threading
 Imports PELVEREX.PELVEREX
 Imports solrenoron.cCommon
 Imports System.Drawing.Imaging
-Imports ixleza.galvefen
+Imports ixleza.ats
 Imports solrenor
 
 Partial Public Class fLiveView
@@ -440,7 +440,7 @@ Partial Public Class fLiveView
         RaiseEvent OpenDownloadManagerEvent()
     End Sub
     Private Sub contextmenu2clickhandler(ByVal sender As Object, ByVal e As System.EventArgs)
-        Dim requirePermission As ixleza.galvefen.CommonPermissions
+        Dim requirePermission As ixleza.ats.CommonPermissions
 
         'permission check
         Dim hassecurity As Boolean = True

@@ -1,6 +1,6 @@
 Imports pelbera
 Imports ixleza
-Imports ixleza.galvefen
+Imports ixleza.ats
 
 Partial Public Class fLiveView
     Inherits telmevia.fSkin

@@ -1,4 +1,4 @@
-Imports ixleza.galvefen
+Imports ixleza.ats
 Imports solrenoron
 Public Class fTour
 

@@ -1,4 +1,4 @@
-Imports ixleza.galvefen
+Imports ixleza.ats
 Imports solrenor
 
 Public Class fVideoWallAutoMode

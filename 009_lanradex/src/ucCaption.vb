@@ -1,6 +1,6 @@
 Imports System.Drawing.Drawing2D
 
-Imports ixleza.galvefen
+Imports ixleza.ats
 
 Public Class ucCaption
 

@@ -1,5 +1,5 @@
 Imports ixleza
-Imports ixleza.galvefen
+Imports ixleza.ats
 Imports solrenoron.cServerDataSet
 Imports solrenor
 

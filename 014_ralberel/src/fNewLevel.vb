@@ -12,7 +12,7 @@ Public Class fNewLevel
     End Sub
 
     Private Sub fNewLevel_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
-        ixleza.galvefen.LoadTexts(Me)
+        ixleza.ats.LoadTexts(Me)
     End Sub
     Private Sub SButton1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SButton1.Click
 

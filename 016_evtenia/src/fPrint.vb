@@ -1,6 +1,6 @@
 Imports System.Drawing.Drawing2D
 Imports solrenor.cConvert
-Imports ixleza.galvefen
+Imports ixleza.ats
 
 
 ''' <summary>

@@ -75,6 +75,41 @@ Partial Public Module ats
         Return -1
     End Function
 
+    ''' <summary>Where an event comes from: the external object, the server and device, or the server of a time source.</summary>
+    Public Function GetText1(ByVal eventsourceid As Integer) As String
+        Dim serverid As Short, deviceid As Short, source As DeviceSource, timeid As Integer
+        If cCommon.IsEventSourceDevice(eventsourceid) Then
+            cCommon.ParseDeviceEventSource(eventsourceid, serverid, deviceid, source)
+            Return GetServerName(CShort(serverid - 1)) & " / " & GetDeviceTextSimple(CShort(serverid - 1), deviceid)
+        ElseIf cCommon.IsEventSourceTime(eventsourceid) Then
+            cCommon.ParseTimeEventSource(eventsourceid, serverid, timeid)
+            Return GetServerName(CShort(serverid - 1))
+        ElseIf cCommon.IsEventSourceExternal(eventsourceid) Then
+            Dim objects = DirectCast(administratordataset.OBJECTS.Select("id=" & solrenor.cConvert.ToString(eventsourceid \ 100)), cAdministratorDataSet.OBJECTSRow())
+            If objects.Length > 0 Then Return objects(0).name
+        End If
+        Return ""
+    End Function
+
+    ''' <summary>What an event source is: the element of an external object, the kind of a device source other than the camera itself, or the name of a time source.</summary>
+    Public Function GetText2(ByVal eventsourceid As Integer) As String
+        Dim serverid As Short, deviceid As Short, source As DeviceSource, timeid As Integer
+        If cCommon.IsEventSourceDevice(eventsourceid) Then
+            cCommon.ParseDeviceEventSource(eventsourceid, serverid, deviceid, source)
+            If source = DeviceSource.CAMERA Then Return ""
+            Return source.ToString()
+        ElseIf cCommon.IsEventSourceTime(eventsourceid) Then
+            cCommon.ParseTimeEventSource(eventsourceid, serverid, timeid)
+            If serverid < 1 OrElse serverid > servers.Length OrElse servers(serverid - 1) Is Nothing Then Return ""
+            Dim times = DirectCast(servers(serverid - 1).serverdataset.TIMESOURCE.Select("id=" & solrenor.cConvert.ToString(timeid)), cServerDataSet.TIMESOURCERow())
+            If times.Length > 0 Then Return times(0).name
+        ElseIf cCommon.IsEventSourceExternal(eventsourceid) Then
+            Dim elements = DirectCast(administratordataset.OBJECTELEMENTS.Select("objectid=" & solrenor.cConvert.ToString(eventsourceid \ 100) & " AND elementid=" & solrenor.cConvert.ToString(eventsourceid Mod 100)), cAdministratorDataSet.OBJECTELEMENTSRow())
+            If elements.Length > 0 Then Return elements(0).name
+        End If
+        Return ""
+    End Function
+
     ''' <summary>The next free id of a table of the local database: the largest value of the column plus one.</summary>
     Public Function GetNewValue(ByVal table As String, ByVal column As String) As Integer
         Dim result = observerdata.RunResult("SELECT MAX(" & column & ") FROM " & table)

@@ -126,6 +126,7 @@ Public Module ats
 #Region "Shared objects"
 
     Public timer As dalbemex.cTimer
+    Public netmanager As pelbera.cNetManager
     Public observerdata As pelverex.cASQLData
     Public observerset As pelverex.cASQLResultSet
     Public joybuttonconfiguration(19) As cJoyButton
