@@ -334,7 +334,7 @@ Partial Class fSetup
         Me.icPanel1.Controls.Add(Me.Panel1)
         Me.icPanel1.Location = New System.Drawing.Point(8, 72)
         Me.icPanel1.Name = "icPanel1"
-        Me.icPanel1.PanelEffect = lanradex.icPanel.enumPanelEffect.VistaIntense
+        Me.icPanel1.PanelEffect = lanradex.icPanel.enumPanelEffect.RAISEDUP
         Me.icPanel1.Size = New System.Drawing.Size(792, 472)
         Me.icPanel1.TabIndex = 1
         '
@@ -794,7 +794,7 @@ Partial Class fSetup
         Me.UcMsgTextBox8.Location = New System.Drawing.Point(4, 356)
         Me.UcMsgTextBox8.Name = "UcMsgTextBox8"
         Me.UcMsgTextBox8.Size = New System.Drawing.Size(516, 84)
-        Me.UcMsgTextBox8.Style = lanradex.ucMsgTextBox.enumStyle.Status
+        Me.UcMsgTextBox8.Style = lanradex.ucMsgTextBox.StyleEnum.INFORMATION
         Me.UcMsgTextBox8.TabIndex = 100
         '
         'SButton13
@@ -965,7 +965,7 @@ Partial Class fSetup
         Me.UcMsgTextBox5.Location = New System.Drawing.Point(4, 356)
         Me.UcMsgTextBox5.Name = "UcMsgTextBox5"
         Me.UcMsgTextBox5.Size = New System.Drawing.Size(504, 72)
-        Me.UcMsgTextBox5.Style = lanradex.ucMsgTextBox.enumStyle.Status
+        Me.UcMsgTextBox5.Style = lanradex.ucMsgTextBox.StyleEnum.INFORMATION
         Me.UcMsgTextBox5.TabIndex = 100
         '
         'SButton3
@@ -1757,7 +1757,7 @@ Partial Class fSetup
         Me.UcMsgTextBox1.Location = New System.Drawing.Point(4, 84)
         Me.UcMsgTextBox1.Name = "UcMsgTextBox1"
         Me.UcMsgTextBox1.Size = New System.Drawing.Size(496, 24)
-        Me.UcMsgTextBox1.Style = lanradex.ucMsgTextBox.enumStyle.Status
+        Me.UcMsgTextBox1.Style = lanradex.ucMsgTextBox.StyleEnum.INFORMATION
         Me.UcMsgTextBox1.TabIndex = 100
         '
         'Panel13
@@ -1806,7 +1806,7 @@ Partial Class fSetup
         Me.UcMsgTextBox7.Location = New System.Drawing.Point(8, 376)
         Me.UcMsgTextBox7.Name = "UcMsgTextBox7"
         Me.UcMsgTextBox7.Size = New System.Drawing.Size(500, 24)
-        Me.UcMsgTextBox7.Style = lanradex.ucMsgTextBox.enumStyle.Status
+        Me.UcMsgTextBox7.Style = lanradex.ucMsgTextBox.StyleEnum.INFORMATION
         Me.UcMsgTextBox7.TabIndex = 10
         '
         'CheckBox7
@@ -1857,7 +1857,7 @@ Partial Class fSetup
         Me.UcMsgTextBox6.Location = New System.Drawing.Point(8, 404)
         Me.UcMsgTextBox6.Name = "UcMsgTextBox6"
         Me.UcMsgTextBox6.Size = New System.Drawing.Size(512, 36)
-        Me.UcMsgTextBox6.Style = lanradex.ucMsgTextBox.enumStyle.Status
+        Me.UcMsgTextBox6.Style = lanradex.ucMsgTextBox.StyleEnum.INFORMATION
         Me.UcMsgTextBox6.TabIndex = 11
         '
         'Panel1
@@ -2373,7 +2373,7 @@ Partial Class fSetup
         Me.IcPanel2.Controls.Add(Me.UcMsgTextBox3)
         Me.IcPanel2.Location = New System.Drawing.Point(8, 72)
         Me.IcPanel2.Name = "IcPanel2"
-        Me.IcPanel2.PanelEffect = lanradex.icPanel.enumPanelEffect.VistaIntense
+        Me.IcPanel2.PanelEffect = lanradex.icPanel.enumPanelEffect.RAISEDUP
         Me.IcPanel2.Size = New System.Drawing.Size(792, 472)
         Me.IcPanel2.TabIndex = 183
         Me.IcPanel2.Visible = False
@@ -2541,7 +2541,7 @@ Partial Class fSetup
         Me.UcMsgTextBox4.Location = New System.Drawing.Point(560, 188)
         Me.UcMsgTextBox4.Name = "UcMsgTextBox4"
         Me.UcMsgTextBox4.Size = New System.Drawing.Size(224, 72)
-        Me.UcMsgTextBox4.Style = lanradex.ucMsgTextBox.enumStyle.Status
+        Me.UcMsgTextBox4.Style = lanradex.ucMsgTextBox.StyleEnum.INFORMATION
         Me.UcMsgTextBox4.TabIndex = 17
         '
         'RadioButton11
@@ -2612,7 +2612,7 @@ Partial Class fSetup
         Me.UcMsgTextBox2.Location = New System.Drawing.Point(12, 444)
         Me.UcMsgTextBox2.Name = "UcMsgTextBox2"
         Me.UcMsgTextBox2.Size = New System.Drawing.Size(776, 24)
-        Me.UcMsgTextBox2.Style = lanradex.ucMsgTextBox.enumStyle.Status
+        Me.UcMsgTextBox2.Style = lanradex.ucMsgTextBox.StyleEnum.INFORMATION
         Me.UcMsgTextBox2.TabIndex = 6
         '
         'SButton9
@@ -2693,7 +2693,7 @@ Partial Class fSetup
         Me.UcMsgTextBox3.Location = New System.Drawing.Point(560, 52)
         Me.UcMsgTextBox3.Name = "UcMsgTextBox3"
         Me.UcMsgTextBox3.Size = New System.Drawing.Size(231, 72)
-        Me.UcMsgTextBox3.Style = lanradex.ucMsgTextBox.enumStyle.Status
+        Me.UcMsgTextBox3.Style = lanradex.ucMsgTextBox.StyleEnum.INFORMATION
         Me.UcMsgTextBox3.TabIndex = 13
         '
         'IcImageBox1

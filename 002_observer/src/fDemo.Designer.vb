@@ -72,7 +72,7 @@ Partial Class fDemo
     Me.UcMsgTextBox1.Location = New System.Drawing.Point(8, 8)
     Me.UcMsgTextBox1.Name = "UcMsgTextBox1"
     Me.UcMsgTextBox1.Size = New System.Drawing.Size(324, 76)
-    Me.UcMsgTextBox1.Style = lanradex.ucMsgTextBox.styles.NONE
+    Me.UcMsgTextBox1.Style = lanradex.ucMsgTextBox.StyleEnum.NONE
     Me.UcMsgTextBox1.TabIndex = 0
     '
     'Label1

@@ -57,7 +57,7 @@ Partial Class fDownload
     Me.UcMsgTextBox1.Location = New System.Drawing.Point(36, 8)
     Me.UcMsgTextBox1.Name = "UcMsgTextBox1"
     Me.UcMsgTextBox1.Size = New System.Drawing.Size(296, 56)
-    Me.UcMsgTextBox1.Style = lanradex.ucMsgTextBox.styles.NONE
+    Me.UcMsgTextBox1.Style = lanradex.ucMsgTextBox.StyleEnum.NONE
     Me.UcMsgTextBox1.TabIndex = 5
     '
     'IcImageBox1

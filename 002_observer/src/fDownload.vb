@@ -77,7 +77,7 @@ Public Class fDownload
     If result = 0 Then
       Me.DialogResult = Windows.Forms.DialogResult.OK
     Else
-      Me.UcMsgTextBox1.Style = lanradex.ucMsgTextBox.styles.Failure
+      Me.UcMsgTextBox1.Style = lanradex.ucMsgTextBox.StyleEnum.Error_
       Me.UcMsgTextBox1.Text = GetText(Me.Name, 4)
     End If
   End Sub

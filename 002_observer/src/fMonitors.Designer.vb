@@ -147,7 +147,7 @@ Partial Class fMonitors
         Me.UcMsgTextBox1.Location = New System.Drawing.Point(16, 116)
         Me.UcMsgTextBox1.Name = "UcMsgTextBox1"
         Me.UcMsgTextBox1.Size = New System.Drawing.Size(512, 36)
-        Me.UcMsgTextBox1.Style = lanradex.ucMsgTextBox.eStyle.NORMAL
+        Me.UcMsgTextBox1.Style = lanradex.ucMsgTextBox.StyleEnum.NONE
         Me.UcMsgTextBox1.TabIndex = 9
         '
         'RadioButton3

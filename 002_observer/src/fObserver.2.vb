@@ -110,7 +110,7 @@ Partial Public Class fObserver
         Me.UcMsgTextBox1.Location = New System.Drawing.Point(0, 144)
         Me.UcMsgTextBox1.Name = "UcMsgTextBox1"
         Me.UcMsgTextBox1.Size = New System.Drawing.Size(206, 40)
-        Me.UcMsgTextBox1.Style = lanradex.ucMsgTextBox.Styles.none
+        Me.UcMsgTextBox1.Style = lanradex.ucMsgTextBox.StyleEnum.NONE
         Me.UcMsgTextBox1.TabIndex = 0
         Me.UcMsgTextBox1.Visible = False
         '

@@ -429,8 +429,8 @@ Partial Public Class fObserver
 
     End Sub
     Private Sub handlemprivatelive()
-        Dim untypedmenu As ATSCONTROLS.ucMenu.cMenuItem
-        Dim currentmenuitem As ATSCONTROLS.ucMenu.cMenuItem
+        Dim untypedmenu As lanradex.ucMenu.cMenuItem
+        Dim currentmenuitem As lanradex.ucMenu.cMenuItem
         Dim fromitem As Integer
 
         If liveformopen1 = True Then Exit Sub

@@ -286,7 +286,7 @@ Partial Public Class fLiveView
         Me.IcPanel2.Controls.Add(Me.UcPanelButton22)
         Me.IcPanel2.Location = New System.Drawing.Point(8, 28)
         Me.IcPanel2.Name = "IcPanel2"
-        Me.IcPanel2.PanelEffect = lanradex.icPanel.enumPanelEffect.Effect1
+        Me.IcPanel2.PanelEffect = lanradex.icPanel.enumPanelEffect.RAISEDUP
         Me.IcPanel2.Size = New System.Drawing.Size(1008, 120)
         Me.IcPanel2.TabIndex = 64
         Me.IcPanel2.Visible = False
@@ -402,7 +402,7 @@ Partial Public Class fLiveView
         Me.IcPanel3.Controls.Add(Me.UcReplayController1)
         Me.IcPanel3.Location = New System.Drawing.Point(8, 28)
         Me.IcPanel3.Name = "IcPanel3"
-        Me.IcPanel3.PanelEffect = lanradex.icPanel.enumPanelEffect.Effect1
+        Me.IcPanel3.PanelEffect = lanradex.icPanel.enumPanelEffect.RAISEDUP
         Me.IcPanel3.Size = New System.Drawing.Size(1008, 120)
         Me.IcPanel3.TabIndex = 0
         Me.IcPanel3.Visible = False
@@ -551,7 +551,7 @@ Partial Public Class fLiveView
         Me.IcPanel1.Controls.Add(Me.ucDeviceViewer1)
         Me.IcPanel1.Location = New System.Drawing.Point(8, 28)
         Me.IcPanel1.Name = "IcPanel1"
-        Me.IcPanel1.PanelEffect = lanradex.icPanel.enumPanelEffect.Effect1
+        Me.IcPanel1.PanelEffect = lanradex.icPanel.enumPanelEffect.RAISEDUP
         Me.IcPanel1.Size = New System.Drawing.Size(1008, 120)
         Me.IcPanel1.TabIndex = 60
         Me.IcPanel1.Visible = False
@@ -856,10 +856,10 @@ Partial Public Class fLiveView
         Me.ucDeviceViewer1.EnableAutoFill = True
         Me.ucDeviceViewer1.Location = New System.Drawing.Point(8, 8)
         Me.ucDeviceViewer1.Name = "ucDeviceViewer1"
-        Me.ucDeviceViewer1.SelectionMode = lanradex.enumerations.SelectionModeEnum.SingleMode
+        Me.ucDeviceViewer1.SelectionMode = lanradex.enumerations.SelectionModeEnum.Single
         Me.ucDeviceViewer1.Size = New System.Drawing.Size(801, 106)
         Me.ucDeviceViewer1.TabIndex = 0
-        Me.ucDeviceViewer1.ViewMode = lanradex.ucDeviceViewer.DisplayModeEnum.Folder
+        Me.ucDeviceViewer1.ViewMode = lanradex.ucDeviceViewer.DisplayModeEnum.LARGE
         '
         'SSlider1
         '

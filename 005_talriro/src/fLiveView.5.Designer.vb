@@ -650,7 +650,7 @@ Partial Public Class fLiveView
         Me.ucMsgTextBox1.Location = New System.Drawing.Point(316, 156)
         Me.ucMsgTextBox1.Name = "ucMsgTextBox1"
         Me.ucMsgTextBox1.Size = New System.Drawing.Size(200, 24)
-        Me.ucMsgTextBox1.Style = lanradex.ucMsgTextBox.Appearance.Critical
+        Me.ucMsgTextBox1.Style = lanradex.ucMsgTextBox.StyleEnum.Error_
         Me.ucMsgTextBox1.TabIndex = 101
         Me.ucMsgTextBox1.TabStop = False
         '

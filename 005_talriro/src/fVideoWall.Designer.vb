@@ -152,7 +152,7 @@ Partial Class fVideoWall
         Me.UcDeviceViewer1.SelectionMode = 0
         Me.UcDeviceViewer1.Size = New System.Drawing.Size(401, 190)
         Me.UcDeviceViewer1.TabIndex = 3
-        Me.UcDeviceViewer1.ViewMode = lanradex.ucDeviceViewer.DisplayModeEnum.List
+        Me.UcDeviceViewer1.ViewMode = lanradex.ucDeviceViewer.DisplayModeEnum.COMPACT
         '
         'SListBox1
         '

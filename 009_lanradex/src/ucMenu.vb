@@ -7,6 +7,15 @@ Public Class ucMenu
     Public Event MenuItemClick(ByVal itemname As String)
 
     ''' <summary>
+    ''' Image indexes (into Images) of the generated items: a group, a view, a popup root.
+    ''' </summary>
+    Public Enum ItemTypeEnum As Short
+        ITEM = 4
+        SUBITEM = 21
+        POPUP = 24
+    End Enum
+
+    ''' <summary>
     ''' One menu node. The submenu collection is 1-based and keyed by item name. The level is 0, 1
     ''' or 2.
     ''' </summary>

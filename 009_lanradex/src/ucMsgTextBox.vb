@@ -4,6 +4,17 @@ Public Class ucMsgTextBox
     Private styleproperty As Integer
 
     ''' <summary>
+    ''' The values of Style. WAIT (a message while an answer is awaited) shows the information icon.
+    ''' </summary>
+    Public Enum StyleEnum
+        NONE = 0
+        INFORMATION = 1
+        WARNING = 2
+        Error_ = 3
+        WAIT = 1
+    End Enum
+
+    ''' <summary>
     ''' 0 shows no icon, 1 info, 2 warning, 3 error. Any other value is stored but keeps the
     ''' previous image.
     ''' </summary>

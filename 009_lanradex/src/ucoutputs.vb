@@ -32,6 +32,13 @@ Public Class ucOutputs
 
     Const OUTPUTPAGE As Integer = 4
 
+    ' Eight outputs, four label slots shown; one pixel between the labels and the arrows, and
+    ' IMAGESEPARATION counts one such pixel per label, so the labels fill the gap exactly.
+    Const OUTPUTS As Integer = 8
+    Const LABELCOUNT As Integer = 4
+    Const LABELSEPARATION As Integer = 1
+    Const IMAGESEPARATION As Integer = LABELCOUNT * LABELSEPARATION
+
     Const DEFAULTPULSETIME As Integer = 5
 
     Private labels(3) As Label

@@ -334,7 +334,7 @@ Partial Class fShotExport
         Me.UcMsgTextBox2.Location = New System.Drawing.Point(12, 148)
         Me.UcMsgTextBox2.Name = "UcMsgTextBox2"
         Me.UcMsgTextBox2.Size = New System.Drawing.Size(388, 48)
-        Me.UcMsgTextBox2.Style = lanradex.ucMsgTextBox.StyleEnum.Message
+        Me.UcMsgTextBox2.Style = lanradex.ucMsgTextBox.StyleEnum.INFORMATION
         Me.UcMsgTextBox2.TabIndex = 9
         '
         'SFrameLabel5

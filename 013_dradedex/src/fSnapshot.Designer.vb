@@ -115,7 +115,7 @@ Partial Class fSnapshot
         Me.IcPanel1.Controls.Add(Me.FlowLayoutPanel1)
         Me.IcPanel1.Location = New System.Drawing.Point(8, 72)
         Me.IcPanel1.Name = "IcPanel1"
-        Me.IcPanel1.PanelEffect = lanradex.icPanel.enumPanelEffect.Gradient
+        Me.IcPanel1.PanelEffect = lanradex.icPanel.enumPanelEffect.RAISEDUP
         Me.IcPanel1.Size = New System.Drawing.Size(1010, 632)
         Me.IcPanel1.TabIndex = 2
         Me.IcPanel1.Visible = False
