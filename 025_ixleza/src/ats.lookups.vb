@@ -21,7 +21,7 @@ Partial Public Module ats
     ''' <summary>The name of a device, "" when it is unknown.</summary>
     Public Function GetDeviceName(ByVal servercontext As Short, ByVal deviceid As Short) As String
         Dim row = devicerow(servercontext, deviceid)
-        If row Is Nothing OrElse row.IsnameNull() Then Return ""
+        If row Is Nothing OrElse row.IsNull("name") Then Return ""
         Return row.name
     End Function
 
@@ -33,7 +33,7 @@ Partial Public Module ats
     ''' <summary>The name of a user of the administrator server by id, "" when unknown.</summary>
     Public Function GetUserName(ByVal userid As Integer) As String
         Dim rows = DirectCast(administratordataset.USERS.Select("id=" & solrenor.cConvert.ToString(userid)), cAdministratorDataSet.USERSRow())
-        If rows.Length = 0 Then Return ""
+        If rows.Length = 0 OrElse rows(0).IsNull("username") Then Return ""
         Return rows(0).username
     End Function
 
@@ -86,7 +86,7 @@ Partial Public Module ats
             Return GetServerName(CShort(serverid - 1))
         ElseIf cCommon.IsEventSourceExternal(eventsourceid) Then
             Dim objects = DirectCast(administratordataset.OBJECTS.Select("id=" & solrenor.cConvert.ToString(eventsourceid \ 100)), cAdministratorDataSet.OBJECTSRow())
-            If objects.Length > 0 Then Return objects(0).name
+            If objects.Length > 0 AndAlso Not objects(0).IsNull("name") Then Return objects(0).name
         End If
         Return ""
     End Function
@@ -102,10 +102,10 @@ Partial Public Module ats
             cCommon.ParseTimeEventSource(eventsourceid, serverid, timeid)
             If serverid < 1 OrElse serverid > servers.Length OrElse servers(serverid - 1) Is Nothing Then Return ""
             Dim times = DirectCast(servers(serverid - 1).serverdataset.TIMESOURCE.Select("id=" & solrenor.cConvert.ToString(timeid)), cServerDataSet.TIMESOURCERow())
-            If times.Length > 0 Then Return times(0).name
+            If times.Length > 0 AndAlso Not times(0).IsNull("name") Then Return times(0).name
         ElseIf cCommon.IsEventSourceExternal(eventsourceid) Then
             Dim elements = DirectCast(administratordataset.OBJECTELEMENTS.Select("objectid=" & solrenor.cConvert.ToString(eventsourceid \ 100) & " AND elementid=" & solrenor.cConvert.ToString(eventsourceid Mod 100)), cAdministratorDataSet.OBJECTELEMENTSRow())
-            If elements.Length > 0 Then Return elements(0).name
+            If elements.Length > 0 AndAlso Not elements(0).IsNull("name") Then Return elements(0).name
         End If
         Return ""
     End Function
