@@ -114,7 +114,7 @@ Partial Public Module ats
     Private Function allows(ByVal row As cServerDataSet.RESTRICTIONSRow, ByVal permissions() As CameraPermissions) As Boolean
         If permissions Is Nothing Then Return True
         For Each permission In permissions
-            If Not hasright(row.rights, permission) Then Return False
+            If row.IsNull("rights") OrElse Not hasright(row.rights, permission) Then Return False
         Next
         Return True
     End Function
@@ -159,7 +159,7 @@ Partial Public Module ats
         Dim restricted As Boolean
         Dim row = restrictionrow(cluster, servercontext, deviceid, restricted)
         If Not restricted Then Return True
-        If row Is Nothing Then Return False
+        If row Is Nothing OrElse row.IsNull("rights") Then Return False
         Return hasright(row.rights, permission)
     End Function
 
@@ -167,7 +167,7 @@ Partial Public Module ats
     Public Function GetCameraPTZPriority(ByVal cluster As Boolean, ByVal servercontext As Short, ByVal deviceid As Short) As Integer
         Dim restricted As Boolean
         Dim row = restrictionrow(cluster, servercontext, deviceid, restricted)
-        If row IsNot Nothing Then Return row.ptzpriority
+        If row IsNot Nothing AndAlso Not row.IsNull("ptzpriority") Then Return row.ptzpriority
         Return admin.ptzpriority2
     End Function
 
@@ -175,7 +175,7 @@ Partial Public Module ats
     Public Function GetCameraRecordLimit(ByVal servercontext As Short, ByVal deviceid As Short, Optional ByVal cluster As Boolean = False) As Integer
         Dim restricted As Boolean
         Dim row = restrictionrow(cluster, servercontext, deviceid, restricted)
-        If row IsNot Nothing Then Return row.recordlimit
+        If row IsNot Nothing AndAlso Not row.IsNull("recordlimit") Then Return row.recordlimit
         Return admin.recordlimit2
     End Function
 
