@@ -1,6 +1,6 @@
 Imports PELBERA.GALVEFEN
 Imports PELBERA.Log
-Imports GALVEFENControls2.Alarms
+Imports atscontrols2.Alarms
 Imports PELBERA.Timing
 Imports IxleZa.ats
 Imports solrenoron

@@ -208,7 +208,7 @@ Partial Class fNewLiveView
         Me.UcPanelButton6.CheckBoxStyle = False
         Me.UcPanelButton6.CheckBoxStyleEx = False
         Me.UcPanelButton6.Checked = False
-        Me.UcPanelButton6.CheckedEx = atscontrols2.ucPanelButton.eChecked.NotChecked
+        Me.UcPanelButton6.CheckedEx = atscontrols2.ucPanelButton.CheckedExEnum.NotChecked
         Me.UcPanelButton6.DisabledImage = Nothing
         Me.UcPanelButton6.Image = My.Resources.Resources.informationgrey
         Me.UcPanelButton6.ImageEx = Nothing
