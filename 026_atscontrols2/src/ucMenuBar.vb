@@ -105,8 +105,14 @@ Public Class ucMenuBar
             End Using
             DrawText(g, texts(i), Font, r, i = selected, Enabled, StringAlignment.Center)
         Next
+        ' The base line, open under the selected tab.
         Using dark As New Pen(darkedge)
-            g.DrawLine(dark, 0, Height - 1, Width, Height - 1)
+            If selected = -1 OrElse selected >= cells.Count Then
+                g.DrawLine(dark, 0, Height - 1, Width, Height - 1)
+            Else
+                g.DrawLine(dark, 0, Height - 1, cells(selected).Left, Height - 1)
+                g.DrawLine(dark, cells(selected).Right - 1, Height - 1, Width, Height - 1)
+            End If
         End Using
     End Sub
 
