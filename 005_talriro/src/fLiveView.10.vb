@@ -1,8 +1,8 @@
 Imports PELBERA.GALVEFEN
 Imports PELBERA.Log
-Imports GALVEFENControls2.Alarms
+Imports atscontrols2.Alarms
 Imports PELBERA.Timing
-Imports IxleZa.galvefen
+Imports IxleZa.ats
 Imports solrenoron
 Imports solrenor
 Imports System.Threading
