@@ -31,6 +31,13 @@ Public Class SkinTests
         End Sub
     End Class
 
+    Private Shared Function Open(ByVal style As fSkin.FormStyle) As SkinForm
+        Dim f As New SkinForm(style)
+        f.Show()
+        Pump(Function() f.Visible)
+        Return f
+    End Function
+
     Private Shared Sub Pump(ByVal until As Func(Of Boolean))
         Dim watch = Stopwatch.StartNew()
         Do
@@ -52,9 +59,7 @@ Public Class SkinTests
 
     <Fact>
     Public Sub FixedFormOpensWithItsClientSizeAndPaintsItsCaption()
-        Using f As New SkinForm(fSkin.FormStyle.FIXED)
-            f.Show()
-            Pump(Function() f.Visible)
+        Using f = Open(fSkin.FormStyle.FIXED)
             ' The frame is added around the designed client area: 3 on the sides, 22 + 3 on top and bottom.
             Assert.Equal(New Size(306, 225), f.Size)
             Assert.Equal(New Size(300, 200), f.ClientSize)
@@ -75,9 +80,7 @@ Public Class SkinTests
 
     <Fact>
     Public Sub CaptionButtonsMaximizeRestoreAndMinimize()
-        Using f As New SkinForm(fSkin.FormStyle.SIZEABLE)
-            f.Show()
-            Pump(Function() f.Visible)
+        Using f = Open(fSkin.FormStyle.SIZEABLE)
             Dim normal = f.Size
             Dim screen = Windows.Forms.Screen.FromControl(f).WorkingArea.Size
             Assert.Equal(HTRIGHT, HitTest(f, 305, 100))
@@ -99,11 +102,9 @@ Public Class SkinTests
 
     <Fact>
     Public Sub CopyDataRaisesCopyDataWithTheUtf8Text()
-        Using f As New SkinForm(fSkin.FormStyle.FIXED)
+        Using f = Open(fSkin.FormStyle.FIXED)
             Dim received As New List(Of String)
             AddHandler f.CopyData, Sub(path) received.Add(path)
-            f.Show()
-            Pump(Function() f.Visible)
             Dim text = "C:\Bilder\Straße ✓.jpg"
             Dim bytes = Encoding.UTF8.GetBytes(text)
             Dim data = Marshal.AllocHGlobal(bytes.Length)
