@@ -34,14 +34,14 @@ Partial Public Module ats
         End Using
     End Function
 
-    Private Sub showover(ByVal owner As IWin32Window, ByVal dialog As Form)
+    Private Sub showover(ByVal owner As IWin32Window, ByVal dialog As telmevia.fSkin)
         Dim parent = TryCast(owner, Form)
         If parent IsNot Nothing AndAlso parent.IsHandleCreated AndAlso parent.Visible Then
             CenterParentAdjusted(parent, dialog)
             dialog.ShowDialog(parent)
         Else
             dialog.StartPosition = FormStartPosition.CenterScreen
-            dialog.ShowDialog()
+            dialog.ShowDialog(Nothing)
         End If
     End Sub
 

@@ -1,16 +1,17 @@
 ''' <summary>Asks for the name (TextBox2) and the description (TextBox1) of a bookmark.</summary>
 Public Class fBookmark
-    Inherits Form
+    Inherits telmevia.fSkin
 
     Friend WithEvents Label1 As Label
     Friend WithEvents Label2 As Label
     Friend WithEvents TextBox1 As TextBox
     Friend WithEvents TextBox2 As TextBox
-    Friend WithEvents Button1 As Button
-    Friend WithEvents Button2 As Button
+    Friend WithEvents Button1 As telmevia.sButton
+    Friend WithEvents Button2 As telmevia.sButton
 
     Public Sub New()
         InitializeComponent()
+        afterinitialize()
     End Sub
 
     Protected Overrides Sub OnLoad(e As EventArgs)
@@ -28,14 +29,14 @@ Public Class fBookmark
         TextBox2 = New TextBox With {.Name = "TextBox2", .Location = New Point(12, 30), .Size = New Size(360, 22), .MaxLength = 50}
         Label1 = New Label With {.Name = "Label1", .Location = New Point(12, 60), .AutoSize = True, .AccessibleDescription = "text|3", .Text = "Description"}
         TextBox1 = New TextBox With {.Name = "TextBox1", .Location = New Point(12, 78), .Size = New Size(360, 80), .Multiline = True, .MaxLength = 255}
-        Button1 = New Button With {.Name = "Button1", .Location = New Point(206, 170), .Size = New Size(80, 26), .DialogResult = DialogResult.OK, .Enabled = False, .AccessibleDescription = "text|4", .Text = "OK"}
-        Button2 = New Button With {.Name = "Button2", .Location = New Point(292, 170), .Size = New Size(80, 26), .DialogResult = DialogResult.Cancel, .AccessibleDescription = "text|5", .Text = "Cancel"}
+        Button1 = New telmevia.sButton With {.Name = "Button1", .Location = New Point(206, 170), .Size = New Size(80, 26), .DialogResult = DialogResult.OK, .Enabled = False, .AccessibleDescription = "text|4", .Text = "OK"}
+        Button2 = New telmevia.sButton With {.Name = "Button2", .Location = New Point(292, 170), .Size = New Size(80, 26), .DialogResult = DialogResult.Cancel, .AccessibleDescription = "text|5", .Text = "Cancel"}
         SuspendLayout()
         Name = "fBookmark"
         AccessibleDescription = "text|1"
         Text = "Bookmark"
         ClientSize = New Size(384, 208)
-        FormBorderStyle = FormBorderStyle.FixedDialog
+        FormBorderStyle2 = telmevia.fSkin.FormStyle.FIXED
         MaximizeBox = False
         MinimizeBox = False
         ShowInTaskbar = False

@@ -1,13 +1,13 @@
 ''' <summary>The dialog of InputBox: a prompt, a label, one line of text, OK and Cancel.</summary>
 Public Class fInput
-    Inherits Form
+    Inherits telmevia.fSkin
 
     Friend WithEvents IcImageBox1 As icImageBox
     Friend WithEvents Label1 As Label
     Friend WithEvents Label2 As Label
     Friend WithEvents TextBox1 As TextBox
-    Friend WithEvents Button1 As Button
-    Friend WithEvents Button2 As Button
+    Friend WithEvents Button1 As telmevia.sButton
+    Friend WithEvents Button2 As telmevia.sButton
     Private ReadOnly allowempty As Boolean
 
     ''' <summary>The text entered.</summary>
@@ -30,6 +30,7 @@ Public Class fInput
         Button1.Text = buttontext(MsgBoxResult.Ok)
         Button2.Text = buttontext(MsgBoxResult.Cancel)
         updateok()
+        afterinitialize()
     End Sub
 
     ' Texts 1 and 2 of class fMsg (OK, Cancel) in the language in use, else English.
@@ -52,11 +53,11 @@ Public Class fInput
         Label1 = New Label With {.Location = New Point(72, 12), .Size = New Size(300, 34)}
         Label2 = New Label With {.Location = New Point(72, 50), .AutoSize = True}
         TextBox1 = New TextBox With {.Location = New Point(72, 70), .Size = New Size(300, 22)}
-        Button1 = New Button With {.Location = New Point(206, 104), .Size = New Size(80, 26), .DialogResult = DialogResult.OK}
-        Button2 = New Button With {.Location = New Point(292, 104), .Size = New Size(80, 26), .DialogResult = DialogResult.Cancel}
+        Button1 = New telmevia.sButton With {.Location = New Point(206, 104), .Size = New Size(80, 26), .DialogResult = DialogResult.OK}
+        Button2 = New telmevia.sButton With {.Location = New Point(292, 104), .Size = New Size(80, 26), .DialogResult = DialogResult.Cancel}
         SuspendLayout()
         ClientSize = New Size(384, 142)
-        FormBorderStyle = FormBorderStyle.FixedDialog
+        FormBorderStyle2 = telmevia.fSkin.FormStyle.FIXED
         MaximizeBox = False
         MinimizeBox = False
         ShowInTaskbar = False

@@ -2,7 +2,7 @@ Partial Public Module ats
 
     ''' <summary>The message box of MsgBox2: an icon, the text and the buttons of a MsgBoxStyle.</summary>
     Public Class fMsg
-        Inherits Form
+        Inherits telmevia.fSkin
 
         ''' <summary>The icons of a message (ucMsgTextBox.Style takes the same values).</summary>
         Public Enum msgstyle
@@ -65,11 +65,12 @@ Partial Public Module ats
             End If
 
             For Each value In results
-                Dim button As New Button With {.Text = buttontext(value), .Tag = value, .AutoSize = True, .MinimumSize = New Size(80, 26)}
+                Dim button As New telmevia.sButton With {.Text = buttontext(value), .Tag = value, .AutoSize = True, .MinimumSize = New Size(80, 26)}
                 AddHandler button.Click, AddressOf button_Click
                 Buttons.Add(button)
             Next
             layoutdialog()
+            afterinitialize()
             AcceptButton = Buttons(defaultindex)
             ActiveControl = Buttons(defaultindex)
         End Sub
@@ -93,7 +94,7 @@ Partial Public Module ats
             Label1 = New Label With {.Location = New Point(64, 16), .AutoSize = True, .MaximumSize = New Size(420, 0)}
             Panel1 = New FlowLayoutPanel With {.Dock = DockStyle.Bottom, .FlowDirection = FlowDirection.RightToLeft, .Height = 44, .Padding = New Padding(8)}
             SuspendLayout()
-            FormBorderStyle = FormBorderStyle.FixedDialog
+            FormBorderStyle2 = telmevia.fSkin.FormStyle.FIXED
             MaximizeBox = False
             MinimizeBox = False
             ShowInTaskbar = False

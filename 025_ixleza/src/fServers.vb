@@ -1,16 +1,17 @@
 ''' <summary>Lets the user pick one of the servers that are online; servercontext is the pick (-1 for none).</summary>
 Public Class fServers
-    Inherits Form
+    Inherits telmevia.fSkin
 
     Friend WithEvents Label1 As Label
     Friend WithEvents ListBox1 As ListBox
-    Friend WithEvents Button1 As Button
-    Friend WithEvents Button2 As Button
+    Friend WithEvents Button1 As telmevia.sButton
+    Friend WithEvents Button2 As telmevia.sButton
 
     Public servercontext As Short = -1
 
     Public Sub New()
         InitializeComponent()
+        afterinitialize()
     End Sub
 
     ''' <summary>Lists the user's servers that are online as "id - name".</summary>
@@ -43,14 +44,14 @@ Public Class fServers
     Private Sub InitializeComponent()
         Label1 = New Label With {.Name = "Label1", .Location = New Point(12, 12), .AutoSize = True, .AccessibleDescription = "text|2", .Text = "Servers"}
         ListBox1 = New ListBox With {.Name = "ListBox1", .Location = New Point(12, 30), .Size = New Size(280, 160)}
-        Button1 = New Button With {.Name = "Button1", .Location = New Point(126, 200), .Size = New Size(80, 26), .DialogResult = DialogResult.OK, .AccessibleDescription = "text|3", .Text = "OK"}
-        Button2 = New Button With {.Name = "Button2", .Location = New Point(212, 200), .Size = New Size(80, 26), .DialogResult = DialogResult.Cancel, .AccessibleDescription = "text|4", .Text = "Cancel"}
+        Button1 = New telmevia.sButton With {.Name = "Button1", .Location = New Point(126, 200), .Size = New Size(80, 26), .DialogResult = DialogResult.OK, .AccessibleDescription = "text|3", .Text = "OK"}
+        Button2 = New telmevia.sButton With {.Name = "Button2", .Location = New Point(212, 200), .Size = New Size(80, 26), .DialogResult = DialogResult.Cancel, .AccessibleDescription = "text|4", .Text = "Cancel"}
         SuspendLayout()
         Name = "fServers"
         AccessibleDescription = "text|1"
         Text = "Servers"
         ClientSize = New Size(304, 238)
-        FormBorderStyle = FormBorderStyle.FixedDialog
+        FormBorderStyle2 = telmevia.fSkin.FormStyle.FIXED
         MaximizeBox = False
         MinimizeBox = False
         ShowInTaskbar = False

@@ -3,6 +3,12 @@ Imports Xunit
 
 Public Class DialogTests
 
+    Public Sub New()
+        ' As the program's start does: the skin scales by the screen's DPI factors.
+        telmevia.mMaster.monitordpixfactor = 1
+        telmevia.mMaster.monitordpiyfactor = 1
+    End Sub
+
     ' Does something to the message box once it is up (from its own message loop).
     Private Shared Function whenopen(ByVal action As Action(Of Form)) As Timer
         Dim timer As New Timer With {.Interval = 50}
