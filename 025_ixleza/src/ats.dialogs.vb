@@ -25,7 +25,7 @@ Partial Public Module ats
     ''' off while the text is empty, a passwordchar other than ChrW(0) hides the text, trim
     ''' returns it trimmed. Nothing when cancelled.
     ''' </summary>
-    Public Function InputBox(ByVal owner As IWin32Window, ByVal prompt As String, ByVal label As String, ByVal title As String, ByVal defaultvalue As String, ByVal maxlength As Integer, ByVal image As Image, Optional ByVal allowempty As Boolean = True, Optional ByVal passwordchar As Char = "*"c, Optional ByVal trim As Boolean = False) As String
+    Public Function InputBox(ByVal owner As IWin32Window, ByVal prompt As String, ByVal label As String, Optional ByVal title As String = "", Optional ByVal defaultvalue As String = "", Optional ByVal maxlength As Integer = 0, Optional ByVal image As Image = Nothing, Optional ByVal allowempty As Boolean = True, Optional ByVal passwordchar As Char = ChrW(0), Optional ByVal trim As Boolean = False) As String
         Using dialog As New fInput(prompt, label, title, defaultvalue, maxlength, image, allowempty, passwordchar)
             showover(owner, dialog)
             If dialog.DialogResult <> DialogResult.OK Then Return Nothing

@@ -170,25 +170,19 @@ Partial Public Module ats
     End Function
 
     ''' <summary>
-    ''' Fills an array with the controls of a container named prefix1, prefix2, ... (the first
-    ''' element gets prefix1), as many as the array holds or the container has.
+    ''' Fills an array with a control array of the designer: the controls under a container named
+    ''' prefix_0, prefix_1, ... go to their index; indexes without a control stay Nothing.
     ''' </summary>
-    Public Sub GetControlArray(Of T As Control)(ByVal container As Control, ByRef controls() As T, ByVal prefix As String)
-        Dim found As New List(Of T)
-        Dim index As Integer = 1
-        Do
-            Dim matches = container.Controls.Find(prefix & solrenor.cConvert.ToString(index), True)
-            If matches.Length = 0 OrElse Not TypeOf matches(0) Is T Then Exit Do
-            found.Add(DirectCast(matches(0), T))
-            index += 1
-        Loop
-        If controls IsNot Nothing AndAlso controls.Length > found.Count Then
-            For i As Integer = 0 To found.Count - 1
-                controls(i) = found(i)
-            Next
-        Else
-            controls = found.ToArray()
-        End If
+    Public Sub GetControlArray(Of T As Control)(ByVal container As Control, ByVal controls() As T, ByVal prefix As String)
+        For Each child As Control In container.Controls
+            Dim name As String = child.Name
+            Dim index As Integer
+            If name.StartsWith(prefix & "_", StringComparison.Ordinal) AndAlso Integer.TryParse(name.Substring(prefix.Length + 1), index) _
+                AndAlso index >= 0 AndAlso index < controls.Length AndAlso TypeOf child Is T Then
+                controls(index) = DirectCast(child, T)
+            End If
+            GetControlArray(child, controls, prefix)
+        Next
     End Sub
 
     ''' <summary>A field of a certificate's distinguished name ("CN=a, O=b" with key CN gives a), "" when it lacks it.</summary>

@@ -21,10 +21,19 @@ Partial Public Module ats
         EdgeStorageEnabledDevice = 1
     End Enum
 
-    ''' <summary>How a live view is spread over the monitors.</summary>
+    ''' <summary>The layouts of a video wall monitor, by the number of views they show.</summary>
     Public Enum LiveViewMonitorModes
-        SINGLE_MONITOR = 0
-        ALL_MONITORS = 1
+        CloseView = 0
+        SingleView = 1
+        QuadView = 4
+        NineView = 9
+    End Enum
+
+    ''' <summary>A three-state flag of the administrator's data (USERS.videowall and the like).</summary>
+    Public Enum atsEnumTristate
+        False2 = 0
+        True2 = 1
+        Default2 = 2
     End Enum
 
     ''' <summary>A recorder server the user may reach: its address, profile and cached data.</summary>
@@ -117,6 +126,7 @@ Partial Public Module ats
 
     ''' <summary>What a joystick button does (JOYBUTTONS: function, number1, number2).</summary>
     Public Class cJoyButton
+        Public id As Integer
         Public functionid As Integer
         Public number1 As Integer
         Public number2 As Integer
