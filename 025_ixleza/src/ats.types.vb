@@ -144,34 +144,63 @@ Partial Public Module ats
         Public patrolling As Integer
     End Class
 
-    ''' <summary>A server's time zone: its base offset and its daylight periods by year.</summary>
+    ''' <summary>
+    ''' A server's time zone as the server reports it: its base offset from UTC in minutes and
+    ''' its daylight saving periods by year (in the server's local time).
+    ''' </summary>
     Public Class cTimeZoneInfo
-        Public ReadOnly baseutcoffset As TimeSpan
-        Public ReadOnly daylightinfo As Dictionary(Of Integer, DaylightTime)
+        Inherits TimeZone
 
+        Private ReadOnly baseoffset As TimeSpan
+        Private ReadOnly daylightinfo As Dictionary(Of Integer, DaylightTime)
+
+        ''' <summary>The client's own zone, until the server reports its own.</summary>
         Public Shared ReadOnly Property Local As cTimeZoneInfo
             Get
-                Return New cTimeZoneInfo(TimeZoneInfo.Local.BaseUtcOffset, New Dictionary(Of Integer, DaylightTime))
+                Return New cTimeZoneInfo(CInt(TimeZoneInfo.Local.BaseUtcOffset.TotalMinutes), New Dictionary(Of Integer, DaylightTime))
             End Get
         End Property
 
-        Public Sub New(ByVal baseutcoffset As TimeSpan, ByVal daylightinfo As Dictionary(Of Integer, DaylightTime))
-            Me.baseutcoffset = baseutcoffset
+        Public Sub New(ByVal baseutcoffset As Integer, ByVal daylightinfo As Dictionary(Of Integer, DaylightTime))
+            baseoffset = TimeSpan.FromMinutes(baseutcoffset)
             Me.daylightinfo = daylightinfo
         End Sub
 
-        ''' <summary>The server's offset from UTC at the given UTC time.</summary>
-        Public Function GetUtcOffset(ByVal utctime As Date) As TimeSpan
+        Public Overrides ReadOnly Property StandardName As String
+            Get
+                Return ""
+            End Get
+        End Property
+
+        Public Overrides ReadOnly Property DaylightName As String
+            Get
+                Return ""
+            End Get
+        End Property
+
+        Public Overrides Function GetDaylightChanges(ByVal year As Integer) As DaylightTime
             Dim daylight As DaylightTime = Nothing
-            If daylightinfo IsNot Nothing AndAlso daylightinfo.TryGetValue(utctime.Year, daylight) Then
-                Dim standard As Date = utctime + baseutcoffset
-                If standard >= daylight.Start AndAlso standard < daylight.End Then Return baseutcoffset + daylight.Delta
-            End If
-            Return baseutcoffset
+            If daylightinfo IsNot Nothing AndAlso daylightinfo.TryGetValue(year, daylight) Then Return daylight
+            Return New DaylightTime(Date.MinValue, Date.MinValue, TimeSpan.Zero)
         End Function
 
-        Public Function ToLocalTime(ByVal utctime As Date) As Date
-            Return utctime + GetUtcOffset(utctime)
+        ''' <summary>The offset from UTC at a time of the server's zone.</summary>
+        Public Overrides Function GetUtcOffset(ByVal time As Date) As TimeSpan
+            Dim daylight = GetDaylightChanges(time.Year)
+            If IsDaylightSavingTime(time, daylight) Then Return baseoffset + daylight.Delta
+            Return baseoffset
+        End Function
+
+        Public Overrides Function ToLocalTime(ByVal time As Date) As Date
+            If time.Kind = DateTimeKind.Local Then Return time
+            Dim utc As Date = DateTime.SpecifyKind(time, DateTimeKind.Utc)
+            Dim standard As Date = DateTime.SpecifyKind(utc + baseoffset, DateTimeKind.Unspecified)
+            Return standard + (GetUtcOffset(standard) - baseoffset)
+        End Function
+
+        Public Overrides Function ToUniversalTime(ByVal time As Date) As Date
+            If time.Kind = DateTimeKind.Utc Then Return time
+            Return DateTime.SpecifyKind(time - GetUtcOffset(time), DateTimeKind.Utc)
         End Function
     End Class
 
