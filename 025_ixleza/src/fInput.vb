@@ -27,18 +27,11 @@ Public Class fInput
         If maxlength > 0 Then TextBox1.MaxLength = maxlength
         If passwordchar <> ChrW(0) Then TextBox1.PasswordChar = passwordchar
         TextBox1.Text = If(defaultvalue, "")
-        Button1.Text = buttontext(MsgBoxResult.Ok)
-        Button2.Text = buttontext(MsgBoxResult.Cancel)
+        Button1.Text = fMsg.ButtonText(MsgBoxResult.Ok)
+        Button2.Text = fMsg.ButtonText(MsgBoxResult.Cancel)
         updateok()
         afterinitialize()
     End Sub
-
-    ' Texts 1 and 2 of class fMsg (OK, Cancel) in the language in use, else English.
-    Private Shared Function buttontext(ByVal value As MsgBoxResult) As String
-        Dim text As String = GetText("fMsg", CInt(value))
-        If text <> "" Then Return text
-        Return value.ToString()
-    End Function
 
     Private Sub updateok()
         Button1.Enabled = allowempty OrElse TextBox1.Text.Trim() <> ""

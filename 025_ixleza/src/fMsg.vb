@@ -65,7 +65,7 @@ Partial Public Module ats
             End If
 
             For Each value In results
-                Dim button As New telmevia.sButton With {.Text = buttontext(value), .Tag = value, .AutoSize = True, .MinimumSize = New Size(80, 26)}
+                Dim button As New telmevia.sButton With {.Text = ButtonText(value), .Tag = value, .AutoSize = True, .MinimumSize = New Size(80, 26)}
                 AddHandler button.Click, AddressOf button_Click
                 Buttons.Add(button)
             Next
@@ -76,10 +76,11 @@ Partial Public Module ats
         End Sub
 
         ' The button captions: texts 1-7 of class fMsg in the language in use, else English.
-        Private Shared Function buttontext(ByVal value As MsgBoxResult) As String
+        Friend Shared Function ButtonText(ByVal value As MsgBoxResult) As String
             Dim id As Integer = CInt(value)
             Dim text As String = GetText("fMsg", id)
             If text <> "" Then Return text
+            If value = MsgBoxResult.Ok Then Return "OK"
             Return value.ToString()
         End Function
 
@@ -112,6 +113,8 @@ Partial Public Module ats
                 Panel1.Controls.Add(Buttons(index))
             Next
             Dim text As Size = Label1.GetPreferredSize(New Size(420, 0))
+            Label1.AutoSize = False
+            Label1.Size = text
             Dim buttonswidth As Integer = Buttons.Sum(Function(b) Math.Max(b.GetPreferredSize(Size.Empty).Width, 80) + 8) + 24
             Dim width As Integer = Math.Max(Label1.Left + text.Width + 24, buttonswidth)
             Dim height As Integer = Math.Max(Label1.Top + text.Height, IcImageBox1.Bottom) + 16 + Panel1.Height
