@@ -36,6 +36,8 @@ Partial Public Module ats
 
     Private Sub showover(ByVal owner As IWin32Window, ByVal dialog As telmevia.fSkin)
         Dim parent = TryCast(owner, Form)
+        ' A user control shows its dialogs over its form.
+        If parent Is Nothing AndAlso TypeOf owner Is Control Then parent = DirectCast(owner, Control).FindForm()
         If parent IsNot Nothing AndAlso parent.IsHandleCreated AndAlso parent.Visible Then
             CenterParentAdjusted(parent, dialog)
             dialog.ShowDialog(parent)
