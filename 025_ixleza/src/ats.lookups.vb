@@ -38,14 +38,14 @@ Partial Public Module ats
     End Function
 
     ''' <summary>
-    ''' What a device type offers, from the DEVICETYPES table of the server's data (or of the
-    ''' cluster server's); a type the table lacks offers nothing.
+    ''' What a device's type offers: the device's DYNAMICTYPES row in the server's data (or the
+    ''' failed server's, for a device a cluster server stands in for); nothing when it has none.
     ''' </summary>
     Public Function GetDeviceType(ByVal servercontext As Short, ByVal deviceid As Short, ByVal devicetypeid As Integer, ByVal cluster As Boolean) As cDeviceType
         Dim result As New cDeviceType With {.id = devicetypeid}
-        Dim dataset = restrictiondataset(cluster, servercontext)
-        If dataset Is Nothing OrElse Not dataset.Tables.Contains("DEVICETYPES") Then Return result
-        Dim rows = dataset.Tables("DEVICETYPES").Select("id=" & solrenor.cConvert.ToString(devicetypeid))
+        Dim dataset = serverdata(cluster, servercontext)
+        If dataset Is Nothing Then Return result
+        Dim rows = dataset.DYNAMICTYPES.Select("id=" & solrenor.cConvert.ToString(deviceid))
         If rows.Length = 0 Then Return result
         Dim row = rows(0)
         result.brandid = column(row, "brandid")

@@ -86,8 +86,8 @@ Partial Public Module ats
         Return rows(0)
     End Function
 
-    ' The server data of a server context, or of the cluster server it relays for.
-    Private Function restrictiondataset(ByVal cluster As Boolean, ByVal servercontext As Short) As cServerDataSet
+    ' The data of a server context, or (cluster) of the failed server whose devices a cluster server stands in for.
+    Private Function serverdata(ByVal cluster As Boolean, ByVal servercontext As Short) As cServerDataSet
         If cluster Then
             Dim info As cClusterInfo = Nothing
             If clusterinfo.TryGetValue(CShort(servercontext + 1), info) Then Return info.dataset
@@ -99,7 +99,7 @@ Partial Public Module ats
 
     ''' <summary>The user's (or the user's group's) RESTRICTIONS rows on a server; none means no camera is restricted.</summary>
     Private Function myrestrictions(ByVal cluster As Boolean, ByVal servercontext As Short) As cServerDataSet.RESTRICTIONSRow()
-        Dim dataset = restrictiondataset(cluster, servercontext)
+        Dim dataset = serverdata(cluster, servercontext)
         If dataset Is Nothing Then Return New cServerDataSet.RESTRICTIONSRow() {}
         Dim groupid As Integer = currentgroupid()
         Dim filter As String
