@@ -3,7 +3,7 @@ Public Class fServers
     Inherits telmevia.fSkin
 
     Friend WithEvents Label1 As Label
-    Friend WithEvents ListBox1 As ListBox
+    Friend WithEvents ListBox1 As telmevia.sListBox
     Friend WithEvents Button1 As telmevia.sButton
     Friend WithEvents Button2 As telmevia.sButton
 
@@ -43,7 +43,7 @@ Public Class fServers
 
     Private Sub InitializeComponent()
         Label1 = New Label With {.Name = "Label1", .Location = New Point(12, 12), .AutoSize = True, .AccessibleDescription = "text|2", .Text = "Servers"}
-        ListBox1 = New ListBox With {.Name = "ListBox1", .Location = New Point(12, 30), .Size = New Size(280, 160)}
+        ListBox1 = New telmevia.sListBox With {.Name = "ListBox1", .Location = New Point(12, 30), .Size = New Size(280, 160)}
         Button1 = New telmevia.sButton With {.Name = "Button1", .Location = New Point(126, 200), .Size = New Size(80, 26), .DialogResult = DialogResult.OK, .AccessibleDescription = "text|3", .Text = "OK"}
         Button2 = New telmevia.sButton With {.Name = "Button2", .Location = New Point(212, 200), .Size = New Size(80, 26), .DialogResult = DialogResult.Cancel, .AccessibleDescription = "text|4", .Text = "Cancel"}
         SuspendLayout()
