@@ -3,21 +3,22 @@ Imports System.Security.Cryptography
 
 ''' <summary>
 ''' A short clip as the server sends it (samples with the 28-byte header of solrenoron.cSample):
-''' JPEG frames of 64 x 48 every 200 ms over 600 ms, and mu-law audio blocks every 30 ms.
+''' JPEG frames of 64 x 48 every 200 ms, each of one colour, over 600 ms, and mu-law audio blocks every 30 ms.
 ''' </summary>
 Friend Class Clip
     Public Const WIDTH As Integer = 64
     Public Const HEIGHT As Integer = 48
     Public Const FRAMES As Integer = 4
     Private Const MS As Long = 10000
+    ''' <summary>The colours of the frames in order.</summary>
+    Public Shared ReadOnly COLORS() As Color = {Color.Red, Color.Lime, Color.Blue, Color.White}
 
     ''' <summary>The samples in order; with key, their bodies encrypted as the server does.</summary>
     Public Shared Function Samples(ByVal key() As Byte) As List(Of Byte())
         Dim start As Long = New DateTime(2026, 1, 2, 3, 4, 5, DateTimeKind.Utc).ToFileTimeUtc()
         Dim result As New List(Of Byte())
-        Dim jpeg() As Byte = Picture()
         For t As Long = 0 To 600 * MS Step 10 * MS
-            If t Mod (200 * MS) = 0 Then result.Add(Sample(0, 1, start + t, jpeg, key))
+            If t Mod (200 * MS) = 0 Then result.Add(Sample(0, 1, start + t, Picture(COLORS(CInt(t \ (200 * MS)))), key))
             If t Mod (30 * MS) = 0 AndAlso t < 600 * MS Then result.Add(Sample(1, 1, start + t, New Byte(239) {}, key))
         Next
         Return result
@@ -42,10 +43,10 @@ Friend Class Clip
         Return header.Concat(body).ToArray()
     End Function
 
-    Private Shared Function Picture() As Byte()
+    Private Shared Function Picture(ByVal fill As Color) As Byte()
         Using bmp As New Bitmap(WIDTH, HEIGHT, PixelFormat.Format24bppRgb), stream As New MemoryStream()
             Using g As Graphics = Graphics.FromImage(bmp)
-                g.Clear(Color.Red)
+                g.Clear(fill)
             End Using
             bmp.Save(stream, ImageFormat.Jpeg)
             Return stream.ToArray()

@@ -1,0 +1,45 @@
+Public Class PlayerTests
+    Implements IDisposable
+
+    Private ReadOnly folder As String = Path.Combine(Path.GetTempPath(), "atsplayer" + Guid.NewGuid().ToString("N"))
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        Directory.Delete(folder, True)
+    End Sub
+
+    <Fact>
+    Public Sub AutoPlayOpensAnArchiveAndPlaysItToItsLastFrame()
+        Dim name As String = Path.Combine(folder, "10_00.ats")
+        Dim writer As New cATSWriter(New Byte() {}, New Byte() {})
+        Assert.Equal(0, writer.CreateFile(folder, name))
+        For Each sample As Byte() In Clip.Samples(Nothing)
+            writer.WriteSample(sample, sample.Length)
+        Next
+        writer.CloseFile()
+
+        ' The program sets the skin's DPI factors at its start.
+        telmevia.mMaster.monitordpixfactor = 1
+        telmevia.mMaster.monitordpiyfactor = 1
+        Using player As New fATSPlayer()
+            player.Show()
+            player.AutoPlay(name)
+            Dim box As PictureBox = player.Controls.OfType(Of PictureBox)().Single()
+            Assert.Equal(New Size(Clip.WIDTH, Clip.HEIGHT), box.Image.Size)
+            Assert.True(isof(box, Color.Red))
+            ' The last frame is due 600 ms after the first.
+            Dim clock As Stopwatch = Stopwatch.StartNew()
+            Do Until isof(box, Color.White) OrElse clock.ElapsedMilliseconds > 5000
+                Application.DoEvents()
+                Threading.Thread.Sleep(10)
+            Loop
+            Assert.True(isof(box, Color.White))
+            Assert.True(clock.ElapsedMilliseconds >= 500)
+        End Using
+    End Sub
+
+    ''' <summary>True when the middle of the picture shown is near the colour (JPEG shifts it a little).</summary>
+    Private Shared Function isof(ByVal box As PictureBox, ByVal color As Color) As Boolean
+        Dim pixel As Color = CType(box.Image, Bitmap).GetPixel(Clip.WIDTH \ 2, Clip.HEIGHT \ 2)
+        Return Math.Abs(CInt(pixel.R) - color.R) < 40 AndAlso Math.Abs(CInt(pixel.G) - color.G) < 40 AndAlso Math.Abs(CInt(pixel.B) - color.B) < 40
+    End Function
+End Class
