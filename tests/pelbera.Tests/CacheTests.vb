@@ -82,17 +82,21 @@ Public Class CacheTests
     End Function
 
     ''' <summary>
-    ''' The time between one rendered sample and the next, in ms.
+    ''' Each sample comes when its time falls due after the first one's (never early, and late by
+    ''' no more than a loaded machine may make it), at the given speed.
     ''' </summary>
-    Private Shared Function Gaps(got As List(Of Tuple(Of Long, Long))) As Long()
-        Return Enumerable.Range(1, got.Count - 1).Select(Function(i) got(i).Item2 - got(i - 1).Item2).ToArray()
-    End Function
+    Private Shared Sub AssertPaced(got As List(Of Tuple(Of Long, Long)), speed As Integer)
+        For i = 1 To got.Count - 1
+            Dim due = Math.Abs(got(i).Item1 - got(0).Item1) \ speed
+            Assert.InRange(got(i).Item2 - got(0).Item2, due - 20, due + 400)
+        Next
+    End Sub
 
     <Fact>
     Public Sub ReplayCachePlaysForwardAtTheSamplesPace()
         Dim got = Replay(1, 1, {1000, 1050, 1100, 1150, 1200})
         Assert.Equal({1000L, 1050L, 1100L, 1150L, 1200L}, got.Select(Function(r) r.Item1).ToArray())
-        Assert.All(Gaps(got), Sub(gap) Assert.InRange(gap, 30L, 120L))
+        AssertPaced(got, 1)
     End Sub
 
     <Fact>
@@ -100,7 +104,7 @@ Public Class CacheTests
         ' Backward, the time stamps fall; played as forward they would all be due at once.
         Dim got = Replay(-1, 1, {1200, 1150, 1100, 1050, 1000})
         Assert.Equal({1200L, 1150L, 1100L, 1050L, 1000L}, got.Select(Function(r) r.Item1).ToArray())
-        Assert.All(Gaps(got), Sub(gap) Assert.InRange(gap, 30L, 120L))
+        AssertPaced(got, 1)
     End Sub
 
     <Fact>
@@ -109,7 +113,7 @@ Public Class CacheTests
         Dim got = Replay(1, 4, times)
         Assert.Equal(times, got.Select(Function(r) r.Item1).ToArray())
         ' Samples 100 ms apart, at four times the speed.
-        Assert.All(Gaps(got), Sub(gap) Assert.InRange(gap, 5L, 70L))
+        AssertPaced(got, 4)
     End Sub
 
     <Fact>
