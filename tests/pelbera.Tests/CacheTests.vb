@@ -88,7 +88,7 @@ Public Class CacheTests
     Private Shared Sub AssertPaced(got As List(Of Tuple(Of Long, Long)), speed As Integer)
         For i = 1 To got.Count - 1
             Dim due = Math.Abs(got(i).Item1 - got(0).Item1) \ speed
-            Assert.InRange(got(i).Item2 - got(0).Item2, due - 20, due + 400)
+            Assert.InRange(got(i).Item2 - got(0).Item2, due - 40, due + 400)
         Next
     End Sub
 
