@@ -27,6 +27,7 @@ Public Class cMasterListener
 
     'Main Variables
     Private port As Integer
+    Private bindaddress As Net.IPAddress
     Private coresocket As Net.Sockets.Socket
     Private deskey() As Byte
     Private desiv() As Byte
@@ -38,10 +39,11 @@ Public Class cMasterListener
     Public Event VerifiedConnection As VerifiedConnectionEventHandler
 
     'Constructor
-    Public Sub New(ByVal localport As Integer, ByVal deskey() As Byte, ByVal desiv() As Byte, ByVal aeskey() As Byte, ByVal aesiv() As Byte)
+    Public Sub New(ByVal localport As Integer, ByVal deskey() As Byte, ByVal desiv() As Byte, ByVal aeskey() As Byte, ByVal aesiv() As Byte, Optional ByVal localaddress As Net.IPAddress = Nothing)
 
         'Create
         Me.port = localport
+        Me.bindaddress = If(localaddress, Net.IPAddress.Any)
         Me.coresocket = New Net.Sockets.Socket(Net.Sockets.AddressFamily.InterNetwork, Net.Sockets.SocketType.Stream, Net.Sockets.ProtocolType.Tcp)
         Me.deskey = deskey
         Me.desiv = desiv
@@ -68,7 +70,7 @@ Public Class cMasterListener
 
         'Run as thread
         Try
-            coresocket.Bind(New Net.IPEndPoint(Net.IPAddress.Any, port))
+            coresocket.Bind(New Net.IPEndPoint(bindaddress, port))
             coresocket.Listen(PENDING)
             coresocket.BeginAccept(AddressOf acceptcallback, coresocket)
         Catch ex As Exception
