@@ -1,0 +1,34 @@
+' Stand-in for the surveillance servers: starts the administrator server and its recorders on
+' 127.0.0.1 from the data file beside the program (or the one given).
+'   server.exe [--data <file>] [--admin-port <port>] [--server-port <port>]
+Module mServer
+
+    Public Const ADMINPORT As Integer = 8700
+    Public Const SERVERPORT As Integer = 8701
+
+    Sub Main(ByVal args() As String)
+        Dim datafile As String = IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "server.xml")
+        Dim adminport As Integer = mServer.ADMINPORT
+        Dim serverport As Integer = mServer.SERVERPORT
+        Dim edition As String = "LICENSE"
+
+        For index As Integer = 0 To args.Length - 2 Step 2
+            Select Case args(index)
+                Case "--data" : datafile = args(index + 1)
+                Case "--admin-port" : adminport = CInt(args(index + 1))
+                Case "--server-port" : serverport = CInt(args(index + 1))
+                ' Only a test or a try starts the stand-in licensed; the README never does.
+                Case "--edition" : edition = args(index + 1)
+            End Select
+        Next
+
+        Dim server As New cStandInServer(datafile, adminport, serverport, edition)
+        server.Start()
+        Console.WriteLine("administrator server on 127.0.0.1:" & adminport & ", edition " & edition)
+        For Each recorder In server.recorders
+            Console.WriteLine("recorder " & recorder.serverid & " (" & recorder.name & ") on 127.0.0.1:" & recorder.port)
+        Next
+        Threading.Thread.Sleep(Threading.Timeout.Infinite)
+    End Sub
+
+End Module
