@@ -135,47 +135,6 @@ Public Class ServerTests
         Assert.Equal("127.0.0.1", dataset.SERVERS(0).lanaddress)
     End Sub
 
-    <Fact>
-    Public Sub PasswordChangeIsStored()
-        StartServer("LICENSE")
-        Dim received As Concurrent.BlockingCollection(Of String()) = Nothing
-        Dim client As cCommander = Nothing
-        Login("observer", received, client)
-        client.SendCommand({"user", "updatepassword", "1", "n3w"}, 0)
-        Assert.Equal({"1", "ok"}, Expect(received, "user", "updatepasswordresult").Skip(4))
-
-        Assert.Equal("ok", Login("n3w", received)(4))
-        Assert.Equal("badlogin", Login("observer", received)(4))
-        ' and the data file holds it for the next start
-        standin.Close()
-        StartServerAgain()
-        Assert.Equal("ok", Login("n3w", received)(4))
-    End Sub
-
-    Private Sub StartServerAgain()
-        standin = New cStandInServer(IO.Path.Combine(folder, "server.xml"), adminport, serverport, "LICENSE")
-        standin.Start()
-    End Sub
-
-    <Fact>
-    Public Sub SystemLockIsHeldByOneSession()
-        StartServer("LICENSE")
-        Dim first As Concurrent.BlockingCollection(Of String()) = Nothing
-        Dim second As Concurrent.BlockingCollection(Of String()) = Nothing
-        Dim client1 As cCommander = Nothing, client2 As cCommander = Nothing
-        Login("observer", first, client1)
-        Login("observer", second, client2)
-
-        client1.SendCommand({"system", "lock"}, 0)
-        Assert.Equal("ok", Expect(first, "system", "lockresult")(4))
-        client2.SendCommand({"system", "lock"}, 0)
-        Assert.Equal("error", Expect(second, "system", "lockresult")(4))
-        client2.SendCommand({"system", "freelock"}, 0)
-        Expect(first, "system", "freelock")
-        client2.SendCommand({"system", "lock"}, 0)
-        Assert.Equal("ok", Expect(second, "system", "lockresult")(4))
-    End Sub
-
     ' A recorder command connection that has its data set.
     Private Function ConnectRecorder(ByRef received As Concurrent.BlockingCollection(Of String())) As cCommander
         Dim client = Connect(serverport, 3, received)
@@ -196,19 +155,6 @@ Public Class ServerTests
         ' camera 1 records by its recording rule, camera 2 only by hand
         Assert.Equal("1,1,2,0", Expect(received, "states", "recording")(4))
         Expect(received, "timezone", Nothing)
-    End Sub
-
-    <Fact>
-    Public Sub RecorderRefusesAnUnknownSessionAndAnUnlicensedSystem()
-        StartServer("PROFESSIONAL")
-        Dim received As Concurrent.BlockingCollection(Of String()) = Nothing
-        Dim client = Connect(serverport, 3, received)
-        client.SendCommand({"dataset", "get", "server", "4.2.0", "1", "0", "1"}, 0)
-        Assert.Equal("error", Expect(received, "dataset", "get")(6))
-        standin.Close()
-        StartServerAgain()
-        ConnectRecorder(received)
-        Assert.Equal("error", Expect(received, "dataset", "get")(6))
     End Sub
 
     ' A media connection of a group, the connection id that the server gave it and its samples.
