@@ -33,7 +33,6 @@ Public Class cCamera
     Private outputuntil As New Dictionary(Of Integer, Date)
     Private functions As New HashSet(Of Integer)
     Private lastaudio As Date = Date.MinValue
-    Private audiobytes As Long
 
     Private ReadOnly recording As New List(Of cSample)
     Private ReadOnly subscribers As New List(Of pelbera.cMediaSender)
@@ -44,8 +43,9 @@ Public Class cCamera
     Private lasttick As Double
     Private timer As Threading.Timer
     Private ticking As Integer
+    Private wasrecording As Boolean
 
-    ''' <summary>Raised when the camera's recording state changes (manual recording started or over).</summary>
+    ''' <summary>Raised when the camera starts or stops recording (a manual recording begins or ends).</summary>
     Public Event RecordingChanged(ByVal sender As cCamera)
 
     ''' <summary>continuous: the device has a recording rule, so every frame is recorded.</summary>
@@ -135,21 +135,12 @@ Public Class cCamera
         End SyncLock
     End Sub
 
-    Public ReadOnly Property Position2 As cPosition
-        Get
-            SyncLock statehandle
-                Return New cPosition With {.x = position.x, .y = position.y, .zoom = position.zoom}
-            End SyncLock
-        End Get
-    End Property
-
     ''' <summary>Starts a manual recording for seconds; False when one is running already.</summary>
     Public Function StartManualRecording(ByVal seconds As Integer) As Boolean
         SyncLock statehandle
             If Date.UtcNow < manualuntil Then Return False
             manualuntil = Date.UtcNow.AddSeconds(seconds)
         End SyncLock
-        RaiseEvent RecordingChanged(Me)
         Return True
     End Function
 
@@ -158,7 +149,6 @@ Public Class cCamera
             If Date.UtcNow >= manualuntil Then Return False
             manualuntil = Date.MinValue
         End SyncLock
-        RaiseEvent RecordingChanged(Me)
         Return True
     End Function
 
@@ -175,20 +165,11 @@ Public Class cCamera
     End Sub
 
     ''' <summary>Push-to-talk audio for the camera's speaker.</summary>
-    Public Sub PlayAudio(ByVal bytes As Integer)
+    Public Sub PlayAudio()
         SyncLock statehandle
             lastaudio = Date.UtcNow
-            audiobytes += bytes
         End SyncLock
     End Sub
-
-    Public ReadOnly Property AudioBytesPlayed As Long
-        Get
-            SyncLock statehandle
-                Return audiobytes
-            End SyncLock
-        End Get
-    End Property
 
     ''' <summary>The recorded samples whose absolute time stamps lie in first..last, oldest first.</summary>
     Public Function GetRecording(ByVal first As Long, ByVal last As Long) As List(Of cSample)
@@ -202,7 +183,12 @@ Public Class cCamera
         If Threading.Interlocked.CompareExchange(ticking, 1, 0) = 1 Then Return
         Try
             Dim sample As cSample = renderframe()
-            If IsRecording Then
+            Dim recordingnow As Boolean = IsRecording
+            If recordingnow <> wasrecording Then
+                wasrecording = recordingnow
+                RaiseEvent RecordingChanged(Me)
+            End If
+            If recordingnow Then
                 SyncLock recording
                     recording.Add(sample)
                     Dim oldest As Long = Date.UtcNow.AddMinutes(-RECORDMINUTES).ToFileTimeUtc

@@ -48,12 +48,6 @@ Public Class cRecorder
         Next
     End Sub
 
-    Public Function GetCamera(ByVal deviceid As Short) As cCamera
-        Dim camera As cCamera = Nothing
-        cameras.TryGetValue(deviceid, camera)
-        Return camera
-    End Function
-
     Public Sub Start()
         netmanager.Open(Nothing, False)
         For Each camera In cameras.Values
@@ -94,7 +88,7 @@ Public Class cRecorder
                     AddHandler receiver.SampleData, Sub(context, data, size)
                                                         SyncLock links
                                                             For Each camera In link.cameras
-                                                                camera.PlayAudio(size)
+                                                                camera.PlayAudio()
                                                             Next
                                                         End SyncLock
                                                     End Sub
