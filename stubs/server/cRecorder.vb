@@ -14,6 +14,8 @@ Public Class cRecorder
         ' Raised by each new replay or download request, so that the one running stops.
         Public generation As Integer
         Public cameras As New List(Of cCamera)
+        ' Group 4: live pictures; group 5 replays and downloads.
+        Public live As Boolean
     End Class
 
     Public ReadOnly serverid As Short
@@ -78,7 +80,7 @@ Public Class cRecorder
             Case 3
                 commander.AddConnectionEx(socket)
             Case 4, 5, 7
-                Dim link As New cMediaLink
+                Dim link As New cMediaLink With {.live = (group = 4)}
                 Dim id As Long = Threading.Interlocked.Increment(lastconnectionid)
                 SyncLock links
                     links.Add(id, link)
@@ -180,7 +182,7 @@ Public Class cRecorder
                 Dim link As cMediaLink = getlink(cConvert.ToLong(values(7)))
                 If link Is Nothing OrElse Not cameras.TryGetValue(cConvert.ToShort(values(6)), camera) Then Return
                 ' The cameras send no sound (media type 2 asks for audio).
-                If values(8) <> "2" Then camera.Subscribe(link.sender)
+                If link.live AndAlso values(8) <> "2" Then camera.Subscribe(link.sender)
 
             Case "media close"
                 ' media close <userid> <userinternalid> <deviceid> <connectionid> <mediatype>
