@@ -3,8 +3,8 @@
 '   server.exe [--data <file>] [--admin-port <port>] [--server-port <port>]
 Module mServer
 
-    Public Const ADMINPORT As Integer = 8700
-    Public Const SERVERPORT As Integer = 8701
+    Public Const ADMINPORT As Integer = 7000
+    Public Const SERVERPORT As Integer = 7001
 
     Sub Main(ByVal args() As String)
         Dim datafile As String = IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "server.xml")
