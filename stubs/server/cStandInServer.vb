@@ -347,10 +347,7 @@ Public Class cStandInServer
     ''' %1 .. %4 and the button's credentials, on a worker thread.
     ''' </summary>
     Private Sub runbutton(ByVal button As cAdministratorDataSet.CUSTOMBUTTONRow, ByVal inputs() As String)
-        Dim address As String = button.httpaction
-        For index As Integer = 0 To 3
-            address = address.Replace("%" & cConvert.ToString(index + 1), Uri.EscapeDataString(inputs(index)))
-        Next
+        Dim address As String = Text.RegularExpressions.Regex.Replace(button.httpaction, "%([1-4])", Function(m) Uri.EscapeDataString(inputs(CInt(m.Groups(1).Value) - 1)))
         Dim username As String = button.username, password As String = button.password
         Threading.ThreadPool.QueueUserWorkItem(
             Sub()
