@@ -20,7 +20,8 @@ Public Class icDataGridImageColumn
         Dim startx As Integer
         Dim starty As Integer
 
-        MyBase.Paint(g, bounds, source, rowNum)
+        ' The brushes are passed on: Mono's shorter Paint overloads call this one again.
+        MyBase.Paint(g, bounds, source, rowNum, backBrush, foreBrush, alignToRight)
         Me.value = CStr(Me.GetColumnValueAtRow(source, rowNum))
         ' Empty text shows no icon. SetImages must supply at least as many images as the longest
         ' value, or the index is out of range.
