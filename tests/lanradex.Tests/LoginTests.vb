@@ -26,6 +26,8 @@ Public Class LoginTests
     <Fact>
     Public Sub ChangePasswordEnforcesThePolicy()
         ats.admin.username = "Operator12"
+        telmevia.mMaster.monitordpixfactor = 1
+        telmevia.mMaster.monitordpiyfactor = 1
         Using login As New ucLogin, f = Shown(login)
             Dim passwords As New List(Of String)
             Dim messages As Integer
