@@ -110,7 +110,7 @@ Public Class ucRecStatViewer
     ''' <summary>A time of the server's clock in this computer's local time.</summary>
     Private Shared Function tolocal(ByVal servertime As Date, ByVal timezoneinfo As cTimeZoneInfo) As Date
         If timezoneinfo Is Nothing Then Return servertime
-        Dim utc As Date = servertime - timezoneinfo.GetUtcOffset(servertime - timezoneinfo.baseutcoffset)
+        Dim utc As Date = servertime - timezoneinfo.GetUtcOffset(servertime)
         Return Date.SpecifyKind(utc, DateTimeKind.Utc).ToLocalTime()
     End Function
 
