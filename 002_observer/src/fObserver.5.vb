@@ -63,7 +63,7 @@ Partial Public Class fObserver
         ' A non-forced login blocks later automatic retries for the rest of this run.
         If forced = False Then autologinblocked = True
 
-        UcMsgTextBox1.Style = fMsg.msgstyle.information
+        UcMsgTextBox1.Style = ucMsgTextBox.StyleEnum.INFORMATION
         UcMsgTextBox1.Text = ats.GetText(Me.Name, 16)
         UcMsgTextBox1.Visible = True
         ' The window repaints now so the message is visible before connecting starts.
@@ -141,7 +141,7 @@ Partial Public Class fObserver
                 If result = -1 Then textindex = 17
                 If result = -2 Then textindex = 4
 
-                UcMsgTextBox1.Style = fMsg.msgstyle.errormessage
+                UcMsgTextBox1.Style = ucMsgTextBox.StyleEnum.Error_
                 UcMsgTextBox1.Text = ats.GetText(Me.Name, textindex) 'could not connect
 
                 UcLogin1.LoginEnabled = True
