@@ -7,12 +7,13 @@ Public Class ucMenu
     Public Event MenuItemClick(ByVal itemname As String)
 
     ''' <summary>
-    ''' Image indexes (into Images) of the generated items: a group, a view, a popup root.
+    ''' Image indexes (into Images) of the items made from data: a group, a view (the monitor
+    ''' image), a popup root.
     ''' </summary>
     Public Enum ItemTypeEnum As Short
         ITEM = 4
-        SUBITEM = 21
-        POPUP = 24
+        SUBITEM = 16
+        POPUP = 21
     End Enum
 
     ''' <summary>
