@@ -16,7 +16,9 @@ Public Class icDrawText
 
 
 	Private fontproperty As Font
-	Private textproperty As String
+	' Empty rather than Nothing: Mono hands the text to the native window as it is created, and
+	' fails on Nothing.
+	Private textproperty As String = String.Empty
 	Private textalignproperty As ContentAlignment
 	Private conformwidthproperty As Boolean
 
