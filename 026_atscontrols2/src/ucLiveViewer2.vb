@@ -1,10 +1,10 @@
 ''' <summary>
 ''' Shows one camera of a recorder server. The media path is the audio receiver's: by the server's
 ''' profile a TCP receiver to lanaddress:serverport (DEFAULT) or wanaddress2:wanport (REMOTE), or
-''' the multicast receiver (LOCAL); once connected, "media open" on the server's commander with the
-''' stream number as the media type. Video samples pass the live cache (the replay cache in record
-''' mode) and are decoded by atsdecode (MJPEG, MPEG-4, H.264); audio samples go to AudioSample
-''' while the audio plays.
+''' the multicast receiver (LOCAL, live streams); once connected, "media open" on the server's
+''' commander with the stream number as the media type. Video samples pass the live cache (the
+''' replay cache in record mode) and are decoded by atsdecode (MJPEG, MPEG-4, H.264); audio
+''' samples go to AudioSample while the audio plays.
 ''' </summary>
 Public Class ucLiveViewer2
     Inherits ucBaseViewer
@@ -158,27 +158,28 @@ Public Class ucLiveViewer2
             SetCaptionText(cConvert.ToString(deviceid))
         End If
 
+        ' Only the live streams (0 main, 1 grid) are multicast; LOCAL takes the others over TCP as DEFAULT.
         Dim profile As String = servers(servercontext).profile
-        Select Case profile
-            Case "LOCAL" ' Multicast, the stream's own group and port.
-                address = cCommon.GetMulticastAddressesIPv4(CShort(servercontext + 1), Me.deviceid)(stream Mod 3)
-                Dim port As Integer = atssystem.multicastmediaportex + cCommon.GetMulticastPortOffset(Me.deviceid, stream Mod 3)
-                localendpoint = New IPEndPoint(IPAddress.Any, port)
-                remoteendpoint = New IPEndPoint(IPAddress.Parse(address), port)
-                mediareceiver = netmanager.CreateUDPReceiver(localendpoint, remoteendpoint)
-            Case "DEFAULT" ' LAN
-                address = servers(servercontext).lanaddress
-                localendpoint = New IPEndPoint(IPAddress.Any, atssystem.serverport)
-                remoteendpoint = New IPEndPoint(IPAddress.Parse(address), atssystem.serverport)
-                mediareceiver = netmanager.CreateTCPReceiver(localendpoint, remoteendpoint)
-            Case "REMOTE" ' WAN
-                address = servers(servercontext).wanaddress2
-                localendpoint = New IPEndPoint(IPAddress.Any, servers(servercontext).wanport)
-                remoteendpoint = New IPEndPoint(IPAddress.Parse(address), servers(servercontext).wanport)
-                mediareceiver = netmanager.CreateTCPReceiver(localendpoint, remoteendpoint)
-            Case Else
-                Return
-        End Select
+        Dim multicast As Boolean = (profile = "LOCAL" And stream < 2)
+        If multicast Then
+            address = cCommon.GetMulticastAddressesIPv4(CShort(servercontext + 1), Me.deviceid)(stream)
+            Dim port As Integer = atssystem.multicastmediaportex + cCommon.GetMulticastPortOffset(Me.deviceid, stream)
+            localendpoint = New IPEndPoint(IPAddress.Any, port)
+            remoteendpoint = New IPEndPoint(IPAddress.Parse(address), port)
+            mediareceiver = netmanager.CreateUDPReceiver(localendpoint, remoteendpoint)
+        ElseIf profile = "LOCAL" Or profile = "DEFAULT" Then ' LAN
+            address = servers(servercontext).lanaddress
+            localendpoint = New IPEndPoint(IPAddress.Any, atssystem.serverport)
+            remoteendpoint = New IPEndPoint(IPAddress.Parse(address), atssystem.serverport)
+            mediareceiver = netmanager.CreateTCPReceiver(localendpoint, remoteendpoint)
+        ElseIf profile = "REMOTE" Then ' WAN
+            address = servers(servercontext).wanaddress2
+            localendpoint = New IPEndPoint(IPAddress.Any, servers(servercontext).wanport)
+            remoteendpoint = New IPEndPoint(IPAddress.Parse(address), servers(servercontext).wanport)
+            mediareceiver = netmanager.CreateTCPReceiver(localendpoint, remoteendpoint)
+        Else
+            Return
+        End If
 
         If recordmode Then
             replaycache = New cReplayMediaCache(If(mediadelay < 0, REPLAYMEDIADELAY, mediadelay), ixleza.ats.timer)
@@ -192,7 +193,7 @@ Public Class ucLiveViewer2
 
         mediareceiver.RegisterEventHandlers(AddressOf connectionhandler, AddressOf samplehandler, AddressOf statushandler, Nothing)
         ' Until the server's id arrives, a TCP connection is known as Long.MaxValue.
-        If profile <> "LOCAL" Then connectionid = Long.MaxValue
+        If Not multicast Then connectionid = Long.MaxValue
         connecting = True
         attached = True
         mediastatusvalue = 1
@@ -208,6 +209,17 @@ Public Class ucLiveViewer2
         ' Cleared first, so that samples arriving during teardown are dropped.
         attached = False
         connecting = False
+        ' The caches close first: that frees a receive that waits for room in the replay cache.
+        If livecache IsNot Nothing Then
+            RemoveHandler livecache.RenderSample, AddressOf rendersamplehandler
+            livecache.Close()
+            livecache = Nothing
+        End If
+        If replaycache IsNot Nothing Then
+            RemoveHandler replaycache.RenderSample, AddressOf rendersamplehandler
+            replaycache.Close()
+            replaycache = Nothing
+        End If
         mediareceiver.UnregisterEventHandlers(AddressOf connectionhandler, AddressOf samplehandler, AddressOf statushandler)
         mediareceiver.Close()
         mediareceiver = Nothing
@@ -223,16 +235,6 @@ Public Class ucLiveViewer2
         commanders(servercontext).SendCommand(pars, 0, False, 0, False)
         connectionid = 0
 
-        If livecache IsNot Nothing Then
-            RemoveHandler livecache.RenderSample, AddressOf rendersamplehandler
-            livecache.Close()
-            livecache = Nothing
-        End If
-        If replaycache IsNot Nothing Then
-            RemoveHandler replaycache.RenderSample, AddressOf rendersamplehandler
-            replaycache.Close()
-            replaycache = Nothing
-        End If
         mediastatusvalue = 0
     End Sub
 

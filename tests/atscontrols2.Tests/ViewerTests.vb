@@ -205,6 +205,34 @@ Public Class ViewerTests
     End Sub
 
     <Fact>
+    Public Sub RecordModeHoldsThePictureWhileTheReplayIsPaused()
+        Using rec As New Recorder, viewer As New ucLiveViewer2 With {.Size = New Size(64, 64)}
+            setupserver(rec)
+            Using Host(viewer)
+                viewer.Open()
+                viewer.SetRecordMode(True)
+                viewer.SetMediaDirection(1, True)
+                ' Replay stream of window 1 from the server.
+                viewer.OpenMedia(0, -1, 3, 1 + 4)
+                Dim sender As cMediaSender = Nothing
+                Assert.True(rec.senders.TryTake(sender, 5000))
+                Assert.Equal("5", rec.NextCommand()(8))
+                Dim jpeg() As Byte = Nothing
+                sender.SendSample(jpegsample(32, 24, jpeg))
+                Thread.Sleep(300)
+                Application.DoEvents()
+                Assert.Equal(1, viewer.MediaStatusEx)
+                viewer.SetMediaDirection(1, False)
+                waitfor(Function() viewer.MediaStatusEx = 2)
+                Assert.Equal(2, viewer.MediaStatusEx)
+                viewer.Close()
+                rec.NextCommand()
+                sender.Close()
+            End Using
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub TryOpenMediaTellsWhyACameraCannotBeOpened()
         setupserver(Nothing)
         Using viewer As New ucLiveViewer2
