@@ -68,6 +68,54 @@ Public Class ViewerTests
         End Sub
     End Class
 
+    ''' <summary>
+    ''' The stand-in server (licensed) in a folder of its own, with the client's commander on its
+    ''' recorder 1 holding the recorder's data set, as servers(0) and commanders(0).
+    ''' </summary>
+    Private Class StandIn
+        Implements IDisposable
+        Private ReadOnly folder As String = Path.Combine(Path.GetTempPath(), "viewer-tests-" & Guid.NewGuid.ToString("N"))
+        Private ReadOnly standin As server.cStandInServer
+        Private ReadOnly client As New cCommander(1, "nortevio", "observer", 0)
+
+        Public Sub New()
+            Directory.CreateDirectory(folder)
+            Dim datafile = Path.Combine(folder, "server.xml")
+            IO.File.Copy(Path.Combine(Path.GetDirectoryName(GetType(StandIn).Assembly.Location), "server.xml"), datafile)
+            Dim port = FreePort()
+            standin = New server.cStandInServer(datafile, FreePort(), port, "PROFESSIONAL")
+            standin.Start()
+            WaitListening(port)
+            Dim answers As New BlockingCollection(Of String())
+            client.SetConnectionParams(3, connectiondeskey, connectiondesiv, connectionaeskey, connectionaesiv)
+            Dim status As New BlockingCollection(Of Integer)
+            AddHandler client.Command, Sub(sender, answer, c, s) answers.Add(answer)
+            AddHandler client.Status1, Sub(sender, r, address, context) status.Add(r)
+            client.Connect("127.0.0.1", port, "")
+            Dim result As Integer = 1
+            status.TryTake(result, 5000)
+            Assert.Equal(0, result)
+            client.SendCommand({"dataset", "get", "server", "4.2.0", "1", "0", cConvert.ToString(standin.SessionId)}, 0)
+            Dim values() As String = Nothing
+            Do
+                Assert.True(answers.TryTake(values, 10000))
+            Loop Until values(2) = "dataset"
+            Assert.Equal("ok", values(6))
+
+            setupserver(Nothing)
+            atssystem.serverport = port
+            servers(0).serverdataset = New cServerDataSet
+            servers(0).serverdataset.ReadXml(New StringReader(values(5)))
+            commanders(0) = client
+        End Sub
+
+        Public Sub Dispose() Implements IDisposable.Dispose
+            client.Close()
+            standin.Close()
+            Directory.Delete(folder, True)
+        End Sub
+    End Class
+
     ''' <summary>Server 1 (context 0) with camera 3 "Gate", reached through the recorder.</summary>
     Private Shared Sub setupserver(ByVal recorder As Recorder)
         admin.userid = 7
@@ -127,8 +175,30 @@ Public Class ViewerTests
     End Sub
 
     <Fact>
-    Public Sub ViewerShowsTheCamerasPictureAndClosesItsMedia()
-        Using rec As New Recorder, viewer As New ucLiveViewer2 With {.Size = New Size(128, 112)}
+    Public Sub ViewerShowsTheStandInCamerasPicture()
+        Using recorder As New StandIn, viewer As New ucLiveViewer2 With {.Size = New Size(160, 136)}
+            Using Host(viewer)
+                viewer.Open()
+                viewer.OpenMedia(0, -1, 1, 0, -1, -1)
+                Assert.Equal("Camera 1", viewer.GetCaptionText())
+                waitfor(Function() viewer.MediaStatusEx = 2)
+                Assert.Equal(2, viewer.MediaStatus)
+                ' The 320 x 240 picture at half size under the caption: its dark blue ground, and
+                ' the orange mark of the camera's position in the middle.
+                Dim ground = pixel(viewer, 120, 16 + 40)
+                Assert.True(Math.Abs(ground.R - 24) < 12 And Math.Abs(ground.G - 40) < 12 And Math.Abs(ground.B - 56) < 12, ground.ToString())
+                Dim mark = pixel(viewer, 80, 16 + 60)
+                Assert.True(mark.R > 220 And mark.G > 130 And mark.G < 200 And mark.B < 60, mark.ToString())
+
+                viewer.Close()
+                Assert.Equal(0, viewer.MediaStatus)
+            End Using
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub ViewerAsksForItsStreamAndClosesIt()
+        Using rec As New Recorder, viewer As New ucLiveViewer2 With {.Size = New Size(64, 64)}
             setupserver(rec)
             Using Host(viewer)
                 Dim connected As New List(Of Long)
@@ -148,9 +218,6 @@ Public Class ViewerTests
                 waitfor(Function() viewer.MediaStatusEx = 2)
                 Assert.Equal(2, viewer.MediaStatus)
                 Assert.Equal(130000000000000000L, DirectCast(viewer, ucBaseViewer).GetLastTimestamp)
-                ' The 64 x 48 picture fills the 128 x 96 video area under the 16-pixel caption.
-                assertred(pixel(viewer, 30, 64))
-                assertblue(pixel(viewer, 98, 64))
 
                 viewer.CloseMedia()
                 Assert.Equal({"ats", "observer", "media", "close", "7", "9", "3", "77", "1"}, rec.NextCommand())
