@@ -177,7 +177,11 @@ Public Class ucBaseViewer
         If old IsNot Nothing Then old.Dispose()
         If Not IsHandleCreated Then Return
         If InvokeRequired Then
-            BeginInvoke(New MethodInvoker(AddressOf framechanged))
+            ' The handle may go between the check and the call: then there is nothing to repaint.
+            Try
+                BeginInvoke(New MethodInvoker(AddressOf framechanged))
+            Catch ex As InvalidOperationException
+            End Try
         Else
             framechanged()
         End If
