@@ -127,6 +127,8 @@ Public Module ats
 
     Public timer As dalbemex.cTimer
     Public netmanager As pelbera.cNetManager
+    ' cJoystick1 (Managed DirectX) or cJoystick2 (SlimDX), as the setup chooses.
+    Public joystick As atsjoystick2.cJoystickBase
     Public observerdata As pelverex.cASQLData
     Public observerset As pelverex.cASQLResultSet
     Public joybuttonconfiguration(19) As cJoyButton

@@ -12,9 +12,6 @@
 #define SC_MAXIMIZE 0xF030
 #define SC_RESTORE 0xF120
 
-/* System.Windows.Forms.FormWindowState */
-enum { STATE_NORMAL = 0, STATE_MINIMIZED = 1, STATE_MAXIMIZED = 2 };
-
 typedef struct {
 	int32_t left, top, right, bottom;
 } RECT;
@@ -38,6 +35,7 @@ static void defsyscommand(void *hwnd, intptr_t wparam)
 	default:
 		return;
 	}
+	swf_sync_window_state(hwnd, state);
 	swf_invoke("System.Windows.Forms.XplatUI",
 		":SetWindowState(intptr,System.Windows.Forms.FormWindowState)", args, &ok);
 }
@@ -81,8 +79,9 @@ int GetWindowRect(void *hwnd, RECT *rect)
 	void *args[8] = { &hwnd, &toplevel, &x, &y, &w, &h, &cw, &ch };
 	MonoObject *r;
 
-	if (!rect)
-		return 0;
+	/* The frame that a window paints depends on its state, which Mono's Form.WindowState reads
+	 * from the driver: bring that in line with the window manager first. */
+	swf_sync_window_state(hwnd, -1);
 	r = swf_invoke("System.Windows.Forms.XplatUI", ":GetParent(intptr,bool)", pargs, &ok);
 	if (!ok || !r)
 		return 0;
@@ -108,15 +107,11 @@ int GetWindowRect(void *hwnd, RECT *rect)
 
 void *GetWindowDC(void *hwnd)
 {
-	int ok;
-	void *args[1] = { &hwnd };
-	MonoObject *window = swf_invoke("System.Windows.Forms.Hwnd", ":ObjectFromHandle(intptr)", args, &ok);
-	intptr_t drawable = ok ? swf_field_intptr(window, "whole_window") : 0;
-	intptr_t display = swf_static_intptr("System.Windows.Forms.XplatUIX11", "DisplayHandle");
+	intptr_t display, window;
 
-	if (!drawable || !display)
+	if (!swf_x11_window(hwnd, &display, &window))
 		return NULL;
-	return gdi_window_dc(drawable, display);
+	return gdi_window_dc(window, display);
 }
 
 int ReleaseDC(void *hwnd, void *hdc)
