@@ -3,12 +3,14 @@ Imports Xunit
 Public Class UpdateTests
 
     Private Shared ReadOnly updater As String = GetType(iupdate.fProgress).Assembly.Location
+    ' The recognition token that observer passes, as mUpdate holds it.
+    Private Shared ReadOnly token As String = CStr(GetType(iupdate.mUpdate).GetField("RECOGNITION", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static).GetValue(Nothing))
 
     ''' <summary>Starts the updater with the command line that observer's updateobserver builds and
     ''' waits (bounded) for it to end; returns its standard error.</summary>
-    Private Shared Function Run(ByVal token As String) As String
+    Private Shared Function Run(ByVal recognition As String) As String
         Dim dir = IO.Path.Combine(IO.Path.GetTempPath(), IO.Path.GetRandomFileName())
-        Dim cmdline = solrenor.mStrings.AJoin(0, token, "OBSERVER", IO.Path.Combine(dir, "observer_setup_64.msi"), dir)
+        Dim cmdline = solrenor.mStrings.AJoin(0, recognition, "OBSERVER", IO.Path.Combine(dir, "observer_setup_64.msi"), dir)
         Dim info As New ProcessStartInfo("mono", """" & updater & """ " & cmdline) With {.UseShellExecute = False, .RedirectStandardError = True}
         Using p = Process.Start(info)
             Dim errors = p.StandardError.ReadToEndAsync()
@@ -26,7 +28,7 @@ Public Class UpdateTests
 
     <Fact>
     Public Sub WrongTokenEndsAtOnce()
-        Assert.Equal("", Run("nortevio2201"))
+        Assert.Equal("", Run(token & "x"))
     End Sub
 
     <Fact>
@@ -34,7 +36,7 @@ Public Class UpdateTests
         ' It passes the argument checks, shows fProgress and takes the update mutex; the first
         ' Windows step, stopping the server's service, ends the run here: Mono's ServiceController
         ' implements nothing on Linux.
-        Dim errors = Run("nortevio2202")
+        Dim errors = Run(token)
         Assert.Contains("NotImplementedException", errors)
         Assert.Contains("jalderex.cUpdate.FinalizeServer", errors)
     End Sub

@@ -42,17 +42,17 @@ Public Class DialogTests
     <Fact>
     Public Sub MsgBox2ReturnsTheButtonPressed()
         Using timer = press(MsgBoxResult.No)
-            Assert.Equal(MsgBoxResult.No, ats.MsgBox2(Nothing, "Delete the view?", MsgBoxStyle.Question Or MsgBoxStyle.YesNo, "NORTEVIO Security", MsgBoxResult.Yes))
+            Assert.Equal(MsgBoxResult.No, ats.MsgBox2(Nothing, "Delete the view?", MsgBoxStyle.Question Or MsgBoxStyle.YesNo, "Security", MsgBoxResult.Yes))
         End Using
         Using timer = press(MsgBoxResult.Retry)
-            Assert.Equal(MsgBoxResult.Retry, ats.MsgBox2(Nothing, "Retry?", MsgBoxStyle.AbortRetryIgnore, "NORTEVIO Security"))
+            Assert.Equal(MsgBoxResult.Retry, ats.MsgBox2(Nothing, "Retry?", MsgBoxStyle.AbortRetryIgnore, "Security"))
         End Using
     End Sub
 
     <Fact>
     Public Sub MsgBox2ClosedWithoutAButtonGivesCancel()
         Using timer = whenopen(Sub(form) form.Close())
-            Assert.Equal(MsgBoxResult.Cancel, ats.MsgBox2(Nothing, "Save?", MsgBoxStyle.YesNoCancel, "NORTEVIO Security"))
+            Assert.Equal(MsgBoxResult.Cancel, ats.MsgBox2(Nothing, "Save?", MsgBoxStyle.YesNoCancel, "Security"))
         End Using
     End Sub
 
