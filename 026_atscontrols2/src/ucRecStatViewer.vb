@@ -110,8 +110,7 @@ Public Class ucRecStatViewer
     ''' <summary>A time of the server's clock in this computer's local time.</summary>
     Private Shared Function tolocal(ByVal servertime As Date, ByVal timezoneinfo As cTimeZoneInfo) As Date
         If timezoneinfo Is Nothing Then Return servertime
-        Dim utc As Date = servertime - timezoneinfo.GetUtcOffset(servertime - timezoneinfo.baseutcoffset)
-        Return Date.SpecifyKind(utc, DateTimeKind.Utc).ToLocalTime()
+        Return timezoneinfo.ToUniversalTime(servertime).ToLocalTime()
     End Function
 
     ''' <summary>Shows span across the width.</summary>
