@@ -266,4 +266,9 @@ Public Class ucCaption
     Me.SetStyle(ControlStyles.OptimizedDoubleBuffer, True)
   End Sub
 
+  ''' <summary>Names for the CaptionStyle values: Slim is style 0, the caption without the red dot.</summary>
+  Public Enum ucCaptionStyle
+    Slim = 0
+  End Enum
+
 End Class

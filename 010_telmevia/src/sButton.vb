@@ -512,6 +512,11 @@ Public Class sButton
         MyBase.OnClick(e)
     End Sub
 
+    ''' <summary>Names for the CheckBoxStyle values: CheckBox is style 1, the toggle.</summary>
+    Public Enum CheckBoxStyles
+        CheckBox = 1
+    End Enum
+
 End Class
 
 ''' <summary>

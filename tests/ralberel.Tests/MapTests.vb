@@ -1,0 +1,213 @@
+Imports System.Drawing.Imaging
+Imports ixleza
+Imports solrenoron
+
+Public Class MapTests
+    Implements IDisposable
+
+    Private Const LEVEL As Integer = 100
+    Private ReadOnly db As New pelverex.cASQLData
+    Private ReadOnly picture As String = "plan" & Guid.NewGuid.ToString("N") & ".png"
+
+    ' A local database with one level whose only layer is a 200 by 100 green picture (its pixels
+    ' are map units), as the map folder and the MAP tables hold it.
+    Public Sub New()
+        telmevia.mMaster.monitordpixfactor = 1
+        telmevia.mMaster.monitordpiyfactor = 1
+        IO.Directory.CreateDirectory(ats.mappath)
+        Using plan As New Bitmap(200, 100), g = Graphics.FromImage(plan)
+            g.Clear(Color.FromArgb(0, 128, 0))
+            plan.Save(ats.mappath & picture, ImageFormat.Png)
+        End Using
+        Assert.True(db.Open(IO.Path.Combine(IO.Path.GetTempPath(), "ralberel" & Guid.NewGuid.ToString("N") & ".db")))
+        db.RunOnce("CREATE TABLE MAPLAYERS(levelid INTEGER, layerid INTEGER, type TEXT, name TEXT, defaultcolor INTEGER DEFAULT 0, textcolor INTEGER DEFAULT 0, textsize INTEGER DEFAULT 0, textflags INTEGER DEFAULT 0, textrotationfield TEXT, outline INTEGER DEFAULT 0, outlinecolor INTEGER DEFAULT 0, rendertype TEXT, sfield TEXT, usertext TEXT, visible INTEGER DEFAULT 0, zoomfactor INTEGER DEFAULT 0, locator INTEGER DEFAULT 0, PRIMARY KEY(levelid,layerid))")
+        db.RunOnce("CREATE TABLE MAPLEVELS(id INTEGER PRIMARY KEY, usertext TEXT, visible INTEGER DEFAULT 0)")
+        db.RunOnce("CREATE TABLE MAPRENDERVALUES(levelid INTEGER, layerid INTEGER, valueid INTEGER, value TEXT, color INTEGER DEFAULT 0, outline INTEGER DEFAULT 0, outlinecolor INTEGER DEFAULT 0, PRIMARY KEY(levelid,layerid,valueid))")
+        db.RunOnce("INSERT INTO MAPLEVELS VALUES(100, 'Ground floor', 1)")
+        db.RunOnce("INSERT INTO MAPLAYERS VALUES(100, 1, 'RASTER', '" & picture & "', 0, 0, 0, 0, 'empty', 0, 0, 'DEFAULT', 'empty', 'Plan', 1, 0, 1)")
+        ats.observerdata = db
+        ats.admin.group = "ADMINISTRATOR"
+        ats.atslocal.mapsymbolsize = 14
+        ats.atslocal.mapeventtime1 = 1
+        ats.atslocal.mapeventtime2 = 1
+        ats.atslocal.mapeventtime3 = 1
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        ats.observerdata = Nothing
+        db.Close()
+        IO.File.Delete(ats.mappath & picture)
+    End Sub
+
+    Private Shared Function show() As fMap
+        Dim map As New fMap
+        map.Show()
+        Application.DoEvents()
+        Return map
+    End Function
+
+    Private Shared Function find(Of T As Control)(ByVal parent As Control, ByVal name As String) As T
+        Return DirectCast(parent.Controls.Find(name, True)(0), T)
+    End Function
+
+    Private Shared Function device(ByVal table As cServerDataSet.DEVICESDataTable, ByVal id As Short, ByVal x As Double, ByVal y As Double) As cServerDataSet.DEVICESRow
+        Dim row = table.NewDEVICESRow()
+        row.id = id
+        row.geolevel = LEVEL
+        row.geocoorx = x
+        row.geocoory = y
+        row.geofontset = "Arial"
+        row.geosymbol = AscW("M"c)
+        row.geocolor = &HFF&
+        table.AddDEVICESRow(row)
+        Return row
+    End Function
+
+    ''' <summary>Where a map point is drawn on the map control.</summary>
+    Private Shared Function screen(ByVal map As AxMapObjects2.AxMap, ByVal x As Double, ByVal y As Double) As Point
+        Dim sx, sy As Single
+        map.FromMapPoint(New MapObjects2.Point With {.X = x, .Y = y}, sx, sy)
+        Return New Point(CInt(sx), CInt(sy))
+    End Function
+
+    Private Shared Function drawn(ByVal map As AxMapObjects2.AxMap) As Bitmap
+        Dim image As New Bitmap(map.Width, map.Height)
+        map.DrawToBitmap(image, New Rectangle(0, 0, map.Width, map.Height))
+        Return image
+    End Function
+
+    <Fact>
+    Public Sub ALevelWithARasterLayerLoads()
+        Using map = show()
+            Dim tree = find(Of TreeView)(map, "TreeView1")
+            Assert.True(tree.Nodes("100").Checked)
+            Assert.Equal("Plan (R)", tree.Nodes("100").Nodes(picture).Text)
+            Dim axmap = find(Of AxMapObjects2.AxMap)(map, "AxMap1")
+            Assert.Equal(1, axmap.Layers.Count)
+            Assert.Equal({0.0, 200.0, 0.0, 100.0}, {axmap.FullExtent.Left, axmap.FullExtent.Right, axmap.FullExtent.Bottom, axmap.FullExtent.Top})
+            Assert.False(find(Of Label)(map, "Label2").Visible)
+            Using image = drawn(axmap)
+                Dim middle = screen(axmap, 100, 50)
+                Assert.Equal(Color.FromArgb(0, 128, 0).ToArgb, image.GetPixel(middle.X, middle.Y).ToArgb)
+            End Using
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub ADeviceWithGeoCoordinatesGetsItsSymbolThere()
+        Dim data As New cServerDataSet
+        Dim camera = device(data.DEVICES, 5, 150, 25)
+        Using map = show()
+            map.RefreshTrackingLayer(LEVEL, New List(Of Short) From {1S}, New List(Of cServerDataSet.DEVICESRow()) From {New cServerDataSet.DEVICESRow() {camera}})
+            Dim axmap = find(Of AxMapObjects2.AxMap)(map, "AxMap1")
+            Dim symbol = axmap.TrackingLayer.FindEvent("dev 100 1 5")
+            Assert.Equal({150.0, 25.0}, {symbol.X, symbol.Y})
+            ' The symbol is drawn in the device's colour (red) where the point lies on the picture.
+            Dim at = screen(axmap, 150, 25)
+            Using image = drawn(axmap)
+                Dim red = Enumerable.Range(-8, 17).SelectMany(Function(dx) Enumerable.Range(-8, 17).Select(Function(dy) image.GetPixel(at.X + dx, at.Y + dy))).Count(Function(c) c.R > 200 AndAlso c.G < 80 AndAlso c.B < 80)
+                Assert.True(red > 5, "red pixels at the device: " & red)
+            End Using
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub ARectangleSelectionReturnsTheTagsOfTheDevicesInIt()
+        Dim data As New cServerDataSet
+        Dim inside = device(data.DEVICES, 5, 150, 25)
+        Dim outside = device(data.DEVICES, 6, 40, 80)
+        Using map = show()
+            map.RefreshTrackingLayer(LEVEL, New List(Of Short) From {1S}, New List(Of cServerDataSet.DEVICESRow()) From {New cServerDataSet.DEVICESRow() {inside, outside}})
+            Dim selected As List(Of String) = Nothing
+            AddHandler map.EventsSelected, Sub(events) selected = events
+            find(Of atscontrols2.ucPanelButton)(map, "UcPanelButton1_2").Checked = True
+            Dim axmap = find(Of AxMapObjects2.AxMap)(map, "AxMap1")
+            Input.Drag(axmap, screen(axmap, 120, 40), screen(axmap, 180, 10))
+            Assert.Equal({"dev 100 1 5"}, selected)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub AnAlarmMarkerAgesAndExpires()
+        Using map = show()
+            ' Times of 1 minute each: an alarm is dropped 3 minutes after it came.
+            map.AddEvent(LEVEL, 60, 60, 7, Date.UtcNow.Ticks)
+            map.AddEvent(LEVEL, 90, 60, 8, Date.UtcNow.AddMinutes(-3).AddMilliseconds(300).Ticks)
+            map.RefreshTrackingLayer(LEVEL, New List(Of Short), New List(Of cServerDataSet.DEVICESRow()))
+            Dim axmap = find(Of AxMapObjects2.AxMap)(map, "AxMap1")
+            Assert.Equal(0, axmap.TrackingLayer.FindEvent("evn 7").SymbolIndex)
+            Assert.Equal(2, axmap.TrackingLayer.FindEvent("evn 8").SymbolIndex)
+            Threading.Thread.Sleep(400)
+            map.RefreshTrackingLayer(LEVEL, New List(Of Short), New List(Of cServerDataSet.DEVICESRow()))
+            Assert.NotNull(axmap.TrackingLayer.FindEvent("evn 7"))
+            Assert.Null(axmap.TrackingLayer.FindEvent("evn 8"))
+        End Using
+    End Sub
+
+    Private Shared Iterator Function descendants(ByVal parent As Control) As IEnumerable(Of Control)
+        For Each child As Control In parent.Controls
+            Yield child
+            For Each grandchild In descendants(child)
+                Yield grandchild
+            Next
+        Next
+    End Function
+
+    ' Answers the dialogs of adding a level as they come up: the message box with OK, the new
+    ' level's name, then the picture in the file dialog.
+    Private Shared Function answer(ByVal map As fMap, ByVal name As String, ByVal file As String) As Timer
+        Dim timer As New Timer With {.Interval = 50}
+        AddHandler timer.Tick,
+            Sub()
+                For Each form As Form In Application.OpenForms
+                    If TypeOf form Is ats.fMsg Then
+                        descendants(form).OfType(Of Button)().First(Function(b) Equals(b.Tag, MsgBoxResult.Ok)).PerformClick()
+                        Return
+                    ElseIf TypeOf form Is fNewLevel Then
+                        find(Of TextBox)(form, "TextBox1").Text = name
+                        find(Of telmevia.sButton)(form, "SButton1").PerformClick()
+                        Return
+                    End If
+                Next
+                Dim dialog = DirectCast(GetType(fMap).GetProperty("OpenFileDialog1", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).GetValue(map), FileDialog)
+                Dim fields = Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic
+                Dim dialogform = DirectCast(GetType(FileDialog).GetField("form", fields).GetValue(dialog), Form)
+                If dialogform Is Nothing OrElse Not dialogform.Visible Then Return
+                DirectCast(GetType(FileDialog).GetField("fileNameComboBox", fields).GetValue(dialog), ComboBox).Text = file
+                DirectCast(GetType(FileDialog).GetField("openSaveButton", fields).GetValue(dialog), Button).PerformClick()
+                timer.Stop()
+            End Sub
+        timer.Start()
+        Return timer
+    End Function
+
+    <Fact>
+    Public Sub AddingABackgroundLevelAddsALevelRowAndCopiesThePicture()
+        Dim source = IO.Path.Combine(IO.Path.GetTempPath(), "cellar" & Guid.NewGuid.ToString("N") & ".png")
+        Using cellar As New Bitmap(50, 40)
+            cellar.Save(source, ImageFormat.Png)
+        End Using
+        Try
+            Using map = show(), timer = answer(map, "Cellar", source)
+                Dim changed As Integer
+                AddHandler map.MapLevelChanged, Sub(id) changed = id
+                Input.Click(find(Of atscontrols2.ucPanelButton)(map, "UcPanelButton1_20"))
+                ' Next to the checked level 100, after it.
+                Assert.Equal(101, changed)
+                Dim level = db.RunResult("SELECT usertext, visible FROM MAPLEVELS WHERE id=101")
+                Assert.True(level.Read)
+                Assert.Equal({"Cellar", "1"}, {level.Item(0), level.Item(1)})
+                Dim layer = db.RunResult("SELECT type, name FROM MAPLAYERS WHERE levelid=101")
+                Assert.True(layer.Read)
+                Assert.Equal("RASTER", layer.Item(0))
+                Assert.StartsWith("background_", layer.Item(1))
+                Assert.Equal(IO.File.ReadAllBytes(source), IO.File.ReadAllBytes(ats.mappath & layer.Item(1)))
+                IO.File.Delete(ats.mappath & layer.Item(1))
+                Assert.True(find(Of TreeView)(map, "TreeView1").Nodes("101").Checked)
+            End Using
+        Finally
+            IO.File.Delete(source)
+        End Try
+    End Sub
+
+End Class
