@@ -153,15 +153,15 @@ Public Class MapTests
         Next
     End Function
 
-    ' Answers the dialogs of adding a level as they come up: the message box with OK, the new
-    ' level's name, then the picture in the file dialog.
-    Private Shared Function answer(ByVal map As fMap, ByVal name As String, ByVal file As String) As Timer
+    ' Answers the dialogs of adding or removing a level as they come up: the message box with
+    ' result, the new level's name, then the picture in the file dialog.
+    Private Shared Function answer(ByVal map As fMap, ByVal result As MsgBoxResult, Optional ByVal name As String = "", Optional ByVal file As String = "") As Timer
         Dim timer As New Timer With {.Interval = 50}
         AddHandler timer.Tick,
             Sub()
                 For Each form As Form In Application.OpenForms
                     If TypeOf form Is ats.fMsg Then
-                        descendants(form).OfType(Of Button)().First(Function(b) Equals(b.Tag, MsgBoxResult.Ok)).PerformClick()
+                        descendants(form).OfType(Of Button)().First(Function(b) Equals(b.Tag, result)).PerformClick()
                         Return
                     ElseIf TypeOf form Is fNewLevel Then
                         find(Of TextBox)(form, "TextBox1").Text = name
@@ -188,7 +188,7 @@ Public Class MapTests
             cellar.Save(source, ImageFormat.Png)
         End Using
         Try
-            Using map = show(), timer = answer(map, "Cellar", source)
+            Using map = show(), timer = answer(map, MsgBoxResult.Ok, "Cellar", source)
                 Dim changed As Integer
                 AddHandler map.MapLevelChanged, Sub(id) changed = id
                 Input.Click(find(Of atscontrols2.ucPanelButton)(map, "UcPanelButton1_20"))
@@ -208,6 +208,57 @@ Public Class MapTests
         Finally
             IO.File.Delete(source)
         End Try
+    End Sub
+
+    <Fact>
+    Public Sub RemovingALevelDeletesItsRowsAndItsPicture()
+        Using map = show(), timer = answer(map, MsgBoxResult.Yes)
+            Input.Click(find(Of atscontrols2.ucPanelButton)(map, "UcPanelButton1_21"))
+            Assert.False(db.RunResult("SELECT id FROM MAPLEVELS").Read)
+            Assert.False(db.RunResult("SELECT levelid FROM MAPLAYERS").Read)
+            Assert.False(IO.File.Exists(ats.mappath & picture))
+            Assert.Equal(0, find(Of TreeView)(map, "TreeView1").Nodes.Count)
+            Assert.True(find(Of Label)(map, "Label2").Visible)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub AValuesLayerDrawsEachListedValueInItsColourAndAMissingLayerIsLeftOut()
+        Dim rooms = "rooms" & Guid.NewGuid.ToString("N")
+        IO.File.WriteAllText(ats.mappath & rooms & ".geo", String.Join(vbLf, "type polygon", "fields name" & vbTab & "kind",
+            "feature Hall" & vbTab & "A", "0 0", "100 0", "100 100", "0 100",
+            "feature Office" & vbTab & "B", "100 0", "200 0", "200 100", "100 100"))
+        ' On top of the picture (a lower layer id), grey by default, kind B in yellow.
+        db.RunOnce("INSERT INTO MAPLAYERS VALUES(100, 0, 'VECTOR', '" & rooms & "', 12632256, 0, 0, 0, 'empty', 0, 0, 'VALUES', 'kind', 'Rooms', 1, 0, 0)")
+        db.RunOnce("INSERT INTO MAPRENDERVALUES VALUES(100, 0, 1, 'B', 65535, 0, 0)")
+        db.RunOnce("INSERT INTO MAPLAYERS VALUES(100, 2, 'VECTOR', 'nowhere', 0, 0, 0, 0, 'empty', 0, 0, 'DEFAULT', 'empty', 'Gone', 1, 0, 0)")
+        Try
+            Using map = show()
+                Dim level = find(Of TreeView)(map, "TreeView1").Nodes("100")
+                Assert.Equal({"Rooms (V)", "Plan (R)"}, level.Nodes.Cast(Of TreeNode).Select(Function(n) n.Text).OrderByDescending(Function(t) t))
+                Dim axmap = find(Of AxMapObjects2.AxMap)(map, "AxMap1")
+                Using image = drawn(axmap)
+                    Dim hall = screen(axmap, 50, 50), office = screen(axmap, 150, 50)
+                    Assert.Equal(Color.FromArgb(192, 192, 192).ToArgb, image.GetPixel(hall.X, hall.Y).ToArgb)
+                    Assert.Equal(Color.Yellow.ToArgb, image.GetPixel(office.X, office.Y).ToArgb)
+                End Using
+            End Using
+        Finally
+            IO.File.Delete(ats.mappath & rooms & ".geo")
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub OneWheelNotchOutAndOneInGiveTheSameView()
+        Const WM_MOUSEWHEEL As Integer = &H20A
+        Using map = show()
+            Dim axmap = find(Of AxMapObjects2.AxMap)(map, "AxMap1")
+            Dim width = axmap.Extent.Width
+            Win.Send(axmap.Handle, WM_MOUSEWHEEL, New IntPtr(-120 << 16), New IntPtr(50 << 16 Or 50))
+            Assert.Equal(width * 1.25, axmap.Extent.Width, 6)
+            Win.Send(axmap.Handle, WM_MOUSEWHEEL, New IntPtr(120 << 16), New IntPtr(50 << 16 Or 50))
+            Assert.Equal(width, axmap.Extent.Width, 6)
+        End Using
     End Sub
 
 End Class
