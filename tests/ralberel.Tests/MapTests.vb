@@ -261,4 +261,31 @@ Public Class MapTests
         End Using
     End Sub
 
+    <Fact>
+    Public Sub RestingTheMouseOnADeviceShowsItsName()
+        Const WM_MOUSEMOVE As Integer = &H200
+        Dim server As New ats.cServer With {.id = 1}
+        Dim camera = device(server.serverdataset.DEVICES, 5, 150, 25)
+        camera.name = "Gate"
+        ats.servers(0) = server
+        Try
+            Using map = show()
+                map.RefreshTrackingLayer(LEVEL, New List(Of Short) From {1S}, New List(Of cServerDataSet.DEVICESRow()) From {New cServerDataSet.DEVICESRow() {camera}})
+                Dim axmap = find(Of AxMapObjects2.AxMap)(map, "AxMap1")
+                Dim at = screen(axmap, 150, 25)
+                Win.Send(axmap.Handle, WM_MOUSEMOVE, IntPtr.Zero, New IntPtr(at.Y << 16 Or at.X))
+                Dim tip = find(Of Label)(map, "tooltiplabel")
+                Dim until = Date.UtcNow.AddSeconds(3)
+                Do While Not tip.Visible AndAlso Date.UtcNow < until
+                    Application.DoEvents()
+                    Threading.Thread.Sleep(10)
+                Loop
+                Assert.True(tip.Visible)
+                Assert.Equal("5 - Gate", tip.Text)
+            End Using
+        Finally
+            ats.servers(0) = Nothing
+        End Try
+    End Sub
+
 End Class
