@@ -262,7 +262,7 @@ Public Class MapTests
     End Sub
 
     <Fact>
-    Public Sub RestingTheMouseOnADeviceShowsItsName()
+    Public Sub RestingTheMouseOnADeviceShowsItsNameAndItsPreview()
         Const WM_MOUSEMOVE As Integer = &H200
         Dim server As New ats.cServer With {.id = 1}
         Dim camera = device(server.serverdataset.DEVICES, 5, 150, 25)
@@ -271,6 +271,7 @@ Public Class MapTests
         Try
             Using map = show()
                 map.RefreshTrackingLayer(LEVEL, New List(Of Short) From {1S}, New List(Of cServerDataSet.DEVICESRow()) From {New cServerDataSet.DEVICESRow() {camera}})
+                find(Of atscontrols2.ucPanelButton)(map, "UcPanelButton2").Checked = True
                 Dim axmap = find(Of AxMapObjects2.AxMap)(map, "AxMap1")
                 Dim at = screen(axmap, 150, 25)
                 Win.Send(axmap.Handle, WM_MOUSEMOVE, IntPtr.Zero, New IntPtr(at.Y << 16 Or at.X))
@@ -282,10 +283,37 @@ Public Class MapTests
                 Loop
                 Assert.True(tip.Visible)
                 Assert.Equal("5 - Gate", tip.Text)
+                ' The first of the floating viewers opens beside the device.
+                Dim preview = find(Of atscontrols2.ucLiveViewer2)(map, "UcLiveViewer21")
+                Assert.True(preview.Visible)
+                Assert.Equal(New Point(at.X + 10, at.Y + 10), preview.Location)
             End Using
         Finally
             ats.servers(0) = Nothing
         End Try
+    End Sub
+
+    <Fact>
+    Public Sub PlacingADeviceReportsTheLevelAndThePointClicked()
+        Const WM_LBUTTONDOWN As Integer = &H201
+        Const WM_LBUTTONUP As Integer = &H202
+        Using map = show()
+            Dim placed As Double() = Nothing
+            AddHandler map.SymbolLocated, Sub(levelid, x, y) placed = {levelid, x, y}
+            map.EnableFunction(10, True)
+            Dim place = find(Of atscontrols2.ucPanelButton)(map, "UcPanelButton1_10")
+            place.Checked = True
+            Dim axmap = find(Of AxMapObjects2.AxMap)(map, "AxMap1")
+            Dim at = screen(axmap, 40, 70)
+            Win.Send(axmap.Handle, WM_LBUTTONDOWN, New IntPtr(1), New IntPtr(at.Y << 16 Or at.X))
+            Win.Send(axmap.Handle, WM_LBUTTONUP, IntPtr.Zero, New IntPtr(at.Y << 16 Or at.X))
+            Assert.Equal(100.0, placed(0))
+            Assert.Equal(40.0, placed(1), 0)
+            Assert.Equal(70.0, placed(2), 0)
+            ' Placing is one-shot: the move tool is back and the button is off.
+            Assert.True(find(Of atscontrols2.ucPanelButton)(map, "UcPanelButton1_0").Checked)
+            Assert.False(place.Enabled)
+        End Using
     End Sub
 
 End Class
