@@ -512,16 +512,13 @@ Public Class sButton
         MyBase.OnClick(e)
     End Sub
 
-    ''' <summary>Names for the CheckBoxStyle values: CheckBox is style 1, the toggle.</summary>
-    Public Enum CheckBoxStyles
-        CheckBox = 1
-    End Enum
-
 End Class
 
 ''' <summary>
-''' Names for the CheckBoxStyle values: Skin is style 0, the plain skinned button.
+''' Names for the CheckBoxStyle values: Skin is style 0, the plain skinned button; CheckBox is
+''' style 1, the toggle.
 ''' </summary>
 Public Enum sButtonCheckStyle
     Skin = 0
+    CheckBox = 1
 End Enum

@@ -281,7 +281,7 @@ Partial Class fMap
         Me.UcCaption1.CaptionBarBottom1 = System.Drawing.Color.Empty
         Me.UcCaption1.CaptionBarTop1 = System.Drawing.Color.Empty
         Me.UcCaption1.CaptionBarTop2 = System.Drawing.Color.Empty
-        Me.UcCaption1.CaptionStyle = 0
+        Me.UcCaption1.CaptionStyle = lanradex.ucCaption.ucCaptionStyle.Slim
         Me.UcCaption1.CaptionText = ""
         Me.UcCaption1.CaptionTextRight = ""
         Me.UcCaption1.Location = New System.Drawing.Point(1, 1)
