@@ -8,9 +8,6 @@ Imports solrenoron.cAdministratorDataSet
 Partial Public Class fObserver
 	Inherits telmevia.fSkin
 
-	'constants
-	Private Const DEMOINTERVAL As Integer = 12 * 60 * 1000
-
 #Region "'Message handlers'"
 
 	Private Sub handlefirstdatasetgetadministrator(ByVal administratorxml As String)

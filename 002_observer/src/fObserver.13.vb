@@ -259,6 +259,20 @@ Partial Public Class fObserver
 
     End Sub
 
+    ''' <summary>
+    ''' A changed event source of a device: the local copy of the server's data follows the
+    ''' device and source it now belongs to. The source's settings (port, configuration, account,
+    ''' script, timing, severity, category, base flag) have no columns in that copy.
+    ''' </summary>
+    Private Sub handledeviceupdateeventsource(ByVal servercontext As Short, ByVal deviceid As Short, ByVal source As solrenoron.DeviceSource, ByVal eventsourceid As Integer, ByVal port As String, ByVal config As String, ByVal username As String, ByVal password As String, ByVal sourceid As String, ByVal tripwireid As String, ByVal commandscript As String, ByVal ourport As String, ByVal waittime As Integer, ByVal savelatency As Integer, ByVal severityid As Integer, ByVal eventcategoryid As Integer, ByVal eventitemgroup1id As Integer, ByVal baseflag As Integer)
+        Dim eventsourcerows() As solrenoron.cServerDataSet.EVENTSOURCESRow
+        eventsourcerows = ats.servers(servercontext).serverdataset.EVENTSOURCES.Select("id=" & cConvert.ToString(eventsourceid))
+        If UBound(eventsourcerows) = -1 Then Exit Sub
+        eventsourcerows(0)("deviceid") = deviceid
+        eventsourcerows(0)("devicesourceid") = CInt(source)
+        eventsourcerows(0).AcceptChanges()
+    End Sub
+
 #Region "Events"
 
     ''' <summary>

@@ -511,10 +511,7 @@ Partial Public Class fObserver
 
     End Class
 
-    Private Delegate Sub Status1EventHandler(ByVal result As Integer, ByVal servercontext As Short)
-    Private Delegate Sub Status2EventHandler(ByVal clientcontext As Short, ByVal servercontext As Short)
     Private Delegate Sub MediaStateDelegate(ByVal mediastate As cMediaDataState, ByVal recordrows() As ats.cRecordRow)
-    Private Delegate Sub CommandEventHandler(ByVal sender As cCommander, ByVal values() As String, ByVal clientcontext As Short, ByVal servercontext As Short)
 
     Private Enum PlaceModeEnum
 

@@ -3,7 +3,6 @@
 -- later start (checkdbdata) takes LPSYSTEMS and TEXTS from it when it upgrades observer.db.
 -- The tables are those of mMain.createtables with the columns that the upgrades to 4.2.0 add
 -- (TEXTS and LPSYSTEMS turkish/slovak, LIVEVIEWS dynamic).
-BEGIN TRANSACTION;
 CREATE TABLE ADMINDATA(id INTEGER PRIMARY KEY, version TEXT, used INTEGER DEFAULT 0, data TEXT);
 CREATE TABLE ADMINSYSTEM(variable TEXT PRIMARY KEY, value TEXT);
 CREATE TABLE AUTOMODEACTIONS(automodeid INTEGER, actionid INTEGER, serverid INTEGER DEFAULT 0, deviceid INTEGER DEFAULT 0, delay INTEGER DEFAULT 0, PRIMARY KEY(automodeid,actionid));
@@ -678,4 +677,3 @@ INSERT INTO TEXTS(class,id,english) VALUES
  ('ucLogin',7,'The password may not be the same as the user name.'),
  ('ucLogin',8,'The password is not strong enough. Use upper and lower case letters, digits and other characters.');
 UPDATE TEXTS SET czech=english, german=english, turkish=english, slovak=english;
-COMMIT;

@@ -786,7 +786,7 @@ goonobserver:
                 End If
             Next
         End If
-        key.Close()
+        If key IsNot Nothing Then key.Close()
     End Sub
 
     Private WithEvents languageform As fLanguage
@@ -830,6 +830,36 @@ goonobserver:
         ats.observerdata = New pelverex.cASQLData()
         Dim res = ats.observerdata.Open(ats.datapath & "observer.db")
     End Sub
+
+    '''''''''''''''''''
+    ' Hands a player request to the running instance: WM_COPYDATA with dwData 2202 and the id as
+    ' UTF-8, sent to the main window of the other observer process (fSkin raises CopyData with it).
+    '
+    Private Sub sendplaymessage(ByVal id As String)
+        Dim current As Process = Process.GetCurrentProcess()
+        For Each running As Process In Process.GetProcessesByName(current.ProcessName)
+            If running.Id <> current.Id AndAlso running.MainWindowHandle <> IntPtr.Zero Then
+                Dim data() As Byte = System.Text.Encoding.UTF8.GetBytes(id)
+                Dim copydata As New sCopyData With {.dwData = New IntPtr(2202), .cbData = data.Length, .lpData = Runtime.InteropServices.Marshal.AllocHGlobal(Math.Max(data.Length, 1))}
+                Runtime.InteropServices.Marshal.Copy(data, 0, copydata.lpData, data.Length)
+                Dim lparam As IntPtr = Runtime.InteropServices.Marshal.AllocHGlobal(Runtime.InteropServices.Marshal.SizeOf(GetType(sCopyData)))
+                Runtime.InteropServices.Marshal.StructureToPtr(copydata, lparam, False)
+                SendMessageA(running.MainWindowHandle, WM_COPYDATA, IntPtr.Zero, lparam)
+                Runtime.InteropServices.Marshal.FreeHGlobal(lparam)
+                Runtime.InteropServices.Marshal.FreeHGlobal(copydata.lpData)
+                Return
+            End If
+        Next
+    End Sub
+
+    <Runtime.InteropServices.StructLayout(Runtime.InteropServices.LayoutKind.Sequential)> Private Structure sCopyData
+        Public dwData As IntPtr
+        Public cbData As Integer
+        Public lpData As IntPtr
+    End Structure
+
+    Private Const WM_COPYDATA As Integer = &H4A
+    Private Declare Function SendMessageA Lib "user32.dll" (ByVal hWnd As IntPtr, ByVal Msg As Integer, ByVal wParam As IntPtr, ByVal lParam As IntPtr) As IntPtr
 
     Private Sub detachdbdata()
         If ats.observerdata IsNot Nothing Then
