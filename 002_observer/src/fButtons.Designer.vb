@@ -130,7 +130,7 @@ Partial Class fButtons
         Me.SButton3.AccessibleDescription = "text|4"
         Me.SButton3.Anchor = CType((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Left), System.Windows.Forms.AnchorStyles)
         Me.SButton3.BackColor = System.Drawing.Color.DimGray
-        Me.SButton3.CheckBoxStyle = telmevia.sButton.ECheckBoxStyle.ST_CHECK_NONE
+        Me.SButton3.CheckBoxStyle = telmevia.sButtonCheckStyle.Skin
         Me.SButton3.Checked = False
         Me.SButton3.Cursor = System.Windows.Forms.Cursors.Hand
         Me.SButton3.ForeColor = System.Drawing.Color.White

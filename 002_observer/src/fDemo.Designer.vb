@@ -39,7 +39,7 @@ Partial Class fDemo
     '
     Me.SButton1.Anchor = CType((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
     Me.SButton1.BackColor = System.Drawing.Color.DimGray
-    Me.SButton1.CheckBoxStyle = telmevia.sButton.checkboxstyles.RADIOBUTTON
+    Me.SButton1.CheckBoxStyle = 2
     Me.SButton1.Checked = False
     Me.SButton1.Cursor = System.Windows.Forms.Cursors.Hand
     Me.SButton1.DialogResult = System.Windows.Forms.DialogResult.OK

@@ -856,14 +856,14 @@ Partial Public Class fObserver
 
         observerset = observerdata.RunResult("SELECT * FROM JOYBUTTONS")
         Do While observerset.Read
-            buttonid = cConvert.ToInteger(observerset(0))
+            buttonid = cConvert.ToInteger(observerset.Item(0))
             ' Button ids are 1 based and stored at id - 1, so ids must lie between 1 and 20. If an
             ' id appears twice, the later row wins.
             joybuttonconfiguration(buttonid - 1) = New cJoyButton
             joybuttonconfiguration(buttonid - 1).id = buttonid
-            joybuttonconfiguration(buttonid - 1).functionid = cConvert.ToInteger(observerset(1))
-            joybuttonconfiguration(buttonid - 1).number1 = cConvert.ToInteger(observerset(2))
-            joybuttonconfiguration(buttonid - 1).number2 = cConvert.ToInteger(observerset(3))
+            joybuttonconfiguration(buttonid - 1).functionid = cConvert.ToInteger(observerset.Item(1))
+            joybuttonconfiguration(buttonid - 1).number1 = cConvert.ToInteger(observerset.Item(2))
+            joybuttonconfiguration(buttonid - 1).number2 = cConvert.ToInteger(observerset.Item(3))
         Loop
 
         'Make sure it exists
@@ -886,7 +886,7 @@ Partial Public Class fObserver
         Dim dr() As cAdministratorDataSet.SYSTEM2Row
 
         'Leave if a videowall module is already active
-        If ats.admin.videowall = atsEnumTristate.True2 Then
+        If ats.admin.videowall = 1 Then
             Exit Sub
         End If
 

@@ -84,7 +84,7 @@ Partial Class fVersion
         Me.SButton2.AccessibleDescription = "text|10"
         Me.SButton2.Anchor = CType((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
         Me.SButton2.BackColor = System.Drawing.Color.DimGray
-        Me.SButton2.CheckBoxStyle = telmevia.sButton.CheckBoxStyles.Disabled
+        Me.SButton2.CheckBoxStyle = telmevia.sButtonCheckStyle.Skin
         Me.SButton2.Checked = False
         Me.SButton2.Cursor = System.Windows.Forms.Cursors.Hand
         Me.SButton2.DialogResult = System.Windows.Forms.DialogResult.OK

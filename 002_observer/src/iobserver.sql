@@ -3,6 +3,7 @@
 -- later start (checkdbdata) takes LPSYSTEMS and TEXTS from it when it upgrades observer.db.
 -- The tables are those of mMain.createtables with the columns that the upgrades to 4.2.0 add
 -- (TEXTS and LPSYSTEMS turkish/slovak, LIVEVIEWS dynamic).
+
 CREATE TABLE ADMINDATA(id INTEGER PRIMARY KEY, version TEXT, used INTEGER DEFAULT 0, data TEXT);
 CREATE TABLE ADMINSYSTEM(variable TEXT PRIMARY KEY, value TEXT);
 CREATE TABLE AUTOMODEACTIONS(automodeid INTEGER, actionid INTEGER, serverid INTEGER DEFAULT 0, deviceid INTEGER DEFAULT 0, delay INTEGER DEFAULT 0, PRIMARY KEY(automodeid,actionid));
@@ -602,6 +603,12 @@ INSERT INTO TEXTS(class,id,english) VALUES
  ('fSpanSetup',9,'OK'),
  ('fSpanSetup',10,'Cancel'),
  ('fSpanSetup',11,'One picture'),
+ ('fTimeLapse',1,'Time-lapse'),
+ ('fTimeLapse',2,'Take one picture'),
+ ('fTimeLapse',3,'every minute|every 15 minutes|every hour|every 6 hours|every day'),
+ ('fTimeLapse',4,'Pictures per second of the video'),
+ ('fTimeLapse',5,'OK'),
+ ('fTimeLapse',6,'Cancel'),
  ('fTour',1,'Tours'),
  ('fTour',2,'New'),
  ('fTour',3,'Edit'),
