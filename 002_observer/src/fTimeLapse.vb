@@ -37,28 +37,28 @@ Public Class fTimeLapse
         frameoutput = CInt(NumericUpDown1.Value)
     End Sub
 
+    ' The rate combo holds five entries; its texts come from LoadTexts (combo|3).
     Private Sub InitializeComponent()
-        Label1 = New Label With {.Name = "Label1", .Location = New Point(12, 14), .AutoSize = True, .AccessibleDescription = "text|2", .Text = "Take one picture"}
-        ComboBox1 = New ComboBox With {.Name = "ComboBox1", .Location = New Point(200, 10), .Size = New Size(160, 22), .DropDownStyle = ComboBoxStyle.DropDownList, .AccessibleDescription = "combo|3"}
-        ComboBox1.Items.AddRange(New Object() {"1", "2", "3", "4", "5"})
-        Label2 = New Label With {.Name = "Label2", .Location = New Point(12, 46), .AutoSize = True, .AccessibleDescription = "text|4", .Text = "Pictures per second of the video"}
-        NumericUpDown1 = New NumericUpDown With {.Name = "NumericUpDown1", .Location = New Point(300, 42), .Size = New Size(60, 22), .Minimum = 1, .Maximum = 25}
-        SButton1 = New telmevia.sButton With {.Name = "SButton1", .Location = New Point(194, 80), .Size = New Size(80, 26), .DialogResult = DialogResult.OK, .AccessibleDescription = "text|5", .Text = "OK"}
-        SButton2 = New telmevia.sButton With {.Name = "SButton2", .Location = New Point(280, 80), .Size = New Size(80, 26), .DialogResult = DialogResult.Cancel, .AccessibleDescription = "text|6", .Text = "Cancel"}
         SuspendLayout()
-        Name = "fTimeLapse"
-        AccessibleDescription = "text|1"
-        Text = "Time-lapse"
-        ClientSize = New Size(372, 118)
-        FormBorderStyle2 = telmevia.fSkin.FormStyle.FIXED
-        MaximizeBox = False
-        MinimizeBox = False
-        ShowInTaskbar = False
-        StartPosition = FormStartPosition.CenterParent
-        AutoScaleMode = AutoScaleMode.None
+        Label1 = New Label With {.Name = "Label1", .Text = "Take one picture", .AccessibleDescription = "text|2", .Bounds = New Rectangle(12, 14, 180, 18)}
+        ComboBox1 = New ComboBox With {.Name = "ComboBox1", .DropDownStyle = ComboBoxStyle.DropDownList, .AccessibleDescription = "combo|3", .Bounds = New Rectangle(200, 10, 160, 22)}
+        ComboBox1.Items.AddRange(New Object() {"1", "2", "3", "4", "5"})
+        Label2 = New Label With {.Name = "Label2", .Text = "Pictures per second of the video", .AccessibleDescription = "text|4", .Bounds = New Rectangle(12, 46, 280, 18)}
+        NumericUpDown1 = New NumericUpDown With {.Name = "NumericUpDown1", .Minimum = 1, .Maximum = 25, .Bounds = New Rectangle(300, 42, 60, 22)}
+        SButton1 = New telmevia.sButton With {.Name = "SButton1", .Text = "OK", .AccessibleDescription = "text|5", .DialogResult = DialogResult.OK, .Bounds = New Rectangle(194, 80, 80, 26)}
+        SButton2 = New telmevia.sButton With {.Name = "SButton2", .Text = "Cancel", .AccessibleDescription = "text|6", .DialogResult = DialogResult.Cancel, .Bounds = New Rectangle(280, 80, 80, 26)}
         Controls.AddRange(New Control() {Label1, ComboBox1, Label2, NumericUpDown1, SButton1, SButton2})
         AcceptButton = SButton1
         CancelButton = SButton2
+        Name = "fTimeLapse"
+        Text = "Time-lapse"
+        AccessibleDescription = "text|1"
+        FormBorderStyle2 = telmevia.fSkin.FormStyle.FIXED
+        StartPosition = FormStartPosition.CenterParent
+        MinimizeBox = False
+        MaximizeBox = False
+        ShowInTaskbar = False
+        ClientSize = New Size(372, 118)
         ResumeLayout(False)
     End Sub
 
