@@ -48,6 +48,9 @@ INSERT INTO LOCAL(variable,value) VALUES
 -- ADMINSYSTEM: what the last online login reported, read back for an offline login.
 INSERT INTO ADMINSYSTEM(variable,value) VALUES
  ('EDITION',''),('VERSIONTYPE',''),('HTTPPORT','0'),('LICENSEKEY',''),('CONTROLCODE',''),('BUILD','0');
+
+-- LOGIN: the administrator servers that the login panel offers, the last used first.
+INSERT INTO LOGIN(id,administrator,used) VALUES(1,'127.0.0.1',0);
 -- TEXTS: the English text of every (class, id) that the code reads (GetText, LoadTexts tags);
 -- the other languages repeat the English until translations are written.
 INSERT INTO TEXTS(class,id,english) VALUES
