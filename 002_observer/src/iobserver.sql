@@ -360,7 +360,7 @@ INSERT INTO TEXTS(class,id,english) VALUES
  ('fObserver',13,'Users'),
  ('fObserver',14,'Help'),
  ('fObserver',15,'Exit'),
- ('fObserver',16,'Connecting to the administrator server...'),
+ ('fObserver',16,'Please wait...'),
  ('fObserver',17,'The administrator server could not be reached.'),
  ('fObserver',18,'The administration is locked by another user.'),
  ('fObserver',19,'Private live views'),
