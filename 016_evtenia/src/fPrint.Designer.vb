@@ -49,7 +49,7 @@ Partial Class fPrint
         '
         Me.SButton1.AccessibleDescription = "text|7"
         Me.SButton1.BackColor = System.Drawing.Color.DimGray
-        Me.SButton1.CheckBoxStyle = telmevia.sButton.CheckBoxStyles.Standard
+        Me.SButton1.CheckBoxStyle = telmevia.sButtonCheckStyle.Skin
         Me.SButton1.Checked = False
         Me.SButton1.Cursor = System.Windows.Forms.Cursors.Hand
         Me.SButton1.ForeColor = System.Drawing.Color.WhiteSmoke
@@ -74,7 +74,7 @@ Partial Class fPrint
         Me.SButton2.AccessibleDescription = "text|1"
         Me.SButton2.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
         Me.SButton2.BackColor = System.Drawing.Color.DimGray
-        Me.SButton2.CheckBoxStyle = telmevia.sButton.CheckBoxStyles.Standard
+        Me.SButton2.CheckBoxStyle = telmevia.sButtonCheckStyle.Skin
         Me.SButton2.Checked = False
         Me.SButton2.Cursor = System.Windows.Forms.Cursors.Hand
         Me.SButton2.ForeColor = System.Drawing.Color.WhiteSmoke
