@@ -434,7 +434,7 @@ Partial Public Class fSetup
     End Sub
 
     ' OK
-    Private Sub SButton4_Click(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub SButton4_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles SButton4.Click
         savedata()
         Me.Close()
     End Sub
@@ -598,7 +598,7 @@ Partial Public Class fSetup
         Panel17.Visible = SListBox1.SelectedIndex = 7
     End Sub
 
-    Private Sub SListBox2_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub SListBox2_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SListBox2.SelectedIndexChanged
         If SListBox2.SelectedIndex = -1 Then
             Exit Sub
         End If
@@ -612,7 +612,7 @@ Partial Public Class fSetup
 
 
     ' Delete. A workspace could be deleted
-    Private Sub SButton8_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub SButton8_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SButton8.Click
         Dim workspaceid As Integer
 
         If SListBox2.SelectedIndex = -1 Then
@@ -637,7 +637,7 @@ Partial Public Class fSetup
 
 
     ' Force autoload workspace 
-    Private Sub SButton2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub SButton2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SButton2.Click
         Dim workspaceid As Integer
         Dim k As Integer
 

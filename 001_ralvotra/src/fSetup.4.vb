@@ -24,7 +24,7 @@ Partial Public Class fSetup
 #Region "Workspace"
 
 
-  Private Sub SButton3_Click(ByVal sender As Object, ByVal e As System.EventArgs)
+  Private Sub SButton3_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles SButton3.Click
     ' -1 means nothing is selected. workspaceids lines up index for index with the SListBox2
     ' entries.
     If SListBox2.SelectedIndex = -1 Then
@@ -37,13 +37,12 @@ Partial Public Class fSetup
 #End Region
 
 #Region "PTZ"
-  Private Declare Function PlaySound Lib "winmm.dll" Alias "PlaySoundA" (ByVal lpszName As String, ByVal hModule As Integer, ByVal dwFlags As UInteger) As Integer
-  Private Sub SSlider1_ValueScroll(ByVal sender As Object)
+  Private Sub SSlider1_ValueScroll(ByVal sender As Object) Handles SSlider1.ValueScroll
     ' While updateflag is False, moving the slider leaves atslocal.ptzsensitivity unchanged.
     If Not updateflag Then Exit Sub
     atslocal.ptzsensitivity = SSlider1.Value
   End Sub
-  Private Sub SButton11_Click(ByVal sender As Object, ByVal e As System.EventArgs)
+  Private Sub SButton11_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles SButton11.Click
     If TextBox2.Text = "" Then Exit Sub
     If File.Exists(TextBox2.Text) = False Then Exit Sub
     ' 131072 is SND_FILENAME, so the string is treated as a file path. SND_ASYNC is not set, so
@@ -51,14 +50,14 @@ Partial Public Class fSetup
     Me.PlaySound(TextBox2.Text, 0, 131072)
   End Sub
 
-  Private Sub SButton12_Click(ByVal sender As Object, ByVal e As System.EventArgs)
+  Private Sub SButton12_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles SButton12.Click
     If mastercloseflag Then Exit Sub
     If OpenFileDialog1.ShowDialog(Me) <> Windows.Forms.DialogResult.OK Then Exit Sub
     ' At most the first 250 characters of the chosen path are kept.
     TextBox2.Text = OpenFileDialog1.FileName.Substring(0, Math.Min(OpenFileDialog1.FileName.Length, 250))
   End Sub
 
-  Private Sub numericvalidationhandler(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs)
+  Private Sub numericvalidationhandler(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles TextBox3.KeyPress
     Select Case e.KeyChar
       ' Only the digit characters '0' to '9' (Keys.D0 to Keys.D9) and backspace pass. All other
       ' typed keys are discarded.
@@ -71,7 +70,7 @@ Partial Public Class fSetup
 
 #Region "IO"
 
-  Private Sub NumericUpDown3_ValueChanged(ByVal sender As Object, ByVal e As System.EventArgs)
+  Private Sub NumericUpDown3_ValueChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles NumericUpDown3.ValueChanged
     ' A value of 0 means no button is selected, so every target control is hidden and emptied.
     If NumericUpDown3.Value = 0 Then
       SComboBox4.SelectedIndex = -1
@@ -120,7 +119,7 @@ Partial Public Class fSetup
     End If
     eventblockflag = False
   End Sub
-  Private Sub SComboBox4_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs)
+  Private Sub SComboBox4_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles SComboBox4.SelectedIndexChanged
     If SComboBox4.SelectedIndex = -1 Then Exit Sub
     Select Case SComboBox4.SelectedIndex
       Case 0 To 3
@@ -190,7 +189,7 @@ Partial Public Class fSetup
     ' together.
     localviewids = lvie.ToArray
   End Sub
-  Private Sub SComboBox1_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs)
+  Private Sub SComboBox1_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles SComboBox1.SelectedIndexChanged
     If SComboBox1.SelectedIndex = -1 Then Exit Sub
     Dim iid As Integer
     Select Case CInt(SComboBox1.Tag)
@@ -224,7 +223,7 @@ Partial Public Class fSetup
         End If
     End Select
   End Sub
-  Private Sub SComboBox2_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs)
+  Private Sub SComboBox2_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles SComboBox2.SelectedIndexChanged
     If SComboBox2.SelectedIndex = -1 Then Exit Sub
     If eventblockflag Then Exit Sub
     Dim iid As Integer = NumericUpDown3.Value
@@ -297,7 +296,7 @@ Partial Public Class fSetup
     commander.SendCommand(parameters, 0, False, 0, False)
   End Sub
 
-  Private Sub CheckBox7_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+  Private Sub CheckBox7_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CheckBox7.CheckedChanged
     ' CheckBox7 and CheckBox10 exclude each other. A box is only cleared when the other is
     ' checked, so the two handlers cannot loop.
     If CheckBox7.Checked Then CheckBox10.Checked = False
