@@ -140,7 +140,7 @@ Partial Class fShotExport
         Me.SButton3.AccessibleDescription = "text|14"
         Me.SButton3.Anchor = CType((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
         Me.SButton3.BackColor = System.Drawing.Color.DimGray
-        Me.SButton3.CheckBoxStyle = telmevia.sButton.CheckBoxStyleEnum.Checker
+        Me.SButton3.CheckBoxStyle = telmevia.sButtonCheckStyle.Skin
         Me.SButton3.Checked = False
         Me.SButton3.Cursor = System.Windows.Forms.Cursors.Hand
         Me.SButton3.DialogResult = System.Windows.Forms.DialogResult.Cancel
@@ -205,7 +205,7 @@ Partial Class fShotExport
         '
         Me.SButton1.AccessibleDescription = "text|8"
         Me.SButton1.BackColor = System.Drawing.Color.DimGray
-        Me.SButton1.CheckBoxStyle = telmevia.sButton.CheckBoxStyleEnum.Checker
+        Me.SButton1.CheckBoxStyle = telmevia.sButtonCheckStyle.Skin
         Me.SButton1.Checked = False
         Me.SButton1.Cursor = System.Windows.Forms.Cursors.Hand
         Me.SButton1.Enabled = False
@@ -257,7 +257,7 @@ Partial Class fShotExport
         'SButton4
         '
         Me.SButton4.BackColor = System.Drawing.Color.DimGray
-        Me.SButton4.CheckBoxStyle = telmevia.sButton.CheckBoxStyleEnum.Checker
+        Me.SButton4.CheckBoxStyle = telmevia.sButtonCheckStyle.Skin
         Me.SButton4.Checked = False
         Me.SButton4.Cursor = System.Windows.Forms.Cursors.Hand
         Me.SButton4.ForeColor = System.Drawing.Color.WhiteSmoke
@@ -292,7 +292,7 @@ Partial Class fShotExport
         Me.SButton2.AccessibleDescription = "text|13"
         Me.SButton2.Anchor = CType((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
         Me.SButton2.BackColor = System.Drawing.Color.DimGray
-        Me.SButton2.CheckBoxStyle = telmevia.sButton.CheckBoxStyleEnum.Checker
+        Me.SButton2.CheckBoxStyle = telmevia.sButtonCheckStyle.Skin
         Me.SButton2.Checked = False
         Me.SButton2.Cursor = System.Windows.Forms.Cursors.Hand
         Me.SButton2.ForeColor = System.Drawing.Color.White
@@ -379,7 +379,7 @@ Partial Class fShotExport
         'SButton5
         '
         Me.SButton5.BackColor = System.Drawing.Color.DimGray
-        Me.SButton5.CheckBoxStyle = telmevia.sButton.CheckBoxStyleEnum.Checker
+        Me.SButton5.CheckBoxStyle = telmevia.sButtonCheckStyle.Skin
         Me.SButton5.Checked = False
         Me.SButton5.Cursor = System.Windows.Forms.Cursors.Hand
         Me.SButton5.Enabled = False
@@ -535,7 +535,7 @@ Partial Class fShotExport
         Me.SButton6.AccessibleDescription = "text|23"
         Me.SButton6.Anchor = CType((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
         Me.SButton6.BackColor = System.Drawing.Color.DimGray
-        Me.SButton6.CheckBoxStyle = telmevia.sButton.CheckBoxStyleEnum.Checker
+        Me.SButton6.CheckBoxStyle = telmevia.sButtonCheckStyle.Skin
         Me.SButton6.Checked = False
         Me.SButton6.Cursor = System.Windows.Forms.Cursors.Hand
         Me.SButton6.ForeColor = System.Drawing.Color.White
@@ -567,7 +567,7 @@ Partial Class fShotExport
         Me.SButton7.AccessibleDescription = "text|22"
         Me.SButton7.Anchor = CType((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
         Me.SButton7.BackColor = System.Drawing.Color.DimGray
-        Me.SButton7.CheckBoxStyle = telmevia.sButton.CheckBoxStyleEnum.Checker
+        Me.SButton7.CheckBoxStyle = telmevia.sButtonCheckStyle.Skin
         Me.SButton7.Checked = False
         Me.SButton7.Cursor = System.Windows.Forms.Cursors.Hand
         Me.SButton7.ForeColor = System.Drawing.Color.White

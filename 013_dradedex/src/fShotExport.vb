@@ -51,7 +51,8 @@ Public Class fShotExport
             Exit Sub
         End Try
 
-        certificates = store.Certificates
+        ' A copy: Mono's store empties the collection it handed out when it closes.
+        certificates = New X509Certificate2Collection(store.Certificates)
 
         ' Combo index equals collection index; SButton1 and SButton2 index certificates with
         ' SelectedIndex.

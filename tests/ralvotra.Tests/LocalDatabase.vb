@@ -1,7 +1,7 @@
 Imports Xunit
 
 ' The client's local database, made from the template script (002_observer/src/iobserver.sql) as the
-' program makes it, and set as ats.observerdata while a test runs.
+' program makes it, and set as ats.observerdata while a test runs (with the common texts read).
 Public Class LocalDatabase
     Implements IDisposable
 
@@ -13,6 +13,7 @@ Public Class LocalDatabase
         Assert.True(data.Open(path))
         Assert.True(data.RunOnce(script))
         ats.observerdata = data
+        ats.LoadCommonTexts()
         ' As the program's start does: the skin scales by the screen's DPI factors.
         telmevia.mMaster.monitordpixfactor = 1
         telmevia.mMaster.monitordpiyfactor = 1
