@@ -171,6 +171,9 @@ Public Class fPrint
         result = PrintDialog1.ShowDialog(Me)
         If result = Windows.Forms.DialogResult.OK Then
             Try
+                ' Mono's preview leaves its own preview controller on the document: print through
+                ' the printer's.
+                PrintDocument1.PrintController = New Printing.StandardPrintController
                 PrintDocument1.Print()
             Catch ex As Exception
                 'avoid error if no printer is selected
