@@ -86,4 +86,132 @@ Public Class SetupTests
         End Using
     End Sub
 
+    ' Does something to the first open form of type T once it is up (from the dialog's own loop).
+    Private Shared Function whenopen(Of T As Form)(ByVal action As Action(Of T)) As Timer
+        Dim timer As New Timer With {.Interval = 50}
+        AddHandler timer.Tick,
+            Sub()
+                Dim form = Application.OpenForms.OfType(Of T).FirstOrDefault()
+                If form Is Nothing OrElse Not form.Visible Then Return
+                timer.Stop()
+                action(form)
+            End Sub
+        timer.Start()
+        Return timer
+    End Function
+
+    Private Shared Iterator Function allcontrols(ByVal parent As Control) As IEnumerable(Of Control)
+        For Each child As Control In parent.Controls
+            Yield child
+            For Each grandchild In allcontrols(child)
+                Yield grandchild
+            Next
+        Next
+    End Function
+
+    <Fact>
+    Public Sub WorkspacesAreListedMarkedLoadedAddedAndDeleted()
+        Using db As New LocalDatabase
+            startlocal()
+            db.data.RunOnce("INSERT INTO WORKSPACE(id,name,startup) VALUES(1,'Day',0),(2,'Night',1)")
+            db.data.RunOnce("INSERT INTO WORKSPACEITEM(spaceid,itemid,itemname) VALUES(1,1,'fLiveView')")
+            Using form = opensetup()
+                Dim loaded As New List(Of Integer), saved As New List(Of String)
+                AddHandler form.LoadWorkspace, Sub(id) loaded.Add(id)
+                AddHandler form.SaveWorkspace, Sub(name, count) saved.Add(name & "|" & count)
+                Dim list = find(Of telmevia.sListBox)(form, "SListBox2")
+                Assert.Equal({"Day", "Night - AUTO"}, list.Items.Cast(Of String).ToArray())
+
+                list.SelectedIndex = 0
+                find(Of telmevia.sButton)(form, "SButton2").PerformClick()
+                Assert.Equal({"Day - AUTO", "Night"}, list.Items.Cast(Of String).ToArray())
+                Assert.Equal(0, list.SelectedIndex)
+
+                find(Of telmevia.sButton)(form, "SButton3").PerformClick()
+                Assert.Equal({1}, loaded.ToArray())
+
+                Using timer = whenopen(Of ixleza.fInput)(
+                        Sub(input)
+                            allcontrols(input).OfType(Of TextBox).Single().Text = "Evening - AUTO"
+                            CType(input.AcceptButton, Button).PerformClick()
+                        End Sub)
+                    find(Of telmevia.sButton)(form, "SButton1").PerformClick()
+                End Using
+                Assert.Equal({"Evening|2"}, saved.ToArray())
+
+                list.SelectedIndex = 0
+                Using timer = whenopen(Of ats.fMsg)(Sub(box) allcontrols(box).OfType(Of Button).First(Function(b) Equals(b.Tag, MsgBoxResult.Yes)).PerformClick())
+                    find(Of telmevia.sButton)(form, "SButton8").PerformClick()
+                End Using
+                Assert.Equal({"Night"}, list.Items.Cast(Of String).ToArray())
+                Dim rs = db.data.RunResult("SELECT COUNT(*) FROM WORKSPACEITEM")
+                rs.Read()
+                Assert.Equal("0", rs.Item(0))
+            End Using
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub AutostartWritesAndRemovesTheRunValue()
+        Const RUNKEY As String = "SOFTWARE\Microsoft\Windows\CurrentVersion\Run"
+        Using db As New LocalDatabase
+            startlocal()
+            ats.atssystem.version = "4.2.0"
+            Dim name = "NORTEVIO Observer 4.2.0"
+            Microsoft.Win32.Registry.LocalMachine.CreateSubKey(RUNKEY).Close()
+            Dim form = opensetup()
+            find(Of CheckBox)(form, "CheckBox6").Checked = True
+            find(Of telmevia.sButton)(form, "SButton4").PerformClick()
+            Using key = Microsoft.Win32.Registry.LocalMachine.OpenSubKey(RUNKEY)
+                Assert.Equal(Chr(34) & ats.exepath & Chr(34), key.GetValue(name))
+            End Using
+            Assert.Equal(1, ats.atslocal.autostart)
+
+            form = opensetup()
+            Assert.True(find(Of CheckBox)(form, "CheckBox6").Checked)
+            find(Of CheckBox)(form, "CheckBox6").Checked = False
+            find(Of telmevia.sButton)(form, "SButton4").PerformClick()
+            Using key = Microsoft.Win32.Registry.LocalMachine.OpenSubKey(RUNKEY)
+                Assert.Null(key.GetValue(name))
+            End Using
+            Assert.Equal(0, ats.atslocal.autostart)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub AJoystickButtonsFunctionIsSavedToJoybuttons()
+        Using db As New LocalDatabase
+            startlocal()
+            Dim stick As New gamecontroller.GameController("Test stick", "USB 1", 3, 4)
+            stick.Attach()
+            Dim owner As New Form
+            Try
+                ats.joystick.Open(owner, Sub(p, t)
+                                         End Sub, Sub(z)
+                                                  End Sub, Sub(b, d)
+                                                           End Sub, 400, 2)
+                Dim deadline = Date.Now.AddSeconds(10)
+                Do While ats.joystick.GetJoystickDescription() Is Nothing AndAlso Date.Now < deadline
+                    Application.DoEvents()
+                    Threading.Thread.Sleep(20)
+                Loop
+                Dim form = opensetup()
+                find(Of NumericUpDown)(form, "NumericUpDown3").Value = 3
+                ' Custom button 7 (function 6).
+                find(Of ComboBox)(form, "SComboBox4").SelectedIndex = 6
+                find(Of NumericUpDown)(form, "NumericUpDown9").Value = 7
+                find(Of telmevia.sButton)(form, "SButton4").PerformClick()
+                Dim rs = db.data.RunResult("SELECT id, function, number1, number2 FROM JOYBUTTONS")
+                Assert.True(rs.Read())
+                Assert.Equal({"3", "6", "7", "0"}, {rs.Item(0), rs.Item(1), rs.Item(2), rs.Item(3)})
+                Assert.False(rs.Read())
+                Assert.Equal(6, ats.joybuttonconfiguration(2).functionid)
+            Finally
+                ats.joystick.Close()
+                stick.Detach()
+                owner.Dispose()
+            End Try
+        End Using
+    End Sub
+
 End Class
