@@ -215,4 +215,72 @@ Public Class SnapshotTests
         End Try
     End Sub
 
+    ' Answers the message box with the button given, keeping its text.
+    Private Shared Function answer(ByVal result As MsgBoxResult, ByVal texts As List(Of String)) As Timer
+        Return whenopen(Of ats.fMsg)(
+            Sub(box)
+                texts.Add(String.Join("|", allcontrols(box).OfType(Of Label).Select(Function(l) l.Text)))
+                allcontrols(box).OfType(Of Button).First(Function(b) Equals(b.Tag, result)).PerformClick()
+            End Sub)
+    End Function
+
+    <Fact>
+    Public Sub PagesHoldTwelveShotsAndAPageAndAYearAreDeleted()
+        Using db As New LocalDatabase
+            IO.Directory.CreateDirectory(ats.snapshotpath)
+            Using form As New dradedex.fSnapshot
+                form.Show()
+                Application.DoEvents()
+                Dim picture = jpeg()
+                For i = 0 To 12
+                    form.SaveSnapshotEx(1, "Recorder", 2, "Gate", shotdate.AddMinutes(i), picture, picture.Length)
+                Next
+                form.SetCustomFilter(shotdate)
+                Application.DoEvents()
+                Dim viewers = allcontrols(form).OfType(Of atscontrols2.ucSnapshotViewer).OrderBy(Function(v) v.TabIndex).ToArray()
+                Assert.Equal(12, viewers.Count(Function(v) v.Visible))
+                ' Newest first.
+                Assert.Equal(13, viewers(0).snapshotid)
+
+                Dim texts As New List(Of String)
+                Using timer = answer(MsgBoxResult.Yes, texts)
+                    find(Of telmevia.sButton)(form, "SButton4").PerformClick()
+                End Using
+                Assert.Equal("1", scalar("SELECT COUNT(*) FROM SNAPSHOTS"))
+                Assert.Equal(1, viewers.Count(Function(v) v.Visible))
+                Assert.Equal(1, viewers(0).snapshotid)
+
+                Dim tree = find(Of TreeView)(form, "TreeView1")
+                tree.SelectedNode = tree.Nodes(0).Nodes("2026")
+                Using confirm = answer(MsgBoxResult.Yes, texts)
+                    Using done = answer(MsgBoxResult.Ok, texts)
+                        click(find(Of Control)(form, "UcPanelButton1"))
+                    End Using
+                End Using
+                Assert.Equal("0", scalar("SELECT COUNT(*) FROM SNAPSHOTS"))
+                Assert.Equal(0, tree.Nodes(0).Nodes.Count)
+                Assert.Contains(ats.GetText("fSnapshot", 36).Replace("<n>", "1"), texts.Last())
+                Assert.Empty(IO.Directory.GetFiles(ats.snapshotpath, "001002_*.jpg"))
+            End Using
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub PrintWithoutAPrinterShowsTheRefusal()
+        ' No print server on this port: Mono offers no printer.
+        Dim port As New Net.Sockets.TcpListener(Net.IPAddress.Loopback, 0)
+        port.Start()
+        Environment.SetEnvironmentVariable("CUPS_SERVER", "127.0.0.1:" & CType(port.LocalEndpoint, Net.IPEndPoint).Port)
+        port.Stop()
+        Using db As New LocalDatabase
+            Using form = openwithshot()
+                Dim texts As New List(Of String)
+                Using timer = answer(MsgBoxResult.Ok, texts)
+                    find(Of telmevia.sButton)(form, "SButton5").PerformClick()
+                End Using
+                Assert.Contains(ats.GetText("fSnapshot", 27), texts.Single())
+            End Using
+        End Using
+    End Sub
+
 End Class
