@@ -4,8 +4,8 @@ Public Class fBookmark
 
     Friend WithEvents Label1 As Label
     Friend WithEvents Label2 As Label
-    Friend WithEvents TextBox1 As TextBox
-    Friend WithEvents TextBox2 As TextBox
+    Public WithEvents TextBox1 As TextBox
+    Public WithEvents TextBox2 As TextBox
     Friend WithEvents Button1 As telmevia.sButton
     Friend WithEvents Button2 As telmevia.sButton
 
