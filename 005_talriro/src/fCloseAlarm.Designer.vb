@@ -47,7 +47,7 @@ Partial Class fCloseAlarm
         Me.SButton1.AccessibleDescription = "text|6"
         Me.SButton1.Anchor = CType((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
         Me.SButton1.BackColor = System.Drawing.Color.DimGray
-        Me.SButton1.CheckBoxStyle = telmevia.sButton.CheckBoxStyles.Classic
+        Me.SButton1.CheckBoxStyle = telmevia.sButtonCheckStyle.Skin
         Me.SButton1.Checked = False
         Me.SButton1.Cursor = System.Windows.Forms.Cursors.Hand
         Me.SButton1.ForeColor = System.Drawing.Color.White
@@ -78,7 +78,7 @@ Partial Class fCloseAlarm
         Me.SButton2.AccessibleDescription = "text|7"
         Me.SButton2.Anchor = CType((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
         Me.SButton2.BackColor = System.Drawing.Color.DimGray
-        Me.SButton2.CheckBoxStyle = telmevia.sButton.CheckBoxStyles.Classic
+        Me.SButton2.CheckBoxStyle = telmevia.sButtonCheckStyle.Skin
         Me.SButton2.Checked = False
         Me.SButton2.Cursor = System.Windows.Forms.Cursors.Hand
         Me.SButton2.DialogResult = System.Windows.Forms.DialogResult.Cancel

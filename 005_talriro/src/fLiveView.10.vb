@@ -12,6 +12,7 @@ Partial Public Class fLiveView
     Inherits telmevia.fSkin
 
     Private Enum DEVICECONTEXT
+        NONE = 0
         PTZ = 1
         OUTPUTS = 2
         TALK = 4

@@ -640,6 +640,7 @@ Partial Public Class fLiveView
 
 
 #Region "replay engine"
+#If False Then ' the old handlers; the live ones are in fLiveView.7/.8
 
 
     Private Sub replayengine_SyncClock(ByVal datetime As Date) Handles replayengine.SyncClock
@@ -651,6 +652,7 @@ Partial Public Class fLiveView
     Private Sub replayengine_NeedClock() Handles replayengine.NeedClock
         replayengine.SyncMyClock(replayclock, replaystreams)
     End Sub
+#End If
 
 
 #End Region

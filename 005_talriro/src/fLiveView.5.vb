@@ -712,4 +712,29 @@ Partial Public Class fLiveView
 
     End Sub
 
+    ''' <summary>Fills liveviewers from UcLiveViewer21..UcLiveViewer2100, each tagged with its index, and attaches their handlers.</summary>
+    Private Sub prepareviewers()
+        For i As Integer = 0 To MAXVIEWERS - 1
+            liveviewers(i) = CallByName(Me, "UcLiveViewer2" & (i + 1), CallType.Get)
+            liveviewers(i).Tag = i
+            AddHandler liveviewers(i).Click, AddressOf liveviewerclickhandler
+            AddHandler liveviewers(i).CaptionDoubleClick, AddressOf liveviewercaptiondoubleclickhandler
+            AddHandler liveviewers(i).Connected, AddressOf liveviewerconnectedhandler
+            AddHandler liveviewers(i).Reconnect, AddressOf liveviewerreconnecthandler
+            AddHandler liveviewers(i).SnapshotTaken, AddressOf liveviewersnapshothandler
+            AddHandler liveviewers(i).AudioSample, AddressOf livevieweraudiosamplehandler
+        Next
+    End Sub
+
+    Private Sub unprepareviewers()
+        For i As Integer = 0 To MAXVIEWERS - 1
+            RemoveHandler liveviewers(i).Click, AddressOf liveviewerclickhandler
+            RemoveHandler liveviewers(i).CaptionDoubleClick, AddressOf liveviewercaptiondoubleclickhandler
+            RemoveHandler liveviewers(i).Connected, AddressOf liveviewerconnectedhandler
+            RemoveHandler liveviewers(i).Reconnect, AddressOf liveviewerreconnecthandler
+            RemoveHandler liveviewers(i).SnapshotTaken, AddressOf liveviewersnapshothandler
+            RemoveHandler liveviewers(i).AudioSample, AddressOf livevieweraudiosamplehandler
+        Next
+    End Sub
+
 End Class

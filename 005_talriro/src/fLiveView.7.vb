@@ -68,7 +68,7 @@ Partial Public Class fLiveView
     params(6) = SolreNor.cConvert.ToString(admin.userid)
     params(7) = SolreNor.cConvert.ToString(admin.userinternalid)
     params(8) = SolreNor.cConvert.ToString(priority)
-    commanders(servercontext).SendCommand(params, , , , )
+    commanders(servercontext).SendCommand(params, 0, , , )
   End Sub
   Private Sub sendsetpreset(ByVal servercontext As Short, ByVal deviceid As Short, ByVal presetid As Integer, ByVal presetname As String)
     Dim params(7) As String
@@ -80,7 +80,7 @@ Partial Public Class fLiveView
     params(5) = presetname
     params(6) = SolreNor.cConvert.ToString(admin.userid)
     params(7) = SolreNor.cConvert.ToString(admin.userinternalid)
-    commanders(servercontext).SendCommand(params, , , , )
+    commanders(servercontext).SendCommand(params, 0, , , )
   End Sub
 #End Region
 
@@ -198,7 +198,7 @@ Partial Public Class fLiveView
     params(2) = SolreNor.cConvert.ToString(dDeviceID)
     params(3) = SolreNor.cConvert.ToString(output)
     params(4) = SolreNor.cConvert.ToString(pulsetime)
-    commanders(dServerContext).SendCommand(params, , , , )
+    commanders(dServerContext).SendCommand(params, 0, , , )
   End Sub
 #End Region
 
@@ -556,7 +556,7 @@ Partial Public Class fLiveView
       RoundSecond(lastreplaytime)
     End If
 
-    replayengine.AbsoluteSeek(lastreplaytime)
+    replayengine.AbsoluteSeek(lastreplaytime, True)
     'start the recover mechanism in this timer 
     seektimer.Enabled = True
 

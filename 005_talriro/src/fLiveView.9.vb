@@ -84,7 +84,7 @@ Partial Public Class fLiveView
             Exit Sub
         End If
 
-        RaiseEvent OpenExternalOutputFormEvent()
+        RaiseEvent OpenExternalOutputForm()
 
     End Sub
 
@@ -377,10 +377,10 @@ Partial Public Class fLiveView
 
         If UcPanelButton25.Checked Then
             ' Locking passes the current PTZ priority. Unlocking always passes 0.
-            RaiseEvent AutoPTZLockEvent(baseserver, checkdevice, True, activeptzpriority)
+            RaiseEvent AutoPTZLock(baseserver, checkdevice, True, activeptzpriority)
 
         Else
-            RaiseEvent AutoPTZLockEvent(baseserver, checkdevice, False, 0)
+            RaiseEvent AutoPTZLock(baseserver, checkdevice, False, 0)
         End If
     End Sub
 
@@ -437,7 +437,7 @@ Partial Public Class fLiveView
     End Sub
 
     Private Sub SButton1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SButton1.Click
-        RaiseEvent OpenDownloadManagerEvent()
+        RaiseEvent OpenDownloadManager()
     End Sub
     Private Sub contextmenu2clickhandler(ByVal sender As Object, ByVal e As System.EventArgs)
         Dim requirePermission As ixleza.ats.CommonPermissions
@@ -715,7 +715,7 @@ Partial Public Class fLiveView
 
 
     Private Sub UcPanelButton18_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles UcPanelButton18.Click
-        RaiseEvent OpenCustomButtonsEvent()
+        RaiseEvent OpenCustomButtons()
     End Sub
     Private Sub UcPanelButton26_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles UcPanelButton26.Click
         Dim baseserver As Short

@@ -62,7 +62,7 @@ Partial Class fNewLiveView
         Me.SButton2.AccessibleDescription = "text|4"
         Me.SButton2.Anchor = CType((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
         Me.SButton2.BackColor = System.Drawing.Color.DimGray
-        Me.SButton2.CheckBoxStyle = telmevia.sButton.CheckBoxStyleEnum.ssCheckBox
+        Me.SButton2.CheckBoxStyle = telmevia.sButtonCheckStyle.Skin
         Me.SButton2.Checked = False
         Me.SButton2.Cursor = System.Windows.Forms.Cursors.Hand
         Me.SButton2.DialogResult = System.Windows.Forms.DialogResult.Cancel
@@ -83,7 +83,7 @@ Partial Class fNewLiveView
         Me.SButton1.AccessibleDescription = "text|3"
         Me.SButton1.Anchor = CType((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
         Me.SButton1.BackColor = System.Drawing.Color.DimGray
-        Me.SButton1.CheckBoxStyle = telmevia.sButton.CheckBoxStyleEnum.ssCheckBox
+        Me.SButton1.CheckBoxStyle = telmevia.sButtonCheckStyle.Skin
         Me.SButton1.Checked = False
         Me.SButton1.Cursor = System.Windows.Forms.Cursors.Hand
         Me.SButton1.ForeColor = System.Drawing.Color.WhiteSmoke

@@ -88,7 +88,7 @@ Partial Class fSpanSetup
         Me.SButton1.AccessibleDescription = "text|9"
         Me.SButton1.Anchor = CType((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
         Me.SButton1.BackColor = System.Drawing.Color.DimGray
-        Me.SButton1.CheckBoxStyle = telmevia.sButton.CheckBoxStyleEnum.CheckBox
+        Me.SButton1.CheckBoxStyle = telmevia.sButtonCheckStyle.Skin
         Me.SButton1.Checked = False
         Me.SButton1.Cursor = System.Windows.Forms.Cursors.Hand
         Me.SButton1.DialogResult = System.Windows.Forms.DialogResult.OK
@@ -109,7 +109,7 @@ Partial Class fSpanSetup
         Me.SButton2.AccessibleDescription = "text|10"
         Me.SButton2.Anchor = CType((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
         Me.SButton2.BackColor = System.Drawing.Color.DimGray
-        Me.SButton2.CheckBoxStyle = telmevia.sButton.CheckBoxStyleEnum.CheckBox
+        Me.SButton2.CheckBoxStyle = telmevia.sButtonCheckStyle.Skin
         Me.SButton2.Checked = False
         Me.SButton2.Cursor = System.Windows.Forms.Cursors.Hand
         Me.SButton2.DialogResult = System.Windows.Forms.DialogResult.Cancel

@@ -53,4 +53,22 @@ Public Class fSpanSetup
         SComboBox1.Enabled = RadioButton5.Checked
     End Sub
 
+    ''' <summary>
+    ''' The chosen step: 10 s, 1 min, 10 min, 1 h, count x unit (seconds|minutes|hours|days), or one
+    ''' picture (Ticks = 1, frame steps); its text is the option's, or count and unit.
+    ''' </summary>
+    Private Sub SButton1_Click(ByVal sender As Object, ByVal e As System.EventArgs)
+        resulttimespantext = ""
+        If RadioButton1.Checked Then resulttimespan = TimeSpan.FromSeconds(10) : resulttimespantext = RadioButton1.Text
+        If RadioButton2.Checked Then resulttimespan = TimeSpan.FromMinutes(1) : resulttimespantext = RadioButton2.Text
+        If RadioButton3.Checked Then resulttimespan = TimeSpan.FromMinutes(10) : resulttimespantext = RadioButton3.Text
+        If RadioButton4.Checked Then resulttimespan = TimeSpan.FromHours(1) : resulttimespantext = RadioButton4.Text
+        If RadioButton6.Checked Then resulttimespan = New TimeSpan(1) : resulttimespantext = RadioButton6.Text
+        If RadioButton5.Checked Then
+            Dim units() As TimeSpan = {TimeSpan.FromSeconds(1), TimeSpan.FromMinutes(1), TimeSpan.FromHours(1), TimeSpan.FromDays(1)}
+            resulttimespan = TimeSpan.FromTicks(units(SComboBox1.SelectedIndex).Ticks * NumericUpDown1.Value)
+            resulttimespantext = NumericUpDown1.Value & " " & SComboBox1.Text
+        End If
+    End Sub
+
 End Class
