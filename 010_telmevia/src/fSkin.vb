@@ -809,8 +809,8 @@ Public Class fSkin
         If (m.WParam.ToInt32 And &HFFF0) = SC_RESTORE Then
             storedminimumsize = MinimumSize
             ' Set through MyBase to get past the clamp in the MinimumSize override, so the restore
-            ' is not held at the skinned minimum. Afterwards the window grows by the border sizes
-            ' and the stored minimum is set back.
+            ' is not held at the skinned minimum. Afterwards the stored minimum is set back, and
+            ' where the restore lost the frame the window grows by the border sizes.
             MyBase.MinimumSize = New Size(0, 0)
             releasehook = True
         End If
@@ -818,7 +818,9 @@ Public Class fSkin
         MyBase.WndProc(m)
 
         If releasehook Then
-            conformborders()
+            ' .NET's forms come back at their designed client size, without the frame. Mono's get
+            ' their whole framed size back from the window manager.
+            If Type.GetType("Mono.Runtime") Is Nothing Then conformborders()
             MinimumSize = storedminimumsize
         End If
     End Sub

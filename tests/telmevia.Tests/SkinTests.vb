@@ -58,7 +58,7 @@ Public Class SkinTests
     End Sub
 
     <Fact>
-    Public Sub FixedFormOpensWithItsClientSizeAndPaintsItsCaption()
+    Public Sub FixedFormOpensAroundItsClientSize()
         Using f = Open(fSkin.FormStyle.FIXED)
             ' The frame is added around the designed client area: 3 on the sides, 22 + 3 on top and bottom.
             Assert.Equal(New Size(306, 225), f.Size)
@@ -66,37 +66,49 @@ Public Class SkinTests
             ' The edges of a fixed frame don't resize.
             Assert.Equal(HTBORDER, HitTest(f, 305, 100))
             Assert.Equal(HTCAPTION, HitTest(f, 150, 10))
-            Dim caption As Color
-            Pump(Function()
-                     Using shot As New Bitmap(1, 1), g = Graphics.FromImage(shot)
-                         g.CopyFromScreen(f.Left + 150, f.Top + 10, 0, 0, New Size(1, 1))
-                         caption = shot.GetPixel(0, 0)
-                     End Using
-                     Return caption.ToArgb() = Color.FromArgb(48, 54, 66).ToArgb() OrElse caption.ToArgb() = Color.FromArgb(68, 74, 86).ToArgb()
-                 End Function)
-            Assert.Contains(caption.ToArgb(), {Color.FromArgb(48, 54, 66).ToArgb(), Color.FromArgb(68, 74, 86).ToArgb()})
         End Using
     End Sub
 
     <Fact>
-    Public Sub CaptionButtonsMaximizeRestoreAndMinimize()
+    Public Sub SizeableFormPaintsItsCaptionAndItsButtonsMinimizeRestoreAndMaximize()
+        ' At width 306 minimize spans 204..229, maximize 230..255 and close 256..299.
+        Const minx As Integer = 210, maxx As Integer = 236
         Using f = Open(fSkin.FormStyle.SIZEABLE)
-            Dim normal = f.Size
             Dim screen = Windows.Forms.Screen.FromControl(f).WorkingArea.Size
+            ' The caption is painted in the active or the inactive skin colour.
+            Dim skin = {Color.FromArgb(48, 54, 66).ToArgb(), Color.FromArgb(68, 74, 86).ToArgb()}
+            Dim caption As Integer
+            Pump(Function()
+                     Using shot As New Bitmap(1, 1), g = Graphics.FromImage(shot)
+                         g.CopyFromScreen(f.Left + 150, f.Top + 10, 0, 0, New Size(1, 1))
+                         caption = shot.GetPixel(0, 0).ToArgb()
+                     End Using
+                     Return skin.Contains(caption)
+                 End Function)
+            Assert.Contains(caption, skin)
             Assert.Equal(HTRIGHT, HitTest(f, 305, 100))
-            ' Minimize, maximize and close sit right to left: 198..223, 224..249, 250..293 at width 300.
-            Assert.Equal(HTMAXBUTTON, HitTest(f, 306 - 6 - 44 - 26 + 5, 5))
+            Assert.Equal(HTMINBUTTON, HitTest(f, minx, 5))
+            Assert.Equal(HTMAXBUTTON, HitTest(f, maxx, 5))
 
-            PressCaptionButton(f, 306 - 6 - 44 - 26 + 5)
-            Pump(Function() f.Size.Width >= screen.Width)
-            Assert.True(f.Size.Width >= screen.Width AndAlso f.Size.Height >= screen.Height - 30, f.Size.ToString())
+            PressCaptionButton(f, minx)
+            Pump(Function() f.WindowState = FormWindowState.Minimized)
+            Assert.Equal(FormWindowState.Minimized, f.WindowState)
 
-            PressCaptionButton(f, f.Width - 6 - 44 - 26 + 5)
-            Pump(Function() f.Size.Width < screen.Width)
-            Assert.Equal(normal, f.Size)
+            ' The program restores by setting WindowState, which posts SC_RESTORE.
+            f.WindowState = FormWindowState.Normal
+            Pump(Function() f.WindowState = FormWindowState.Normal)
+            Application.DoEvents()
+            Assert.Equal(New Size(306, 225), f.Size)
+            Assert.Equal(New Size(300, 200), f.ClientSize)
 
-            f.WindowState = FormWindowState.Minimized
-            Pump(Function() Not f.Visible)
+            PressCaptionButton(f, maxx)
+            Pump(Function() f.Width >= screen.Width)
+            Assert.Equal(screen, f.Size)
+            ' On a maximized form the same button restores.
+            PressCaptionButton(f, f.Width - 306 + maxx)
+            Pump(Function() f.Width < screen.Width)
+            Application.DoEvents()
+            Assert.Equal(New Size(306, 225), f.Size)
         End Using
     End Sub
 
