@@ -79,4 +79,39 @@ Public Class PrintTests
         End Using
     End Sub
 
+    ' The number of pages that the preview control holds (it keeps its start page within them).
+    Private Shared Function previewpages(ByVal form As Form) As Integer
+        Dim preview = form.Controls.OfType(Of PrintPreviewControl).Single()
+        preview.Refresh()
+        preview.StartPage = 1000
+        Return preview.StartPage + 1
+    End Function
+
+    <Fact>
+    Public Sub DeviceReportRunsOnOverPagesAndAlarmReportIsLandscape()
+        Using db As New LocalDatabase
+            Dim devices = Enumerable.Range(1, 150).Select(Function(i) New evtenia.fPrint.cDeviceRecord With {
+                .id = CStr(i), .name = "Camera " & i, .type = "MJPEG", .address = "127.0.0.1", .port = "80", .user = "admin", .ptz = "No", .rule = "Always"}).ToList()
+            Using form As New evtenia.fPrint
+                form.PrepareDeviceReport("admin", "Recorder", devices)
+                form.UpdateWindow(False, New Point(0, 0), New Size(1000, 800))
+                form.Show()
+                Application.DoEvents()
+                Assert.Equal("Print the device report", form.Text)
+                Assert.Equal(3, previewpages(form))
+            End Using
+            Dim alarms As New List(Of evtenia.fPrint.cAlarmRecord) From {New evtenia.fPrint.cAlarmRecord With {
+                .alarmopen = True, .alarmtime = "10:20:30", .alarmdevice = "Gate", .alarmsource = "Motion", .alarmdata = "", .alarmcomment = ""}}
+            Using form As New evtenia.fPrint
+                form.PrepareAlarmReport("admin", Date.Today, alarms)
+                form.UpdateWindow(True, New Point(0, 0), New Size(1000, 800))
+                form.Show()
+                Application.DoEvents()
+                Assert.Equal(New Size(CInt(740 * 1.3F), 740), form.Size)
+                Assert.True(form.Controls.OfType(Of PrintPreviewControl).Single().Document.DefaultPageSettings.Landscape)
+                Assert.Equal(1, previewpages(form))
+            End Using
+        End Using
+    End Sub
+
 End Class
