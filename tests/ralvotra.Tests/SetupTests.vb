@@ -214,4 +214,80 @@ Public Class SetupTests
         End Using
     End Sub
 
+    Private Shared Function freeport() As Integer
+        Dim listener As New Net.Sockets.TcpListener(Net.IPAddress.Loopback, 0)
+        listener.Start()
+        Dim port = CType(listener.LocalEndpoint, Net.IPEndPoint).Port
+        listener.Stop()
+        Return port
+    End Function
+
+    ' A logged-in administrator connection to the stand-in server and the login answers it gets.
+    Private Shared Function login(ByVal port As Integer, ByVal answers As Concurrent.BlockingCollection(Of String())) As solrenor.cCommander
+        Dim client As New solrenor.cCommander(1, "nortevio", "observer", 0)
+        Dim connected As New Threading.AutoResetEvent(False)
+        Dim result = 1
+        client.SetConnectionParams(2, server.mKeys.deskey, server.mKeys.desiv, server.mKeys.aeskey, server.mKeys.aesiv)
+        AddHandler client.Status1, Sub(sender, r, address, context)
+                                       result = r
+                                       connected.Set()
+                                   End Sub
+        AddHandler client.Command, Sub(sender, values, c, s)
+                                       If values(2) = "user" AndAlso values(3) = "login" Then answers.Add(values)
+                                   End Sub
+        For attempt = 1 To 50
+            client.Connect("127.0.0.1", port, "")
+            connected.WaitOne(5000)
+            If result = 0 Then Exit For
+            Threading.Thread.Sleep(100)
+        Next
+        Assert.Equal(0, result)
+        client.SendCommand({"user", "login", "admin", "observer", "4.2.0", "", "0", "WIN", "", "0"}, 0)
+        Return client
+    End Function
+
+    <Fact>
+    Public Sub TheLanguageGoesToTheAdministratorServer()
+        Dim folder = IO.Path.Combine(IO.Path.GetTempPath(), "setup" & Guid.NewGuid.ToString("N"))
+        IO.Directory.CreateDirectory(folder)
+        IO.File.Copy(IO.Path.Combine(IO.Path.GetDirectoryName(GetType(SetupTests).Assembly.Location), "server.xml"), IO.Path.Combine(folder, "server.xml"))
+        Dim adminport = freeport()
+        Dim standin As New server.cStandInServer(IO.Path.Combine(folder, "server.xml"), adminport, freeport())
+        standin.Start()
+        Dim answers As New Concurrent.BlockingCollection(Of String())
+        Dim answer() As String = Nothing
+        Dim client = login(adminport, answers)
+        Dim again As solrenor.cCommander = Nothing
+        Try
+            Assert.True(answers.TryTake(answer, 10000))
+            Assert.Equal("0", answer(23))
+            Using db As New LocalDatabase
+                startlocal()
+                ats.admin.userinternalid = 1
+                ats.commander = client
+                ats.administratoronline = True
+                ats.administratordataset.SYSTEM2.Rows.Add("USERPOLICYPARAM3", "1")
+                Dim form = opensetup()
+                find(Of RadioButton)(form, "LRadioButton4").Checked = True
+                find(Of telmevia.sButton)(form, "SButton4").PerformClick()
+            End Using
+            ' Language ids at the server count from 1: Turkish (3 here) is 4.
+            Dim deadline = Date.Now.AddSeconds(10)
+            Do
+                again = login(adminport, answers)
+                Assert.True(answers.TryTake(answer, 10000))
+                If answer(23) = "4" OrElse Date.Now > deadline Then Exit Do
+                again.Close()
+            Loop
+            Assert.Equal("4", answer(23))
+        Finally
+            ats.administratoronline = False
+            ats.administratordataset.SYSTEM2.Clear()
+            client.Close()
+            If again IsNot Nothing Then again.Close()
+            standin.Close()
+            IO.Directory.Delete(folder, True)
+        End Try
+    End Sub
+
 End Class
