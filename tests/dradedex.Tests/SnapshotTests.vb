@@ -1,4 +1,3 @@
-Imports System.Reflection
 Imports System.Security.Cryptography
 Imports System.Security.Cryptography.Pkcs
 Imports System.Security.Cryptography.X509Certificates
@@ -16,41 +15,6 @@ Public Class SnapshotTests
         End Using
     End Function
 
-    Private Shared Function find(Of T As Control)(ByVal parent As Control, ByVal name As String) As T
-        Return CType(parent.Controls.Find(name, True).Single(), T)
-    End Function
-
-    ' Does something to the first open form of type T once it is up (from the dialog's own loop).
-    Private Shared Function whenopen(Of T As Form)(ByVal action As Action(Of T)) As Timer
-        Dim timer As New Timer With {.Interval = 50}
-        AddHandler timer.Tick,
-            Sub()
-                Dim form = Application.OpenForms.OfType(Of T).FirstOrDefault()
-                If form Is Nothing OrElse Not form.Visible Then Return
-                timer.Stop()
-                action(form)
-            End Sub
-        timer.Start()
-        Return timer
-    End Function
-
-    Private Shared Function press(ByVal result As MsgBoxResult) As Timer
-        Return whenopen(Of ats.fMsg)(Sub(form) allcontrols(form).OfType(Of Button).First(Function(b) Equals(b.Tag, result)).PerformClick())
-    End Function
-
-    Private Shared Iterator Function allcontrols(ByVal parent As Control) As IEnumerable(Of Control)
-        For Each child As Control In parent.Controls
-            Yield child
-            For Each grandchild In allcontrols(child)
-                Yield grandchild
-            Next
-        Next
-    End Function
-
-    Private Shared Sub click(ByVal control As Control)
-        GetType(Control).GetMethod("OnClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(control, {EventArgs.Empty})
-    End Sub
-
     ' The snapshot window with one stored shot, its day selected and the shot clicked.
     Private Shared Function openwithshot() As dradedex.fSnapshot
         IO.Directory.CreateDirectory(ats.snapshotpath)
@@ -62,7 +26,7 @@ Public Class SnapshotTests
         form.SaveSnapshotEx(1, "Recorder", 2, "Gate", shotdate, picture, picture.Length)
         form.SetCustomFilter(shotdate)
         Application.DoEvents()
-        click(viewer(form, 0))
+        raise(viewer(form, 0), "OnClick", EventArgs.Empty)
         Return form
     End Function
 
@@ -96,7 +60,7 @@ Public Class SnapshotTests
                 find(Of telmevia.sButton)(form, "SButton3").PerformClick()
                 Assert.Equal("gate left open", scalar("SELECT note FROM SNAPSHOTS WHERE id=1"))
 
-                Using timer = press(MsgBoxResult.Yes)
+                Using timer = answer(MsgBoxResult.Yes)
                     find(Of telmevia.sButton)(form, "SButton6").PerformClick()
                 End Using
                 Assert.Null(scalar("SELECT id FROM SNAPSHOTS"))
@@ -114,7 +78,7 @@ Public Class SnapshotTests
                     setup(exportform)
                     find(Of telmevia.sButton)(exportform, "SButton2").PerformClick()
                 End Sub),
-              done = press(MsgBoxResult.Ok)
+              done = answer(MsgBoxResult.Ok)
             find(Of telmevia.sButton)(form, "SButton1").PerformClick()
         End Using
     End Sub
@@ -215,15 +179,6 @@ Public Class SnapshotTests
         End Try
     End Sub
 
-    ' Answers the message box with the button given, keeping its text.
-    Private Shared Function answer(ByVal result As MsgBoxResult, ByVal texts As List(Of String)) As Timer
-        Return whenopen(Of ats.fMsg)(
-            Sub(box)
-                texts.Add(String.Join("|", allcontrols(box).OfType(Of Label).Select(Function(l) l.Text)))
-                allcontrols(box).OfType(Of Button).First(Function(b) Equals(b.Tag, result)).PerformClick()
-            End Sub)
-    End Function
-
     <Fact>
     Public Sub PagesHoldTwelveShotsAndAPageAndAYearAreDeleted()
         Using db As New LocalDatabase
@@ -254,7 +209,7 @@ Public Class SnapshotTests
                 tree.SelectedNode = tree.Nodes(0).Nodes("2026")
                 Using confirm = answer(MsgBoxResult.Yes, texts)
                     Using done = answer(MsgBoxResult.Ok, texts)
-                        click(find(Of Control)(form, "UcPanelButton1"))
+                        raise(find(Of Control)(form, "UcPanelButton1"), "OnClick", EventArgs.Empty)
                     End Using
                 End Using
                 Assert.Equal("0", scalar("SELECT COUNT(*) FROM SNAPSHOTS"))

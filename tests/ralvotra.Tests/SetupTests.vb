@@ -26,10 +26,6 @@ Public Class SetupTests
         Return values
     End Function
 
-    Friend Shared Function find(Of T As Control)(ByVal parent As Control, ByVal name As String) As T
-        Return CType(parent.Controls.Find(name, True).Single(), T)
-    End Function
-
     Private Shared Function opensetup() As ralvotra.fSetup
         Dim form As New ralvotra.fSetup
         form.Show()
@@ -79,35 +75,12 @@ Public Class SetupTests
                 zoom.Focus()
                 For Each key In "2x5"
                     Dim e As New KeyPressEventArgs(key)
-                    GetType(Control).GetMethod("OnKeyPress", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(zoom, {e})
+                    raise(zoom, "OnKeyPress", e)
                     Assert.Equal(key = "x"c, e.Handled)
                 Next
             End Using
         End Using
     End Sub
-
-    ' Does something to the first open form of type T once it is up (from the dialog's own loop).
-    Private Shared Function whenopen(Of T As Form)(ByVal action As Action(Of T)) As Timer
-        Dim timer As New Timer With {.Interval = 50}
-        AddHandler timer.Tick,
-            Sub()
-                Dim form = Application.OpenForms.OfType(Of T).FirstOrDefault()
-                If form Is Nothing OrElse Not form.Visible Then Return
-                timer.Stop()
-                action(form)
-            End Sub
-        timer.Start()
-        Return timer
-    End Function
-
-    Private Shared Iterator Function allcontrols(ByVal parent As Control) As IEnumerable(Of Control)
-        For Each child As Control In parent.Controls
-            Yield child
-            For Each grandchild In allcontrols(child)
-                Yield grandchild
-            Next
-        Next
-    End Function
 
     <Fact>
     Public Sub WorkspacesAreListedMarkedLoadedAddedAndDeleted()
@@ -140,7 +113,7 @@ Public Class SetupTests
                 Assert.Equal({"Evening|2"}, saved.ToArray())
 
                 list.SelectedIndex = 0
-                Using timer = whenopen(Of ats.fMsg)(Sub(box) allcontrols(box).OfType(Of Button).First(Function(b) Equals(b.Tag, MsgBoxResult.Yes)).PerformClick())
+                Using timer = answer(MsgBoxResult.Yes)
                     find(Of telmevia.sButton)(form, "SButton8").PerformClick()
                 End Using
                 Assert.Equal({"Night"}, list.Items.Cast(Of String).ToArray())
