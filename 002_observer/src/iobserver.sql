@@ -48,6 +48,9 @@ INSERT INTO LOCAL(variable,value) VALUES
 -- ADMINSYSTEM: what the last online login reported, read back for an offline login.
 INSERT INTO ADMINSYSTEM(variable,value) VALUES
  ('EDITION',''),('VERSIONTYPE',''),('HTTPPORT','0'),('LICENSEKEY',''),('CONTROLCODE',''),('BUILD','0');
+
+-- LOGIN: the administrator servers that the login panel offers, the last used first.
+INSERT INTO LOGIN(id,administrator,used) VALUES(1,'127.0.0.1',0);
 -- TEXTS: the English text of every (class, id) that the code reads (GetText, LoadTexts tags);
 -- the other languages repeat the English until translations are written.
 INSERT INTO TEXTS(class,id,english) VALUES
@@ -357,15 +360,15 @@ INSERT INTO TEXTS(class,id,english) VALUES
  ('fObserver',13,'Users'),
  ('fObserver',14,'Help'),
  ('fObserver',15,'Exit'),
- ('fObserver',16,'Connecting to the administrator server...'),
+ ('fObserver',16,'Please wait...'),
  ('fObserver',17,'The administrator server could not be reached.'),
  ('fObserver',18,'The administration is locked by another user.'),
  ('fObserver',19,'Private live views'),
  ('fObserver',20,'You have no access to the administration.'),
  ('fObserver',22,'Do you want to open the administration? The system is locked for other administrators while it is open.'),
- ('fObserver',23,'No file name was given.'),
+ ('fObserver',23,'The help file was not found.'),
  ('fObserver',24,'Version'),
- ('fObserver',26,'The configuration refers to servers that do not exist.'),
+ ('fObserver',26,'The profile names servers that are not available to you.'),
  ('fObserver',27,'The license key was not accepted.'),
  ('fObserver',28,'The license key was accepted.'),
  ('fObserver',29,'License'),
@@ -373,7 +376,7 @@ INSERT INTO TEXTS(class,id,english) VALUES
  ('fObserver',31,'The number of client connections allowed by the license has been reached.'),
  ('fObserver',34,'Views'),
  ('fObserver',35,'Welcome. Please log in to the system.'),
- ('fObserver',37,'The file could not be written.'),
+ ('fObserver',37,'The help file could not be opened.'),
  ('fObserver',38,'Check that a program that can open PDF files is installed.'),
  ('fObserver',39,'Help (offline)'),
  ('fObserver',40,'Help (online)'),
@@ -397,7 +400,7 @@ INSERT INTO TEXTS(class,id,english) VALUES
  ('fObserver',59,'The connection to the administrator server was lost. The application works offline.'),
  ('fObserver',60,'You have no access to this part of the administration.'),
  ('fObserver',61,'The administration is locked by another user. Do you want to unlock it?'),
- ('fObserver',62,'The application is closed because an update is being installed.'),
+ ('fObserver',62,'The administration was closed, because another administrator has taken it over.'),
  ('fObserver',63,'No custom buttons are configured.'),
  ('fObserver',64,'Message from <u>:'),
  ('fObserver',65,'The map is not available in the 64-bit version of the application.'),
@@ -603,12 +606,6 @@ INSERT INTO TEXTS(class,id,english) VALUES
  ('fSpanSetup',9,'OK'),
  ('fSpanSetup',10,'Cancel'),
  ('fSpanSetup',11,'One picture'),
- ('fTimeLapse',1,'Time-lapse'),
- ('fTimeLapse',2,'Take one picture'),
- ('fTimeLapse',3,'every minute|every 15 minutes|every hour|every 6 hours|every day'),
- ('fTimeLapse',4,'Pictures per second of the video'),
- ('fTimeLapse',5,'OK'),
- ('fTimeLapse',6,'Cancel'),
  ('fTour',1,'Tours'),
  ('fTour',2,'New'),
  ('fTour',3,'Edit'),

@@ -515,8 +515,10 @@ Public Class sButton
 End Class
 
 ''' <summary>
-''' Names for the CheckBoxStyle values: Skin is style 0, the plain skinned button.
+''' Names for the CheckBoxStyle values: Skin is style 0, the plain skinned button; CheckBox is
+''' style 1, the toggle.
 ''' </summary>
 Public Enum sButtonCheckStyle
     Skin = 0
+    CheckBox = 1
 End Enum
