@@ -26,10 +26,6 @@ Public Class SetupTests
         Return values
     End Function
 
-    Friend Shared Function find(Of T As Control)(ByVal parent As Control, ByVal name As String) As T
-        Return CType(parent.Controls.Find(name, True).Single(), T)
-    End Function
-
     Private Shared Function opensetup() As ralvotra.fSetup
         Dim form As New ralvotra.fSetup
         form.Show()
@@ -79,35 +75,12 @@ Public Class SetupTests
                 zoom.Focus()
                 For Each key In "2x5"
                     Dim e As New KeyPressEventArgs(key)
-                    GetType(Control).GetMethod("OnKeyPress", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(zoom, {e})
+                    raise(zoom, "OnKeyPress", e)
                     Assert.Equal(key = "x"c, e.Handled)
                 Next
             End Using
         End Using
     End Sub
-
-    ' Does something to the first open form of type T once it is up (from the dialog's own loop).
-    Private Shared Function whenopen(Of T As Form)(ByVal action As Action(Of T)) As Timer
-        Dim timer As New Timer With {.Interval = 50}
-        AddHandler timer.Tick,
-            Sub()
-                Dim form = Application.OpenForms.OfType(Of T).FirstOrDefault()
-                If form Is Nothing OrElse Not form.Visible Then Return
-                timer.Stop()
-                action(form)
-            End Sub
-        timer.Start()
-        Return timer
-    End Function
-
-    Private Shared Iterator Function allcontrols(ByVal parent As Control) As IEnumerable(Of Control)
-        For Each child As Control In parent.Controls
-            Yield child
-            For Each grandchild In allcontrols(child)
-                Yield grandchild
-            Next
-        Next
-    End Function
 
     <Fact>
     Public Sub WorkspacesAreListedMarkedLoadedAddedAndDeleted()
@@ -140,7 +113,7 @@ Public Class SetupTests
                 Assert.Equal({"Evening|2"}, saved.ToArray())
 
                 list.SelectedIndex = 0
-                Using timer = whenopen(Of ats.fMsg)(Sub(box) allcontrols(box).OfType(Of Button).First(Function(b) Equals(b.Tag, MsgBoxResult.Yes)).PerformClick())
+                Using timer = answer(MsgBoxResult.Yes)
                     find(Of telmevia.sButton)(form, "SButton8").PerformClick()
                 End Using
                 Assert.Equal({"Night"}, list.Items.Cast(Of String).ToArray())
@@ -212,6 +185,82 @@ Public Class SetupTests
                 owner.Dispose()
             End Try
         End Using
+    End Sub
+
+    Private Shared Function freeport() As Integer
+        Dim listener As New Net.Sockets.TcpListener(Net.IPAddress.Loopback, 0)
+        listener.Start()
+        Dim port = CType(listener.LocalEndpoint, Net.IPEndPoint).Port
+        listener.Stop()
+        Return port
+    End Function
+
+    ' A logged-in administrator connection to the stand-in server and the login answers it gets.
+    Private Shared Function login(ByVal port As Integer, ByVal answers As Concurrent.BlockingCollection(Of String())) As solrenor.cCommander
+        Dim client As New solrenor.cCommander(1, "nortevio", "observer", 0)
+        Dim connected As New Threading.AutoResetEvent(False)
+        Dim result = 1
+        client.SetConnectionParams(2, server.mKeys.deskey, server.mKeys.desiv, server.mKeys.aeskey, server.mKeys.aesiv)
+        AddHandler client.Status1, Sub(sender, r, address, context)
+                                       result = r
+                                       connected.Set()
+                                   End Sub
+        AddHandler client.Command, Sub(sender, values, c, s)
+                                       If values(2) = "user" AndAlso values(3) = "login" Then answers.Add(values)
+                                   End Sub
+        For attempt = 1 To 50
+            client.Connect("127.0.0.1", port, "")
+            connected.WaitOne(5000)
+            If result = 0 Then Exit For
+            Threading.Thread.Sleep(100)
+        Next
+        Assert.Equal(0, result)
+        client.SendCommand({"user", "login", "admin", "observer", "4.2.0", "", "0", "WIN", "", "0"}, 0)
+        Return client
+    End Function
+
+    <Fact>
+    Public Sub TheLanguageGoesToTheAdministratorServer()
+        Dim folder = IO.Path.Combine(IO.Path.GetTempPath(), "setup" & Guid.NewGuid.ToString("N"))
+        IO.Directory.CreateDirectory(folder)
+        IO.File.Copy(IO.Path.Combine(IO.Path.GetDirectoryName(GetType(SetupTests).Assembly.Location), "server.xml"), IO.Path.Combine(folder, "server.xml"))
+        Dim adminport = freeport()
+        Dim standin As New server.cStandInServer(IO.Path.Combine(folder, "server.xml"), adminport, freeport())
+        standin.Start()
+        Dim answers As New Concurrent.BlockingCollection(Of String())
+        Dim answer() As String = Nothing
+        Dim client = login(adminport, answers)
+        Dim again As solrenor.cCommander = Nothing
+        Try
+            Assert.True(answers.TryTake(answer, 10000))
+            Assert.Equal("0", answer(23))
+            Using db As New LocalDatabase
+                startlocal()
+                ats.admin.userinternalid = 1
+                ats.commander = client
+                ats.administratoronline = True
+                ats.administratordataset.SYSTEM2.Rows.Add("USERPOLICYPARAM3", "1")
+                Dim form = opensetup()
+                find(Of RadioButton)(form, "LRadioButton4").Checked = True
+                find(Of telmevia.sButton)(form, "SButton4").PerformClick()
+            End Using
+            ' Language ids at the server count from 1: Turkish (3 here) is 4.
+            Dim deadline = Date.Now.AddSeconds(10)
+            Do
+                again = login(adminport, answers)
+                Assert.True(answers.TryTake(answer, 10000))
+                If answer(23) = "4" OrElse Date.Now > deadline Then Exit Do
+                again.Close()
+            Loop
+            Assert.Equal("4", answer(23))
+        Finally
+            ats.administratoronline = False
+            ats.administratordataset.SYSTEM2.Clear()
+            client.Close()
+            If again IsNot Nothing Then again.Close()
+            standin.Close()
+            IO.Directory.Delete(folder, True)
+        End Try
     End Sub
 
 End Class
