@@ -17,20 +17,65 @@ Public Class LiveViewTests
     End Sub
 
     Private Function viewer(ByVal index As Integer) As atscontrols2.ucLiveViewer2
-        Return CType(form.Controls.Find("UcLiveViewer2" & (index + 1), True).Single(), atscontrols2.ucLiveViewer2)
+        Return find(Of atscontrols2.ucLiveViewer2)(form, "UcLiveViewer2" & (index + 1))
     End Function
 
-    <Fact>
-    Public Sub PrivateViewShowsLivePictures()
+    ''' <summary>Opens a private view of camera 2 and camera 1 in 4 tiles and selects the first, showing pictures.</summary>
+    Private Sub openview()
         system.data.RunOnce("INSERT INTO LIVEVIEWS VALUES(1, 'Gate', 4, 0, 0, 0)")
         system.data.RunOnce("INSERT INTO LIVEVIEWDEVICES VALUES(1, 0, 1, 2, 0, 0)")
         system.data.RunOnce("INSERT INTO LIVEVIEWDEVICES VALUES(1, 1, 1, 1, 0, 0)")
         form.OpenLocalView(1)
         Assert.True(StandInSystem.waitfor(Function() viewer(0).MediaStatusEx = 2 AndAlso viewer(1).MediaStatusEx = 2))
+        click(viewer(0))
+    End Sub
+
+    <Fact>
+    Public Sub PrivateViewShowsLivePictures()
+        openview()
         Assert.Equal("Camera 2", viewer(0).GetCaptionText())
         Assert.Equal("Camera 1", viewer(1).GetCaptionText())
         Assert.Equal(0, viewer(2).MediaStatus)
         Assert.True(viewer(0).Visible And viewer(3).Visible And Not viewer(4).Visible)
+    End Sub
+
+    <Fact>
+    Public Sub SharedViewShowsItsCameras()
+        form.OpenSharedView(1)
+        Assert.True(StandInSystem.waitfor(Function() viewer(0).MediaStatusEx = 2 AndAlso viewer(1).MediaStatusEx = 2))
+        Assert.Equal("Camera 1", viewer(0).GetCaptionText())
+        Assert.Equal("Camera 2", viewer(1).GetCaptionText())
+    End Sub
+
+    <Fact>
+    Public Sub SnapshotRaisesSaveSnapshot()
+        Dim saved As New List(Of Object())
+        AddHandler form.SaveSnapshot, Sub(server, servername, device, devicename, time, bitmap, size) saved.Add({server, servername, device, devicename, bitmap, size})
+        openview()
+        click(find(Of Control)(form, "UcPanelButton8"))
+        Assert.Single(saved)
+        Assert.Equal({CObj(1S), "Recorder 1", CObj(2S), "Camera 2"}, saved(0).Take(4))
+        Dim jpeg = CType(saved(0)(4), Byte())
+        Assert.Equal({&HFF, &HD8}, jpeg.Take(2).Select(Function(b) CInt(b)))
+        Assert.Equal(jpeg.Length, saved(0)(5))
+    End Sub
+
+    <Fact>
+    Public Sub ManualRecordingStartsOnTheRecorder()
+        openview()
+        click(find(Of Control)(form, "UcPanelButton23"))
+        Assert.Equal("ok", StandInSystem.expect(system.serveranswers, "device", "manualrecordingstart")(6))
+        Assert.Contains(system.standin.GetDeviceEvents(1, 2), Function(e) e.usermessage = "manual recording started by admin")
+    End Sub
+
+    <Fact>
+    Public Sub PanTiltLocksTheCameraAndAPresetReleasesIt()
+        openview()
+        click(viewer(1))
+        find(Of lanradex.ucPTZ)(form, "UcPTZ1").ExternalPanTilt(3, 0, 0)
+        Assert.Equal({"1", CStr(admin.userinternalid)}, StandInSystem.expect(system.serveranswers, "ptz", "lock").Skip(4))
+        find(Of lanradex.ucPresets)(form, "UcPresets1").TrySelectPreset(1)
+        Assert.Equal({"1"}, StandInSystem.expect(system.serveranswers, "ptz", "unlock").Skip(4))
     End Sub
 
 End Class

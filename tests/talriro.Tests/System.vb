@@ -7,7 +7,7 @@ Public Class StandInSystem
     Implements IDisposable
 
     Private ReadOnly folder As String = Path.Combine(Path.GetTempPath(), "talriro-tests-" & Guid.NewGuid.ToString("N"))
-    Private ReadOnly standin As server.cStandInServer
+    Public ReadOnly standin As server.cStandInServer
     Public ReadOnly data As New pelverex.cASQLData
     ''' <summary>What the administrator server and the recorder send, in order.</summary>
     Public ReadOnly adminanswers As New BlockingCollection(Of String())
