@@ -125,13 +125,16 @@ Partial Public Module ats
         Next
     End Sub
 
-    ''' <summary>The id at the start of a list item "id - name"; 0 when there is none.</summary>
+    ''' <summary>The id at the start of a list item ("id - name", "4 (2 x 2)"); 0 when there is none.</summary>
     Public Function ParseID(ByVal item As Object) As Integer
         If item Is Nothing Then Return 0
-        Dim text As String = item.ToString()
-        Dim separator As Integer = text.IndexOf(" - ", StringComparison.Ordinal)
-        If separator >= 0 Then text = text.Substring(0, separator)
-        Return solrenor.cConvert.ToInteger(text.Trim())
+        Dim text As String = item.ToString().Trim()
+        Dim length As Integer = 0
+        While length < text.Length AndAlso Char.IsDigit(text(length))
+            length += 1
+        End While
+        If length = 0 Then Return 0
+        Return solrenor.cConvert.ToInteger(text.Substring(0, length))
     End Function
 
     ''' <summary>Rounds a time span, or a time, to the nearest whole second.</summary>
