@@ -17,7 +17,7 @@ Public Class LiveViewTests
     End Sub
 
     Private Function viewer(ByVal index As Integer) As atscontrols2.ucLiveViewer2
-        Return find(Of atscontrols2.ucLiveViewer2)(form, "UcLiveViewer2" & (index + 1))
+        Return named(Of atscontrols2.ucLiveViewer2)(form, "UcLiveViewer2" & (index + 1))
     End Function
 
     ''' <summary>Opens a private view of camera 2 and camera 1 in 4 tiles and selects the first, showing pictures.</summary>
@@ -27,7 +27,7 @@ Public Class LiveViewTests
         system.data.RunOnce("INSERT INTO LIVEVIEWDEVICES VALUES(1, 1, 1, 1, 0, 0)")
         form.OpenLocalView(1)
         Assert.True(StandInSystem.waitfor(Function() viewer(0).MediaStatusEx = 2 AndAlso viewer(1).MediaStatusEx = 2))
-        click(viewer(0))
+        userclick(viewer(0))
     End Sub
 
     <Fact>
@@ -52,7 +52,7 @@ Public Class LiveViewTests
         Dim saved As New List(Of Object())
         AddHandler form.SaveSnapshot, Sub(server, servername, device, devicename, time, bitmap, size) saved.Add({server, servername, device, devicename, bitmap, size})
         openview()
-        click(find(Of Control)(form, "UcPanelButton8"))
+        userclick(named(Of Control)(form, "UcPanelButton8"))
         Assert.Single(saved)
         Assert.Equal({CObj(1S), "Recorder 1", CObj(2S), "Camera 2"}, saved(0).Take(4))
         Dim jpeg = CType(saved(0)(4), Byte())
@@ -63,7 +63,7 @@ Public Class LiveViewTests
     <Fact>
     Public Sub ManualRecordingStartsOnTheRecorder()
         openview()
-        click(find(Of Control)(form, "UcPanelButton23"))
+        userclick(named(Of Control)(form, "UcPanelButton23"))
         Assert.Equal("ok", StandInSystem.expect(system.serveranswers, "device", "manualrecordingstart")(6))
         Assert.Contains(system.standin.GetDeviceEvents(1, 2), Function(e) e.usermessage = "manual recording started by admin")
     End Sub
@@ -71,11 +71,35 @@ Public Class LiveViewTests
     <Fact>
     Public Sub PanTiltLocksTheCameraAndAPresetReleasesIt()
         openview()
-        click(viewer(1))
-        find(Of lanradex.ucPTZ)(form, "UcPTZ1").ExternalPanTilt(3, 0, 0)
+        userclick(viewer(1))
+        named(Of lanradex.ucPTZ)(form, "UcPTZ1").ExternalPanTilt(3, 0, 0)
         Assert.Equal({"1", CStr(admin.userinternalid)}, StandInSystem.expect(system.serveranswers, "ptz", "lock").Skip(4))
-        find(Of lanradex.ucPresets)(form, "UcPresets1").TrySelectPreset(1)
+        named(Of lanradex.ucPresets)(form, "UcPresets1").TrySelectPreset(1)
         Assert.Equal({"1"}, StandInSystem.expect(system.serveranswers, "ptz", "unlock").Skip(4))
+    End Sub
+
+    <Fact>
+    Public Sub NewViewTakesACameraFromTheGridIsSavedAndDeleted()
+        whenshown(Of fNewLiveView)(Sub(dialog)
+                                       named(Of TextBox)(dialog, "TextBox1").Text = "Lobby"
+                                       named(Of Button)(dialog, "SButton1").PerformClick()
+                                   End Sub)
+        userclick(named(Of Control)(form, "UcPanelButton1"))
+        Assert.Equal("4", system.row("SELECT mode FROM LIVEVIEWS WHERE name='Lobby'"))
+
+        ' The third tile chosen, then camera 1 in the device grid (its grid selects one device at a time).
+        userclick(viewer(2))
+        Input.Click(Input.All(Of lanradex.icDeviceLabel)(form).First(Function(l) l.Text = "1"))
+        Assert.True(StandInSystem.waitfor(Function() viewer(2).MediaStatusEx = 2))
+        Assert.Equal("Camera 1", viewer(2).GetCaptionText())
+
+        answermessage(MsgBoxResult.Ok)
+        userclick(named(Of Control)(form, "UcPanelButton2"))
+        Assert.Equal("1 1", system.row("SELECT serverid, deviceid FROM LIVEVIEWDEVICES WHERE position=3"))
+
+        answermessage(MsgBoxResult.Yes)
+        userclick(named(Of Control)(form, "UcPanelButton3"))
+        Assert.Equal("0", system.row("SELECT COUNT(*) FROM LIVEVIEWS"))
     End Sub
 
 End Class

@@ -49,6 +49,7 @@ Public Class StandInSystem
         servers(0).serverdataset.ReadXml(New StringReader(values(5)))
         servers(0).hasdataactual = True
         servers(0).hasdataonce = True
+        serverids = {1S}
         If ixleza.ats.timer Is Nothing Then ixleza.ats.timer = New dalbemex.cTimer(0)
         If netmanager Is Nothing Then
             netmanager = New pelbera.cNetManager
@@ -88,6 +89,13 @@ Public Class StandInSystem
         End While
         Application.DoEvents()
         Return condition()
+    End Function
+
+    ''' <summary>The first row of a query of the local database, its fields joined by blanks ("" when none).</summary>
+    Public Function row(ByVal sql As String) As String
+        Dim result = data.RunResult(sql)
+        If Not result.Read() Then Return ""
+        Return String.Join(" ", Enumerable.Range(0, result.ColumnCount).Select(Function(i) CStr(result.Item(i))))
     End Function
 
     Public Sub Dispose() Implements IDisposable.Dispose

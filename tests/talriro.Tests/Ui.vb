@@ -3,7 +3,7 @@ Imports System.Reflection
 ''' <summary>A user's click or mouse press on a control, as its window delivers it (the control's own OnClick / OnMouseDown).</summary>
 Friend Module Ui
 
-    Public Sub click(ByVal c As Control)
+    Public Sub userclick(ByVal c As Control)
         GetType(Control).GetMethod("OnClick", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(c, {EventArgs.Empty})
         Application.DoEvents()
     End Sub
@@ -13,8 +13,29 @@ Friend Module Ui
         Application.DoEvents()
     End Sub
 
-    Public Function find(Of T As Control)(ByVal parent As Control, ByVal name As String) As T
+    Public Function named(Of T As Control)(ByVal parent As Control, ByVal name As String) As T
         Return CType(parent.Controls.Find(name, True).Single(), T)
     End Function
+
+End Module
+
+''' <summary>Answers the next modal dialog of a type as the user would, once it shows.</summary>
+Friend Module Dialogs
+
+    Public Sub whenshown(Of T As Form)(ByVal answer As Action(Of T))
+        Dim timer As New System.Windows.Forms.Timer With {.Interval = 50}
+        AddHandler timer.Tick, Sub()
+                                   Dim shown = Application.OpenForms.OfType(Of T)().FirstOrDefault(Function(f) f.Visible)
+                                   If shown Is Nothing Then Return
+                                   timer.Dispose()
+                                   answer(shown)
+                               End Sub
+        timer.Start()
+    End Sub
+
+    ''' <summary>Answers the next message box with the button of the result.</summary>
+    Public Sub answermessage(ByVal result As MsgBoxResult)
+        whenshown(Of fMsg)(Sub(f) Input.All(Of Button)(f).First(Function(b) result.Equals(b.Tag)).PerformClick())
+    End Sub
 
 End Module
