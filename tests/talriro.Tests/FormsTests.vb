@@ -3,45 +3,53 @@ Public Class FormsTests
     Implements IDisposable
 
     Private ReadOnly system As New StandInSystem
+    Private ReadOnly opened As New List(Of Form)
+
+    ''' <summary>Shows the window; it is closed (as the user closes it) after the test.</summary>
+    Private Function open(Of T As Form)(ByVal form As T) As T
+        opened.Add(form)
+        form.Show()
+        Application.DoEvents()
+        Return form
+    End Function
 
     Public Sub Dispose() Implements IDisposable.Dispose
+        For Each form In opened
+            form.Close()
+            form.Dispose()
+        Next
         system.Dispose()
     End Sub
 
     <Fact>
     Public Sub VideoWallPutsACameraOnASubmonitor()
-        Using form As New fVideoWall
-            form.Show()
-            Application.DoEvents()
-            Dim wall = named(Of atscontrols2.ucVideoWall)(form, "UcVideoWall1")
-            ' Monitor 2 starts at 4 + 128 + 4; its lower left quarter is submonitor 3.
-            Input.Press(wall, 136 + 32, 4 + 72)
-            Input.Release(wall, 136 + 32, 4 + 72)
-            Assert.Equal({2, 3}, {wall.SelectedMonitor, wall.SelectedSubMonitor})
-            Input.Click(Input.All(Of lanradex.icDeviceLabel)(form).First(Function(l) l.Text = "2"))
-            ' The wall's contents after the open, as the program hands the server's refresh to the window.
-            Dim refresh = StandInSystem.expect(system.adminanswers, "videowall", "media")
-            Do While refresh(4) <> "refresh" OrElse refresh(5).Split(" "c).All(Function(field) field = "0" Or field = "")
-                refresh = StandInSystem.expect(system.adminanswers, "videowall", "media")
-            Loop
-            form.MediaRefresh(refresh(5), CInt(refresh(6)))
-            Dim server, device As Short
-            wall.GetDevice(2, 3, server, device)
-            Assert.Equal({1S, 2S}, {server, device})
-        End Using
+        Dim form = open(New fVideoWall)
+        Dim wall = named(Of atscontrols2.ucVideoWall)(form, "UcVideoWall1")
+        ' Monitor 2 starts at 4 + 128 + 4; its lower left quarter is submonitor 3.
+        Input.Press(wall, 136 + 32, 4 + 72)
+        Input.Release(wall, 136 + 32, 4 + 72)
+        Assert.Equal({2, 3}, {wall.SelectedMonitor, wall.SelectedSubMonitor})
+        Input.Click(Input.All(Of lanradex.icDeviceLabel)(form).First(Function(l) l.Text = "2"))
+        ' The wall's contents after the open, as the program hands the server's refresh to the window.
+        Dim refresh = StandInSystem.expect(system.adminanswers, "videowall", "media")
+        Do While refresh(4) <> "refresh" OrElse refresh(5).Split(" "c).All(Function(field) field = "0" Or field = "")
+            refresh = StandInSystem.expect(system.adminanswers, "videowall", "media")
+        Loop
+        form.MediaRefresh(refresh(5), CInt(refresh(6)))
+        Dim server, device As Short
+        wall.GetDevice(2, 3, server, device)
+        Assert.Equal({1S, 2S}, {server, device})
     End Sub
 
     <Fact>
     Public Sub MonitorShowsFourCameras()
-        Using form As New fMonitor With {.Size = New Size(640, 480)}
-            form.Show()
-            form.OpenDevice(1, 0, 1, 0, LiveViewMonitorModes.QuadView)
-            form.OpenDevice(4, 0, 2, 0, LiveViewMonitorModes.QuadView)
-            Dim viewers = Input.All(Of atscontrols2.ucLiveViewer2)(form).Where(Function(v) v.Visible).ToList()
-            Assert.Equal(4, viewers.Count)
-            Assert.True(StandInSystem.waitfor(Function() viewers.Where(Function(v) v.MediaStatusEx = 2).Count() = 2))
-            Assert.Equal({"Camera 1", "", "", "Camera 2"}, viewers.OrderBy(Function(v) v.Top * 10000 + v.Left).Select(Function(v) If(v.MediaStatus > 0, v.GetCaptionText(), "")))
-        End Using
+        Dim form = open(New fMonitor With {.Size = New Size(640, 480)})
+        form.OpenDevice(1, 0, 1, 0, LiveViewMonitorModes.QuadView)
+        form.OpenDevice(4, 0, 2, 0, LiveViewMonitorModes.QuadView)
+        Dim viewers = Input.All(Of atscontrols2.ucLiveViewer2)(form).Where(Function(v) v.Visible).ToList()
+        Assert.Equal(4, viewers.Count)
+        Assert.True(StandInSystem.waitfor(Function() viewers.Where(Function(v) v.MediaStatusEx = 2).Count() = 2))
+        Assert.Equal({"Camera 1", "", "", "Camera 2"}, viewers.OrderBy(Function(v) v.Top * 10000 + v.Left).Select(Function(v) If(v.MediaStatus > 0, v.GetCaptionText(), "")))
     End Sub
 
     <Fact>
@@ -54,16 +62,14 @@ Public Class FormsTests
             element.objectid = 3 : element.elementid = 1 : element.name = "Open" : element.snmpclass = "OUTPUT" : element.snmpnumber = 2
             .OBJECTELEMENTS.AddOBJECTELEMENTSRow(element)
         End With
-        Using form As New fExternalOutput
-            form.Show()
-            Dim list = named(Of ListBox)(form, "SListBox1")
-            Assert.Equal({"3 - Barrier"}, list.Items.Cast(Of String)())
-            list.SelectedIndex = 0
-            Dim outputs = named(Of lanradex.ucoutputs)(form, "UcOutputs1")
-            Input.Press(named(Of Label)(outputs, "Label1_1"), 2, 2)
-            Dim message = StandInSystem.expect(system.adminanswers, "eventex", Nothing)
-            Assert.Contains(message, Function(field) field = "output 2 pulsed for 5 ms by admin")
-        End Using
+        Dim form = open(New fExternalOutput)
+        Dim list = named(Of ListBox)(form, "SListBox1")
+        Assert.Equal({"3 - Barrier"}, list.Items.Cast(Of String)())
+        list.SelectedIndex = 0
+        Dim outputs = named(Of lanradex.ucoutputs)(form, "UcOutputs1")
+        Input.Press(named(Of Label)(outputs, "Label1_1"), 2, 2)
+        Dim message = StandInSystem.expect(system.adminanswers, "eventex", Nothing)
+        Assert.Contains(message, Function(field) field = "output 2 pulsed for 5 ms by admin")
     End Sub
 
 End Class
