@@ -897,7 +897,7 @@ Public Class fSkin
         Public proposed As NRECT
         Public beforemove As NRECT
         Public clientbeforemove As NRECT
-        Public wpostion As WINDOWPOS
+        Public wpostion As IntPtr ' lppos: a pointer to the WINDOWPOS, not the structure itself
     End Structure
 
     Private Declare Function SetWindowPos Lib "user32.dll" (ByVal hWnd As IntPtr, ByVal hWndInsertAfter As IntPtr, ByVal x As Integer, ByVal y As Integer, ByVal cx As Integer, ByVal cy As Integer, ByVal uFlags As UInteger) As Integer
