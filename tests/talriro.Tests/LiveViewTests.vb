@@ -102,4 +102,23 @@ Public Class LiveViewTests
         Assert.Equal("0", system.row("SELECT COUNT(*) FROM LIVEVIEWS"))
     End Sub
 
+    <Fact>
+    Public Sub TourIsAddedAndRunFromTheTourDialog()
+        openview()
+        userclick(viewer(1))
+        whenshown(Of fTour)(Sub(tours)
+                                whenshown(Of ixleza.fInput)(Sub(dialog)
+                                                         Input.All(Of TextBox)(dialog).Single().Text = "Round"
+                                                         Input.All(Of Button)(dialog).First(Function(b) b.DialogResult = DialogResult.OK).PerformClick()
+                                                     End Sub)
+                                named(Of Button)(tours, "SButton3").PerformClick()
+                                ' "No tour" chosen and run: the dialog closes.
+                                named(Of ListBox)(tours, "SListBox1").SelectedIndex = 0
+                                named(Of Button)(tours, "SButton1").PerformClick()
+                            End Sub)
+        userclick(named(Of Control)(form, "UcPanelButton9"))
+        Assert.Equal({"1", "Round"}, StandInSystem.expect(system.serveranswers, "ptztour", "add").Skip(5).Take(2))
+        Assert.Equal({"1", "0"}, StandInSystem.expect(system.serveranswers, "ptz", "runtour").Skip(4).Take(2))
+    End Sub
+
 End Class
