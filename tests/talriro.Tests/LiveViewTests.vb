@@ -7,6 +7,7 @@ Public Class LiveViewTests
 
     Public Sub New()
         form.Show()
+        form.SetWindow(1, "")
         Application.DoEvents()
     End Sub
 
@@ -61,11 +62,17 @@ Public Class LiveViewTests
     End Sub
 
     <Fact>
-    Public Sub ManualRecordingStartsOnTheRecorder()
+    Public Sub ManualRecordingStartsOnTheRecorderAndItsEventIsListed()
         openview()
         userclick(named(Of Control)(form, "UcPanelButton23"))
         Assert.Equal("ok", StandInSystem.expect(system.serveranswers, "device", "manualrecordingstart")(6))
-        Assert.Contains(system.standin.GetDeviceEvents(1, 2), Function(e) e.usermessage = "manual recording started by admin")
+        ' Its event, handed to the window as the program hands the administrator's events on, is listed.
+        Dim e = StandInSystem.expect(system.adminanswers, "eventex", "event")
+        Assert.Equal("manual recording started by admin", e(7))
+        form.HandleEvent(CInt(e(4)), cConvert.ToDate(e(5)), CInt(e(6)), e(7), "", e(13), 0)
+        Dim list = named(Of ListView)(form, "SListView1")
+        Assert.Equal(1, list.Items.Count)
+        Assert.Contains(list.Items(0).SubItems.Cast(Of ListViewItem.ListViewSubItem)(), Function(item) item.Text = "manual recording started by admin")
     End Sub
 
     <Fact>
@@ -119,6 +126,26 @@ Public Class LiveViewTests
         userclick(named(Of Control)(form, "UcPanelButton9"))
         Assert.Equal({"1", "Round"}, StandInSystem.expect(system.serveranswers, "ptztour", "add").Skip(5).Take(2))
         Assert.Equal({"1", "0"}, StandInSystem.expect(system.serveranswers, "ptz", "runtour").Skip(4).Take(2))
+    End Sub
+
+    <Fact>
+    Public Sub AutoModeShowsItsCamerasInTurn()
+        system.data.RunOnce("INSERT INTO LIVEVIEWS VALUES(1, 'Round', 1, 0, 0, 0)")
+        system.data.RunOnce("INSERT INTO LIVEVIEWDEVICES VALUES(1, 1, 0, 0, 5, 0)")
+        system.data.RunOnce("INSERT INTO AUTOMODEACTIONS VALUES(5, 1, 1, 2, 1)")
+        system.data.RunOnce("INSERT INTO AUTOMODEACTIONS VALUES(5, 2, 1, 1, 1)")
+        form.OpenLocalView(1)
+        Assert.True(StandInSystem.waitfor(Function() viewer(0).MediaStatusEx = 2 AndAlso viewer(0).GetCaptionText() = "Camera 2"))
+        Assert.True(StandInSystem.waitfor(Function() viewer(0).MediaStatusEx = 2 AndAlso viewer(0).GetCaptionText() = "Camera 1"))
+    End Sub
+
+    <Fact>
+    Public Sub ReplayTabShowsTheRecordingOfAnEvent()
+        Thread.Sleep(1500)
+        form.OpenReplay(0, 1, Date.UtcNow.AddSeconds(-1).ToFileTimeUtc())
+        Assert.True(named(Of Control)(form, "IcPanel3").Visible, "tab")
+        Assert.True(StandInSystem.waitfor(Function() viewer(0).MediaStatusEx = 2), viewer(0).MediaStatus & " " & viewer(0).GetCaptionText())
+        Assert.Equal("Camera 1", viewer(0).GetCaptionText())
     End Sub
 
 End Class
