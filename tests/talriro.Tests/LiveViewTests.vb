@@ -148,4 +148,20 @@ Public Class LiveViewTests
         Assert.Equal("Camera 1", viewer(0).GetCaptionText())
     End Sub
 
+    <Fact>
+    Public Sub LayoutsPlaceTheirTiles()
+        system.data.RunOnce("INSERT INTO LIVEVIEWS VALUES(1, 'Centre', 13, 0, 0, 0)")
+        system.data.RunOnce("INSERT INTO LIVEVIEWS VALUES(2, 'All', 100, 0, 0, 0)")
+        form.OpenLocalView(1)
+        Application.DoEvents()
+        ' 1 + 12: the first tile in the centre, twice the size of the others.
+        Assert.Equal(13, Enumerable.Range(0, 100).Count(Function(i) viewer(i).Visible))
+        Assert.InRange(viewer(0).Width, 2 * viewer(1).Width - 4, 2 * viewer(1).Width + 4)
+        Assert.True(viewer(0).Left > viewer(1).Left And viewer(0).Top > viewer(1).Top)
+        form.OpenLocalView(2)
+        Application.DoEvents()
+        Assert.Equal(100, Enumerable.Range(0, 100).Count(Function(i) viewer(i).Visible))
+        Assert.Equal(viewer(0).Width, viewer(99).Width)
+    End Sub
+
 End Class
