@@ -62,7 +62,7 @@ Public Class LiveViewTests
     End Sub
 
     <Fact>
-    Public Sub ManualRecordingStartsOnTheRecorderAndItsEventIsListed()
+    Public Sub ManualRecordingStartsOnTheRecorderAndItsEventIsListedAndClosed()
         openview()
         userclick(named(Of Control)(form, "UcPanelButton23"))
         Assert.Equal("ok", StandInSystem.expect(system.serveranswers, "device", "manualrecordingstart")(6))
@@ -73,6 +73,16 @@ Public Class LiveViewTests
         Dim list = named(Of ListView)(form, "SListView1")
         Assert.Equal(1, list.Items.Count)
         Assert.Contains(list.Items(0).SubItems.Cast(Of ListViewItem.ListViewSubItem)(), Function(item) item.Text = "manual recording started by admin")
+
+        ' Closed with a comment: the server drops it and tells every client.
+        list.Items(0).Selected = True
+        whenshown(Of fCloseAlarm)(Sub(dialog)
+                                      named(Of TextBox)(dialog, "TextBox1").Text = "checked"
+                                      named(Of Button)(dialog, "SButton1").PerformClick()
+                                  End Sub)
+        userclick(named(Of Control)(form, "UcPanelButton29"))
+        Assert.Equal({e(13), CStr(admin.userid), CStr(admin.userinternalid), "checked", "1"}, StandInSystem.expect(system.adminanswers, "eventex", "close").Skip(4))
+        Assert.Empty(system.standin.GetDeviceEvents(1, 2))
     End Sub
 
     <Fact>
