@@ -174,4 +174,28 @@ Public Class LiveViewTests
         Assert.Equal(viewer(0).Width, viewer(99).Width)
     End Sub
 
+    <Fact>
+    Public Sub SkipSetupSetsTheStepOfASkipBack()
+        ' Some seconds recorded first.
+        Thread.Sleep(4500)
+        form.OpenReplay(0, 1, Date.UtcNow.AddSeconds(-1).ToFileTimeUtc())
+        Assert.True(StandInSystem.waitfor(Function() viewer(0).MediaStatusEx = 2))
+        userclick(named(Of Control)(form, "UcPanelButton15"))
+        Dim before = Date.ParseExact(named(Of Label)(form, "Label19").Text, "d.M.yyyy HH:mm:ss", Nothing)
+        ' The span button, then "other": 3 seconds.
+        whenshown(Of fSpanSetup)(Sub(dialog)
+                                     named(Of RadioButton)(dialog, "RadioButton5").Checked = True
+                                     named(Of NumericUpDown)(dialog, "NumericUpDown1").Value = 3
+                                     named(Of ComboBox)(dialog, "SComboBox1").SelectedIndex = 0
+                                     named(Of Button)(dialog, "SButton1").PerformClick()
+                                 End Sub)
+        Dim controller = named(Of Control)(form, "UcReplayController1")
+        Input.Press(controller, controller.Width - 4, controller.Height - 3)
+        Input.Release(controller, controller.Width - 4, controller.Height - 3)
+        Input.Press(controller, 3, 3)
+        Input.Release(controller, 3, 3)
+        userclick(named(Of Control)(form, "UcPanelButton16"))
+        Assert.Equal(before.AddSeconds(-3), Date.ParseExact(named(Of Label)(form, "Label18").Text, "d.M.yyyy HH:mm:ss", Nothing))
+    End Sub
+
 End Class

@@ -8,8 +8,18 @@ Friend Module Ui
         Application.DoEvents()
     End Sub
 
+    ''' <summary>The window's own control of the name (not one inside a user control of it).</summary>
     Public Function named(Of T As Control)(ByVal parent As Control, ByVal name As String) As T
-        Return CType(parent.Controls.Find(name, True).Single(), T)
+        Return CType(parent.Controls.Find(name, True).Single(Function(c) own(parent, c)), T)
+    End Function
+
+    Private Function own(ByVal parent As Control, ByVal c As Control) As Boolean
+        c = c.Parent
+        While c IsNot parent
+            If TypeOf c Is UserControl Then Return False
+            c = c.Parent
+        End While
+        Return True
     End Function
 
 End Module
