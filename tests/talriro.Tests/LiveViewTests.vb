@@ -175,17 +175,19 @@ Public Class LiveViewTests
     End Sub
 
     <Fact>
-    Public Sub SkipSetupSetsTheStepOfASkipBack()
+    Public Sub SkipSetupSetsTheStepOfASkipBackAndTheRangeBetweenTwoMarksIsExported()
+        Dim downloads As New List(Of Long())
+        AddHandler form.MediaDownload, Sub(server, device, spos, epos, replay, storage) downloads.Add({server, device, spos, epos})
         ' Some seconds recorded first.
-        Thread.Sleep(4500)
+        Thread.Sleep(7500)
         form.OpenReplay(0, 1, Date.UtcNow.AddSeconds(-1).ToFileTimeUtc())
         Assert.True(StandInSystem.waitfor(Function() viewer(0).MediaStatusEx = 2))
-        userclick(named(Of Control)(form, "UcPanelButton15"))
-        Dim before = Date.ParseExact(named(Of Label)(form, "Label19").Text, "d.M.yyyy HH:mm:ss", Nothing)
-        ' The span button, then "other": 3 seconds.
+        userclick(named(Of Control)(form, "UcPanelButton16"))
+        Dim last = Date.ParseExact(named(Of Label)(form, "Label18").Text, "d.M.yyyy HH:mm:ss", Nothing)
+        ' The span button, then "other": 6 seconds.
         whenshown(Of fSpanSetup)(Sub(dialog)
                                      named(Of RadioButton)(dialog, "RadioButton5").Checked = True
-                                     named(Of NumericUpDown)(dialog, "NumericUpDown1").Value = 3
+                                     named(Of NumericUpDown)(dialog, "NumericUpDown1").Value = 6
                                      named(Of ComboBox)(dialog, "SComboBox1").SelectedIndex = 0
                                      named(Of Button)(dialog, "SButton1").PerformClick()
                                  End Sub)
@@ -194,8 +196,14 @@ Public Class LiveViewTests
         Input.Release(controller, controller.Width - 4, controller.Height - 3)
         Input.Press(controller, 3, 3)
         Input.Release(controller, 3, 3)
-        userclick(named(Of Control)(form, "UcPanelButton16"))
-        Assert.Equal(before.AddSeconds(-3), Date.ParseExact(named(Of Label)(form, "Label18").Text, "d.M.yyyy HH:mm:ss", Nothing))
+        userclick(named(Of Control)(form, "UcPanelButton15"))
+        Dim first = Date.ParseExact(named(Of Label)(form, "Label19").Text, "d.M.yyyy HH:mm:ss", Nothing)
+        Assert.Equal(last.AddSeconds(-6), first)
+
+        userclick(named(Of Control)(form, "UcPanelButton17"))
+        Assert.Single(downloads)
+        Assert.Equal({0L, 1L}, downloads(0).Take(2))
+        Assert.Equal(60000000L, downloads(0)(3) - downloads(0)(2))
     End Sub
 
 End Class
