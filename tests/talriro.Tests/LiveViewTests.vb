@@ -206,4 +206,21 @@ Public Class LiveViewTests
         Assert.Equal(60000000L, downloads(0)(3) - downloads(0)(2))
     End Sub
 
+    <Fact>
+    Public Sub OrganizerPutsAViewIntoANewGroup()
+        system.data.RunOnce("INSERT INTO LIVEVIEWS VALUES(1, 'Gate', 4, 0, 0, 0)")
+        whenshown(Of fOrganizer)(Sub(organizer)
+                                     whenshown(Of ixleza.fInput)(Sub(dialog)
+                                                                     Input.All(Of TextBox)(dialog).Single().Text = "Floor 1"
+                                                                     Input.All(Of Button)(dialog).First(Function(b) b.DialogResult = DialogResult.OK).PerformClick()
+                                                                 End Sub)
+                                     named(Of Button)(organizer, "SButton1").PerformClick()
+                                     named(Of ListBox)(organizer, "SListBox3").SelectedIndex = 0
+                                     userclick(named(Of Control)(organizer, "UcPanelButton2"))
+                                     organizer.Close()
+                                 End Sub)
+        userclick(named(Of Control)(form, "UcPanelButton12"))
+        Assert.Equal("Gate 1", system.row("SELECT LIVEVIEWS.name, LIVEGROUPS.id FROM LIVEVIEWS, LIVEGROUPS WHERE LIVEGROUPS.name='Floor 1' AND livegroup=LIVEGROUPS.id"))
+    End Sub
+
 End Class
