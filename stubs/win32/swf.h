@@ -25,4 +25,7 @@ int swf_x11_window(void *hwnd, intptr_t *display, intptr_t *window);
  * atom list for 32-bit items, and sees a maximized window as normal). target is the state
  * about to be set, or -1. */
 void swf_sync_window_state(void *hwnd, int target);
+/* Mono's thread-state transitions (exported by the runtime, not in its installed headers). */
+void *mono_threads_enter_gc_unsafe_region(void **stackdata);
+void mono_threads_exit_gc_unsafe_region(void *cookie, void **stackdata);
 #endif

@@ -40,7 +40,7 @@ static void defsyscommand(void *hwnd, intptr_t wparam)
 		":SetWindowState(intptr,System.Windows.Forms.FormWindowState)", args, &ok);
 }
 
-int PostMessageA(void *hwnd, uint32_t msg, intptr_t wparam, intptr_t lparam)
+static int postmessage(void *hwnd, uint32_t msg, intptr_t wparam, intptr_t lparam)
 {
 	int ok;
 	void *args[4] = { &hwnd, &msg, &wparam, &lparam };
@@ -54,7 +54,7 @@ int PostMessageA(void *hwnd, uint32_t msg, intptr_t wparam, intptr_t lparam)
 	return 1;
 }
 
-intptr_t SendMessageA(void *hwnd, uint32_t msg, intptr_t wparam, intptr_t lparam)
+static intptr_t sendmessage(void *hwnd, uint32_t msg, intptr_t wparam, intptr_t lparam)
 {
 	int ok;
 	void *args[4] = { &hwnd, &msg, &wparam, &lparam };
@@ -68,7 +68,7 @@ intptr_t SendMessageA(void *hwnd, uint32_t msg, intptr_t wparam, intptr_t lparam
 	return *(intptr_t *)mono_object_unbox(r);
 }
 
-int GetWindowRect(void *hwnd, RECT *rect)
+static int getwindowrect(void *hwnd, RECT *rect)
 {
 	int32_t x = 0, y = 0, w = 0, h = 0, cw, ch;
 	MonoBoolean toplevel;
@@ -105,7 +105,7 @@ int GetWindowRect(void *hwnd, RECT *rect)
 	return 1;
 }
 
-void *GetWindowDC(void *hwnd)
+static void *getwindowdc(void *hwnd)
 {
 	intptr_t display, window;
 
@@ -119,3 +119,15 @@ int ReleaseDC(void *hwnd, void *hdc)
 	(void)hwnd;
 	return gdi_release_window_dc(hdc);
 }
+
+/* The entry points are called through P/Invoke, which leaves the thread in Mono's GC-safe
+ * (blocking) state: the runtime is entered (swf_invoke, managed objects) only inside a GC-unsafe
+ * region, as Mono's own native calls do, else a runtime lock that another thread holds aborts
+ * the process. */
+#define GC_UNSAFE(type, call) { void *stackdata; void *cookie = mono_threads_enter_gc_unsafe_region(&stackdata); \
+	type r = call; mono_threads_exit_gc_unsafe_region(cookie, &stackdata); return r; }
+
+int PostMessageA(void *hwnd, uint32_t msg, intptr_t wparam, intptr_t lparam) GC_UNSAFE(int, postmessage(hwnd, msg, wparam, lparam))
+intptr_t SendMessageA(void *hwnd, uint32_t msg, intptr_t wparam, intptr_t lparam) GC_UNSAFE(intptr_t, sendmessage(hwnd, msg, wparam, lparam))
+int GetWindowRect(void *hwnd, RECT *rect) GC_UNSAFE(int, getwindowrect(hwnd, rect))
+void *GetWindowDC(void *hwnd) GC_UNSAFE(void *, getwindowdc(hwnd))
