@@ -150,16 +150,26 @@ Public Class LiveViewTests
     End Sub
 
     <Fact>
-    Public Sub ReplayTabShowsTheRecordingOfAnEvent()
+    Public Sub ReplayTabShowsTheRecordingOfAnEventAndTakesABookmark()
         Thread.Sleep(1500)
         form.OpenReplay(0, 1, Date.UtcNow.AddSeconds(-1).ToFileTimeUtc())
         Assert.True(named(Of Control)(form, "IcPanel3").Visible, "tab")
         Assert.True(StandInSystem.waitfor(Function() viewer(0).MediaStatusEx = 2), viewer(0).MediaStatus & " " & viewer(0).GetCaptionText())
         Assert.Equal("Camera 1", viewer(0).GetCaptionText())
+
+        ' A bookmark at the marked time.
+        userclick(named(Of Control)(form, "UcPanelButton15"))
+        whenshown(Of ixleza.fBookmark)(Sub(dialog)
+                                    dialog.TextBox2.Text = "Van"
+                                    dialog.TextBox1.Text = "white van at the gate"
+                                    named(Of Button)(dialog, "Button1").PerformClick()
+                                End Sub)
+        userclick(named(Of Control)(form, "UcPanelButton26"))
+        Assert.Equal({"1", "ok"}, StandInSystem.expect(system.serveranswers, "bookmark", "createresult").Skip(4))
     End Sub
 
     <Fact>
-    Public Sub LayoutsPlaceTheirTiles()
+    Public Sub LayoutsPlaceTheirTilesAlsoInFullScreen()
         system.data.RunOnce("INSERT INTO LIVEVIEWS VALUES(1, 'Centre', 13, 0, 0, 0)")
         system.data.RunOnce("INSERT INTO LIVEVIEWS VALUES(2, 'All', 100, 0, 0, 0)")
         form.OpenLocalView(1)
@@ -172,6 +182,14 @@ Public Class LiveViewTests
         Application.DoEvents()
         Assert.Equal(100, Enumerable.Range(0, 100).Count(Function(i) viewer(i).Visible))
         Assert.Equal(viewer(0).Width, viewer(99).Width)
+        ' Full screen: the tiles take the whole window, and back.
+        Dim tile = viewer(0).Size
+        form.FullScreen(True)
+        Application.DoEvents()
+        Assert.True(viewer(0).Width > tile.Width And viewer(0).Height > tile.Height)
+        form.FullScreen(False)
+        Application.DoEvents()
+        Assert.Equal(tile, viewer(0).Size)
     End Sub
 
     <Fact>
