@@ -21,6 +21,15 @@ Public Class FormsTests
         system.Dispose()
     End Sub
 
+    ''' <summary>The wall's contents once something is on it, as the program hands the server's refresh to the window.</summary>
+    Private Sub showwall(ByVal form As fVideoWall)
+        Dim refresh = StandInSystem.expect(system.adminanswers, "videowall", "media")
+        Do While refresh(4) <> "refresh" OrElse refresh(5).Split(" "c).All(Function(field) field = "0" Or field = "")
+            refresh = StandInSystem.expect(system.adminanswers, "videowall", "media")
+        Loop
+        form.MediaRefresh(refresh(5), CInt(refresh(6)))
+    End Sub
+
     <Fact>
     Public Sub VideoWallPutsACameraOnASubmonitor()
         Dim form = open(New fVideoWall)
@@ -30,12 +39,7 @@ Public Class FormsTests
         Input.Release(wall, 136 + 32, 4 + 72)
         Assert.Equal({2, 3}, {wall.SelectedMonitor, wall.SelectedSubMonitor})
         Input.Click(Input.All(Of lanradex.icDeviceLabel)(form).First(Function(l) l.Text = "2"))
-        ' The wall's contents after the open, as the program hands the server's refresh to the window.
-        Dim refresh = StandInSystem.expect(system.adminanswers, "videowall", "media")
-        Do While refresh(4) <> "refresh" OrElse refresh(5).Split(" "c).All(Function(field) field = "0" Or field = "")
-            refresh = StandInSystem.expect(system.adminanswers, "videowall", "media")
-        Loop
-        form.MediaRefresh(refresh(5), CInt(refresh(6)))
+        showwall(form)
         Dim server, device As Short
         wall.GetDevice(2, 3, server, device)
         Assert.Equal({1S, 2S}, {server, device})
@@ -70,6 +74,23 @@ Public Class FormsTests
         Input.Press(named(Of Label)(outputs, "Label1_1"), 2, 2)
         Dim message = StandInSystem.expect(system.adminanswers, "eventex", Nothing)
         Assert.Contains(message, Function(field) field = "output 2 pulsed for 5 ms by admin")
+    End Sub
+
+    <Fact>
+    Public Sub VideoWallOpensAWallView()
+        system.data.RunOnce("INSERT INTO VIDEOWALLVIEWS VALUES(1, 'Entrance')")
+        system.data.RunOnce("INSERT INTO VIDEOWALLVIEWDEVICES VALUES(1, 2, 1, 1, 1)")
+        system.data.RunOnce("INSERT INTO VIDEOWALLVIEWDEVICES VALUES(1, 2, 4, 1, 2)")
+        Dim form = open(New fVideoWall)
+        named(Of ListBox)(form, "SListBox1").SelectedIndex = 0
+        userclick(named(Of Control)(form, "UcPanelButton1"))
+        showwall(form)
+        Dim wall = named(Of atscontrols2.ucVideoWall)(form, "UcVideoWall1")
+        Dim server, device As Short
+        wall.GetDevice(2, 1, server, device)
+        Assert.Equal({1S, 1S}, {server, device})
+        wall.GetDevice(2, 4, server, device)
+        Assert.Equal({1S, 2S}, {server, device})
     End Sub
 
 End Class
