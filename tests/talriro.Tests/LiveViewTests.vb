@@ -86,13 +86,20 @@ Public Class LiveViewTests
     End Sub
 
     <Fact>
-    Public Sub PanTiltLocksTheCameraAndAPresetReleasesIt()
+    Public Sub PanTiltLocksTheCameraAndAPresetReleasesItAndTheLockButtonAsksForALock()
         openview()
         userclick(viewer(1))
         named(Of lanradex.ucPTZ)(form, "UcPTZ1").ExternalPanTilt(3, 0, 0)
         Assert.Equal({"1", CStr(admin.userinternalid)}, StandInSystem.expect(system.serveranswers, "ptz", "lock").Skip(4))
         named(Of lanradex.ucPresets)(form, "UcPresets1").TrySelectPreset(1)
         Assert.Equal({"1"}, StandInSystem.expect(system.serveranswers, "ptz", "unlock").Skip(4))
+
+        ' The PTZ lock button asks the program to keep the camera locked, and to let it go.
+        Dim locks As New List(Of String)
+        AddHandler form.AutoPTZLock, Sub(server, device, locked, priority) locks.Add(server & " " & device & " " & locked)
+        userclick(named(Of Control)(form, "UcPanelButton25"))
+        userclick(named(Of Control)(form, "UcPanelButton25"))
+        Assert.Equal({"0 1 True", "0 1 False"}, locks)
     End Sub
 
     <Fact>
