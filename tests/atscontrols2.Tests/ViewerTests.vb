@@ -211,7 +211,9 @@ Public Class ViewerTests
                 Assert.True(rec.senders.TryTake(sender, 5000))
                 ' media open userid internalid device connectionid mediatype(stream) priority
                 Assert.Equal({"ats", "observer", "media", "open", "7", "9", "3", "77", "1", "-1"}, rec.NextCommand())
-                Assert.Equal({77L}, connected)
+                ' Connected is raised on the receiving thread, after the command went out.
+                waitfor(Function() connected.Count > 0)
+                Assert.Equal(77L, connected(0))
 
                 Dim jpeg() As Byte = Nothing
                 sender.SendSample(jpegsample(64, 48, jpeg))
