@@ -25,4 +25,20 @@ int swf_x11_window(void *hwnd, intptr_t *display, intptr_t *window);
  * atom list for 32-bit items, and sees a maximized window as normal). target is the state
  * about to be set, or -1. */
 void swf_sync_window_state(void *hwnd, int target);
+
+/* A P/Invoke runs native code in GC-safe (blocking) mode, in which the embedding API may not be
+ * called: an entry point that calls it starts with SWF_UNSAFE_REGION, which switches the thread
+ * to GC-unsafe mode until the function returns. The runtime exports these two, its headers don't. */
+void *mono_threads_enter_gc_unsafe_region(void **stackdata);
+void mono_threads_exit_gc_unsafe_region(void *cookie, void **stackdata);
+typedef struct {
+	void *cookie, *stackdata;
+} swf_region;
+static inline void swf_region_exit(swf_region *r)
+{
+	mono_threads_exit_gc_unsafe_region(r->cookie, &r->stackdata);
+}
+#define SWF_UNSAFE_REGION \
+	swf_region swf_region_ __attribute__((cleanup(swf_region_exit))); \
+	swf_region_.cookie = mono_threads_enter_gc_unsafe_region(&swf_region_.stackdata)
 #endif

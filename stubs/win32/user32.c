@@ -42,6 +42,7 @@ static void defsyscommand(void *hwnd, intptr_t wparam)
 
 int PostMessageA(void *hwnd, uint32_t msg, intptr_t wparam, intptr_t lparam)
 {
+	SWF_UNSAFE_REGION;
 	int ok;
 	void *args[4] = { &hwnd, &msg, &wparam, &lparam };
 	MonoObject *r = swf_invoke("System.Windows.Forms.XplatUI",
@@ -56,6 +57,7 @@ int PostMessageA(void *hwnd, uint32_t msg, intptr_t wparam, intptr_t lparam)
 
 intptr_t SendMessageA(void *hwnd, uint32_t msg, intptr_t wparam, intptr_t lparam)
 {
+	SWF_UNSAFE_REGION;
 	int ok;
 	void *args[4] = { &hwnd, &msg, &wparam, &lparam };
 	MonoObject *r = swf_invoke("System.Windows.Forms.XplatUI",
@@ -70,6 +72,7 @@ intptr_t SendMessageA(void *hwnd, uint32_t msg, intptr_t wparam, intptr_t lparam
 
 int GetWindowRect(void *hwnd, RECT *rect)
 {
+	SWF_UNSAFE_REGION;
 	int32_t x = 0, y = 0, w = 0, h = 0, cw, ch;
 	MonoBoolean toplevel;
 	MonoBoolean withowner = 0;
@@ -107,6 +110,7 @@ int GetWindowRect(void *hwnd, RECT *rect)
 
 void *GetWindowDC(void *hwnd)
 {
+	SWF_UNSAFE_REGION;
 	intptr_t display, window;
 
 	if (!swf_x11_window(hwnd, &display, &window))
