@@ -1,0 +1,130 @@
+Imports System.Net
+Imports System.Net.Sockets
+Imports pelverex
+Imports Xunit
+
+' Observer's jobs from the main window, as a user runs them against the stand-in server: Main runs
+' in a process of its own (StartTests' driver, answering its windows), the servers in this one on
+' free loopback ports that the data folder's SYSTEM rows name.
+Public Class LoginTests
+    Implements IDisposable
+
+    Private ReadOnly folder As String = StartTests.install()
+    Private ReadOnly adminport As Integer = freeport()
+    Private ReadOnly serverport As Integer = freeport()
+    Private standin As server.cStandInServer
+
+    Private Shared Function freeport() As Integer
+        Dim listener As New TcpListener(IPAddress.Loopback, 0)
+        listener.Start()
+        Dim port = CType(listener.LocalEndpoint, IPEndPoint).Port
+        listener.Stop()
+        Return port
+    End Function
+
+    ' The data folder of a program that has started before (one monitor, English), pointed at the
+    ' servers' ports, and the servers started in the given edition.
+    Private Sub serve(ByVal edition As String)
+        Dim path = IO.Path.Combine(folder, "data", "observer.db")
+        IO.File.Copy(IO.Path.Combine(folder, "data", "iobserver.db"), path)
+        Dim db As New cASQLData
+        Assert.True(db.Open(path))
+        Assert.True(db.PrepareQuery(1, "UPDATE SYSTEM SET value=? WHERE variable=?"))
+        Assert.True(db.PrepareQuery(2, "UPDATE LOCAL SET value=? WHERE variable=?"))
+        For Each row In {({"1", "FIRSTLAUNCH"}), ({CStr(adminport), "ADMINISTRATORPORT"}), ({CStr(serverport), "SERVERPORT"})}
+            Assert.True(db.RunOnce(1, row(0), row(1)))
+        Next
+        Assert.True(db.RunOnce(2, "1", "MONITORS"))
+        Assert.True(db.Close())
+        standin = New server.cStandInServer(IO.Path.Combine(folder, "server.xml"), adminport, serverport, edition)
+        standin.Start()
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        If standin IsNot Nothing Then standin.Close()
+        IO.Directory.Delete(folder, True)
+    End Sub
+
+    <Fact>
+    Public Sub BadPasswordIsRefusedWithItsMessage()
+        serve("LICENSE")
+        Dim windows = StartTests.start(folder, "fObserver=click:mlogin;login:admin:Observer;message;close", "fMsg=Yes")
+        Assert.Contains("message=3 Wrong user name or password.", windows)
+    End Sub
+
+End Class
+
+' In the program's process: answers the main window by steps separated by ';', each done once the
+' window is ready for it, and the licence key dialog.
+Public Module Jobs
+
+    Friend Function answer(ByVal form As Form, ByVal what As String) As Boolean
+        Select Case form.GetType().Name
+            Case "fObserver"
+                Dim steps As New Queue(Of String)(what.Split(";"c))
+                Dim timer As New Timer With {.Interval = 100}
+                AddHandler timer.Tick,
+                    Sub()
+                        If steps.Count = 0 Then
+                            timer.Dispose()
+                        ElseIf [step](form, steps.Peek().Split(":"c)) Then
+                            steps.Dequeue()
+                        End If
+                    End Sub
+                timer.Start()
+            Case "fLicenseKey"
+                ' start: the button that fills the start key, then OK.
+                If what = "start" Then raise(find(form, "SButton6"), "OnClick", EventArgs.Empty)
+                If what = "close" Then Return False
+                raise(find(form, "SButton1"), "OnClick", EventArgs.Empty)
+            Case Else
+                Return False
+        End Select
+        Return True
+    End Function
+
+    ' Does a step when the main window is ready for it; False to wait.
+    Private Function [step](ByVal form As Form, ByVal words() As String) As Boolean
+        Dim login As Object = find(form, "UcLogin1")
+        Dim message As Object = find(form, "UcMsgTextBox1")
+        Dim menu As Object = find(form, "mainmenu")
+        Select Case words(0)
+            Case "login"
+                ' The user name, the password and Enter in the password box.
+                If Not login.Visible OrElse Not login.LoginEnabled Then Return False
+                find(login, "TextBox1").Text = words(1)
+                find(login, "TextBox2").Text = words(2)
+                find(login, "SComboBox1").Text = "127.0.0.1"
+                raise(find(login, "TextBox2"), "OnKeyDown", New KeyEventArgs(Keys.Enter))
+            Case "message"
+                ' The login's answer (not the information that it is under way).
+                If Not message.Visible OrElse message.Style = 1 Then Return False
+                Console.WriteLine("message=" & CInt(message.Style) & " " & message.Text)
+            Case "menu"
+                If menu.rootmenu.Count <= 2 Then Return False
+                Console.WriteLine("menu=" & String.Join(" ", items(menu.rootmenu).Select(Function(item) item.control.itemname)))
+            Case "click"
+                Dim item = items(menu.rootmenu).FirstOrDefault(Function(i) i.control.itemname = words(1))
+                If item Is Nothing Then Return False
+                raise(find(item.control, "LinkLabel1"), "OnClick", EventArgs.Empty)
+            Case "close"
+                form.Close()
+        End Select
+        Return True
+    End Function
+
+    ' The menu items at every level.
+    Private Function items(ByVal collection As Microsoft.VisualBasic.Collection) As IEnumerable(Of lanradex.ucMenu.cMenuItem)
+        Return collection.Cast(Of lanradex.ucMenu.cMenuItem).SelectMany(Function(item) {item}.Concat(items(item.submenu)))
+    End Function
+
+    Private Function find(ByVal parent As Control, ByVal name As String) As Control
+        Return parent.Controls.Find(name, True)(0)
+    End Function
+
+    ' What a user's click or key does: the control's own event method.
+    Private Sub raise(ByVal control As Control, ByVal method As String, ByVal e As EventArgs)
+        GetType(Control).GetMethod(method, Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic, Nothing, {e.GetType()}, Nothing).Invoke(control, {e})
+    End Sub
+
+End Module
