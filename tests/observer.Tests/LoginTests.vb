@@ -52,6 +52,24 @@ Public Class LoginTests
         Assert.Contains("message=3 Wrong user name or password.", windows)
     End Sub
 
+    ' Unlicensed: login asks for a key; the start key that its button fills is sent and refused
+    ' (the refusal's message), the dialog comes back, and cancelling it closes the program.
+    <Fact>
+    Public Sub UnlicensedLoginAsksForAKeyAndTheStandInRefusesIt()
+        serve("LICENSE")
+        Dim windows = StartTests.start(folder, "fObserver=click:mlogin;login:admin:observer", "fLicenseKey=start", "fMsg=OK", "fLicenseKey=close", "fMsg=Yes")
+        Assert.Equal({"fObserver", "fLicenseKey", "fMsg", "fLicenseKey"}, windows.Where(Function(w) w.StartsWith("f")).Take(4))
+    End Sub
+
+    ' Licensed by the test: the data sets load and the menu grows; exit asks first.
+    <Fact>
+    Public Sub LicensedLoginGrowsTheMenuAndExitAsks()
+        serve("PROFESSIONAL")
+        Dim windows = StartTests.start(folder, "fObserver=click:mlogin;login:admin:observer;menu;click:mexit", "fMsg=Yes")
+        Assert.Contains("menu=msharedlive msharedlivegroup1 msharedliveview1 mprivatelive mrecordings msetup madmin madmindevices madminrecordings madminviews madminaddons madminusers madminexternal madminlicense mplayer mhelp mhelpoffline mhelponline mhelpateas mexit", windows)
+        Assert.Equal("fMsg", windows.Last())
+    End Sub
+
 End Class
 
 ' In the program's process: answers the main window by steps separated by ';', each done once the
