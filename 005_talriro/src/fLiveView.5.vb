@@ -715,7 +715,7 @@ Partial Public Class fLiveView
     ''' <summary>Fills liveviewers from UcLiveViewer21..UcLiveViewer2100, each tagged with its index, and attaches their handlers.</summary>
     Private Sub prepareviewers()
         For i As Integer = 0 To MAXVIEWERS - 1
-            liveviewers(i) = CallByName(Me, "UcLiveViewer2" & (i + 1), CallType.Get)
+            liveviewers(i) = Controls.Find("UcLiveViewer2" & (i + 1), True)(0)
             liveviewers(i).Tag = i
             AddHandler liveviewers(i).Click, AddressOf liveviewerclickhandler
             AddHandler liveviewers(i).CaptionDoubleClick, AddressOf liveviewercaptiondoubleclickhandler

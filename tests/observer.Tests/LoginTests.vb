@@ -70,6 +70,34 @@ Public Class LoginTests
         Assert.Equal("fMsg", windows.Last())
     End Sub
 
+    ' Licensed, logged in: the menu item (its path of clicks) opens its window, then exit.
+    Private Function opens(ByVal clicks As String, ByVal window As String) As String()
+        serve("PROFESSIONAL")
+        Dim windows = StartTests.start(folder, "fObserver=click:mlogin;login:admin:observer;menu;" & clicks & ";wait:" & window & ";click:mexit", "fMsg=Yes")
+        Assert.Contains(window, windows)
+        Return windows
+    End Function
+
+    <Fact>
+    Public Sub SharedLiveViewOpensInALiveWindow()
+        opens("click:msharedlive;click:msharedlivegroup1;click:msharedliveview1", "fLiveView")
+    End Sub
+
+    <Fact>
+    Public Sub RecordingsOpen()
+        opens("click:mrecordings", "fReplay2")
+    End Sub
+
+    <Fact>
+    Public Sub SetupOpens()
+        opens("click:msetup", "fSetup")
+    End Sub
+
+    <Fact>
+    Public Sub AdministrationLocksTheSystem()
+        opens("click:madmin;click:madmindevices", "fAdministration")
+    End Sub
+
 End Class
 
 ' In the program's process: answers the main window by steps separated by ';', each done once the
@@ -125,6 +153,9 @@ Public Module Jobs
                 Dim item = items(menu.rootmenu).FirstOrDefault(Function(i) i.control.itemname = words(1))
                 If item Is Nothing Then Return False
                 raise(find(item.control, "LinkLabel1"), "OnClick", EventArgs.Empty)
+            Case "wait"
+                ' Until a window of the type is up.
+                Return Application.OpenForms.Cast(Of Form).Any(Function(f) f.Visible AndAlso f.GetType().Name = words(1))
             Case "close"
                 form.Close()
         End Select
