@@ -93,9 +93,13 @@ Public Class LoginTests
         opens("click:msetup", "fSetup")
     End Sub
 
+    ' The lock is asked for, the window opens; closed, it unlocks, and the next lock is granted.
     <Fact>
-    Public Sub AdministrationLocksTheSystem()
-        opens("click:madmin;click:madmindevices", "fAdministration")
+    Public Sub AdministrationLocksTheSystemAndUnlocksOnClose()
+        serve("PROFESSIONAL")
+        Dim windows = StartTests.start(folder, "fObserver=click:mlogin;login:admin:observer;menu;click:madmin;click:madmindevices;shut:fAdministration;click:madminusers;shut:fAdministration;click:mexit", "fMsg=Yes", "fMsg=Yes", "fMsg=Yes")
+        Assert.Equal(2, windows.Count(Function(w) w = "shut fAdministration"))
+        Assert.Equal(3, windows.Count(Function(w) w = "fMsg"))
     End Sub
 
 End Class
@@ -156,6 +160,12 @@ Public Module Jobs
             Case "wait"
                 ' Until a window of the type is up.
                 Return Application.OpenForms.Cast(Of Form).Any(Function(f) f.Visible AndAlso f.GetType().Name = words(1))
+            Case "shut"
+                ' Closes the window of the type once it is up.
+                Dim window = Application.OpenForms.Cast(Of Form).FirstOrDefault(Function(f) f.Visible AndAlso f.GetType().Name = words(1))
+                If window Is Nothing Then Return False
+                Console.WriteLine("shut " & words(1))
+                window.Close()
             Case "close"
                 form.Close()
         End Select
