@@ -83,6 +83,17 @@ Public Class LoginTests
         opens("click:msharedlive;click:msharedlivegroup1;click:msharedliveview1", "fLiveView")
     End Sub
 
+    ' No private live views stored: the plain live window.
+    <Fact>
+    Public Sub PrivateLiveOpensALiveWindow()
+        opens("click:mprivatelive", "fLiveView")
+    End Sub
+
+    <Fact>
+    Public Sub PlayerOpens()
+        opens("click:mplayer", "fATSPlayer")
+    End Sub
+
     <Fact>
     Public Sub RecordingsOpen()
         opens("click:mrecordings", "fReplay2")
