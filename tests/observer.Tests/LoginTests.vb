@@ -70,6 +70,18 @@ Public Class LoginTests
         Assert.Equal("fMsg", windows.Last())
     End Sub
 
+    ' A login online caches the administrator data; with the server down the next login offers
+    ' to sign in offline from it, and the menu grows from the cache.
+    <Fact>
+    Public Sub OfflineLoginFromTheCachedDataWhenTheServerIsDown()
+        serve("PROFESSIONAL")
+        StartTests.start(folder, "fObserver=click:mlogin;login:admin:observer;menu;click:mexit", "fMsg=Yes")
+        standin.Close()
+        standin = Nothing
+        Dim windows = StartTests.start(folder, "fObserver=click:mlogin;login:admin:observer;menu;click:mexit", "fMsg=Yes", "fMsg=Yes")
+        Assert.Contains("menu=msharedlive msharedlivegroup1 msharedliveview1 mprivatelive mrecordings msetup madmin madmindevices madminrecordings madminviews madminaddons madminusers madminexternal madminlicense mplayer mhelp mhelpoffline mhelponline mhelpateas mexit", windows)
+    End Sub
+
     ' Licensed, logged in: the menu item (its path of clicks) opens its window, then exit.
     Private Function opens(ByVal clicks As String, ByVal window As String) As String()
         serve("PROFESSIONAL")
