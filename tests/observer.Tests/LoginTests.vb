@@ -82,6 +82,14 @@ Public Class LoginTests
         Assert.Contains("menu=msharedlive msharedlivegroup1 msharedliveview1 mprivatelive mrecordings msetup madmin madmindevices madminrecordings madminviews madminaddons madminusers madminexternal madminlicense mplayer mhelp mhelpoffline mhelponline mhelpateas mexit", windows)
     End Sub
 
+    ' The recorder of the SERVERS row gets its data set and goes online.
+    <Fact>
+    Public Sub RecorderGoesOnlineWithItsDataSet()
+        serve("PROFESSIONAL")
+        Dim windows = StartTests.start(folder, "fObserver=click:mlogin;login:admin:observer;online;click:mexit", "fMsg=Yes")
+        Assert.Contains("online " & standin.recorders(0).name & ": Camera 1, Camera 2", windows)
+    End Sub
+
     ' Licensed, logged in: the menu item (its path of clicks) opens its window, then exit.
     Private Function opens(ByVal clicks As String, ByVal window As String) As String()
         serve("PROFESSIONAL")
@@ -183,6 +191,11 @@ Public Module Jobs
             Case "wait"
                 ' Until a window of the type is up.
                 Return Application.OpenForms.Cast(Of Form).Any(Function(f) f.Visible AndAlso f.GetType().Name = words(1))
+            Case "online"
+                ' Until the first recorder is online with its data set: its name and cameras.
+                Dim server = ixleza.ats.servers(0)
+                If server Is Nothing OrElse Not server.online OrElse server.serverdataset Is Nothing OrElse server.serverdataset.DEVICES.Count = 0 Then Return False
+                Console.WriteLine("online " & server.name & ": " & String.Join(", ", server.serverdataset.DEVICES.Rows.Cast(Of Object).Select(Function(d) d.name)))
             Case "shut"
                 ' Closes the window of the type once it is up.
                 Dim window = Application.OpenForms.Cast(Of Form).FirstOrDefault(Function(f) f.Visible AndAlso f.GetType().Name = words(1))
