@@ -90,6 +90,25 @@ Public Class LoginTests
         Assert.Contains("online " & standin.recorders(0).name & ": Camera 1, Camera 2", windows)
     End Sub
 
+    ' The recorder is down at login; when it comes back (here in a second stand-in on the same
+    ' server port) the watchdog reconnects it.
+    <Fact>
+    Public Sub WatchdogReconnectsARecorderThatWasStopped()
+        serve("PROFESSIONAL")
+        standin.recorders(0).Close()
+        Dim run = Task.Run(Function() StartTests.start(folder, "fObserver=click:mlogin;login:admin:observer;offline;online;click:mexit", "fMsg=Yes"))
+        Threading.Thread.Sleep(5000)
+        Dim back As New server.cStandInServer(IO.Path.Combine(folder, "server.xml"), freeport(), serverport, "PROFESSIONAL")
+        back.Start()
+        Try
+            Dim windows = run.Result
+            Assert.Contains("offline " & back.recorders(0).name, windows)
+            Assert.Contains("online " & back.recorders(0).name & ": Camera 1, Camera 2", windows)
+        Finally
+            back.Close()
+        End Try
+    End Sub
+
     ' Licensed, logged in: the menu item (its path of clicks) opens its window, then exit.
     Private Function opens(ByVal clicks As String, ByVal window As String) As String()
         serve("PROFESSIONAL")
@@ -191,6 +210,11 @@ Public Module Jobs
             Case "wait"
                 ' Until a window of the type is up.
                 Return Application.OpenForms.Cast(Of Form).Any(Function(f) f.Visible AndAlso f.GetType().Name = words(1))
+            Case "offline"
+                ' Until the first recorder is known, offline, its watchdog armed.
+                Dim server = ixleza.ats.servers(0)
+                If server Is Nothing OrElse server.online OrElse Not server.serverwatchdog.Enabled Then Return False
+                Console.WriteLine("offline " & server.name)
             Case "online"
                 ' Until the first recorder is online with its data set: its name and cameras.
                 Dim server = ixleza.ats.servers(0)
