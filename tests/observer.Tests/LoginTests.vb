@@ -14,6 +14,9 @@ Public Class LoginTests
     Private ReadOnly serverport As Integer = freeport()
     Private standin As server.cStandInServer
 
+    ' The menu of an administrator logged in with the stand-in's data.
+    Private Const GROWN As String = "menu=msharedlive msharedlivegroup1 msharedliveview1 mprivatelive mrecordings msetup madmin madmindevices madminrecordings madminviews madminaddons madminusers madminexternal madminlicense mplayer mhelp mhelpoffline mhelponline mhelpateas mexit"
+
     Private Shared Function freeport() As Integer
         Dim listener As New TcpListener(IPAddress.Loopback, 0)
         listener.Start()
@@ -66,7 +69,7 @@ Public Class LoginTests
     Public Sub LicensedLoginGrowsTheMenuAndExitAsks()
         serve("PROFESSIONAL")
         Dim windows = StartTests.start(folder, "fObserver=click:mlogin;login:admin:observer;menu;click:mexit", "fMsg=Yes")
-        Assert.Contains("menu=msharedlive msharedlivegroup1 msharedliveview1 mprivatelive mrecordings msetup madmin madmindevices madminrecordings madminviews madminaddons madminusers madminexternal madminlicense mplayer mhelp mhelpoffline mhelponline mhelpateas mexit", windows)
+        Assert.Equal(GROWN, windows.FirstOrDefault(Function(w) w.StartsWith("menu=")))
         Assert.Equal("fMsg", windows.Last())
     End Sub
 
@@ -79,7 +82,7 @@ Public Class LoginTests
         standin.Close()
         standin = Nothing
         Dim windows = StartTests.start(folder, "fObserver=click:mlogin;login:admin:observer;menu;click:mexit", "fMsg=Yes", "fMsg=Yes")
-        Assert.Contains("menu=msharedlive msharedlivegroup1 msharedliveview1 mprivatelive mrecordings msetup madmin madmindevices madminrecordings madminviews madminaddons madminusers madminexternal madminlicense mplayer mhelp mhelpoffline mhelponline mhelpateas mexit", windows)
+        Assert.Equal(GROWN, windows.FirstOrDefault(Function(w) w.StartsWith("menu=")))
     End Sub
 
     ' The recorder of the SERVERS row gets its data set and goes online.
@@ -201,7 +204,8 @@ Public Module Jobs
                 If Not message.Visible OrElse message.Style = 1 Then Return False
                 Console.WriteLine("message=" & CInt(message.Style) & " " & message.Text)
             Case "menu"
-                If menu.rootmenu.Count <= 2 Then Return False
+                ' Once the administrator data set is in.
+                If menu.rootmenu.Count <= 2 OrElse ixleza.ats.administratordataset.USERS.Count = 0 Then Return False
                 Console.WriteLine("menu=" & String.Join(" ", items(menu.rootmenu).Select(Function(item) item.control.itemname)))
             Case "click"
                 Dim item = items(menu.rootmenu).FirstOrDefault(Function(i) i.control.itemname = words(1))
