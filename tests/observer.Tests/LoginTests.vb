@@ -112,6 +112,18 @@ Public Class LoginTests
         End Try
     End Sub
 
+    ' A password shorter than the policy asks for a new one; it is sent and the login goes on.
+    <Fact>
+    Public Sub PasswordPolicyAsksForANewPassword()
+        Dim data = XDocument.Load(IO.Path.Combine(folder, "server.xml"))
+        data.Descendants("SYSTEM2").First(Function(row) row.Element("variable").Value = "USERPOLICYPARAM1").Element("value").Value = "12"
+        data.Save(IO.Path.Combine(folder, "server.xml"))
+        serve("PROFESSIONAL")
+        Dim windows = StartTests.start(folder, "fObserver=click:mlogin;login:admin:observer;change:observer2202;menu;click:mexit", "fMsg=Yes")
+        Assert.Equal(GROWN, windows.FirstOrDefault(Function(w) w.StartsWith("menu=")))
+        Assert.Equal(solrenoron.cCommon.ProtectStringOneWay("observer2202"), standin.administratordataset.USERS.Select("username='admin'")(0)("password"))
+    End Sub
+
     ' Licensed, logged in: the menu item (its path of clicks) opens its window, then exit.
     Private Function opens(ByVal clicks As String, ByVal window As String) As String()
         serve("PROFESSIONAL")
@@ -198,6 +210,12 @@ Public Module Jobs
                 find(login, "TextBox1").Text = words(1)
                 find(login, "TextBox2").Text = words(2)
                 find(login, "SComboBox1").Text = "127.0.0.1"
+                raise(find(login, "TextBox2"), "OnKeyDown", New KeyEventArgs(Keys.Enter))
+            Case "change"
+                ' The password-policy dialog: the new password twice, Enter.
+                If Not login.LoginEnabled OrElse find(login, "SComboBox1").Visible Then Return False
+                find(login, "TextBox1").Text = words(1)
+                find(login, "TextBox2").Text = words(1)
                 raise(find(login, "TextBox2"), "OnKeyDown", New KeyEventArgs(Keys.Enter))
             Case "message"
                 ' The login's answer (not the information that it is under way).
