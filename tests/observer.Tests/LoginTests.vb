@@ -43,6 +43,15 @@ Public Class LoginTests
         standin.Start()
     End Sub
 
+    ' A statement with its values on the data folder's observer.db.
+    Private Sub store(ByVal sql As String, ByVal ParamArray values() As Object)
+        Dim db As New cASQLData
+        Assert.True(db.Open(IO.Path.Combine(folder, "data", "observer.db")))
+        Assert.True(db.PrepareQuery(1, sql))
+        Assert.True(db.RunOnce(1, values))
+        Assert.True(db.Close())
+    End Sub
+
     Public Sub Dispose() Implements IDisposable.Dispose
         If standin IsNot Nothing Then standin.Close()
         IO.Directory.Delete(folder, True)
@@ -124,9 +133,19 @@ Public Class LoginTests
         Assert.Equal(solrenoron.cCommon.ProtectStringOneWay("observer2202"), standin.administratordataset.USERS.Select("username='admin'")(0)("password"))
     End Sub
 
-    ' Licensed, logged in: the menu item (its path of clicks) opens its window, then exit.
-    Private Function opens(ByVal clicks As String, ByVal window As String) As String()
+    ' Workspaces shown: a stored workspace is in the menu and loading it opens its windows.
+    <Fact>
+    Public Sub WorkspaceLoadsItsWindows()
         serve("PROFESSIONAL")
+        store("UPDATE LOCAL SET value=? WHERE variable=?", "1", "WORKSPACESHOW")
+        store("INSERT INTO WORKSPACE(id,name,startup) VALUES(?,?,?)", 1, "Replay", 0)
+        store("INSERT INTO WORKSPACEITEM(spaceid,itemid,itemname,locationx,locationy,sizewidth,sizeheight) VALUES(?,?,?,?,?,?,?)", 1, 5, "REPLAY", 10, 10, 800, 600)
+        opens("click:mworkspaces;click:mworkspace1", "fReplay2", False)
+    End Sub
+
+    ' Licensed, logged in: the menu item (its path of clicks) opens its window, then exit.
+    Private Function opens(ByVal clicks As String, ByVal window As String, Optional ByVal serving As Boolean = True) As String()
+        If serving Then serve("PROFESSIONAL")
         Dim windows = StartTests.start(folder, "fObserver=click:mlogin;login:admin:observer;menu;" & clicks & ";wait:" & window & ";click:mexit", "fMsg=Yes")
         Assert.Contains(window, windows)
         Return windows
