@@ -143,6 +143,16 @@ Public Class LoginTests
         opens("click:mworkspaces;click:mworkspace1", "fReplay2", False)
     End Sub
 
+    ' The startup workspace loads by itself after the first login.
+    <Fact>
+    Public Sub StartupWorkspaceLoadsAfterLogin()
+        serve("PROFESSIONAL")
+        store("INSERT INTO WORKSPACE(id,name,startup) VALUES(?,?,?)", 1, "Replay", 1)
+        store("INSERT INTO WORKSPACEITEM(spaceid,itemid,itemname,locationx,locationy,sizewidth,sizeheight) VALUES(?,?,?,?,?,?,?)", 1, 5, "REPLAY", 10, 10, 800, 600)
+        Dim windows = StartTests.start(folder, "fObserver=click:mlogin;login:admin:observer;wait:fReplay2;click:mexit", "fMsg=Yes")
+        Assert.Contains("fReplay2", windows)
+    End Sub
+
     ' Licensed, logged in: the menu item (its path of clicks) opens its window, then exit.
     Private Function opens(ByVal clicks As String, ByVal window As String, Optional ByVal serving As Boolean = True) As String()
         If serving Then serve("PROFESSIONAL")
