@@ -43,6 +43,13 @@ Public Class LoginTests
         standin.Start()
     End Sub
 
+    ' A SYSTEM2 row of the servers' data, before they start.
+    Private Sub setting(ByVal variable As String, ByVal value As String)
+        Dim data = XDocument.Load(IO.Path.Combine(folder, "server.xml"))
+        data.Descendants("SYSTEM2").First(Function(row) row.Element("variable").Value = variable).Element("value").Value = value
+        data.Save(IO.Path.Combine(folder, "server.xml"))
+    End Sub
+
     ' A statement with its values on the data folder's observer.db.
     Private Sub store(ByVal sql As String, ByVal ParamArray values() As Object)
         Dim db As New cASQLData
@@ -124,9 +131,7 @@ Public Class LoginTests
     ' A password shorter than the policy asks for a new one; it is sent and the login goes on.
     <Fact>
     Public Sub PasswordPolicyAsksForANewPassword()
-        Dim data = XDocument.Load(IO.Path.Combine(folder, "server.xml"))
-        data.Descendants("SYSTEM2").First(Function(row) row.Element("variable").Value = "USERPOLICYPARAM1").Element("value").Value = "12"
-        data.Save(IO.Path.Combine(folder, "server.xml"))
+        setting("USERPOLICYPARAM1", "12")
         serve("PROFESSIONAL")
         Dim windows = StartTests.start(folder, "fObserver=click:mlogin;login:admin:observer;change:observer2202;menu;click:mexit", "fMsg=Yes")
         Assert.Equal(GROWN, windows.FirstOrDefault(Function(w) w.StartsWith("menu=")))
@@ -151,6 +156,15 @@ Public Class LoginTests
         store("INSERT INTO WORKSPACEITEM(spaceid,itemid,itemname,locationx,locationy,sizewidth,sizeheight) VALUES(?,?,?,?,?,?,?)", 1, 5, "REPLAY", 10, 10, 800, 600)
         Dim windows = StartTests.start(folder, "fObserver=click:mlogin;login:admin:observer;wait:fReplay2;click:mexit", "fMsg=Yes")
         Assert.Contains("fReplay2", windows)
+    End Sub
+
+    ' A system with a video wall offers it in the menu, and it opens.
+    <Fact>
+    Public Sub VideoWallOpens()
+        setting("VIDEOWALLCOLUMNS", "2")
+        setting("VIDEOWALLROWS", "2")
+        serve("PROFESSIONAL")
+        opens("click:mvideowall", "fVideoWall", False)
     End Sub
 
     ' Licensed, logged in: the menu item (its path of clicks) opens its window, then exit.
