@@ -25,11 +25,6 @@ int swf_x11_window(void *hwnd, intptr_t *display, intptr_t *window);
  * atom list for 32-bit items, and sees a maximized window as normal). target is the state
  * about to be set, or -1. */
 void swf_sync_window_state(void *hwnd, int target);
-<<<<<<< HEAD
-/* Mono's thread-state transitions (exported by the runtime, not in its installed headers). */
-void *mono_threads_enter_gc_unsafe_region(void **stackdata);
-void mono_threads_exit_gc_unsafe_region(void *cookie, void **stackdata);
-=======
 
 /* A P/Invoke runs native code in GC-safe (blocking) mode, in which the embedding API may not be
  * called: an entry point that calls it starts with SWF_UNSAFE_REGION, which switches the thread
@@ -46,5 +41,4 @@ static inline void swf_region_exit(swf_region *r)
 #define SWF_UNSAFE_REGION \
 	swf_region swf_region_ __attribute__((cleanup(swf_region_exit))); \
 	swf_region_.cookie = mono_threads_enter_gc_unsafe_region(&swf_region_.stackdata)
->>>>>>> w2b
 #endif

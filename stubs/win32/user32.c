@@ -40,7 +40,7 @@ static void defsyscommand(void *hwnd, intptr_t wparam)
 		":SetWindowState(intptr,System.Windows.Forms.FormWindowState)", args, &ok);
 }
 
-static int postmessage(void *hwnd, uint32_t msg, intptr_t wparam, intptr_t lparam)
+int PostMessageA(void *hwnd, uint32_t msg, intptr_t wparam, intptr_t lparam)
 {
 	SWF_UNSAFE_REGION;
 	int ok;
@@ -55,7 +55,7 @@ static int postmessage(void *hwnd, uint32_t msg, intptr_t wparam, intptr_t lpara
 	return 1;
 }
 
-static intptr_t sendmessage(void *hwnd, uint32_t msg, intptr_t wparam, intptr_t lparam)
+intptr_t SendMessageA(void *hwnd, uint32_t msg, intptr_t wparam, intptr_t lparam)
 {
 	SWF_UNSAFE_REGION;
 	int ok;
@@ -70,7 +70,7 @@ static intptr_t sendmessage(void *hwnd, uint32_t msg, intptr_t wparam, intptr_t 
 	return *(intptr_t *)mono_object_unbox(r);
 }
 
-static int getwindowrect(void *hwnd, RECT *rect)
+int GetWindowRect(void *hwnd, RECT *rect)
 {
 	SWF_UNSAFE_REGION;
 	int32_t x = 0, y = 0, w = 0, h = 0, cw, ch;
@@ -108,7 +108,7 @@ static int getwindowrect(void *hwnd, RECT *rect)
 	return 1;
 }
 
-static void *getwindowdc(void *hwnd)
+void *GetWindowDC(void *hwnd)
 {
 	SWF_UNSAFE_REGION;
 	intptr_t display, window;
@@ -123,15 +123,3 @@ int ReleaseDC(void *hwnd, void *hdc)
 	(void)hwnd;
 	return gdi_release_window_dc(hdc);
 }
-
-/* The entry points are called through P/Invoke, which leaves the thread in Mono's GC-safe
- * (blocking) state: the runtime is entered (swf_invoke, managed objects) only inside a GC-unsafe
- * region, as Mono's own native calls do, else a runtime lock that another thread holds aborts
- * the process. */
-#define GC_UNSAFE(type, call) { void *stackdata; void *cookie = mono_threads_enter_gc_unsafe_region(&stackdata); \
-	type r = call; mono_threads_exit_gc_unsafe_region(cookie, &stackdata); return r; }
-
-int PostMessageA(void *hwnd, uint32_t msg, intptr_t wparam, intptr_t lparam) GC_UNSAFE(int, postmessage(hwnd, msg, wparam, lparam))
-intptr_t SendMessageA(void *hwnd, uint32_t msg, intptr_t wparam, intptr_t lparam) GC_UNSAFE(intptr_t, sendmessage(hwnd, msg, wparam, lparam))
-int GetWindowRect(void *hwnd, RECT *rect) GC_UNSAFE(int, getwindowrect(hwnd, rect))
-void *GetWindowDC(void *hwnd) GC_UNSAFE(void *, getwindowdc(hwnd))
