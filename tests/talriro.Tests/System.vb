@@ -33,7 +33,11 @@ Public Class StandInSystem
         ' Its video wall: 2 x 1 screens, the second in 4 submonitors; monitor settings for fMonitor.
         With standin.administratordataset
             For Each setting In {"VIDEOWALLCOLUMNS=2", "VIDEOWALLROWS=1", "VIDEOWALLUPSAMPLING=0", "VIDEOWALLASPECTRATIO=1", "VIDEOWALLFPS=0", "VIDEOWALLTEXTDELAY=3"}
-                .SYSTEM2.Rows.Add(setting.Split("="c))
+                Dim pair = setting.Split("="c)
+                For Each old In .SYSTEM2.Select("variable = '" & pair(0) & "'")
+                    old.Delete()
+                Next
+                .SYSTEM2.Rows.Add(pair)
             Next
             For id = 1 To 2
                 Dim monitor = .VIDEOWALL.NewVIDEOWALLRow()
