@@ -43,7 +43,7 @@ Public Class StartTests
         End Try
     End Sub
 
-    Private Shared Function install() As String
+    Friend Shared Function install() As String
         Dim source = IO.Path.GetDirectoryName(GetType(StartTests).Assembly.Location)
         Dim folder = IO.Path.Combine(IO.Path.GetTempPath(), "observer" & Guid.NewGuid.ToString("N"))
         IO.Directory.CreateDirectory(IO.Path.Combine(folder, "data"))
@@ -56,7 +56,7 @@ Public Class StartTests
 
     ' Runs observer's Main in a process of its own, started in the folder by this assembly's
     ' Driver; returns the windows that came up, in order.
-    Private Shared Function start(ByVal folder As String, ByVal ParamArray actions() As String) As String()
+    Friend Shared Function start(ByVal folder As String, ByVal ParamArray actions() As String) As String()
         Dim info As New ProcessStartInfo(Process.GetCurrentProcess().MainModule.FileName, """" & IO.Path.Combine(folder, "observer.Tests.dll") & """ " & String.Join(" ", actions)) With {.UseShellExecute = False, .RedirectStandardOutput = True}
         Using child = Process.Start(info)
             Dim output = child.StandardOutput.ReadToEndAsync()
@@ -66,7 +66,7 @@ Public Class StartTests
         End Using
     End Function
 
-    Private Shared Function read(ByVal folder As String, ByVal table As String, ByVal variable As String) As String
+    Friend Shared Function read(ByVal folder As String, ByVal table As String, ByVal variable As String) As String
         Dim db As New cASQLData
         Assert.True(db.Open(IO.Path.Combine(folder, "data", "observer.db")))
         Dim rs = db.RunResult("SELECT value FROM " & table & " WHERE variable='" & variable & "'")
@@ -116,7 +116,7 @@ Public Module Driver
             Case "fMsg"
                 tagged(form, [Enum].Parse(GetType(MsgBoxResult), what, True)).PerformClick()
             Case Else
-                form.Close()
+                If Not Steps.run(form, what) Then form.Close()
         End Select
     End Sub
 
