@@ -28,6 +28,58 @@ Public Class JobsTests
         End Try
     End Sub
 
+    <Fact>
+    Public Sub DemoVersionShowsTheDemoReminder()
+        Dim folder = installed("VERSIONTYPE", "DEMO")
+        Try
+            Dim standin = licensed(folder)
+            Try
+                Dim windows = StartTests.start(folder, "fObserver=login:admin:observer;tick:demotimer", "fDemo=close", "fMsg=Yes")
+                Assert.Equal({"fObserver", "language=0 monitors=1", "fDemo", "fMsg"}, windows)
+            Finally
+                standin.Close()
+            End Try
+        Finally
+            IO.Directory.Delete(folder, True)
+        End Try
+    End Sub
+
+    ' A copy of the program whose data folder has had its first start (one monitor) and whose
+    ' SYSTEM rows name free ports on loopback for the servers; server.xml beside it gets the
+    ' SYSTEM2 value given.
+    Private Shared Function installed(ByVal variable As String, ByVal value As String) As String
+        Dim folder = StartTests.install()
+        IO.File.Copy(IO.Path.Combine(folder, "data", "iobserver.db"), IO.Path.Combine(folder, "data", "observer.db"))
+        Dim db As New pelverex.cASQLData
+        Assert.True(db.Open(IO.Path.Combine(folder, "data", "observer.db")))
+        Assert.True(db.PrepareQuery(1, "UPDATE SYSTEM SET value=? WHERE variable=?"))
+        Assert.True(db.PrepareQuery(2, "UPDATE LOCAL SET value=? WHERE variable=?"))
+        For Each row In {"FIRSTLAUNCH", "ADMINISTRATORPORT", "SERVERPORT", "MULTICASTMEDIAPORT", "VIRTUALPORT"}
+            Assert.True(db.RunOnce(1, If(row = "FIRSTLAUNCH", "1", CStr(freeport())), row))
+        Next
+        Assert.True(db.RunOnce(2, "1", "MONITORS"))
+        Assert.True(db.Close())
+        Dim xml = XDocument.Load(IO.Path.Combine(folder, "server.xml"))
+        xml.Descendants("SYSTEM2").First(Function(e) e.Element("variable").Value = variable).Element("value").Value = value
+        xml.Save(IO.Path.Combine(folder, "server.xml"))
+        Return folder
+    End Function
+
+    ' The stand-in server, started licensed on the ports of the folder's SYSTEM rows.
+    Private Shared Function licensed(ByVal folder As String) As server.cStandInServer
+        Dim standin As New server.cStandInServer(IO.Path.Combine(folder, "server.xml"), CInt(StartTests.read(folder, "SYSTEM", "ADMINISTRATORPORT")), CInt(StartTests.read(folder, "SYSTEM", "SERVERPORT")), "UNLIMITED")
+        standin.Start()
+        Return standin
+    End Function
+
+    Private Shared Function freeport() As Integer
+        Dim listener As New Net.Sockets.TcpListener(Net.IPAddress.Loopback, 0)
+        listener.Start()
+        Dim port = DirectCast(listener.LocalEndpoint, Net.IPEndPoint).Port
+        listener.Stop()
+        Return port
+    End Function
+
     ' Answers one HTTP request with the body; returns its request line.
     Private Shared Function serve(ByVal listener As Net.Sockets.TcpListener, ByVal body As String) As String
         Using client = listener.AcceptTcpClient(), stream = client.GetStream(), reader As New IO.StreamReader(stream)
@@ -48,8 +100,31 @@ Public Module Steps
     ' click:<control> clicks a control of the form; wait:<control>:<text> waits (at most 15 s)
     ' until the control shows the text, prints it, and closes the form and its owner.
     Public Function run(ByVal form As Form, ByVal what As String) As Boolean
+        If what.Contains(";") Then
+            Dim first = what.Substring(0, what.IndexOf(";"c)), rest = what.Substring(what.IndexOf(";"c) + 1)
+            Return run(form, first) AndAlso run(form, rest)
+        End If
         Dim parts = what.Split(":"c)
         Select Case parts(0)
+            Case "login"
+                ' Typed into the login panel (the administrator server 127.0.0.1), Enter in the password box.
+                Dim panel = form.Controls.Find("UcLogin1", True)(0)
+                panel.Controls.Find("TextBox1", True)(0).Text = parts(1)
+                Dim password = panel.Controls.Find("TextBox2", True)(0)
+                password.Text = parts(2)
+                panel.Controls.Find("SComboBox1", True)(0).Text = "127.0.0.1"
+                GetType(Control).GetMethod("OnKeyDown", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(password, {New KeyEventArgs(Keys.Enter)})
+            Case "tick"
+                ' Once the form's timer runs (at most 15 s), its tick comes at once; the form closes
+                ' after it.
+                Dim field = form.GetType().GetField("_" & parts(1), Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+                Dim timer = DirectCast(field.GetValue(form), Timer)
+                Dim until = Date.Now.AddSeconds(15)
+                poll(Function() timer.Enabled OrElse Date.Now > until,
+                     Sub()
+                         form.GetType().GetMethod(parts(1) & "_Tick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(form, {timer, EventArgs.Empty})
+                         form.Close()
+                     End Sub)
             Case "click"
                 GetType(Control).GetMethod("OnClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(form.Controls.Find(parts(1), True)(0), {EventArgs.Empty})
             Case "wait"
@@ -63,7 +138,7 @@ Public Module Steps
                         Console.WriteLine(parts(1) & "=" & control.Text)
                         Dim owner = form.Owner
                         form.Close()
-                        If owner IsNot Nothing Then later(Sub() owner.Close())
+                        If owner IsNot Nothing Then poll(Function() True, Sub() owner.Close())
                     End Sub
                 timer.Start()
             Case Else
@@ -72,10 +147,11 @@ Public Module Steps
         Return True
     End Function
 
-    ' Runs the action once the modal loop that is running has ended.
-    Private Sub later(ByVal action As Action)
-        Dim timer As New Timer With {.Interval = 300}
+    ' Runs the action once the condition holds (checked every 100 ms).
+    Private Sub poll(ByVal condition As Func(Of Boolean), ByVal action As Action)
+        Dim timer As New Timer With {.Interval = 100}
         AddHandler timer.Tick, Sub()
+                                   If Not condition() Then Return
                                    timer.Dispose()
                                    action()
                                End Sub
