@@ -30,7 +30,7 @@ Public Class JobsTests
 
     <Fact>
     Public Sub DemoVersionShowsTheDemoReminder()
-        Dim folder = installed("VERSIONTYPE", "DEMO")
+        Dim folder = installed(Sub(xml) xml.Descendants("SYSTEM2").First(Function(e) e.Element("variable").Value = "VERSIONTYPE").Element("value").Value = "DEMO")
         Try
             Dim standin = licensed(folder)
             Try
@@ -44,10 +44,33 @@ Public Class JobsTests
         End Try
     End Sub
 
+    <Fact>
+    Public Sub CustomButtonRunsItsActionThroughTheServer()
+        Dim page As New Net.Sockets.TcpListener(Net.IPAddress.Loopback, 0)
+        page.Start()
+        Dim folder = installed(Sub(xml) xml.Descendants("httpaction").First().Value = "http://127.0.0.1:" & DirectCast(page.LocalEndpoint, Net.IPEndPoint).Port & "/button?text=%1")
+        Try
+            Dim standin = licensed(folder)
+            Try
+                Dim request = Threading.Tasks.Task.Run(Function() serve(page, "done"))
+                ' The live window's custom buttons open fButtons; button 1 (Gate) with a text.
+                Dim windows = StartTests.start(folder, "fObserver=login:admin:observer;menu:mprivatelive", "fLiveView=click:UcPanelButton18", "fButtons=type:TextBox1:north;press:1;quit", "fMsg=Yes")
+                Assert.True(request.Wait(10000), "the button's action was not run")
+                Assert.Equal("GET /button?text=north HTTP/1.1", request.Result)
+                Assert.Equal({"fObserver", "language=0 monitors=1", "fLiveView", "fButtons", "fMsg"}, windows)
+            Finally
+                standin.Close()
+            End Try
+        Finally
+            page.Stop()
+            IO.Directory.Delete(folder, True)
+        End Try
+    End Sub
+
     ' A copy of the program whose data folder has had its first start (one monitor) and whose
-    ' SYSTEM rows name free ports on loopback for the servers; server.xml beside it gets the
-    ' SYSTEM2 value given.
-    Private Shared Function installed(ByVal variable As String, ByVal value As String) As String
+    ' SYSTEM rows name free ports on loopback for the servers; server.xml beside it gets the edit
+    ' given.
+    Private Shared Function installed(ByVal edit As Action(Of XDocument)) As String
         Dim folder = StartTests.install()
         IO.File.Copy(IO.Path.Combine(folder, "data", "iobserver.db"), IO.Path.Combine(folder, "data", "observer.db"))
         Dim db As New pelverex.cASQLData
@@ -60,7 +83,7 @@ Public Class JobsTests
         Assert.True(db.RunOnce(2, "1", "MONITORS"))
         Assert.True(db.Close())
         Dim xml = XDocument.Load(IO.Path.Combine(folder, "server.xml"))
-        xml.Descendants("SYSTEM2").First(Function(e) e.Element("variable").Value = variable).Element("value").Value = value
+        edit(xml)
         xml.Save(IO.Path.Combine(folder, "server.xml"))
         Return folder
     End Function
@@ -106,6 +129,17 @@ Public Module Steps
         End If
         Dim parts = what.Split(":"c)
         Select Case parts(0)
+            Case "menu"
+                ' Once the menu shows after the login (at most 15 s), a click on its item.
+                Dim menu = form.Controls.Find("Panel1", True)(0)
+                Dim until = Date.Now.AddSeconds(15)
+                poll(Function() menu.Visible OrElse Date.Now > until, Sub() form.GetType().GetMethod("mainmenu_MenuItemClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(form, {parts(1)}))
+            Case "type"
+                form.Controls.Find(parts(1), True)(0).Text = parts(2)
+            Case "press"
+                Driver.tagged(form, CInt(parts(1))).PerformClick()
+            Case "quit"
+                poll(Function() True, Sub() Application.OpenForms("fObserver").Close())
             Case "login"
                 ' Typed into the login panel (the administrator server 127.0.0.1), Enter in the password box.
                 Dim panel = form.Controls.Find("UcLogin1", True)(0)

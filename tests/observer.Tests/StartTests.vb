@@ -121,7 +121,7 @@ Public Module Driver
     End Sub
 
     ' The button of the form (at any depth) whose Tag is the given value.
-    Private Function tagged(ByVal form As Form, ByVal tag As Object) As Button
+    Friend Function tagged(ByVal form As Form, ByVal tag As Object) As Button
         Dim pending As New Queue(Of Control)(form.Controls.Cast(Of Control)())
         While pending.Count > 0
             Dim control = pending.Dequeue()
