@@ -130,10 +130,10 @@ Public Module Steps
         Dim parts = what.Split(":"c)
         Select Case parts(0)
             Case "menu"
-                ' Once the menu shows after the login (at most 15 s), a click on its item.
-                Dim menu = form.Controls.Find("Panel1", True)(0)
+                ' Once the login has loaded the administrator's data set and the menu (at most 15 s), a
+                ' click on its item.
                 Dim until = Date.Now.AddSeconds(15)
-                poll(Function() menu.Visible OrElse Date.Now > until, Sub() form.GetType().GetMethod("mainmenu_MenuItemClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(form, {parts(1)}))
+                poll(Function() ixleza.ats.administratordataset.USERS.Count > 0 OrElse Date.Now > until, Sub() form.GetType().GetMethod("mainmenu_MenuItemClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(form, {parts(1)}))
             Case "type"
                 form.Controls.Find(parts(1), True)(0).Text = parts(2)
             Case "press"
