@@ -116,7 +116,12 @@ Public Module Driver
             Case "fMsg"
                 tagged(form, [Enum].Parse(GetType(MsgBoxResult), what, True)).PerformClick()
             Case Else
-                If Not Jobs.answer(form, what) Then form.Close()
+                ' "+" marks the steps of JobsTests (Steps.run); the others are LoginTests' (Jobs.answer).
+                If what.StartsWith("+") Then
+                    If Not Steps.run(form, what.Substring(1)) Then form.Close()
+                ElseIf Not Jobs.answer(form, what) Then
+                    form.Close()
+                End If
         End Select
     End Sub
 
