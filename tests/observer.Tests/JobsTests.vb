@@ -2,6 +2,7 @@ Imports Xunit
 
 ' Observer's own jobs (issue 18, second half), each run through Main in a process of its own by
 ' StartTests' helpers, its windows answered by the Driver and the Steps below.
+<Collection("JobsTests")>
 Public Class JobsTests
 
     <Fact>
@@ -70,7 +71,7 @@ Public Class JobsTests
     ' A copy of the program whose data folder has had its first start (one monitor) and whose
     ' SYSTEM rows name free ports on loopback for the servers; server.xml beside it gets the edit
     ' given.
-    Private Shared Function installed(ByVal edit As Action(Of XDocument)) As String
+    Friend Shared Function installed(ByVal edit As Action(Of XDocument)) As String
         Dim folder = StartTests.install()
         IO.File.Copy(IO.Path.Combine(folder, "data", "iobserver.db"), IO.Path.Combine(folder, "data", "observer.db"))
         Dim db As New pelverex.cASQLData
@@ -89,7 +90,7 @@ Public Class JobsTests
     End Function
 
     ' The stand-in server, started licensed on the ports of the folder's SYSTEM rows.
-    Private Shared Function licensed(ByVal folder As String) As server.cStandInServer
+    Friend Shared Function licensed(ByVal folder As String) As server.cStandInServer
         Dim standin As New server.cStandInServer(IO.Path.Combine(folder, "server.xml"), CInt(StartTests.read(folder, "SYSTEM", "ADMINISTRATORPORT")), CInt(StartTests.read(folder, "SYSTEM", "SERVERPORT")), "UNLIMITED")
         standin.Start()
         Return standin
@@ -176,7 +177,7 @@ Public Module Steps
                     End Sub
                 timer.Start()
             Case Else
-                Return False
+                Return SnapshotSteps.run(form, what)
         End Select
         Return True
     End Function
