@@ -9,6 +9,7 @@ Public Class SkinTests
     Private Const WM_NCLBUTTONDOWN As Integer = &HA1
     Private Const WM_NCLBUTTONUP As Integer = &HA2
     Private Const WM_COPYDATA As Integer = &H4A
+    Private Const WM_NCPAINT As Integer = &H85
     Private Const HTCAPTION As Integer = 2
     Private Const HTMINBUTTON As Integer = 8
     Private Const HTMAXBUTTON As Integer = 9
@@ -78,9 +79,16 @@ Public Class SkinTests
             ' The caption is painted in the active or the inactive skin colour.
             Dim skin = {Color.FromArgb(48, 54, 66).ToArgb(), Color.FromArgb(68, 74, 86).ToArgb()}
             Dim caption As Integer
+            ' The frame painted as the form shows may not reach the screen, so once the form is
+            ' active it is painted again through WM_NCPAINT, as an exposed window's frame would be.
+            ' The point (150, 10) of the frame is found from the client area (3 in, 22 down): once
+            ' the window manager has taken the window in, the form's Location can read (0, 0).
+            Pump(Function() Form.ActiveForm Is f)
             Pump(Function()
+                     Win.Send(f.Handle, WM_NCPAINT, New IntPtr(1), IntPtr.Zero)
+                     Dim spot = f.PointToScreen(New Point(150 - 3, 10 - 22))
                      Using shot As New Bitmap(1, 1), g = Graphics.FromImage(shot)
-                         g.CopyFromScreen(f.Left + 150, f.Top + 10, 0, 0, New Size(1, 1))
+                         g.CopyFromScreen(spot.X, spot.Y, 0, 0, New Size(1, 1))
                          caption = shot.GetPixel(0, 0).ToArgb()
                      End Using
                      Return skin.Contains(caption)
