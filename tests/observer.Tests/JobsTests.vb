@@ -70,7 +70,7 @@ Public Class JobsTests
     ' A copy of the program whose data folder has had its first start (one monitor) and whose
     ' SYSTEM rows name free ports on loopback for the servers; server.xml beside it gets the edit
     ' given.
-    Private Shared Function installed(ByVal edit As Action(Of XDocument)) As String
+    Friend Shared Function installed(ByVal edit As Action(Of XDocument)) As String
         Dim folder = StartTests.install()
         IO.File.Copy(IO.Path.Combine(folder, "data", "iobserver.db"), IO.Path.Combine(folder, "data", "observer.db"))
         Dim db As New pelverex.cASQLData
@@ -89,7 +89,7 @@ Public Class JobsTests
     End Function
 
     ' The stand-in server, started licensed on the ports of the folder's SYSTEM rows.
-    Private Shared Function licensed(ByVal folder As String) As server.cStandInServer
+    Friend Shared Function licensed(ByVal folder As String) As server.cStandInServer
         Dim standin As New server.cStandInServer(IO.Path.Combine(folder, "server.xml"), CInt(StartTests.read(folder, "SYSTEM", "ADMINISTRATORPORT")), CInt(StartTests.read(folder, "SYSTEM", "SERVERPORT")), "UNLIMITED")
         standin.Start()
         Return standin
@@ -134,6 +134,19 @@ Public Module Steps
                 ' click on its item.
                 Dim until = Date.Now.AddSeconds(15)
                 poll(Function() ixleza.ats.administratordataset.USERS.Count > 0 OrElse Date.Now > until, Sub() form.GetType().GetMethod("mainmenu_MenuItemClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(form, {parts(1)}))
+            Case "pick"
+                DirectCast(form.Controls.Find(parts(1), True)(0), ComboBox).SelectedIndex = CInt(parts(2))
+            Case "span"
+                ' span:<n> asks for n seconds that ended two seconds ago (the form's date and time pickers and its span).
+                Dim first = Date.Now.AddSeconds(-CInt(parts(1)) - 2)
+                DirectCast(form.Controls.Find("SDateTimePicker1", True)(0), DateTimePicker).Value = first
+                DirectCast(form.Controls.Find("SDateTimePicker2", True)(0), DateTimePicker).Value = first
+                CallByName(form.Controls.Find("UcTimeSpanPicker1", True)(0), "Value", CallType.Let, TimeSpan.FromSeconds(CInt(parts(1))))
+            Case "done"
+                ' Once every task of the list is done (its image 2, at most 20 s), the program ends.
+                Dim list = DirectCast(form.Controls.Find("SListView1", True)(0), ListView)
+                Dim until = Date.Now.AddSeconds(20)
+                poll(Function() (list.Items.Count > 0 AndAlso list.Items.Cast(Of ListViewItem).All(Function(i) i.ImageIndex = 2)) OrElse Date.Now > until, Sub() Application.OpenForms("fObserver").Close())
             Case "type"
                 form.Controls.Find(parts(1), True)(0).Text = parts(2)
             Case "press"

@@ -1,0 +1,34 @@
+Imports Xunit
+
+' fDownloadManager through the program (issue 18): a camera's recording downloaded to a local clip.
+Public Class DownloadTests
+
+    <Fact>
+    Public Sub DownloadOfARecordingStoresALocalClip()
+        Dim folder = JobsTests.installed(Sub(xml) Return)
+        Try
+            Dim standin = JobsTests.licensed(folder)
+            Try
+                ' The span asked for (whole seconds) lies in what the stand-in has recorded since it started.
+                Threading.Thread.Sleep(4000)
+                ' The live window's button opens the download manager; Camera 1 (it records all the
+                ' time) for a second that has passed, queued to start now.
+                Dim windows = StartTests.start(folder, "fObserver=+login:admin:observer;menu:mprivatelive", "fLiveView=+click:SButton1", "fDownloadManager=+pick:SComboBox1:0;pick:SComboBox2:1;span:1;click:UcPanelButton1;done", "fMsg=Yes")
+                Assert.Equal({"fObserver", "language=0 monitors=1", "fLiveView", "fDownloadManager", "fMsg"}, windows)
+            Finally
+                standin.Close()
+            End Try
+            Dim db As New pelverex.cASQLData
+            Assert.True(db.Open(IO.Path.Combine(folder, "data", "observer.db")))
+            Dim rs = db.RunResult("SELECT deviceid, filename, filesize FROM MEDIASCENES")
+            Assert.True(rs.Read(), "no media scene stored")
+            Dim row = {rs.Item(0), rs.Item(1), rs.Item(2)}
+            db.Close()
+            Assert.Equal("1", row(0))
+            Assert.True(CLng(row(2)) > 0 AndAlso IO.Directory.GetFiles(folder, IO.Path.GetFileName(row(1)) & ".da?", IO.SearchOption.AllDirectories).Length = 2, String.Join("|", row))
+        Finally
+            IO.Directory.Delete(folder, True)
+        End Try
+    End Sub
+
+End Class
