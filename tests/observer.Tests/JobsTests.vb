@@ -135,6 +135,19 @@ Public Module Steps
                 ' click on its item.
                 Dim until = Date.Now.AddSeconds(15)
                 poll(Function() ixleza.ats.administratordataset.USERS.Count > 0 OrElse Date.Now > until, Sub() form.GetType().GetMethod("mainmenu_MenuItemClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(form, {parts(1)}))
+            Case "pick"
+                DirectCast(form.Controls.Find(parts(1), True)(0), ComboBox).SelectedIndex = CInt(parts(2))
+            Case "span"
+                ' span:<n> asks for n seconds that ended two seconds ago (the form's date and time pickers and its span).
+                Dim first = Date.Now.AddSeconds(-CInt(parts(1)) - 2)
+                DirectCast(form.Controls.Find("SDateTimePicker1", True)(0), DateTimePicker).Value = first
+                DirectCast(form.Controls.Find("SDateTimePicker2", True)(0), DateTimePicker).Value = first
+                CallByName(form.Controls.Find("UcTimeSpanPicker1", True)(0), "Value", CallType.Let, TimeSpan.FromSeconds(CInt(parts(1))))
+            Case "done"
+                ' Once every task of the list is done (its image 2, at most 20 s), the program ends.
+                Dim list = DirectCast(form.Controls.Find("SListView1", True)(0), ListView)
+                Dim until = Date.Now.AddSeconds(20)
+                poll(Function() (list.Items.Count > 0 AndAlso list.Items.Cast(Of ListViewItem).All(Function(i) i.ImageIndex = 2)) OrElse Date.Now > until, Sub() Application.OpenForms("fObserver").Close())
             Case "type"
                 form.Controls.Find(parts(1), True)(0).Text = parts(2)
             Case "press"
