@@ -157,6 +157,7 @@ Public Class MapTests
     ' result, the new level's name, then the picture in the file dialog.
     Private Shared Function answer(ByVal map As fMap, ByVal result As MsgBoxResult, Optional ByVal name As String = "", Optional ByVal file As String = "") As Timer
         Dim timer As New Timer With {.Interval = 50}
+        Dim shown As Integer
         AddHandler timer.Tick,
             Sub()
                 For Each form As Form In Application.OpenForms
@@ -173,6 +174,9 @@ Public Class MapTests
                 Dim fields = Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic
                 Dim dialogform = DirectCast(GetType(FileDialog).GetField("form", fields).GetValue(dialog), Form)
                 If dialogform Is Nothing OrElse Not dialogform.Visible Then Return
+                ' Mono's dialog deadlocks when closed while it still makes the folder's thumbnails.
+                shown += 1
+                If shown < 10 Then Return
                 DirectCast(GetType(FileDialog).GetField("fileNameComboBox", fields).GetValue(dialog), ComboBox).Text = file
                 DirectCast(GetType(FileDialog).GetField("openSaveButton", fields).GetValue(dialog), Button).PerformClick()
                 timer.Stop()
@@ -183,14 +187,17 @@ Public Class MapTests
 
     <Fact>
     Public Sub AddingABackgroundLevelAddsALevelRowAndCopiesThePicture()
-        Dim source = IO.Path.Combine(IO.Path.GetTempPath(), "cellar" & Guid.NewGuid.ToString("N") & ".png")
+        Dim folder = IO.Directory.CreateDirectory(IO.Path.Combine(IO.Path.GetTempPath(), "cellar" & Guid.NewGuid.ToString("N"))).FullName
+        Dim source = IO.Path.Combine(folder, "cellar.jpg")
         Using cellar As New Bitmap(50, 40)
-            cellar.Save(source, ImageFormat.Png)
+            cellar.Save(source, ImageFormat.Jpeg)
         End Using
         Try
             Using map = show(), timer = answer(map, MsgBoxResult.Ok, "Cellar", source)
                 Dim changed As Integer
                 AddHandler map.MapLevelChanged, Sub(id) changed = id
+                ' Mono's dialog opens on ~/Desktop and refuses any file while that folder is missing.
+                DirectCast(GetType(fMap).GetProperty("OpenFileDialog1", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).GetValue(map), FileDialog).InitialDirectory = folder
                 Input.Click(find(Of atscontrols2.ucPanelButton)(map, "UcPanelButton1_20"))
                 ' Next to the checked level 100, after it.
                 Assert.Equal(101, changed)
@@ -206,7 +213,7 @@ Public Class MapTests
                 Assert.True(find(Of TreeView)(map, "TreeView1").Nodes("101").Checked)
             End Using
         Finally
-            IO.File.Delete(source)
+            IO.Directory.Delete(folder, True)
         End Try
     End Sub
 
