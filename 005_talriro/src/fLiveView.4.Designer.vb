@@ -856,7 +856,7 @@ Partial Public Class fLiveView
         Me.ucDeviceViewer1.EnableAutoFill = True
         Me.ucDeviceViewer1.Location = New System.Drawing.Point(8, 8)
         Me.ucDeviceViewer1.Name = "ucDeviceViewer1"
-        Me.ucDeviceViewer1.SelectionMode = lanradex.enumerations.SelectionModeEnum.Single
+        Me.ucDeviceViewer1.SelectionMode = lanradex.enumerations.SelectionModeEnum.Multiple
         Me.ucDeviceViewer1.Size = New System.Drawing.Size(801, 106)
         Me.ucDeviceViewer1.TabIndex = 0
         Me.ucDeviceViewer1.ViewMode = lanradex.ucDeviceViewer.DisplayModeEnum.LARGE
