@@ -16,7 +16,7 @@ Public Class StandInSystem
     Public Sub New()
         ' Each stand-in system that a test closes keeps a pool thread or two (of the server half's
         ' connections); enough threads at hand that the next test's login is not kept waiting.
-        ThreadPool.SetMinThreads(32, 32)
+        ThreadPool.SetMinThreads(64, 64)
         telmevia.mMaster.monitordpixfactor = 1
         telmevia.mMaster.monitordpiyfactor = 1
         Directory.CreateDirectory(folder)

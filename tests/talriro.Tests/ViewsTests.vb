@@ -134,8 +134,8 @@ Public Class ViewsTests
         choosecamera1(2, 0)
         Dim outputs = named(Of lanradex.ucoutputs)(form, "UcOutputs1")
         Input.Press(named(Of Label)(outputs, "Label1_1"), 2, 2)
-        Dim message = StandInSystem.expect(system.adminanswers, "eventex", "event")
-        Assert.Contains("output 2 pulsed for 5 ms", message)
+        ' The recorder tells the clients of the pulse.
+        Assert.Contains("output 2 pulsed for 5 ms", StandInSystem.expect(system.adminanswers, "eventex", "event"))
         Assert.Equal("output 2 pulsed for 5 ms", system.standin.GetDeviceEvents(1, 1).Single().usermessage)
     End Sub
 
