@@ -152,7 +152,8 @@ Public Class fDownloadManager
             If atsroot.Length < 3 Then
                 invalidpath = True
             Else
-                If Not atsroot.Substring(1, 2) = ":\" Then
+                ' A drive's full path, or (where the program runs on Unix) an absolute one.
+                If Not atsroot.Substring(1, 2) = ":\" AndAlso Not atsroot.StartsWith("/") Then
                     invalidpath = True
                 End If
                 If Not Directory.Exists(atsroot) Then

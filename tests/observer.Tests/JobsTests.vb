@@ -190,13 +190,13 @@ Public Module Steps
                     End Sub
                 timer.Start()
             Case Else
-                Return SnapshotSteps.run(form, what)
+                Return SnapshotSteps.run(form, what) OrElse ArchiveSteps.run(form, what)
         End Select
         Return True
     End Function
 
     ' Runs the action once the condition holds (checked every 100 ms).
-    Private Sub poll(ByVal condition As Func(Of Boolean), ByVal action As Action)
+    Friend Sub poll(ByVal condition As Func(Of Boolean), ByVal action As Action)
         Dim timer As New Timer With {.Interval = 100}
         AddHandler timer.Tick, Sub()
                                    If Not condition() Then Return

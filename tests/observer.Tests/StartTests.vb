@@ -86,7 +86,8 @@ Public Module Driver
     <STAThread>
     Public Sub Main(ByVal actions() As String)
         Dim answered As New HashSet(Of Form)
-        Dim pending As New Queue(Of String)(actions)
+        ' After "/player <file>", the program's own command line, the actions are the lines of the file "actions" beside it.
+        Dim pending As New Queue(Of String)(If(actions.FirstOrDefault() = "/player", IO.File.ReadAllLines(IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "actions")), actions))
         Dim timer As New Timer With {.Interval = 50}
         AddHandler timer.Tick,
             Sub()

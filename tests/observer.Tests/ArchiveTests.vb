@@ -1,0 +1,65 @@
+Imports Xunit
+
+' fDownloadManager's archive files and the player (issue 18): a camera's recording downloaded to
+' an archive with a password (cATSWriter), then played by fATSPlayer from `/player <file>`.
+<Collection("JobsTests")>
+Public Class ArchiveTests
+
+    <Fact>
+    Public Sub ArchiveDownloadedWithAPasswordPlaysFromTheCommandLine()
+        Dim folder = JobsTests.installed(Sub(xml) Return)
+        Try
+            IO.Directory.CreateDirectory(IO.Path.Combine(folder, "archive"))
+            Dim standin = JobsTests.licensed(folder)
+            Try
+                ' The span asked for lies in what the stand-in has recorded since it started.
+                Threading.Thread.Sleep(4000)
+                Dim windows = StartTests.start(folder, "fObserver=+login:admin:observer;menu:mprivatelive", "fLiveView=+click:SButton1", "fDownloadManager=+pick:SComboBox1:0;pick:SComboBox2:1;span:1;archive;click:SButton10;click:UcPanelButton1;done", "fInput=+answer:secret", "fMsg=Yes")
+                Assert.Equal({"fObserver", "language=0 monitors=1", "fLiveView", "fDownloadManager", "fInput", "fMsg"}, windows)
+            Finally
+                standin.Close()
+            End Try
+            ' S<server>\<camera>\<date>\<HH_mm>.ats under the folder chosen, its samples encrypted.
+            Dim archive = IO.Directory.GetFiles(IO.Path.Combine(folder, "archive", "S1", "1"), "*.ats", IO.SearchOption.AllDirectories).Single()
+            Assert.Equal(1, IO.File.ReadAllBytes(archive)(0))
+
+            ' The player opens it from the command line, asks its password and shows its pictures.
+            IO.File.WriteAllLines(IO.Path.Combine(folder, "actions"), {"fATSPlayer=+picture", "fInput=+answer:secret", "fMsg=Yes"})
+            Dim played = StartTests.start(folder, "/player", archive)
+            Assert.Equal({"fATSPlayer", "fInput", "picture", "fMsg"}, played.Where(Function(w) w <> "fObserver"))
+        Finally
+            IO.Directory.Delete(folder, True)
+        End Try
+    End Sub
+
+End Class
+
+' In the program's process: the download manager's and the player's steps.
+Public Module ArchiveSteps
+
+    Public Function run(ByVal form As Form, ByVal what As String) As Boolean
+        Select Case what.Split(":"c)(0)
+            Case "archive"
+                ' Downloads go to archive files under the folder "archive" beside the program.
+                DirectCast(form.Controls.Find("RadioButton4", True)(0), RadioButton).Checked = True
+                form.Controls.Find("TextBox1", True)(0).Text = IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "archive")
+            Case "answer"
+                ' The input dialog's text (its controls have no names), then its OK.
+                form.Controls.OfType(Of TextBox)().Single().Text = what.Substring(7)
+                form.AcceptButton.PerformClick()
+            Case "picture"
+                ' Once the player shows a picture (at most 15 s), the program ends.
+                Dim box = form.Controls.OfType(Of PictureBox)().Single()
+                Dim until = Date.Now.AddSeconds(15)
+                Steps.poll(Function() box.Image IsNot Nothing OrElse Date.Now > until,
+                           Sub()
+                               If box.Image IsNot Nothing Then Console.WriteLine("picture")
+                               Application.OpenForms("fObserver").Close()
+                           End Sub)
+            Case Else
+                Return False
+        End Select
+        Return True
+    End Function
+
+End Module
