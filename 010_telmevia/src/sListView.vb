@@ -292,7 +292,7 @@ Public Class sListView
     Public Sub EnsureVisible(ByVal key As String)
         Dim rowitem As ListViewItem = Me.Items(key)
         If rowitem Is Nothing Then Return
-        Me.EnsureVisible(rowitem.Index)
+        MyBase.EnsureVisible(rowitem.Index)
     End Sub
     Public Function GetItemIndex(ByVal key As String) As Integer
         Dim rowitem As ListViewItem = Me.Items(key)

@@ -32,6 +32,25 @@ Public Class ArchiveTests
         End Try
     End Sub
 
+    <Fact>
+    Public Sub DeleteAndClearEmptyTheTaskList()
+        Dim folder = JobsTests.installed(Sub(xml) Return)
+        Try
+            Dim standin = JobsTests.licensed(folder)
+            Try
+                ' All cameras queued for the next full hour; the first task deleted, then the rest
+                ' cleared (confirmed).
+                Dim windows = StartTests.start(folder, "fObserver=+login:admin:observer;menu:mprivatelive", "fLiveView=+click:SButton1", "fDownloadManager=+pick:SComboBox1:0;pick:SComboBox2:0;span:1;click:UcPanelButton1;tasks;select:0;click:SButton3;tasks;click:SButton2;tasks;quit", "fMsg=Yes", "fMsg=Yes")
+                Dim cameras = standin.recorders(0).dataset.DEVICES.Count
+                Assert.Equal({"fObserver", "language=0 monitors=1", "fLiveView", "fDownloadManager", "tasks=" & cameras, "tasks=" & cameras - 1, "fMsg", "tasks=0", "fMsg"}, windows)
+            Finally
+                standin.Close()
+            End Try
+        Finally
+            IO.Directory.Delete(folder, True)
+        End Try
+    End Sub
+
 End Class
 
 ' In the program's process: the download manager's and the player's steps.
@@ -39,10 +58,16 @@ Public Module ArchiveSteps
 
     Public Function run(ByVal form As Form, ByVal what As String) As Boolean
         Select Case what.Split(":"c)(0)
+            Case "check"
+                DirectCast(form.Controls.Find(what.Substring(6), True)(0), RadioButton).Checked = True
             Case "archive"
                 ' Downloads go to archive files under the folder "archive" beside the program.
-                DirectCast(form.Controls.Find("RadioButton4", True)(0), RadioButton).Checked = True
+                run(form, "check:RadioButton4")
                 form.Controls.Find("TextBox1", True)(0).Text = IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "archive")
+            Case "tasks"
+                Console.WriteLine("tasks=" & DirectCast(form.Controls.Find("SListView1", True)(0), ListView).Items.Count)
+            Case "select"
+                DirectCast(form.Controls.Find("SListView1", True)(0), ListView).Items(CInt(what.Substring(7))).Selected = True
             Case "answer"
                 ' The input dialog's text (its controls have no names), then its OK.
                 form.Controls.OfType(Of TextBox)().Single().Text = what.Substring(7)
