@@ -157,13 +157,13 @@ Public Module ats
     Public barcolorsrecording1 As Color = Color.FromArgb(160, 32, 32)
     Public barcolorsrecording2 As Color = Color.FromArgb(224, 96, 0)
 
-    ''' <summary>PTZ speeds by sensitivity (1..5) and joystick deflection step (1..10).</summary>
+    ''' <summary>PTZ speeds by sensitivity (1..5) and deflection step (1..20, as the PTZ pad and the joystick give it).</summary>
     Public ReadOnly speedtable(,) As Integer = {
-        {1, 2, 3, 4, 5, 6, 7, 8, 9, 10},
-        {2, 4, 6, 8, 10, 12, 14, 16, 18, 20},
-        {3, 6, 9, 12, 15, 18, 21, 24, 27, 30},
-        {5, 10, 15, 20, 25, 30, 35, 40, 45, 50},
-        {10, 20, 30, 40, 50, 60, 70, 80, 90, 100}}
+        {1, 2, 3, 4, 5, 6, 7, 8, 9, 10, 11, 12, 13, 14, 15, 16, 17, 18, 19, 20},
+        {2, 4, 6, 8, 10, 12, 14, 16, 18, 20, 22, 24, 26, 28, 30, 32, 34, 36, 38, 40},
+        {3, 6, 9, 12, 15, 18, 21, 24, 27, 30, 33, 36, 39, 42, 45, 48, 51, 54, 57, 60},
+        {5, 10, 15, 20, 25, 30, 35, 40, 45, 50, 55, 60, 65, 70, 75, 80, 85, 90, 95, 100},
+        {10, 20, 30, 40, 50, 60, 70, 80, 90, 100, 110, 120, 130, 140, 150, 160, 170, 180, 190, 200}}
 
 #End Region
 
