@@ -51,6 +51,35 @@ Public Class ArchiveTests
         End Try
     End Sub
 
+    <Fact>
+    Public Sub DownloadWhoseRecorderWasDownIsRetried()
+        Dim folder = JobsTests.installed(Sub(xml) Return)
+        Try
+            Dim standin = JobsTests.licensed(folder)
+            Try
+                Threading.Thread.Sleep(4000)
+                ' The program's steps ask, through the file "recorder" beside it, for the stand-in's
+                ' recorder to be closed or started; the file goes once that is done.
+                Dim signal = IO.Path.Combine(folder, "recorder")
+                Dim run = Threading.Tasks.Task.Run(Function() StartTests.start(folder, "fObserver=+login:admin:observer;menu:mprivatelive", "fLiveView=+click:SButton1", "fDownloadManager=+pick:SComboBox1:0;pick:SComboBox2:1;span:1;recorder:Close;click:UcPanelButton1;stall;recorder:Start;due", "fMsg=Yes"))
+                Dim until = Date.Now.AddSeconds(70)
+                While Not run.IsCompleted AndAlso Date.Now < until
+                    If IO.File.Exists(signal) Then
+                        CallByName(standin.recorders(0), IO.File.ReadAllText(signal), CallType.Method)
+                        IO.File.Delete(signal)
+                    End If
+                    Threading.Thread.Sleep(100)
+                End While
+                Assert.Equal({"fObserver", "language=0 monitors=1", "fLiveView", "fDownloadManager", "retry in 5 min", "fMsg"}, run.Result)
+            Finally
+                standin.Close()
+            End Try
+            Assert.Equal(2, IO.Directory.GetFiles(IO.Path.Combine(folder, "record"), "001_001_*.da?").Length)
+        Finally
+            IO.Directory.Delete(folder, True)
+        End Try
+    End Sub
+
 End Class
 
 ' In the program's process: the download manager's and the player's steps.
@@ -68,6 +97,32 @@ Public Module ArchiveSteps
                 Console.WriteLine("tasks=" & DirectCast(form.Controls.Find("SListView1", True)(0), ListView).Items.Count)
             Case "select"
                 DirectCast(form.Controls.Find("SListView1", True)(0), ListView).Items(CInt(what.Substring(7))).Selected = True
+            Case "recorder"
+                ' Asks the test for the recorder's Close or Start and waits (at most 10 s) until it is done.
+                Dim signal = IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "recorder")
+                IO.File.WriteAllText(signal, what.Substring(9))
+                Dim until = Date.Now.AddSeconds(10)
+                While IO.File.Exists(signal) AndAlso Date.Now < until
+                    Threading.Thread.Sleep(50)
+                End While
+            Case "stall"
+                ' The running task has had no sample for the scheduler's 90 s (its last sample
+                ' stamp put back), and the scheduler runs; it prints when the task is due again.
+                Dim task = tasks(form).Single()
+                task.GetType().GetField("receivetimestamp").SetValue(task, ixleza.ats.timer.GetRelativeTimeStamp() - 10000L * 1000 * 91)
+                invoke(form, "managedownloadtasks")
+                Console.WriteLine("retry in " & Math.Round((DirectCast(task.GetType().GetField("start").GetValue(task), Date) - Date.Now).TotalMinutes) & " min")
+            Case "due"
+                ' Once the program is connected to the recorder again (at most 20 s), the 5 minutes
+                ' have passed: the scheduler starts the task, and the program ends when it is done.
+                Dim until = Date.Now.AddSeconds(20)
+                Steps.poll(Function() ixleza.ats.commanders(0).ServerConnected OrElse Date.Now > until,
+                           Sub()
+                               Dim task = tasks(form).Single()
+                               task.GetType().GetField("start").SetValue(task, Date.Now)
+                               invoke(form, "managedownloadtasks")
+                               Steps.run(form, "done")
+                           End Sub)
             Case "answer"
                 ' The input dialog's text (its controls have no names), then its OK.
                 form.Controls.OfType(Of TextBox)().Single().Text = what.Substring(7)
@@ -86,5 +141,14 @@ Public Module ArchiveSteps
         End Select
         Return True
     End Function
+
+    ' The download manager's tasks.
+    Private Function tasks(ByVal form As Form) As IEnumerable(Of Object)
+        Return DirectCast(form.GetType().GetField("downloadtasks1", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(form), IDictionary).Values.Cast(Of Object)()
+    End Function
+
+    Private Sub invoke(ByVal form As Form, ByVal method As String)
+        form.GetType().GetMethod(method, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(form, Nothing)
+    End Sub
 
 End Module
