@@ -29,7 +29,7 @@ End Class
 Public Module JoystickSteps
 
     ' joystick: a stick is attached; once camera 1 shows a picture in the window (at most 30 s in
-    ' all), its viewer is selected, the window activated and the stick held right until the
+    ' all), its viewer is selected, the window activated and the stick pushed right until the
     ' server has locked the camera's PTZ; then the program ends.
     Public Function run(ByVal form As Form, ByVal what As String) As Boolean
         If what <> "joystick" Then Return False
@@ -37,16 +37,19 @@ Public Module JoystickSteps
         stick.Attach()
         Dim flags = Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance
         Dim until = Date.Now.AddSeconds(30)
-        Dim selected = False
+        Dim selected = False, pushed = False
         Steps.poll(Function()
                        Dim viewers = DirectCast(form.GetType().GetField("liveviewers", flags).GetValue(form), atscontrols2.ucLiveViewer2())
                        Dim index = Array.IndexOf(DirectCast(form.GetType().GetField("liveviewbasedevices", flags).GetValue(form), Short()), 1S)
                        If Not selected AndAlso index >= 0 AndAlso viewers(index) IsNot Nothing AndAlso viewers(index).MediaStatus >= 2 Then
                            form.GetType().GetMethod("liveviewerclickhandler", flags).Invoke(form, {viewers(index)})
-                           form.Activate()
+                           ' Made the active window as a click on it makes it (the display is shared with other tests' windows).
+                           GetType(Form).GetMethod("OnActivated", flags).Invoke(form, {EventArgs.Empty})
                            selected = True
                        End If
-                       If selected Then stick.Move(gamecontroller.GameController.RAWMAX, gamecontroller.GameController.RAWMAX \ 2)
+                       ' Right, full and three quarters in turn, so that each poll is a move.
+                       pushed = Not pushed
+                       If selected Then stick.Move(If(pushed, gamecontroller.GameController.RAWMAX, gamecontroller.GameController.RAWMAX * 3 \ 4), gamecontroller.GameController.RAWMAX \ 2)
                        Return ixleza.ats.servers(0).ptzlocks.ContainsKey(1S) OrElse Date.Now > until
                    End Function,
                    Sub()
