@@ -38,8 +38,8 @@ Public Class ArchiveTests
         Try
             Dim standin = JobsTests.licensed(folder)
             Try
-                ' All cameras queued for the next full hour; the first task deleted, then the rest
-                ' cleared (confirmed).
+                ' All cameras queued to start now; the first task deleted, then the rest cleared
+                ' (confirmed).
                 Dim windows = StartTests.start(folder, "fObserver=+login:admin:observer;menu:mprivatelive", "fLiveView=+click:SButton1", "fDownloadManager=+pick:SComboBox1:0;pick:SComboBox2:0;span:1;click:UcPanelButton1;tasks;select:0;click:SButton3;tasks;click:SButton2;tasks;quit", "fMsg=Yes", "fMsg=Yes")
                 Dim cameras = standin.recorders(0).dataset.DEVICES.Count
                 Assert.Equal({"fObserver", "language=0 monitors=1", "fLiveView", "fDownloadManager", "tasks=" & cameras, "tasks=" & cameras - 1, "fMsg", "tasks=0", "fMsg"}, windows)
@@ -85,13 +85,14 @@ End Class
 ' In the program's process: the download manager's and the player's steps.
 Public Module ArchiveSteps
 
+    ' The commander of the recorder while it was down.
+    Private downcommander As solrenor.cCommander
+
     Public Function run(ByVal form As Form, ByVal what As String) As Boolean
         Select Case what.Split(":"c)(0)
-            Case "check"
-                DirectCast(form.Controls.Find(what.Substring(6), True)(0), RadioButton).Checked = True
             Case "archive"
                 ' Downloads go to archive files under the folder "archive" beside the program.
-                run(form, "check:RadioButton4")
+                DirectCast(form.Controls.Find("RadioButton4", True)(0), RadioButton).Checked = True
                 form.Controls.Find("TextBox1", True)(0).Text = IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "archive")
             Case "tasks"
                 Console.WriteLine("tasks=" & DirectCast(form.Controls.Find("SListView1", True)(0), ListView).Items.Count)
@@ -109,14 +110,16 @@ Public Module ArchiveSteps
                 ' The running task has had no sample for the scheduler's 90 s (its last sample
                 ' stamp put back), and the scheduler runs; it prints when the task is due again.
                 Dim task = tasks(form).Single()
+                downcommander = ixleza.ats.commanders(0)
                 task.GetType().GetField("receivetimestamp").SetValue(task, ixleza.ats.timer.GetRelativeTimeStamp() - 10000L * 1000 * 91)
                 invoke(form, "managedownloadtasks")
                 Console.WriteLine("retry in " & Math.Round((DirectCast(task.GetType().GetField("start").GetValue(task), Date) - Date.Now).TotalMinutes) & " min")
             Case "due"
-                ' Once the program is connected to the recorder again (at most 20 s), the 5 minutes
-                ' have passed: the scheduler starts the task, and the program ends when it is done.
+                ' Once the watchdog has connected the program to the recorder again (at most 20 s),
+                ' the 5 minutes have passed: the scheduler starts the task, and the program ends when
+                ' it is done.
                 Dim until = Date.Now.AddSeconds(20)
-                Steps.poll(Function() ixleza.ats.commanders(0).ServerConnected OrElse Date.Now > until,
+                Steps.poll(Function() ixleza.ats.commanders(0) IsNot downcommander AndAlso ixleza.ats.commanders(0).ServerConnected OrElse Date.Now > until,
                            Sub()
                                Dim task = tasks(form).Single()
                                task.GetType().GetField("start").SetValue(task, Date.Now)
