@@ -300,7 +300,9 @@ Public Class cStandInServer
 
         SyncLock datahandle
             For Each row As cAdministratorDataSet.USERSRow In administratordataset.USERS.Rows
-                If String.Compare(row.username, values(4), True) = 0 AndAlso row.password = cCommon.ProtectStringOneWay(values(5)) Then user = row
+                ' An automatic login sends the reserved password and the user code that the client
+                ' made for this user and system.
+                If String.Compare(row.username, values(4), True) = 0 AndAlso (row.password = cCommon.ProtectStringOneWay(values(5)) OrElse values(5) = mKeys.AUTOLOGINPASSWORD AndAlso values(10) = usercode(row.username)) Then user = row
             Next
             reply(0) = "user" : reply(1) = "login"
             For index As Integer = 2 To 22
@@ -341,6 +343,14 @@ Public Class cStandInServer
         End SyncLock
         commander.SendCommand(reply, context)
     End Sub
+
+    ' The code of a user on this system: MD5 of the upper-case name, the control code and the
+    ' secret, in Base64.
+    Private Function usercode(ByVal username As String) As String
+        Using md5 As New Security.Cryptography.MD5CryptoServiceProvider
+            Return Convert.ToBase64String(md5.ComputeHash(Text.Encoding.UTF8.GetBytes(username.ToUpperInvariant() & system2("CONTROLCODE") & mKeys.USERCODESECRET)))
+        End Using
+    End Function
 
     ''' <summary>
     ''' Runs a custom button: an HTTP GET of its action URL, with the user's four inputs put in for

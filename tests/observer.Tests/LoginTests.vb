@@ -242,7 +242,7 @@ Public Module Jobs
     End Function
 
     ' Does a step when the main window is ready for it; False to wait.
-    Private Function [step](ByVal form As Form, ByVal words() As String) As Boolean
+    Friend Function [step](ByVal form As Form, ByVal words() As String) As Boolean
         Dim login As Object = find(form, "UcLogin1")
         Dim message As Object = find(form, "UcMsgTextBox1")
         Dim menu As Object = find(form, "mainmenu")
@@ -293,6 +293,8 @@ Public Module Jobs
                 window.Close()
             Case "close"
                 form.Close()
+            Case Else
+                Return SessionSteps.step(form, words)
         End Select
         Return True
     End Function
