@@ -31,6 +31,8 @@ Public Class cRecorder
     ' PTZ locks: device -> (client context, user internal id).
     Private ReadOnly ptzlocks As New Dictionary(Of Short, Integer())
     Private ReadOnly bookmarks As New List(Of String())
+    ' The plates that the LPR add-on has on its lists: plate -> list (1..4).
+    Private ReadOnly plates As New Dictionary(Of String, Integer)
     Private ReadOnly datahandle As New Object
 
     Public Sub New(ByVal owner As cStandInServer, ByVal serverid As Short, ByVal name As String, ByVal port As Integer, ByVal dataset As cServerDataSet)
@@ -319,6 +321,14 @@ Public Class cRecorder
             Case "ptzspecial function"
                 ' ptzspecial function <deviceid> <functionid> <state> <userid> <userinternalid> <source>
                 If cameras.TryGetValue(cConvert.ToShort(values(4)), camera) Then camera.SetFunction(cConvert.ToInteger(values(5)), values(6) = "1")
+
+            Case "addon lpr"
+                ' addon lpr plate update <list> <plate> <source> <uuid>: the plate goes on the list, list 0 takes it off
+                If values(4) & " " & values(5) <> "plate update" Then Return
+                SyncLock datahandle
+                    If values(6) = "0" Then plates.Remove(values(7)) Else plates(values(7)) = cConvert.ToInteger(values(6))
+                End SyncLock
+                send(context, "addon", "lpr", "plate", "updateresult", values(8), values(9), "ok")
 
             Case "output pulse"
                 ' output pulse <deviceid> <output> <pulsetime ms>
