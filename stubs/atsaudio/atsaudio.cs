@@ -1,8 +1,10 @@
 // Stand-in for the COM server behind 011_atsaudio's interop files: the audio player with its wave
 // codecs, under the names that its callers use. The codecs decode for real (G.711 mu-law and
 // A-law, IMA ADPCM) to 16-bit PCM. Sound output and input are devices that are not here: output
-// is accepted and discarded, input cannot be opened, so AudioData is never raised.
+// is counted (Played) and discarded, input records silence.
 using System;
+using System.Runtime.InteropServices;
+using System.Threading;
 using solrenoron;
 
 namespace atsaudio
@@ -43,6 +45,13 @@ namespace atsaudio
 		private bool codecsopen;
 		private int adpcmpredictor;
 		private int adpcmindex;
+
+		/// <summary>The coded bytes that the sound output of all players took: what a listener would hear.</summary>
+		public static long Played;
+
+		private Timer input;
+		private IntPtr inputblock;
+		private readonly object inputlock = new object();
 
 		public event _IAudioPlayerEvents_AudioDataEventHandler AudioData;
 
@@ -136,6 +145,7 @@ namespace atsaudio
 
 		public int RenderAudioSample(byte[] sampledata, int samplesize)
 		{
+			Interlocked.Add(ref Played, samplesize - HEADERSIZE);
 			return 0;
 		}
 
@@ -153,14 +163,42 @@ namespace atsaudio
 		{
 		}
 
-		/// <summary>There is no sound input device here.</summary>
+		/// <summary>
+		/// The sound input of a wave subtype: there is no microphone here, so it records silence, a
+		/// block of sampledatasize coded bytes of 8 kHz audio at a time, raised by AudioData; 0 on success.
+		/// </summary>
 		public int OpenIn(int type, int sampledatasize)
 		{
-			return FAILED;
+			AudioSubTypeEnum subtype = (AudioSubTypeEnum)type;
+			if (sampledatasize <= 0 || subtype < AudioSubTypeEnum.MULAW || subtype > AudioSubTypeEnum.ADPCM)
+				return FAILED;
+			CloseIn();
+			lock (inputlock)
+			{
+				inputblock = Marshal.AllocHGlobal(sampledatasize);
+				byte silence = subtype == AudioSubTypeEnum.MULAW ? (byte)0xFF : subtype == AudioSubTypeEnum.ALAW ? (byte)0xD5 : (byte)0;
+				for (int i = 0; i < sampledatasize; i++)
+					Marshal.WriteByte(inputblock, i, silence);
+				// G.711 codes one sample in a byte, ADPCM two.
+				int milliseconds = sampledatasize * (subtype == AudioSubTypeEnum.ADPCM ? 2 : 1) / 8;
+				input = new Timer(state =>
+				{
+					lock (inputlock)
+						if (input != null) AudioData?.Invoke(inputblock.ToInt64(), sampledatasize);
+				}, null, milliseconds, milliseconds);
+			}
+			return 0;
 		}
 
 		public void CloseIn()
 		{
+			lock (inputlock)
+			{
+				if (input == null) return;
+				input.Dispose();
+				input = null;
+				Marshal.FreeHGlobal(inputblock);
+			}
 		}
 	}
 }

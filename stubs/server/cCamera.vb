@@ -1,7 +1,8 @@
 ' Stand-in for a camera on a recorder server: it renders its own pictures (the device's name,
 ' the clock and a mark that its PTZ moves) as JPEG, hands them out as MJPEG samples with the
 ' 28-byte header, and keeps the samples that it records so that replay and downloads can read
-' them back.
+' them back. Its microphone hears a beep at each full second (8 kHz mu-law); its speaker plays
+' push-to-talk audio.
 Imports System.Drawing.Imaging
 Imports solrenoron
 
@@ -36,6 +37,7 @@ Public Class cCamera
 
     Private ReadOnly recording As New List(Of cSample)
     Private ReadOnly subscribers As New List(Of pelbera.cMediaSender)
+    Private ReadOnly listeners As New List(Of pelbera.cMediaSender)
     Private ReadOnly statehandle As New Object
     ' libgdiplus draws text through pango, which takes one thread at a time.
     Private Shared ReadOnly renderhandle As New Object
@@ -72,16 +74,20 @@ Public Class cCamera
         End Get
     End Property
 
-    Public Sub Subscribe(ByVal sender As pelbera.cMediaSender)
-        SyncLock subscribers
-            If Not subscribers.Contains(sender) Then subscribers.Add(sender)
+    ''' <summary>The sender gets the pictures, or with sound the microphone's audio.</summary>
+    Public Sub Subscribe(ByVal sender As pelbera.cMediaSender, Optional ByVal sound As Boolean = False)
+        Dim receivers = If(sound, listeners, subscribers)
+        SyncLock receivers
+            If Not receivers.Contains(sender) Then receivers.Add(sender)
         End SyncLock
     End Sub
 
     Public Sub Unsubscribe(ByVal sender As pelbera.cMediaSender)
-        SyncLock subscribers
-            subscribers.Remove(sender)
-        End SyncLock
+        For Each receivers In {subscribers, listeners}
+            SyncLock receivers
+                receivers.Remove(sender)
+            End SyncLock
+        Next
     End Sub
 
     ''' <summary>Continuous PTZ move: pan and tilt speeds (0, 0 stops).</summary>
@@ -171,6 +177,15 @@ Public Class cCamera
         End SyncLock
     End Sub
 
+    ''' <summary>When the speaker last played push-to-talk audio.</summary>
+    Public ReadOnly Property AudioPlayedAt As Date
+        Get
+            SyncLock statehandle
+                Return lastaudio
+            End SyncLock
+        End Get
+    End Property
+
     ''' <summary>The recorded samples whose absolute time stamps lie in first..last, oldest first.</summary>
     Public Function GetRecording(ByVal first As Long, ByVal last As Long) As List(Of cSample)
         SyncLock recording
@@ -196,13 +211,16 @@ Public Class cCamera
                     If count > 0 Then recording.RemoveRange(0, count)
                 End SyncLock
             End If
-            Dim receivers() As pelbera.cMediaSender
-            SyncLock subscribers
-                subscribers.RemoveAll(Function(s) Not s.Connected)
-                receivers = subscribers.ToArray
-            End SyncLock
-            For Each receiver In receivers
-                receiver.SendSample(sample)
+            For Each receivers In {subscribers, listeners}
+                Dim targets() As pelbera.cMediaSender
+                SyncLock receivers
+                    receivers.RemoveAll(Function(s) Not s.Connected)
+                    targets = receivers.ToArray
+                End SyncLock
+                Dim outgoing As cSample = If(receivers Is listeners AndAlso targets.Length > 0, rendersound(), sample)
+                For Each receiver In targets
+                    receiver.SendSample(outgoing)
+                Next
             Next
         Finally
             ticking = 0
@@ -261,13 +279,40 @@ Public Class cCamera
             End Using
         End SyncLock
 
-        Dim buffer(cSample.HEADERSIZE + jpeg.Length - 1) As Byte
-        buffer(2) = CByte(VideoSubTypeEnum.MSMJPEG)
-        buffer(3) = CByte(MediaTypeEnum.Video)
+        Return makesample(now, VideoSubTypeEnum.MSMJPEG, MediaTypeEnum.Video, jpeg)
+    End Function
+
+    ''' <summary>The sound of one frame's time: 1 kHz in the first 100 ms of each second, else silence.</summary>
+    Private Function rendersound() As cSample
+        Dim first As Double = clock.Elapsed.TotalSeconds
+        Dim sound(8000 \ framerate - 1) As Byte
+        For i As Integer = 0 To sound.Length - 1
+            Dim t As Double = first + i / 8000
+            sound(i) = mulaw(If(t Mod 1 < 0.1, CInt(8000 * Math.Sin(2 * Math.PI * 1000 * t)), 0))
+        Next
+        Return makesample(Date.UtcNow, AudioSubTypeEnum.MULAW, MediaTypeEnum.Audio, sound)
+    End Function
+
+    ''' <summary>G.711 mu-law of a 16-bit sample.</summary>
+    Private Shared Function mulaw(ByVal value As Integer) As Byte
+        Dim sign As Integer = If(value < 0, &H80, 0)
+        Dim magnitude As Integer = Math.Min(Math.Abs(value), 32635) + &H84
+        Dim exponent As Integer = 7
+        While exponent > 0 AndAlso (magnitude And (&H80 << exponent)) = 0
+            exponent -= 1
+        End While
+        Return CByte(Not (sign Or (exponent << 4) Or ((magnitude >> (exponent + 3)) And &HF)) And &HFF)
+    End Function
+
+    ''' <summary>A sample with the 28-byte header in front of the body.</summary>
+    Private Function makesample(ByVal now As Date, ByVal subtype As Integer, ByVal mediatype As MediaTypeEnum, ByVal body() As Byte) As cSample
+        Dim buffer(cSample.HEADERSIZE + body.Length - 1) As Byte
+        buffer(2) = CByte(subtype)
+        buffer(3) = CByte(mediatype)
         BitConverter.GetBytes(now.ToFileTimeUtc).CopyTo(buffer, 6)
         BitConverter.GetBytes(buffer.Length).CopyTo(buffer, 14)
         BitConverter.GetBytes(clock.Elapsed.Ticks).CopyTo(buffer, 18)
-        jpeg.CopyTo(buffer, cSample.HEADERSIZE)
+        body.CopyTo(buffer, cSample.HEADERSIZE)
         Dim sample As cSample = cSample.FromHeader(buffer, False, 0)
         sample.samplebuffer = buffer
         Return sample

@@ -25,7 +25,7 @@ Public Class cRecorder
 
     Private ReadOnly owner As cStandInServer
     Private ReadOnly netmanager As New pelbera.cNetManager
-    Private ReadOnly cameras As New Dictionary(Of Short, cCamera)
+    Public ReadOnly cameras As New Dictionary(Of Short, cCamera)
     Private ReadOnly links As New Dictionary(Of Long, cMediaLink)
     Private lastconnectionid As Long
     ' PTZ locks: device -> (client context, user internal id).
@@ -183,8 +183,8 @@ Public Class cRecorder
                 ' media open <userid> <userinternalid> <deviceid> <connectionid> <mediatype> <priority>
                 Dim link As cMediaLink = getlink(cConvert.ToLong(values(7)))
                 If link Is Nothing OrElse Not cameras.TryGetValue(cConvert.ToShort(values(6)), camera) Then Return
-                ' The cameras send no sound (media type 2 asks for audio).
-                If link.live AndAlso values(8) <> "2" Then camera.Subscribe(link.sender)
+                ' Media type 2 asks for the sound of the camera's microphone.
+                If link.live Then camera.Subscribe(link.sender, values(8) = "2")
 
             Case "media close"
                 ' media close <userid> <userinternalid> <deviceid> <connectionid> <mediatype>

@@ -357,10 +357,10 @@ Public Class ViewerTests
         wave.Close()
         dsound.Close()
 
-        ' The recorder takes wave subtypes only; there is no sound input here.
+        ' The recorder takes wave subtypes only.
         Dim recorder As New cWAVEAudioRecorder
         Assert.Equal(-2, recorder.Open(AudioSubTypeEnum.AAC_LC))
-        Assert.Equal(-1, recorder.Open(AudioSubTypeEnum.PCM))
+        Assert.Equal(0, recorder.Open(AudioSubTypeEnum.PCM))
         recorder.Close()
     End Sub
 
