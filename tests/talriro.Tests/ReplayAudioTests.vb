@@ -116,6 +116,7 @@ Public Class ReplayAudioTests
     Public Sub EdgeStorageAsksTheRecorderForTheCameraOwnRecording()
         Dim form = replay(2)
         userclick(named(Of Control)(form, "UcPanelButton28"))
+        Assert.Equal(Color.Orange, named(Of atscontrols2.ucRecStatViewer)(form, "UcRecStatViewer1").BaseColor)
         Assert.Equal("1", StandInSystem.expect(system.serveranswers, "media", "loadstats2")(4))
         Assert.True(StandInSystem.waitfor(Function() viewer(form, 0).MediaStatusEx = 2))
     End Sub
