@@ -31,7 +31,7 @@ Public Class SessionTests
         StartTests.start(folder, "fObserver=click:mlogin;login:admin:observer;menu;click:msetup;autologin;click:mexit", "fMsg=Yes")
         Dim windows = StartTests.start(folder, "fObserver=menu;click:mexit", "fMsg=Yes")
         Assert.Contains(windows, Function(w) w.StartsWith("menu=msharedlive "))
-        Assert.Contains(standin.seen, Function(c) c.StartsWith("user login admin reserved_nortevio2202 "))
+        Assert.Contains(standin.seen, Function(c) c.StartsWith("user login admin " & server.mKeys.AUTOLOGINPASSWORD & " "))
     End Sub
 
     ' On exit the program logs its user out of the administrator server.
