@@ -70,7 +70,8 @@ Public Class SessionTests
             Assert.True(holder.answers.TryTake(Nothing, 10000) AndAlso holder.answers.TryTake(lock, 10000))
             Assert.Equal("system lockresult ok", lock)
             Dim windows = StartTests.start(folder, "fObserver=click:mlogin;login:admin:observer;menu;click:madmin;click:madmindevices;settled;click:madmindevices;shut:fAdministration;click:mexit", "fMsg=Yes", "fMsg=Yes", "fMsg=Yes", "fMsg=Yes")
-            Assert.Equal({"fObserver", "fMsg", "fMsg", "fMsg", "fAdministration", "fMsg"}, windows.Where(Function(w) w.StartsWith("f")))
+            ' The step prints "shut fAdministration" once the window is up (at times before the driver sees it).
+            Assert.Equal({"fObserver", "fMsg", "fMsg", "fMsg", "shut fAdministration", "fMsg"}, windows.Where(Function(w) (w.StartsWith("f") AndAlso w <> "fAdministration") OrElse w.StartsWith("shut ")))
             Assert.True(holder.answers.TryTake(told, 5000))
             Assert.Equal("system freelock", told)
         Finally
