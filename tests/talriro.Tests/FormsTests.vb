@@ -3,21 +3,16 @@ Public Class FormsTests
     Implements IDisposable
 
     Private ReadOnly system As New StandInSystem
-    Private ReadOnly opened As New List(Of Form)
 
     ''' <summary>Shows the window; it is closed (as the user closes it) after the test.</summary>
     Private Function open(Of T As Form)(ByVal form As T) As T
-        opened.Add(form)
+        system.windows.Add(form)
         form.Show()
         Application.DoEvents()
         Return form
     End Function
 
     Public Sub Dispose() Implements IDisposable.Dispose
-        For Each form In opened
-            form.Close()
-            form.Dispose()
-        Next
         system.Dispose()
     End Sub
 

@@ -18,16 +18,12 @@ Public Class LiveViewTests
     End Sub
 
     Private Function viewer(ByVal index As Integer) As atscontrols2.ucLiveViewer2
-        Return named(Of atscontrols2.ucLiveViewer2)(form, "UcLiveViewer2" & (index + 1))
+        Return Ui.viewer(form, index)
     End Function
 
-    ''' <summary>Opens a private view of camera 2 and camera 1 in 4 tiles and selects the first, showing pictures.</summary>
+    ''' <summary>Opens the private view of camera 2 and camera 1 in 4 tiles and selects the first.</summary>
     Private Sub openview()
-        system.data.RunOnce("INSERT INTO LIVEVIEWS VALUES(1, 'Gate', 4, 0, 0, 0)")
-        system.data.RunOnce("INSERT INTO LIVEVIEWDEVICES VALUES(1, 0, 1, 2, 0, 0)")
-        system.data.RunOnce("INSERT INTO LIVEVIEWDEVICES VALUES(1, 1, 1, 1, 0, 0)")
-        form.OpenLocalView(1)
-        Assert.True(StandInSystem.waitfor(Function() viewer(0).MediaStatusEx = 2 AndAlso viewer(1).MediaStatusEx = 2))
+        system.openview(form)
         userclick(viewer(0))
     End Sub
 

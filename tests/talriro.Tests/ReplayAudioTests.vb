@@ -5,12 +5,11 @@ Public Class ReplayAudioTests
     Implements IDisposable
 
     Private ReadOnly system As New StandInSystem
-    Private ReadOnly opened As New List(Of Form)
 
     ''' <summary>fLiveView as the program's main window creates it (Tag = its live window).</summary>
     Private Function liveview() As fLiveView
         Dim form As New fLiveView With {.Tag = 1, .Size = New Size(1000, 700)}
-        opened.Add(form)
+        system.windows.Add(form)
         form.Show()
         form.SetWindow(1, "")
         Application.DoEvents()
@@ -18,16 +17,8 @@ Public Class ReplayAudioTests
     End Function
 
     Public Sub Dispose() Implements IDisposable.Dispose
-        For Each form In opened
-            form.Close()
-            form.Dispose()
-        Next
         system.Dispose()
     End Sub
-
-    Private Shared Function viewer(ByVal form As fLiveView, ByVal index As Integer) As atscontrols2.ucLiveViewer2
-        Return named(Of atscontrols2.ucLiveViewer2)(form, "UcLiveViewer2" & (index + 1))
-    End Function
 
     ''' <summary>The menu's items as they are when it pops up.</summary>
     Private Shared Function popup(ByVal menu As ContextMenu) As Menu.MenuItemCollection
@@ -131,7 +122,7 @@ Public Class ReplayAudioTests
         system.data.RunOnce("INSERT INTO VIDEOWALLAUTOMODEACTIONS VALUES(1, 1, 1, 1)")
         system.data.RunOnce("INSERT INTO VIDEOWALLAUTOMODEACTIONS VALUES(1, 2, 2, 1)")
         Dim form As New fVideoWall
-        opened.Add(form)
+        system.windows.Add(form)
         form.Show()
         Application.DoEvents()
         named(Of ComboBox)(form, "SComboBox1").SelectedIndex = 0

@@ -12,6 +12,8 @@ Public Class StandInSystem
     ''' <summary>What the administrator server and the recorder send, in order.</summary>
     Public ReadOnly adminanswers As New BlockingCollection(Of String())
     Public ReadOnly serveranswers As New BlockingCollection(Of String())
+    ''' <summary>The test's windows, closed (as the user closes them) before the system goes.</summary>
+    Public ReadOnly windows As New List(Of Form)
 
     Public Sub New()
         ' Each stand-in system that a test closes keeps a pool thread or two (of the server half's
@@ -98,6 +100,15 @@ Public Class StandInSystem
         Throw New Xunit.Sdk.XunitException("no " & topic & " " & action)
     End Function
 
+    ''' <summary>Opens a private view of 4 tiles in the window, camera 2 and camera 1 in the first two, showing pictures.</summary>
+    Public Sub openview(ByVal form As fLiveView)
+        data.RunOnce("INSERT INTO LIVEVIEWS VALUES(1, 'Gate', 4, 0, 0, 0)")
+        data.RunOnce("INSERT INTO LIVEVIEWDEVICES VALUES(1, 0, 1, 2, 0, 0)")
+        data.RunOnce("INSERT INTO LIVEVIEWDEVICES VALUES(1, 1, 1, 1, 0, 0)")
+        form.OpenLocalView(1)
+        Assert.True(waitfor(Function() viewer(form, 0).MediaStatusEx = 2 AndAlso viewer(form, 1).MediaStatusEx = 2))
+    End Sub
+
     ''' <summary>Runs the message loop until the condition holds (at most 10 s).</summary>
     Public Shared Function waitfor(ByVal condition As Func(Of Boolean)) As Boolean
         Dim clock = Stopwatch.StartNew()
@@ -117,6 +128,10 @@ Public Class StandInSystem
     End Function
 
     Public Sub Dispose() Implements IDisposable.Dispose
+        For Each form In windows
+            form.Close()
+            form.Dispose()
+        Next
         commanders(0).Close()
         commander.Close()
         standin.Close()

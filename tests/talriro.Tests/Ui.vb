@@ -8,6 +8,11 @@ Friend Module Ui
         Application.DoEvents()
     End Sub
 
+    ''' <summary>The live window's tile of the index (0 for the first).</summary>
+    Public Function viewer(ByVal window As fLiveView, ByVal index As Integer) As atscontrols2.ucLiveViewer2
+        Return named(Of atscontrols2.ucLiveViewer2)(window, "UcLiveViewer2" & (index + 1))
+    End Function
+
     ''' <summary>The window's own control of the name (not one inside a user control of it).</summary>
     Public Function named(Of T As Control)(ByVal parent As Control, ByVal name As String) As T
         Return CType(parent.Controls.Find(name, True).Single(Function(c) own(parent, c)), T)

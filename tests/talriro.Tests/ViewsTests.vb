@@ -6,33 +6,16 @@ Public Class ViewsTests
 
     Private ReadOnly system As New StandInSystem
     Private ReadOnly form As New fLiveView With {.Tag = 1, .Size = New Size(1000, 700)}
-    Private ReadOnly opened As New List(Of Form) From {form}
 
     Public Sub New()
+        system.windows.Add(form)
         form.Show()
         form.SetWindow(1, "")
         Application.DoEvents()
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
-        For Each window In opened
-            window.Close()
-            window.Dispose()
-        Next
         system.Dispose()
-    End Sub
-
-    Private Shared Function viewer(ByVal window As fLiveView, ByVal index As Integer) As atscontrols2.ucLiveViewer2
-        Return named(Of atscontrols2.ucLiveViewer2)(window, "UcLiveViewer2" & (index + 1))
-    End Function
-
-    ''' <summary>A view of 4 tiles, camera 2 and camera 1 in the first two, showing pictures.</summary>
-    Private Sub openview()
-        system.data.RunOnce("INSERT INTO LIVEVIEWS VALUES(1, 'Gate', 4, 0, 0, 0)")
-        system.data.RunOnce("INSERT INTO LIVEVIEWDEVICES VALUES(1, 0, 1, 2, 0, 0)")
-        system.data.RunOnce("INSERT INTO LIVEVIEWDEVICES VALUES(1, 1, 1, 1, 0, 0)")
-        form.OpenLocalView(1)
-        Assert.True(StandInSystem.waitfor(Function() viewer(form, 0).MediaStatusEx = 2 AndAlso viewer(form, 1).MediaStatusEx = 2))
     End Sub
 
     ''' <summary>Camera 1 as its type describes it to the client (outputs on its port 1, auto-tracking), then its tile chosen.</summary>
@@ -48,7 +31,7 @@ Public Class ViewsTests
                 .SYMBOLICNAMES.AddSYMBOLICNAMESRow(name)
             Next
         End With
-        openview()
+        system.openview(form)
         userclick(viewer(form, 1))
     End Sub
 
@@ -57,11 +40,11 @@ Public Class ViewsTests
         ' The hotspot window is live window 2; the program hands the window's Hotspot to it.
         atslocal.hotspot = 2
         Dim hotspot As New fLiveView With {.Tag = 2, .Size = New Size(800, 600)}
-        opened.Add(hotspot)
+        system.windows.Add(hotspot)
         hotspot.Show()
         hotspot.SetWindow(2, "")
         AddHandler form.Hotspot, Sub(server, device) hotspot.OpenHotspotView(server, device)
-        openview()
+        system.openview(form)
         GetType(Control).GetMethod("OnDoubleClick", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(viewer(form, 1), {EventArgs.Empty})
         Assert.True(StandInSystem.waitfor(Function() viewer(hotspot, 0).MediaStatusEx = 2))
         Assert.Equal("Camera 1", viewer(hotspot, 0).GetCaptionText())
