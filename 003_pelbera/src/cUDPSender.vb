@@ -78,17 +78,17 @@ Friend Class cUDPSender
     Private Function preparedata(ByVal sample As solrenoron.cSample) As Byte()
         Dim totalsize = sample.samplebuffer.Length
 
-        Dim packetsize As Int16 = Int(totalsize / DATACHUNK)
+        Dim fullpackets As Int16 = Int(totalsize / DATACHUNK)
         Dim packetid As Int16
-        Dim lastpacketsize As Int16 = totalsize - packetsize * DATACHUNK
-        Dim totalpackets As Int16 = packetsize
+        Dim lastpacketsize As Int16 = totalsize - fullpackets * DATACHUNK
+        Dim totalpackets As Int16 = fullpackets
         If lastpacketsize > 0 Then totalpackets += 1
 
         totalsize += totalpackets * HEADERSIZE
         Dim temp(totalsize - 1) As Byte
 
         Dim offset As Int32
-        For i As Int32 = 0 To packetsize - 1
+        For i As Int32 = 0 To fullpackets - 1
             packetid = i
             offset = packetid * PACKETSIZE
 
@@ -107,7 +107,7 @@ Friend Class cUDPSender
         Next
 
         If lastpacketsize > 0 Then
-            If packetsize > 0 Then packetid += 1
+            If fullpackets > 0 Then packetid += 1
             offset = packetid * PACKETSIZE
 
             temp(offset) = PACKETMARKER
@@ -121,7 +121,7 @@ Friend Class cUDPSender
             temp(offset + 14) = 205
             temp(offset + 15) = 206
 
-            Buffer.BlockCopy(sample.samplebuffer, packetsize * DATACHUNK, temp, offset + HEADERSIZE, lastpacketsize)
+            Buffer.BlockCopy(sample.samplebuffer, fullpackets * DATACHUNK, temp, offset + HEADERSIZE, lastpacketsize)
         End If
 
         sampleid += 1
@@ -143,7 +143,7 @@ Friend Class cUDPSender
         Dim qcount = samplequeue.Count
         queuehandle.Set()
 
-        If qcount <= 0 Then
+        If qcount <= 0 AndAlso sendbuffersize = 0 Then
             Interlocked.Decrement(medialock)
             Exit Sub
         End If
