@@ -294,6 +294,10 @@ Partial Public Class cDrawRectangle
             Me.memoryrectangle.Width = movewidth
             Me.memoryrectangle.Height = moveheight
             drawrectangle()
+            ' Hiding the line ended its hold on the pointer (under Mono) while the line still counts itself
+            ' captured: the capture is taken anew, so the drag goes on until the button is up.
+            line.Capture = False
+            line.Capture = True
             RaiseEvent Resize(Me.tagproperty)
         End If
     End Sub

@@ -93,6 +93,32 @@ Public Class DrawingTests
         End Using
     End Sub
 
+    <Fact>
+    Public Sub DrawRectangleEdgeFollowsThePointerUntilReleased()
+        Using panel As New Panel With {.Size = New Size(200, 200)}, f = Shown(panel)
+            Dim rectangle As New cDrawRectangle(Color.Red) With {.Visible = True, .Enabled = True}
+            rectangle.AddToControl(panel)
+            rectangle.SetClippingRectangle(New Rectangle(0, 0, 200, 200))
+            rectangle.SetAbsoluteRange(1000, 1000, False)
+            rectangle.SetRectangle(New Rectangle(100, 100, 500, 500))
+            Dim bottom = Find(panel, "line1")
+            Dim start = bottom.PointToScreen(New Point(5, 1))
+            Cursor.Position = start
+            Application.DoEvents()
+            ' The press captures the pointer; the moves come from the display, to the window that holds it.
+            Press(bottom, 5, 1)
+            For steps = 1 To 4
+                Cursor.Position = New Point(start.X, start.Y + steps * 10)
+                Dim watch = Stopwatch.StartNew()
+                Do While watch.ElapsedMilliseconds < 200
+                    Application.DoEvents()
+                Loop
+            Next
+            Release(bottom, 5, 1)
+            Assert.Equal(118 + 40, bottom.Top)
+        End Using
+    End Sub
+
     Private Shared Function Filled(ByVal color As Color) As Bitmap
         Dim picture As New Bitmap(14, 14)
         Using g = Graphics.FromImage(picture)
