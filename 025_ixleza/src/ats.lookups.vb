@@ -143,7 +143,7 @@ Partial Public Module ats
     End Sub
 
     Public Sub RoundSecond(ByRef time As Date)
-        Dim ticks As Long = (time.Ticks + TimeSpan.TicksPerSecond \ 2) \ TimeSpan.TicksPerSecond * TimeSpan.TicksPerSecond
+        Dim ticks As Long = ((time.Ticks + TimeSpan.TicksPerSecond \ 2) \ TimeSpan.TicksPerSecond) * TimeSpan.TicksPerSecond
         time = New Date(ticks, time.Kind)
     End Sub
 

@@ -104,6 +104,16 @@ Public Class ReplayAudioTests
     End Sub
 
     <Fact>
+    Public Sub ReplayTabOpenedFirstStartsASecondBeforeNow()
+        Dim form = liveview()
+        system.openview(form)
+        named(Of atscontrols2.ucMenuBar)(form, "UcMenuBar1").ForceItem("replay", True)
+        userclick(named(Of Control)(form, "UcPanelButton16"))
+        Dim shown = Date.ParseExact(named(Of Label)(form, "Label18").Text, "d.M.yyyy HH:mm:ss", Nothing)
+        Assert.InRange(shown, Date.Now.AddSeconds(-10), Date.Now)
+    End Sub
+
+    <Fact>
     Public Sub EdgeStorageAsksTheRecorderForTheCameraOwnRecording()
         Dim form = replay(2)
         userclick(named(Of Control)(form, "UcPanelButton28"))
