@@ -46,11 +46,27 @@ Public Class fAdministration
     End Sub
 
     ''' <summary>
-    ''' Shows the section of the administration menu item (e.g. "madminusers").
+    ''' Shows the section of the administration menu item (e.g. "madminusers") by the item's text
+    ''' in the main window's menu.
     ''' </summary>
     Public Sub SwitchContents(ByVal itemname As String)
         Label1.Text = itemname
+        For Each form As Form In Application.OpenForms
+            For Each menu As lanradex.ucMenu In form.Controls.Find("mainmenu", True).OfType(Of lanradex.ucMenu)()
+                Dim item As lanradex.ucMenu.cMenuItem = finditem(menu.rootmenu, itemname)
+                If item IsNot Nothing Then Label1.Text = item.control.Controls("LinkLabel1").Text
+            Next
+        Next
     End Sub
+
+    Private Shared Function finditem(ByVal items As Collection, ByVal itemname As String) As lanradex.ucMenu.cMenuItem
+        For Each item As lanradex.ucMenu.cMenuItem In items
+            If item.control.itemname = itemname Then Return item
+            Dim found As lanradex.ucMenu.cMenuItem = finditem(item.submenu, itemname)
+            If found IsNot Nothing Then Return found
+        Next
+        Return Nothing
+    End Function
 
     ''' <summary>
     ''' A server (-1: the administrator server) has been disconnected.
