@@ -1,13 +1,15 @@
 ''' <summary>
 ''' The player of archive files (.ats, as cATSWriter writes them): AutoPlay opens one and plays its
 ''' video at the pace it was recorded, decoding each frame as melnevel's cAviATSExporter does. An
-''' archive with a password asks for it first.
+''' archive with a password asks for it first. Its Open button chooses the archive to play.
 ''' </summary>
 Public Class fATSPlayer
     Inherits telmevia.fSkin
 
     Friend WithEvents PictureBox1 As PictureBox
     Friend WithEvents Timer1 As Timer
+    Friend WithEvents Button1 As Button
+    Friend WithEvents OpenFileDialog1 As OpenFileDialog
 
     Private mediastream As FileStream
     Private decryptor As cCrypt
@@ -56,6 +58,11 @@ Public Class fATSPlayer
         playclock = Stopwatch.StartNew()
         showdue()
         Timer1.Start()
+    End Sub
+
+    Private Sub Button1_Click(sender As Object, e As EventArgs) Handles Button1.Click
+        If OpenFileDialog1.ShowDialog(Me) <> DialogResult.OK Then Return
+        AutoPlay(OpenFileDialog1.FileName)
     End Sub
 
     Private Sub Timer1_Tick(sender As Object, e As EventArgs) Handles Timer1.Tick
@@ -161,9 +168,13 @@ Public Class fATSPlayer
     Private Sub InitializeComponent()
         PictureBox1 = New PictureBox With {.Dock = DockStyle.Fill, .BackColor = Color.Black, .SizeMode = PictureBoxSizeMode.Zoom}
         Timer1 = New Timer With {.Interval = 40}
+        Button1 = New Button With {.Dock = DockStyle.Top, .Height = 26, .Text = "Open"}
+        OpenFileDialog1 = New OpenFileDialog With {.Filter = "Archive (*.ats)|*.ats"}
         SuspendLayout()
-        ClientSize = New Size(640, 480)
+        ClientSize = New Size(640, 506)
+        Text = "Player"
         Controls.Add(PictureBox1)
+        Controls.Add(Button1)
         ResumeLayout(False)
     End Sub
 

@@ -37,6 +37,43 @@ Public Class PlayerTests
         End Using
     End Sub
 
+    <Fact>
+    Public Sub OpenButtonPlaysTheArchiveChosenInTheFileDialog()
+        Dim name As String = Path.Combine(folder, "11_00.ats")
+        Dim writer As New cATSWriter(New Byte() {}, New Byte() {})
+        Assert.Equal(0, writer.CreateFile(folder, name))
+        For Each sample As Byte() In Clip.Samples(Nothing)
+            writer.WriteSample(sample, sample.Length)
+        Next
+        writer.CloseFile()
+
+        telmevia.mMaster.monitordpixfactor = 1
+        telmevia.mMaster.monitordpiyfactor = 1
+        Using player As New fATSPlayer()
+            player.Show()
+            Assert.Equal("Player", player.Text)
+            ' The file dialog, once it shows: the archive's name typed, then its Open button.
+            Dim timer As New Timer With {.Interval = 50}
+            AddHandler timer.Tick, Sub()
+                                       Dim dialog = Application.OpenForms.Cast(Of Form)().FirstOrDefault(Function(f) f IsNot player AndAlso f.Visible)
+                                       If dialog Is Nothing Then Return
+                                       timer.Dispose()
+                                       Dim controls = all(dialog)
+                                       controls.OfType(Of ComboBox)().First(Function(c) c.DropDownStyle = ComboBoxStyle.DropDown).Text = name
+                                       controls.OfType(Of Button)().First(Function(b) b.Text.Replace("&", "") = "Open").PerformClick()
+                                   End Sub
+            timer.Start()
+            player.Controls.OfType(Of Button)().Single().PerformClick()
+            Assert.Equal("11_00.ats", player.Text)
+            Dim box As PictureBox = player.Controls.OfType(Of PictureBox)().Single()
+            Assert.True(isof(box, Color.Red))
+        End Using
+    End Sub
+
+    Private Shared Function all(ByVal parent As Control) As IEnumerable(Of Control)
+        Return parent.Controls.Cast(Of Control)().SelectMany(Function(c) {c}.Concat(all(c)))
+    End Function
+
     ''' <summary>True when the middle of the picture shown is near the colour (JPEG shifts it a little).</summary>
     Private Shared Function isof(ByVal box As PictureBox, ByVal color As Color) As Boolean
         Dim pixel As Color = CType(box.Image, Bitmap).GetPixel(Clip.WIDTH \ 2, Clip.HEIGHT \ 2)
