@@ -7,19 +7,24 @@ Public Class PlayerTests
         Directory.Delete(folder, True)
     End Sub
 
-    <Fact>
-    Public Sub AutoPlayOpensAnArchiveAndPlaysItToItsLastFrame()
-        Dim name As String = Path.Combine(folder, "10_00.ats")
+    ''' <summary>An archive of the clip, without a password, in the folder.</summary>
+    Private Function archive(ByVal filename As String) As String
+        Dim name As String = Path.Combine(folder, filename)
         Dim writer As New cATSWriter(New Byte() {}, New Byte() {})
         Assert.Equal(0, writer.CreateFile(folder, name))
         For Each sample As Byte() In Clip.Samples(Nothing)
             writer.WriteSample(sample, sample.Length)
         Next
         writer.CloseFile()
-
         ' The program sets the skin's DPI factors at its start.
         telmevia.mMaster.monitordpixfactor = 1
         telmevia.mMaster.monitordpiyfactor = 1
+        Return name
+    End Function
+
+    <Fact>
+    Public Sub AutoPlayOpensAnArchiveAndPlaysItToItsLastFrame()
+        Dim name As String = archive("10_00.ats")
         Using player As New fATSPlayer()
             player.Show()
             player.AutoPlay(name)
@@ -39,16 +44,7 @@ Public Class PlayerTests
 
     <Fact>
     Public Sub OpenButtonPlaysTheArchiveChosenInTheFileDialog()
-        Dim name As String = Path.Combine(folder, "11_00.ats")
-        Dim writer As New cATSWriter(New Byte() {}, New Byte() {})
-        Assert.Equal(0, writer.CreateFile(folder, name))
-        For Each sample As Byte() In Clip.Samples(Nothing)
-            writer.WriteSample(sample, sample.Length)
-        Next
-        writer.CloseFile()
-
-        telmevia.mMaster.monitordpixfactor = 1
-        telmevia.mMaster.monitordpiyfactor = 1
+        Dim name As String = archive("11_00.ats")
         Using player As New fATSPlayer()
             player.Show()
             Assert.Equal("Player", player.Text)
