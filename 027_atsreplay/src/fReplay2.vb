@@ -36,12 +36,52 @@ Public Class fReplay2
         afterinitialize()
     End Sub
 
-    Public Sub MediaLoadEventsCallback(ByVal servercontext As Short, ByVal deviceid As Short, ByVal firststamp As Long, ByVal laststamp As Long, ByVal eventdata As String)
-        additems("Events", servercontext, deviceid, firststamp, laststamp, eventdata)
+    Protected Overrides Sub OnLoad(ByVal e As EventArgs)
+        MyBase.OnLoad(e)
+        requestdata()
     End Sub
 
+    ''' <summary>
+    ''' Asks each online recorder for the recording statistics of its devices (user context 10, the
+    ''' Recordings window's) and for their bookmarks and events up to now.
+    ''' </summary>
+    Private Sub requestdata()
+        Dim now As String = cConvert.ToString(Date.UtcNow.ToFileTimeUtc())
+        Dim timezonename As String = TimeZone.CurrentTimeZone.StandardName
+
+        If timezonename Is Nothing Then timezonename = ""
+        For Each id As Short In ats.serverids
+            Dim servercontext As Short = CShort(id - 1)
+            Dim commander As cCommander = ats.commanders(servercontext)
+            If commander Is Nothing OrElse ats.servers(servercontext) Is Nothing OrElse Not ats.servers(servercontext).online Then Continue For
+            Dim devices As String() = ats.servers(servercontext).serverdataset.DEVICES.Rows.Cast(Of cServerDataSet.DEVICESRow)().Select(Function(row) cConvert.ToString(row.id)).ToArray()
+            If devices.Length = 0 Then Continue For
+            commander.SendCommand({"media", "loadstats", "10", "0", "0", String.Join(",", devices), "", timezonename}, 0, False, 0, False)
+            For Each device As String In devices
+                commander.SendCommand({"media", "loadbookmarks", device, "0", now}, 0, False, 0, False)
+                commander.SendCommand({"media", "loadevents", device, "0", now}, 0, False, 0, False)
+            Next
+        Next
+    End Sub
+
+    ''' <summary>Each event (its time, then its message) is a row at its time.</summary>
+    Public Sub MediaLoadEventsCallback(ByVal servercontext As Short, ByVal deviceid As Short, ByVal firststamp As Long, ByVal laststamp As Long, ByVal eventdata As String)
+        additemsat("Events", servercontext, deviceid, eventdata)
+    End Sub
+
+    ''' <summary>Each bookmark (its time, name and text) is a row at its time.</summary>
     Public Sub MediaLoadBookmarksCallback(ByVal servercontext As Short, ByVal deviceid As Short, ByVal firststamp As Long, ByVal laststamp As Long, ByVal bookmarkdata As String)
-        additems("Bookmarks", servercontext, deviceid, firststamp, laststamp, bookmarkdata)
+        additemsat("Bookmarks", servercontext, deviceid, bookmarkdata)
+    End Sub
+
+    ''' <summary>One row per item ("|"-separated, its fields space-separated, the first its time).</summary>
+    Private Sub additemsat(ByVal kind As String, ByVal servercontext As Short, ByVal deviceid As Short, ByVal data As String)
+        For Each item As String In mStrings.ASplit(1, data)
+            Dim fields As String() = mStrings.ASplit(0, item)
+            If fields.Length < 2 Then Continue For
+            Dim stamp As Long = cConvert.ToLong(fields(0))
+            additem(kind, servercontext, deviceid, stamp, stamp, String.Join(", ", fields.Skip(1)))
+        Next
     End Sub
 
     ''' <summary>
