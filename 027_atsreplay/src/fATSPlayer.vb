@@ -171,6 +171,7 @@ Public Class fATSPlayer
         Button1 = New Button With {.Dock = DockStyle.Top, .Height = 26, .Text = "Open"}
         OpenFileDialog1 = New OpenFileDialog With {.Filter = "Archive (*.ats)|*.ats"}
         SuspendLayout()
+        StartPosition = FormStartPosition.Manual
         ClientSize = New Size(640, 506)
         Text = "Player"
         Controls.Add(PictureBox1)
