@@ -46,11 +46,27 @@ Public Class fAdministration
     End Sub
 
     ''' <summary>
-    ''' Shows the section of the administration menu item (e.g. "madminusers").
+    ''' Shows the section of the administration menu item (e.g. "madminusers") by the item's text
+    ''' in the main window's menu.
     ''' </summary>
     Public Sub SwitchContents(ByVal itemname As String)
         Label1.Text = itemname
+        For Each form As Form In Application.OpenForms
+            For Each menu As lanradex.ucMenu In form.Controls.Find("mainmenu", True).OfType(Of lanradex.ucMenu)()
+                Dim item As lanradex.ucMenu.cMenuItem = finditem(menu.rootmenu, itemname)
+                If item IsNot Nothing Then Label1.Text = item.control.Controls("LinkLabel1").Text
+            Next
+        Next
     End Sub
+
+    Private Shared Function finditem(ByVal items As Collection, ByVal itemname As String) As lanradex.ucMenu.cMenuItem
+        For Each item As lanradex.ucMenu.cMenuItem In items
+            If item.control.itemname = itemname Then Return item
+            Dim found As lanradex.ucMenu.cMenuItem = finditem(item.submenu, itemname)
+            If found IsNot Nothing Then Return found
+        Next
+        Return Nothing
+    End Function
 
     ''' <summary>
     ''' A server (-1: the administrator server) has been disconnected.
@@ -217,17 +233,31 @@ Public Class fAdministration
         RaiseEvent OpenSpyForm()
     End Sub
 
+    ''' <summary>
+    ''' The list fills the client area between the labels and the buttons (laid out here: under
+    ''' Mono the skin's borders leave anchored controls beyond the client area).
+    ''' </summary>
+    Protected Overrides Sub OnLayout(ByVal levent As LayoutEventArgs)
+        MyBase.OnLayout(levent)
+        If ListView1 Is Nothing Then Return
+        Label2.Left = ClientSize.Width - 408
+        ListView1.Size = New Size(ClientSize.Width - 16, ClientSize.Height - 74)
+        Button1.Top = ClientSize.Height - 34
+        Button2.Top = ClientSize.Height - 34
+    End Sub
+
     Private Sub InitializeComponent()
         Label1 = New Label With {.Location = New Point(8, 8), .Size = New Size(380, 20)}
-        Label2 = New Label With {.Location = New Point(392, 8), .Size = New Size(400, 20), .TextAlign = ContentAlignment.TopRight, .Anchor = AnchorStyles.Top Or AnchorStyles.Right}
-        ListView1 = New ListView With {.View = View.Details, .FullRowSelect = True, .Location = New Point(8, 32), .Size = New Size(784, 488), .Anchor = AnchorStyles.Top Or AnchorStyles.Bottom Or AnchorStyles.Left Or AnchorStyles.Right}
+        Label2 = New Label With {.Location = New Point(392, 8), .Size = New Size(400, 20), .TextAlign = ContentAlignment.TopRight}
+        ListView1 = New ListView With {.View = View.Details, .FullRowSelect = True, .Location = New Point(8, 32), .Size = New Size(784, 488)}
         ListView1.Columns.Add("Time", 70)
         ListView1.Columns.Add("Answer", 140)
         ListView1.Columns.Add("Server", 50)
         ListView1.Columns.Add("", 500)
-        Button1 = New Button With {.Location = New Point(8, 528), .Size = New Size(120, 26), .Text = "Map", .Anchor = AnchorStyles.Bottom Or AnchorStyles.Left}
-        Button2 = New Button With {.Location = New Point(134, 528), .Size = New Size(120, 26), .Text = "Log", .Anchor = AnchorStyles.Bottom Or AnchorStyles.Left}
+        Button1 = New Button With {.Location = New Point(8, 528), .Size = New Size(120, 26), .Text = "Map"}
+        Button2 = New Button With {.Location = New Point(134, 528), .Size = New Size(120, 26), .Text = "Log"}
         SuspendLayout()
+        StartPosition = FormStartPosition.Manual
         ClientSize = New Size(800, 562)
         Text = "Administration"
         Controls.AddRange(New Control() {Label1, Label2, ListView1, Button1, Button2})

@@ -7,19 +7,24 @@ Public Class PlayerTests
         Directory.Delete(folder, True)
     End Sub
 
-    <Fact>
-    Public Sub AutoPlayOpensAnArchiveAndPlaysItToItsLastFrame()
-        Dim name As String = Path.Combine(folder, "10_00.ats")
+    ''' <summary>An archive of the clip, without a password, in the folder.</summary>
+    Private Function archive(ByVal filename As String) As String
+        Dim name As String = Path.Combine(folder, filename)
         Dim writer As New cATSWriter(New Byte() {}, New Byte() {})
         Assert.Equal(0, writer.CreateFile(folder, name))
         For Each sample As Byte() In Clip.Samples(Nothing)
             writer.WriteSample(sample, sample.Length)
         Next
         writer.CloseFile()
-
         ' The program sets the skin's DPI factors at its start.
         telmevia.mMaster.monitordpixfactor = 1
         telmevia.mMaster.monitordpiyfactor = 1
+        Return name
+    End Function
+
+    <Fact>
+    Public Sub AutoPlayOpensAnArchiveAndPlaysItToItsLastFrame()
+        Dim name As String = archive("10_00.ats")
         Using player As New fATSPlayer()
             player.Show()
             player.AutoPlay(name)
@@ -36,6 +41,34 @@ Public Class PlayerTests
             Assert.True(clock.ElapsedMilliseconds >= 500)
         End Using
     End Sub
+
+    <Fact>
+    Public Sub OpenButtonPlaysTheArchiveChosenInTheFileDialog()
+        Dim name As String = archive("11_00.ats")
+        Using player As New fATSPlayer()
+            player.Show()
+            Assert.Equal("Player", player.Text)
+            ' The file dialog, once it shows: the archive's name typed, then its Open button.
+            Dim timer As New Timer With {.Interval = 50}
+            AddHandler timer.Tick, Sub()
+                                       Dim dialog = Application.OpenForms.Cast(Of Form)().FirstOrDefault(Function(f) f IsNot player AndAlso f.Visible)
+                                       If dialog Is Nothing Then Return
+                                       timer.Dispose()
+                                       Dim controls = all(dialog)
+                                       controls.OfType(Of ComboBox)().First(Function(c) c.DropDownStyle = ComboBoxStyle.DropDown).Text = name
+                                       controls.OfType(Of Button)().First(Function(b) b.Text.Replace("&", "") = "Open").PerformClick()
+                                   End Sub
+            timer.Start()
+            player.Controls.OfType(Of Button)().Single().PerformClick()
+            Assert.Equal("11_00.ats", player.Text)
+            Dim box As PictureBox = player.Controls.OfType(Of PictureBox)().Single()
+            Assert.True(isof(box, Color.Red))
+        End Using
+    End Sub
+
+    Private Shared Function all(ByVal parent As Control) As IEnumerable(Of Control)
+        Return parent.Controls.Cast(Of Control)().SelectMany(Function(c) {c}.Concat(all(c)))
+    End Function
 
     ''' <summary>True when the middle of the picture shown is near the colour (JPEG shifts it a little).</summary>
     Private Shared Function isof(ByVal box As PictureBox, ByVal color As Color) As Boolean
