@@ -181,7 +181,8 @@ Public Module ats
     Public ReadOnly helppath As String = folder(Path.Combine(applpath, "help"))
     Public ReadOnly mappath As String = folder(Path.Combine(applpath, "map"))
     Public ReadOnly updatepath As String = folder(Path.Combine(applpath, "update"))
-    Public ReadOnly updatebinpath As String = folder(Path.Combine(updatepath, "bin"))
+    ''' <summary>The updater's folder: iupdate finds observer.exe by cutting "updatebin\update.exe" off its own path.</summary>
+    Public ReadOnly updatebinpath As String = folder(Path.Combine(applpath, "updatebin"))
     Public ReadOnly temppath As String = folder(Path.Combine(applpath, "temp"))
 
     Private Function folder(path As String) As String
