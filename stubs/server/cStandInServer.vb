@@ -18,9 +18,6 @@ Public Class cStandInServer
         Public name2 As String
     End Class
 
-    ' The version that the administrator server reports at login.
-    Public Const VERSION As String = "4.2.0"
-
     Public ReadOnly administratordataset As New cAdministratorDataSet
     Public ReadOnly recorders As New List(Of cRecorder)
 
@@ -35,6 +32,7 @@ Public Class cStandInServer
     Private ReadOnly videowall As New SortedDictionary(Of Integer, Short())
     Private ReadOnly videowallclients As New HashSet(Of Short)
     Private ReadOnly systemlog As New List(Of String)
+    Private http As Net.Sockets.TcpListener
 
     ''' <summary>
     ''' Loads the data file. serverport is the port of the recorders whose SERVERS row names none
@@ -72,8 +70,19 @@ Public Class cStandInServer
         End Get
     End Property
 
+    ''' <summary>The port of the HTTP server of the update packages: SYSTEM2 HTTPPORT, a free one when that is 0.</summary>
+    Public ReadOnly Property HttpPort As Integer
+        Get
+            Return CType(http.LocalEndpoint, Net.IPEndPoint).Port
+        End Get
+    End Property
+
     Public Sub Start()
         listen(adminport)
+        http = New Net.Sockets.TcpListener(Net.IPAddress.Loopback, cConvert.ToInteger(system2("HTTPPORT")))
+        http.Start()
+        Dim serving As New Threading.Thread(AddressOf httpserve) With {.IsBackground = True}
+        serving.Start()
         For Each recorder In recorders
             recorder.Start()
         Next
@@ -81,6 +90,7 @@ Public Class cStandInServer
 
     Public Sub Close()
         closelistener()
+        http.Stop()
         For Each recorder In recorders
             recorder.Close()
         Next
@@ -290,7 +300,8 @@ Public Class cStandInServer
     End Sub
 
     ' user login <username> <password> <version> <reserved> <sessionid> <platform> <usercode> <reserved>
-    ' answered with user login and 21 fields: result, userid, internalid, group, edition,
+    ' answered with user login and 21 fields (badversion with SYSTEM2 UPDATECODE when the client's
+    ' version is below SYSTEM2 VERSION): result, userid, internalid, group, edition,
     ' permission, versiontype, updatecode, httpport, licensekey, controlcode, version,
     ' adminsection, dynamicgroupid, build, sessionid, aesstring, password policy (2),
     ' languageid, acceptlowerversion.
@@ -317,18 +328,18 @@ Public Class cStandInServer
                 End Using
                 Dim language As Integer
                 languages.TryGetValue(user.id, language)
-                reply(2) = "ok"
+                reply(2) = If(cVersion.FromString(system2("VERSION")).CompareTo(cVersion.FromString(values(6))) > 0, "badversion", "ok")
                 reply(3) = cConvert.ToString(user.id)
                 reply(4) = cConvert.ToString(user.internalid)
                 reply(5) = user.group
                 reply(6) = edition
                 reply(7) = user.rights
                 reply(8) = system2("VERSIONTYPE")
-                reply(9) = "0"
-                reply(10) = system2("HTTPPORT")
+                reply(9) = If(reply(2) = "ok", "0", system2("UPDATECODE"))
+                reply(10) = cConvert.ToString(HttpPort)
                 reply(11) = system2("LICENSEKEY")
                 reply(12) = system2("CONTROLCODE")
-                reply(13) = VERSION
+                reply(13) = system2("VERSION")
                 reply(14) = user.adminsection
                 reply(15) = If(user.dynamicgroupids = "EMPTY", "0", user.dynamicgroupids.Split(","c)(0))
                 reply(16) = system2("BUILD")
@@ -375,6 +386,38 @@ Public Class cStandInServer
                     systemlog.Add(Date.Now.ToString("s") & " custombutton " & address & " " & result)
                 End SyncLock
             End Sub)
+    End Sub
+
+    ' The HTTP server of the update packages: a GET of /install/<file> gets the file <file> of the
+    ' folder "install" beside the data file, else 404; one request per connection.
+    Private Sub httpserve()
+        Dim folder As String = IO.Path.Combine(IO.Path.GetDirectoryName(IO.Path.GetFullPath(datafile)), "install")
+        Do
+            Dim client As Net.Sockets.TcpClient
+            Try
+                client = http.AcceptTcpClient()
+            Catch ex As Exception
+                Return ' Close stopped the listener
+            End Try
+            Using client
+                Try
+                    Dim stream As Net.Sockets.NetworkStream = client.GetStream()
+                    Dim reader As New IO.StreamReader(stream, Text.Encoding.ASCII)
+                    ' GET <path> HTTP/1.1, then the headers up to an empty line
+                    Dim request() As String = reader.ReadLine().Split(" "c)
+                    Do While reader.ReadLine() <> ""
+                    Loop
+                    Dim file As String = IO.Path.Combine(folder, IO.Path.GetFileName(request(1)))
+                    Dim found As Boolean = request(0) = "GET" AndAlso request(1).StartsWith("/install/") AndAlso IO.File.Exists(file)
+                    Dim body() As Byte = If(found, IO.File.ReadAllBytes(file), New Byte() {})
+                    Dim head() As Byte = Text.Encoding.ASCII.GetBytes("HTTP/1.1 " & If(found, "200 OK", "404 Not Found") & vbCrLf & "Content-Type: application/octet-stream" & vbCrLf & "Content-Length: " & cConvert.ToString(body.Length) & vbCrLf & "Connection: close" & vbCrLf & vbCrLf)
+                    stream.Write(head, 0, head.Length)
+                    stream.Write(body, 0, body.Length)
+                Catch ex As Exception
+                    ' A request cut short or not HTTP: the connection is dropped.
+                End Try
+            End Using
+        Loop
     End Sub
 
     ' videowall media init <userid> | open <monitor> <submonitor> <serverid> <deviceid> | close <monitor> <submonitor> | refresh

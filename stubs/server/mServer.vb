@@ -25,6 +25,7 @@ Module mServer
         Dim server As New cStandInServer(datafile, adminport, serverport, edition)
         server.Start()
         Console.WriteLine("administrator server on 127.0.0.1:" & adminport & ", edition " & edition)
+        Console.WriteLine("update packages on http://127.0.0.1:" & server.HttpPort & "/install/")
         For Each recorder In server.recorders
             Console.WriteLine("recorder " & recorder.serverid & " (" & recorder.name & ") on 127.0.0.1:" & recorder.port)
         Next
