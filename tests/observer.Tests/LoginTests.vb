@@ -167,6 +167,26 @@ Public Class LoginTests
         opens("click:mvideowall", "fVideoWall", False)
     End Sub
 
+    ' The system is of a higher version: login asks to update (before any licence), Yes downloads the
+    ' package from the stand-in's HTTP port into the update folder, copies the updater's files into
+    ' updatebin and starts update.exe there with its four arguments, which runs up to its service
+    ' step (README), and the main window closes. A second fMsg=Yes answers the question that a user without
+    ' administrator rights gets.
+    <Fact>
+    Public Sub UpdateFromLoginDownloadsThePackageAndStartsTheUpdater()
+        Dim package = IO.Path.Combine(IO.Path.GetDirectoryName(GetType(server.cStandInServer).Assembly.Location), "install", "observer_setup_64.msi")
+        IO.Directory.CreateDirectory(IO.Path.Combine(folder, "install"))
+        IO.File.Copy(package, IO.Path.Combine(folder, "install", "observer_setup_64.msi"))
+        setting("VERSION", "4.3.0")
+        serve("LICENSE")
+        Dim errors As New Text.StringBuilder
+        Dim windows = StartTests.start(folder, errors, {"fObserver=click:mlogin;login:admin:observer", "fMsg=Yes", "fMsg=Yes"})
+        Assert.Equal({"fObserver", "fMsg", "fDownload"}, windows.Where(Function(w) w.StartsWith("f")).Distinct())
+        Assert.Equal(IO.File.ReadAllBytes(package), IO.File.ReadAllBytes(IO.Path.Combine(folder, "update", "observer_setup_64.msi")))
+        Assert.True(IO.File.Exists(IO.Path.Combine(folder, "updatebin", "update.exe")))
+        Assert.Contains("jalderex.cUpdate.FinalizeServer", errors.ToString())
+    End Sub
+
     ' Licensed, logged in: the menu item (its path of clicks) opens its window, then exit.
     Private Function opens(ByVal clicks As String, ByVal window As String, Optional ByVal serving As Boolean = True) As String()
         If serving Then serve("PROFESSIONAL")

@@ -57,10 +57,17 @@ Public Class StartTests
     ' Runs observer's Main in a process of its own, started in the folder by this assembly's
     ' Driver; returns the windows that came up, in order.
     Friend Shared Function start(ByVal folder As String, ByVal ParamArray actions() As String) As String()
-        Dim info As New ProcessStartInfo(Process.GetCurrentProcess().MainModule.FileName, """" & IO.Path.Combine(folder, "observer.Tests.dll") & """ " & String.Join(" ", actions)) With {.UseShellExecute = False, .RedirectStandardOutput = True}
+        Return start(folder, Nothing, actions)
+    End Function
+
+    ' errors, when given, gets what the program and the programs that it starts write to standard error.
+    Friend Shared Function start(ByVal folder As String, ByVal errors As Text.StringBuilder, ByVal actions() As String) As String()
+        Dim info As New ProcessStartInfo(Process.GetCurrentProcess().MainModule.FileName, """" & IO.Path.Combine(folder, "observer.Tests.dll") & """ " & String.Join(" ", actions)) With {.UseShellExecute = False, .RedirectStandardOutput = True, .RedirectStandardError = errors IsNot Nothing}
         Using child = Process.Start(info)
             Dim output = child.StandardOutput.ReadToEndAsync()
+            Dim errortext = If(errors Is Nothing, Nothing, child.StandardError.ReadToEndAsync())
             If Not child.WaitForExit(60000) Then child.Kill()
+            If errors IsNot Nothing Then errors.Append(errortext.Result)
             Assert.True(child.HasExited AndAlso child.ExitCode = 0, "observer did not end: " & output.Result)
             Return output.Result.Split({vbLf}, StringSplitOptions.RemoveEmptyEntries)
         End Using
