@@ -245,6 +245,11 @@ Public Class fSkin
         ' Runs before the base handler, so HandleCreated handlers see the window with its theme
         ' already set.
         SetWindowTheme(Handle, "", "")
+        ' The new window's client area is the designed one again, without the borders that
+        ' conformborders added. Windows lays the anchored controls out again for it; Mono doesn't
+        ' while the window's size stays the same, and its base handler takes their places as they are.
+        UpdateBounds()
+        PerformLayout()
         MyBase.OnHandleCreated(e)
 
     End Sub
