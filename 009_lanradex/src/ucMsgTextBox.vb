@@ -73,14 +73,18 @@ Public Class ucMsgTextBox
         Dim h As Integer
         Dim strformat As StringFormat
         Dim mgr As Graphics
+        ' Measured on a bitmap: CreateGraphics would create the control's window before its
+        ' parents have theirs, and Mono then leaves it out of sight under its parking window.
+        Dim surface As New Bitmap(1, 1)
 
-        mgr = Me.CreateGraphics
+        mgr = Graphics.FromImage(surface)
         strformat = New System.Drawing.StringFormat
         strformat.Alignment = System.Drawing.StringAlignment.Near
         strformat.LineAlignment = System.Drawing.StringAlignment.Near
         mgr.MeasureString(Label1.Text, Label1.Font, Label1.Size, strformat, w, h)
         strformat.Dispose()
         mgr.Dispose()
+        surface.Dispose()
         If h > 1 Then
             Label1.Padding = New System.Windows.Forms.Padding(0, 0, 0, 0)
         Else
