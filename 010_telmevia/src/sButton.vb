@@ -470,6 +470,14 @@ Public Class sButton
     Protected Overrides Sub OnPaintBackground(ByVal pevent As System.Windows.Forms.PaintEventArgs)
     End Sub
 
+    Protected Overrides Sub OnEnabledChanged(ByVal e As EventArgs)
+        MyBase.OnEnabledChanged(e)
+        ' Windows' hit test passes a pointer over a disabled child window on to the window under
+        ' it; Mono hands the click to the parent instead, so a disabled button goes under the
+        ' controls that it covers (fLiveView's SButton2 lies on its Custom buttons button).
+        If Not Enabled AndAlso Type.GetType("Mono.Runtime") IsNot Nothing Then SendToBack()
+    End Sub
+
     Protected Overrides Sub OnMouseEnter(ByVal e As EventArgs)
         buttonstatus = 1
         MyBase.OnMouseEnter(e)
