@@ -447,18 +447,20 @@ Public Class fDownloadManager
         ' then appear or disappear below them, instead of the list stretching.
         Me.suspendanchoring()
 
+        ' The lower panels are shown while the height changes: Mono, unlike Windows, doesn't move
+        ' hidden anchored controls with the window's bottom.
         If compact Then
+            Me.Height = CInt(Me.Height - 176 * ixleza.ats.monitordpiyfactor)
             SFrameLabel4.Visible = False
             Panel3.Visible = False
             SFrameLabel2.Visible = False
             Panel1.Visible = False
-            Me.Height = CInt(Me.Height - 176 * ixleza.ats.monitordpiyfactor)
         Else
-            Me.Height = CInt(Me.Height + 176 * ixleza.ats.monitordpiyfactor)
             SFrameLabel4.Visible = True
             Panel3.Visible = True
             SFrameLabel2.Visible = True
             Panel1.Visible = True
+            Me.Height = CInt(Me.Height + 176 * ixleza.ats.monitordpiyfactor)
         End If
 
         SButton6.Visible = compact
