@@ -286,6 +286,14 @@ Public Class fSkin
             Exit Sub
         End If
 
+        ' Mono's driver sends WM_NCMOUSEMOVE and WM_NCLBUTTONUP with the mouse keys in wParam,
+        ' where Windows puts the hit-test code of the point; it is taken from the point here.
+        If m.Msg = WM_NCMOUSEMOVE Or m.Msg = WM_NCLBUTTONUP Then
+            Dim hit = Message.Create(m.HWnd, WM_NCHITTEST, IntPtr.Zero, m.LParam)
+            nchittest(hit)
+            m.WParam = hit.Result
+        End If
+
         Select Case m.Msg
             Case WM_NCCALCSIZE
                 nccalcsize(m)

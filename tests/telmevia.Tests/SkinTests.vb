@@ -53,9 +53,11 @@ Public Class SkinTests
     End Function
 
     Private Shared Sub PressCaptionButton(ByVal f As Form, ByVal x As Integer)
-        Dim code = New IntPtr(HitTest(f, x, 5))
-        Win.Send(f.Handle, WM_NCLBUTTONDOWN, code, IntPtr.Zero)
-        Win.Send(f.Handle, WM_NCLBUTTONUP, code, IntPtr.Zero)
+        ' As Mono's driver sends them: the point on the screen in lParam, the hit-test code in
+        ' wParam of the press and the mouse keys (none) in wParam of the release.
+        Dim point = New IntPtr((f.Top + 5) << 16 Or (f.Left + x))
+        Win.Send(f.Handle, WM_NCLBUTTONDOWN, New IntPtr(HitTest(f, x, 5)), point)
+        Win.Send(f.Handle, WM_NCLBUTTONUP, IntPtr.Zero, point)
     End Sub
 
     <Fact>
