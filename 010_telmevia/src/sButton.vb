@@ -474,8 +474,10 @@ Public Class sButton
         MyBase.OnEnabledChanged(e)
         ' Windows' hit test passes a pointer over a disabled child window on to the window under
         ' it; Mono hands the click to the parent instead, so a disabled button goes under the
-        ' controls that it covers (fLiveView's SButton2 lies on its Custom buttons button).
-        If Not Enabled AndAlso Type.GetType("Mono.Runtime") IsNot Nothing Then SendToBack()
+        ' controls that it covers, and back on top once enabled (fLiveView's disabled SButton2
+        ' lies on its Custom buttons button).
+        If Type.GetType("Mono.Runtime") Is Nothing Then Return
+        If Enabled Then BringToFront() Else SendToBack()
     End Sub
 
     Protected Overrides Sub OnMouseEnter(ByVal e As EventArgs)
