@@ -33,4 +33,21 @@ Public Class DownloadTests
         End Try
     End Sub
 
+    ' More >> shows the lower panels (format, folder and password; the new download) inside the window.
+    <Fact>
+    Public Sub MoreShowsTheLowerPanelsInsideTheWindow()
+        Dim folder = JobsTests.installed(Sub(xml) Return)
+        Try
+            Dim standin = JobsTests.licensed(folder)
+            Try
+                Dim windows = StartTests.start(folder, "fObserver=+login:admin:observer;menu:mprivatelive", "fLiveView=+click:SButton1", "fDownloadManager=+click:SButton6;inside:Panel3:Panel1;quit", "fMsg=Yes")
+                Assert.Contains("inside Panel3 Panel1", windows)
+            Finally
+                standin.Close()
+            End Try
+        Finally
+            IO.Directory.Delete(folder, True)
+        End Try
+    End Sub
+
 End Class

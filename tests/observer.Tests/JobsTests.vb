@@ -148,6 +148,9 @@ Public Module Steps
                 Dim list = DirectCast(form.Controls.Find("SListView1", True)(0), ListView)
                 Dim until = Date.Now.AddSeconds(20)
                 poll(Function() (list.Items.Count > 0 AndAlso list.Items.Cast(Of ListViewItem).All(Function(i) i.ImageIndex = 2)) OrElse Date.Now > until, Sub() Application.OpenForms("fObserver").Close())
+            Case "inside"
+                ' inside:<control>:... prints those of the form's controls that lie in its client area.
+                Console.WriteLine("inside " & String.Join(" ", parts.Skip(1).Where(Function(n) form.ClientRectangle.Contains(form.Controls.Find(n, True)(0).Bounds))))
             Case "type"
                 form.Controls.Find(parts(1), True)(0).Text = parts(2)
             Case "press"

@@ -69,6 +69,16 @@ Public Class LoginTests
         serve("LICENSE")
         Dim windows = StartTests.start(folder, "fObserver=click:mlogin;login:admin:Observer;message;close", "fMsg=Yes")
         Assert.Contains("message=3 Wrong user name or password.", windows)
+        Assert.Contains("message window inside fObserver", windows)
+    End Sub
+
+    ' The licence dialog once shown: its OK and Cancel buttons (anchored to its bottom) lie inside
+    ' its client area.
+    <Fact>
+    Public Sub LicenceDialogShowsItsButtonsInside()
+        serve("LICENSE")
+        Dim windows = StartTests.start(folder, "fObserver=click:mlogin;login:admin:observer", "fLicenseKey=buttons", "fMsg=Yes")
+        Assert.Contains("buttons inside", windows)
     End Sub
 
     ' Unlicensed: login asks for a key; the start key that its button fills is sent and refused
@@ -234,6 +244,10 @@ Public Module Jobs
                 ' start: the button that fills the start key, then OK.
                 If what = "start" Then raise(find(form, "SButton6"), "OnClick", EventArgs.Empty)
                 If what = "close" Then Return False
+                If what = "buttons" Then
+                    Console.WriteLine("buttons " & If({"SButton1", "SButton2"}.All(Function(b) form.ClientRectangle.Contains(find(form, b).Bounds)), "inside", "outside"))
+                    Return False
+                End If
                 raise(find(form, "SButton1"), "OnClick", EventArgs.Empty)
             Case Else
                 Return False
@@ -264,6 +278,13 @@ Public Module Jobs
                 ' The login's answer (not the information that it is under way).
                 If Not message.Visible OrElse message.Style = 1 Then Return False
                 Console.WriteLine("message=" & CInt(message.Style) & " " & message.Text)
+                ' Its window among the main window's, up the parents that the windowing driver holds.
+                Dim parent As Func(Of IntPtr, IntPtr) = Function(h) CType(GetType(Form).Assembly.GetType("System.Windows.Forms.XplatUI").GetMethod("GetParent", Reflection.BindingFlags.Static Or Reflection.BindingFlags.NonPublic, Nothing, {GetType(IntPtr), GetType(Boolean)}, Nothing).Invoke(Nothing, {h, False}), IntPtr)
+                Dim window = message.Handle
+                While window <> IntPtr.Zero AndAlso window <> form.Handle
+                    window = parent(window)
+                End While
+                Console.WriteLine("message window " & If(window = form.Handle, "inside fObserver", "outside"))
             Case "menu"
                 ' Once the administrator data set is in.
                 If menu.rootmenu.Count <= 2 OrElse ixleza.ats.administratordataset.USERS.Count = 0 Then Return False
