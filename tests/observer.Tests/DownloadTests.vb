@@ -13,10 +13,11 @@ Public Class DownloadTests
             Try
                 ' The span asked for (whole seconds) lies in what the stand-in has recorded since it started.
                 Threading.Thread.Sleep(4000)
-                ' The live window's button opens the download manager; Camera 1 (it records all the
-                ' time) for a second that has passed, queued to start now.
-                Dim windows = StartTests.start(folder, "fObserver=+login:admin:observer;menu:mprivatelive", "fLiveView=+click:SButton1", "fDownloadManager=+pick:SComboBox1:0;pick:SComboBox2:1;span:1;click:UcPanelButton1;done", "fMsg=Yes")
-                Assert.Equal({"fObserver", "language=0 monitors=1", "fLiveView", "fDownloadManager", "fMsg"}, windows)
+                ' The live window's button opens the download manager; More >> shows its lower panels
+                ' inside the window; Camera 1 (it records all the time) for a second that has passed,
+                ' queued to start now.
+                Dim windows = StartTests.start(folder, "fObserver=+login:admin:observer;menu:mprivatelive", "fLiveView=+click:SButton1", "fDownloadManager=+click:SButton6;inside:Panel3:Panel1;pick:SComboBox1:0;pick:SComboBox2:1;span:1;click:UcPanelButton1;done", "fMsg=Yes")
+                Assert.Equal({"fObserver", "language=0 monitors=1", "fLiveView", "fDownloadManager", "inside Panel3 Panel1", "fMsg"}, windows)
             Finally
                 standin.Close()
             End Try
@@ -28,23 +29,6 @@ Public Class DownloadTests
             db.Close()
             Assert.Equal("1", row(0))
             Assert.True(CLng(row(2)) > 0 AndAlso IO.Directory.GetFiles(folder, IO.Path.GetFileName(row(1)) & ".da?", IO.SearchOption.AllDirectories).Length = 2, String.Join("|", row))
-        Finally
-            IO.Directory.Delete(folder, True)
-        End Try
-    End Sub
-
-    ' More >> shows the lower panels (format, folder and password; the new download) inside the window.
-    <Fact>
-    Public Sub MoreShowsTheLowerPanelsInsideTheWindow()
-        Dim folder = JobsTests.installed(Sub(xml) Return)
-        Try
-            Dim standin = JobsTests.licensed(folder)
-            Try
-                Dim windows = StartTests.start(folder, "fObserver=+login:admin:observer;menu:mprivatelive", "fLiveView=+click:SButton1", "fDownloadManager=+click:SButton6;inside:Panel3:Panel1;quit", "fMsg=Yes")
-                Assert.Contains("inside Panel3 Panel1", windows)
-            Finally
-                standin.Close()
-            End Try
         Finally
             IO.Directory.Delete(folder, True)
         End Try
