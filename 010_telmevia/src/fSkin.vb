@@ -245,6 +245,11 @@ Public Class fSkin
         ' Runs before the base handler, so HandleCreated handlers see the window with its theme
         ' already set.
         SetWindowTheme(Handle, "", "")
+        ' The new window's client area is the designed one again, without the borders that
+        ' conformborders added. Windows lays the anchored controls out again for it; Mono doesn't
+        ' while the window's size stays the same, and its base handler takes their places as they are.
+        UpdateBounds()
+        PerformLayout()
         MyBase.OnHandleCreated(e)
 
     End Sub
@@ -279,6 +284,14 @@ Public Class fSkin
         If formstyleproperty = FormStyle.NONE Then
             MyBase.WndProc(m)
             Exit Sub
+        End If
+
+        ' Mono's driver sends WM_NCMOUSEMOVE and WM_NCLBUTTONUP with the mouse keys in wParam,
+        ' where Windows puts the hit-test code of the point; it is taken from the point here.
+        If m.Msg = WM_NCMOUSEMOVE Or m.Msg = WM_NCLBUTTONUP Then
+            Dim hit = Message.Create(m.HWnd, WM_NCHITTEST, IntPtr.Zero, m.LParam)
+            nchittest(hit)
+            m.WParam = hit.Result
         End If
 
         Select Case m.Msg

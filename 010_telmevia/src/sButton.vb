@@ -470,6 +470,16 @@ Public Class sButton
     Protected Overrides Sub OnPaintBackground(ByVal pevent As System.Windows.Forms.PaintEventArgs)
     End Sub
 
+    Protected Overrides Sub OnEnabledChanged(ByVal e As EventArgs)
+        MyBase.OnEnabledChanged(e)
+        ' Windows' hit test passes a pointer over a disabled child window on to the window under
+        ' it; Mono hands the click to the parent instead, so a disabled button goes under the
+        ' controls that it covers, and back on top once enabled (fLiveView's disabled SButton2
+        ' lies on its Custom buttons button).
+        If Type.GetType("Mono.Runtime") Is Nothing Then Return
+        If Enabled Then BringToFront() Else SendToBack()
+    End Sub
+
     Protected Overrides Sub OnMouseEnter(ByVal e As EventArgs)
         buttonstatus = 1
         MyBase.OnMouseEnter(e)

@@ -13,10 +13,11 @@ Public Class DownloadTests
             Try
                 ' The span asked for (whole seconds) lies in what the stand-in has recorded since it started.
                 Threading.Thread.Sleep(4000)
-                ' The live window's button opens the download manager; Camera 1 (it records all the
-                ' time) for a second that has passed, queued to start now.
-                Dim windows = StartTests.start(folder, "fObserver=+login:admin:observer;menu:mprivatelive", "fLiveView=+click:SButton1", "fDownloadManager=+pick:SComboBox1:0;pick:SComboBox2:1;span:1;click:UcPanelButton1;done", "fMsg=Yes")
-                Assert.Equal({"fObserver", "language=0 monitors=1", "fLiveView", "fDownloadManager", "fMsg"}, windows)
+                ' The live window's button opens the download manager; More >> shows its lower panels
+                ' inside the window; Camera 1 (it records all the time) for a second that has passed,
+                ' queued to start now.
+                Dim windows = StartTests.start(folder, "fObserver=+login:admin:observer;menu:mprivatelive", "fLiveView=+click:SButton1", "fDownloadManager=+click:SButton6;inside:Panel3:Panel1;pick:SComboBox1:0;pick:SComboBox2:1;span:1;click:UcPanelButton1;done", "fMsg=Yes")
+                Assert.Equal({"fObserver", "language=0 monitors=1", "fLiveView", "fDownloadManager", "inside Panel3 Panel1", "fMsg"}, windows)
             Finally
                 standin.Close()
             End Try
