@@ -203,31 +203,18 @@ Public Class fReplay2
         If item IsNot Nothing Then RaiseEvent SetCustomFilter(DateTime.FromFileTimeUtc(item.firststamp).ToLocalTime)
     End Sub
 
-    ''' <summary>
-    ''' The list fills the client area above the row of buttons (laid out here: under Mono the
-    ''' skin's borders leave anchored controls beyond the client area).
-    ''' </summary>
-    Protected Overrides Sub OnLayout(ByVal levent As LayoutEventArgs)
-        MyBase.OnLayout(levent)
-        If ListView1 Is Nothing Then Return
-        ListView1.Size = New Size(ClientSize.Width - 16, ClientSize.Height - 50)
-        For Each button As Button In {Button1, Button2, Button3, Button4}
-            button.Top = ClientSize.Height - 34
-        Next
-    End Sub
-
     Private Sub InitializeComponent()
-        ListView1 = New ListView With {.View = View.Details, .FullRowSelect = True, .MultiSelect = False, .HideSelection = False, .Location = New Point(8, 8), .Size = New Size(784, 512)}
+        ListView1 = New ListView With {.View = View.Details, .FullRowSelect = True, .MultiSelect = False, .HideSelection = False, .Location = New Point(8, 8), .Size = New Size(784, 512), .Anchor = AnchorStyles.Top Or AnchorStyles.Bottom Or AnchorStyles.Left Or AnchorStyles.Right}
         ListView1.Columns.Add("", 90)
         ListView1.Columns.Add("Server", 50)
         ListView1.Columns.Add("Device", 50)
         ListView1.Columns.Add("From", 130)
         ListView1.Columns.Add("To", 130)
         ListView1.Columns.Add("", 320)
-        Button1 = New Button With {.Location = New Point(8, 528), .Size = New Size(120, 26), .Text = "Replay"}
-        Button2 = New Button With {.Location = New Point(134, 528), .Size = New Size(120, 26), .Text = "Download"}
-        Button3 = New Button With {.Location = New Point(260, 528), .Size = New Size(120, 26), .Text = "Downloads"}
-        Button4 = New Button With {.Location = New Point(386, 528), .Size = New Size(120, 26), .Text = "Snapshots"}
+        Button1 = New Button With {.Location = New Point(8, 528), .Size = New Size(120, 26), .Text = "Replay", .Anchor = AnchorStyles.Bottom Or AnchorStyles.Left}
+        Button2 = New Button With {.Location = New Point(134, 528), .Size = New Size(120, 26), .Text = "Download", .Anchor = AnchorStyles.Bottom Or AnchorStyles.Left}
+        Button3 = New Button With {.Location = New Point(260, 528), .Size = New Size(120, 26), .Text = "Downloads", .Anchor = AnchorStyles.Bottom Or AnchorStyles.Left}
+        Button4 = New Button With {.Location = New Point(386, 528), .Size = New Size(120, 26), .Text = "Snapshots", .Anchor = AnchorStyles.Bottom Or AnchorStyles.Left}
         SuspendLayout()
         StartPosition = FormStartPosition.Manual
         ClientSize = New Size(800, 562)

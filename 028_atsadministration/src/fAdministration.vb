@@ -233,29 +233,16 @@ Public Class fAdministration
         RaiseEvent OpenSpyForm()
     End Sub
 
-    ''' <summary>
-    ''' The list fills the client area between the labels and the buttons (laid out here: under
-    ''' Mono the skin's borders leave anchored controls beyond the client area).
-    ''' </summary>
-    Protected Overrides Sub OnLayout(ByVal levent As LayoutEventArgs)
-        MyBase.OnLayout(levent)
-        If ListView1 Is Nothing Then Return
-        Label2.Left = ClientSize.Width - 408
-        ListView1.Size = New Size(ClientSize.Width - 16, ClientSize.Height - 74)
-        Button1.Top = ClientSize.Height - 34
-        Button2.Top = ClientSize.Height - 34
-    End Sub
-
     Private Sub InitializeComponent()
         Label1 = New Label With {.Location = New Point(8, 8), .Size = New Size(380, 20)}
-        Label2 = New Label With {.Location = New Point(392, 8), .Size = New Size(400, 20), .TextAlign = ContentAlignment.TopRight}
-        ListView1 = New ListView With {.View = View.Details, .FullRowSelect = True, .Location = New Point(8, 32), .Size = New Size(784, 488)}
+        Label2 = New Label With {.Location = New Point(392, 8), .Size = New Size(400, 20), .TextAlign = ContentAlignment.TopRight, .Anchor = AnchorStyles.Top Or AnchorStyles.Right}
+        ListView1 = New ListView With {.View = View.Details, .FullRowSelect = True, .Location = New Point(8, 32), .Size = New Size(784, 488), .Anchor = AnchorStyles.Top Or AnchorStyles.Bottom Or AnchorStyles.Left Or AnchorStyles.Right}
         ListView1.Columns.Add("Time", 70)
         ListView1.Columns.Add("Answer", 140)
         ListView1.Columns.Add("Server", 50)
         ListView1.Columns.Add("", 500)
-        Button1 = New Button With {.Location = New Point(8, 528), .Size = New Size(120, 26), .Text = "Map"}
-        Button2 = New Button With {.Location = New Point(134, 528), .Size = New Size(120, 26), .Text = "Log"}
+        Button1 = New Button With {.Location = New Point(8, 528), .Size = New Size(120, 26), .Text = "Map", .Anchor = AnchorStyles.Bottom Or AnchorStyles.Left}
+        Button2 = New Button With {.Location = New Point(134, 528), .Size = New Size(120, 26), .Text = "Log", .Anchor = AnchorStyles.Bottom Or AnchorStyles.Left}
         SuspendLayout()
         StartPosition = FormStartPosition.Manual
         ClientSize = New Size(800, 562)
