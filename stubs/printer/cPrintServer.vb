@@ -225,13 +225,13 @@ Public Class cPrintServer
         target.Write(bytes, 0, bytes.Length)
     End Sub
 
-    ''' <summary>printer [port] [spool folder]: serves until Enter is pressed.</summary>
+    ''' <summary>printer [port] [spool folder]: serves until the process is stopped.</summary>
     Public Shared Sub Main(ByVal args As String())
         Dim port = If(args.Length > 0, CInt(args(0)), 6310)
         Dim spool = If(args.Length > 1, args(1), Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "spool"))
         Using server As New cPrintServer(port, spool)
             Console.WriteLine("printer " & PRINTERNAME & ": CUPS_SERVER=127.0.0.1:" & server.Port & ", documents in " & spool)
-            Console.ReadLine()
+            Threading.Thread.Sleep(Threading.Timeout.Infinite)
         End Using
     End Sub
 

@@ -158,9 +158,9 @@ Public Class cCamera
         Return True
     End Function
 
-    Public Sub PulseOutput(ByVal output As Integer, ByVal milliseconds As Integer)
+    Public Sub PulseOutput(ByVal output As Integer, ByVal seconds As Integer)
         SyncLock statehandle
-            outputuntil(output) = Date.UtcNow.AddMilliseconds(milliseconds)
+            outputuntil(output) = Date.UtcNow.AddSeconds(seconds)
         End SyncLock
     End Sub
 

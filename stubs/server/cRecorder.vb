@@ -183,8 +183,9 @@ Public Class cRecorder
                 ' media open <userid> <userinternalid> <deviceid> <connectionid> <mediatype> <priority>
                 Dim link As cMediaLink = getlink(cConvert.ToLong(values(7)))
                 If link Is Nothing OrElse Not cameras.TryGetValue(cConvert.ToShort(values(6)), camera) Then Return
-                ' Media type 2 asks for the sound of the camera's microphone.
-                If link.live Then camera.Subscribe(link.sender, values(8) = "2")
+                ' Media type 2 asks for the sound of the camera's microphone; from 4 on (window + 4,
+                ' window + 10) a replay viewer asks, which gets only recorded samples.
+                If link.live AndAlso cConvert.ToInteger(values(8)) < 4 Then camera.Subscribe(link.sender, values(8) = "2")
 
             Case "media close"
                 ' media close <userid> <userinternalid> <deviceid> <connectionid> <mediatype>
@@ -276,11 +277,12 @@ Public Class cRecorder
                 SyncLock datahandle
                     tourid = 1 + dataset.TOURS.Rows.Cast(Of cServerDataSet.TOURSRow).Select(Function(t) t.id).DefaultIfEmpty(0).Max
                     Dim row As cServerDataSet.TOURSRow = DirectCast(dataset.TOURS.NewRow, cServerDataSet.TOURSRow)
-                    row.id = tourid : row.deviceid = camera.deviceid : row.name = values(5) : row.resumetime = 0 : row.random = 0
+                    ' The least resume time that the client's tour editor takes (10..3600 s).
+                    row.id = tourid : row.deviceid = camera.deviceid : row.name = values(5) : row.resumetime = 10 : row.random = 0
                     dataset.TOURS.AddTOURSRow(row)
                 End SyncLock
                 owner.Save()
-                commander.SendCommandToAll({"ptztour", "add", cConvert.ToString(tourid), values(4), values(5), "0"})
+                commander.SendCommandToAll({"ptztour", "add", cConvert.ToString(tourid), values(4), values(5), "10"})
 
             Case "ptztour update"
                 ' ptztour update <tourid> <deviceid> <tourdata> <resumetime> <random>; tourdata rows: presetid, speed, delay
@@ -331,10 +333,10 @@ Public Class cRecorder
                 send(context, "addon", "lpr", "plate", "updateresult", values(8), values(9), "ok")
 
             Case "output pulse"
-                ' output pulse <deviceid> <output> <pulsetime ms>
+                ' output pulse <deviceid> <output> <pulsetime s>
                 If Not cameras.TryGetValue(cConvert.ToShort(values(4)), camera) Then Return
                 camera.PulseOutput(cConvert.ToInteger(values(5)), cConvert.ToInteger(values(6)))
-                owner.AddDeviceEvent(Me, camera, "output " & values(5) & " pulsed for " & values(6) & " ms")
+                owner.AddDeviceEvent(Me, camera, "output " & values(5) & " pulsed for " & values(6) & " s")
 
             Case "device manualrecordingstart", "device manualrecordingstop"
                 ' device manualrecordingstart <deviceid> <livecontext> <seconds> <userid> <userinternalid>
@@ -462,8 +464,8 @@ Public Class cRecorder
 
     ''' <summary>
     ''' The recording statistics of devices: rows of day (yyyymmdd, local time), device id and 24
-    ''' hour values, each a bit mask whose bit n is set when minutes 2n and 2n+1 of the hour hold
-    ''' recorded pictures; the first element is the number of rows.
+    ''' hour values, each a bit mask whose bit n is set when the camera recorded minutes 2n and 2n+1
+    ''' of the hour from their start on; the first element is the number of rows.
     ''' </summary>
     Private Function recordstats(ByVal devices As IEnumerable(Of Short)) As String
         Dim rows As New List(Of String)
@@ -471,8 +473,11 @@ Public Class cRecorder
             Dim camera As cCamera = Nothing
             If Not cameras.TryGetValue(deviceid, camera) Then Continue For
             Dim days As New SortedDictionary(Of Integer, UInteger())
-            For Each sample In camera.GetRecording(0, Long.MaxValue)
+            Dim samples As List(Of cSample) = camera.GetRecording(0, Long.MaxValue)
+            For Each sample In samples
                 Dim time As Date = Date.FromFileTimeUtc(sample.absolutetimestamp).ToLocalTime
+                ' The two minutes in which the recording begins are only partly recorded: left out.
+                If time.AddTicks(-time.Ticks Mod TimeSpan.TicksPerMinute).AddMinutes(-(time.Minute Mod 2)).ToFileTime < samples(0).absolutetimestamp Then Continue For
                 Dim day As Integer = time.Year * 10000 + time.Month * 100 + time.Day
                 If Not days.ContainsKey(day) Then days.Add(day, New UInteger(23) {})
                 days(day)(time.Hour) = days(day)(time.Hour) Or (1UI << (time.Minute \ 2))

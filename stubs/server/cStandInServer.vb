@@ -176,6 +176,8 @@ Public Class cStandInServer
             SyncLock datahandle
                 systemlog.Add(Date.Now.ToString("s") & " " & GetUserName(cConvert.ToInteger(values(3))) & " " & values(5) & " " & values(6))
             End SyncLock
+            ' to the logged-in clients: systemlog item <timestamp> <userid> <userinternalid> <action> <actiondata>
+            commander.SendCommandToAll({"systemlog", "item", cConvert.ToString(Date.UtcNow.ToFileTimeUtc), values(3), values(4), values(5), values(6)})
             Return
         End If
 
@@ -266,7 +268,8 @@ Public Class cStandInServer
                     removed = events.RemoveAll(Function(e) e.eventid = values(4))
                 End SyncLock
                 If removed > 0 Then commander.SendCommandToAll({"eventex", "close", values(4), values(5), values(6), values(7), values(8)})
-                send(context, "eventex", "closeresult", values(4), values(8), If(removed > 0, "ok", "error"))
+                ' Only a close that failed is answered.
+                If removed = 0 Then send(context, "eventex", "closeresult", values(4), values(8), "error")
 
             Case "object output"
                 ' object output pulse <objectid> <output> <pulsetime>
@@ -276,7 +279,7 @@ Public Class cStandInServer
                     item.eventid = "event-object-0-" & cConvert.ToString(lasteventid)
                     item.eventsourceid = cCommon.GetExternalEventSource(cConvert.ToInteger(values(5)), cConvert.ToInteger(values(6)))
                     item.time = Date.Now
-                    item.usermessage = "output " & values(6) & " pulsed for " & values(7) & " ms by " & username
+                    item.usermessage = "output " & values(6) & " pulsed for " & values(7) & " s by " & username
                     item.name1 = "" : item.name2 = ""
                     events.Add(item)
                 End SyncLock

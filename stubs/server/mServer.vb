@@ -10,21 +10,19 @@ Module mServer
         Dim datafile As String = IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "server.xml")
         Dim adminport As Integer = mServer.ADMINPORT
         Dim serverport As Integer = mServer.SERVERPORT
-        Dim edition As String = "LICENSE"
 
         For index As Integer = 0 To args.Length - 2 Step 2
             Select Case args(index)
                 Case "--data" : datafile = args(index + 1)
                 Case "--admin-port" : adminport = CInt(args(index + 1))
                 Case "--server-port" : serverport = CInt(args(index + 1))
-                ' Only a test or a try starts the stand-in licensed; the README never does.
-                Case "--edition" : edition = args(index + 1)
             End Select
         Next
 
-        Dim server As New cStandInServer(datafile, adminport, serverport, edition)
+        ' Started this way it has no licence: only a caller's own constructor call (a test's, a try's) licenses it.
+        Dim server As New cStandInServer(datafile, adminport, serverport)
         server.Start()
-        Console.WriteLine("administrator server on 127.0.0.1:" & adminport & ", edition " & edition)
+        Console.WriteLine("administrator server on 127.0.0.1:" & adminport & ", no licence")
         For Each recorder In server.recorders
             Console.WriteLine("recorder " & recorder.serverid & " (" & recorder.name & ") on 127.0.0.1:" & recorder.port)
         Next

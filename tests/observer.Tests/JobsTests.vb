@@ -190,7 +190,7 @@ Public Module Steps
                     End Sub
                 timer.Start()
             Case Else
-                Return SnapshotSteps.run(form, what) OrElse ArchiveSteps.run(form, what) OrElse JoystickSteps.run(form, what)
+                Return SnapshotSteps.run(form, what) OrElse ArchiveSteps.run(form, what) OrElse JoystickSteps.run(form, what) OrElse AlarmLogSteps.run(form, what)
         End Select
         Return True
     End Function

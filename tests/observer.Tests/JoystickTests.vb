@@ -8,8 +8,7 @@ Public Class JoystickTests
 
     <Fact>
     Public Sub JoystickMovesTheCameraOfTheActiveLiveWindow()
-        ' The administrator's profile DEFAULT: the live video over TCP (the stand-in sends no multicast).
-        Dim folder = JobsTests.installed(Sub(xml) xml.Descendants("USERPROFILES").First().Element("profile").Value = "DEFAULT")
+        Dim folder = JobsTests.installed(Sub(xml) Return)
         Try
             Dim standin = JobsTests.licensed(folder)
             Try

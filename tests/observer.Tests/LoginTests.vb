@@ -161,10 +161,7 @@ Public Class LoginTests
     ' A system with a video wall offers it in the menu, and it opens.
     <Fact>
     Public Sub VideoWallOpens()
-        setting("VIDEOWALLCOLUMNS", "2")
-        setting("VIDEOWALLROWS", "2")
-        serve("PROFESSIONAL")
-        opens("click:mvideowall", "fVideoWall", False)
+        opens("click:mvideowall", "fVideoWall")
     End Sub
 
     ' Licensed, logged in: the menu item (its path of clicks) opens its window, then exit.

@@ -7,8 +7,7 @@ Public Class SnapshotTests
 
     <Fact>
     Public Sub SnapshotOfALiveCameraLandsInTheSnapshotWindow()
-        ' The administrator's profile DEFAULT: the live video over TCP (the stand-in sends no multicast).
-        Dim folder = JobsTests.installed(Sub(xml) xml.Descendants("USERPROFILES").First().Element("profile").Value = "DEFAULT")
+        Dim folder = JobsTests.installed(Sub(xml) Return)
         Try
             Dim standin = JobsTests.licensed(folder)
             Try

@@ -129,7 +129,7 @@ Public Class ServerTests
         Dim values = Expect(received, "dataset", "get")
         Dim dataset As New cAdministratorDataSet
         dataset.ReadXml(New IO.StringReader(values(5)))
-        Assert.Equal(2, dataset.USERS.Count)
+        Assert.Equal(3, dataset.USERS.Count)
         Dim users = DirectCast(dataset.USERS.Select("username='operator'"), cAdministratorDataSet.USERSRow())
         Assert.Equal(cCommon.ProtectStringOneWay("operator1"), users(0).password)
         Assert.Equal("127.0.0.1", dataset.SERVERS(0).lanaddress)

@@ -53,22 +53,14 @@ Public Class FormsTests
 
     <Fact>
     Public Sub ExternalOutputPulsesAnObjectOutput()
-        With administratordataset
-            Dim item = .OBJECTS.NewOBJECTSRow()
-            item.id = 3 : item.name = "Barrier"
-            .OBJECTS.AddOBJECTSRow(item)
-            Dim element = .OBJECTELEMENTS.NewOBJECTELEMENTSRow()
-            element.objectid = 3 : element.elementid = 1 : element.name = "Open" : element.snmpclass = "OUTPUT" : element.snmpnumber = 2
-            .OBJECTELEMENTS.AddOBJECTELEMENTSRow(element)
-        End With
         Dim form = open(New fExternalOutput)
         Dim list = named(Of ListBox)(form, "SListBox1")
-        Assert.Equal({"3 - Barrier"}, list.Items.Cast(Of String)())
+        Assert.Equal({"1 - Barrier"}, list.Items.Cast(Of String)())
         list.SelectedIndex = 0
         Dim outputs = named(Of lanradex.ucoutputs)(form, "UcOutputs1")
         Input.Press(named(Of Label)(outputs, "Label1_1"), 2, 2)
         Dim message = StandInSystem.expect(system.adminanswers, "eventex", Nothing)
-        Assert.Contains(message, Function(field) field = "output 2 pulsed for 5 ms by admin")
+        Assert.Contains(message, Function(field) field = "output 2 pulsed for 5 s by admin")
     End Sub
 
     <Fact>

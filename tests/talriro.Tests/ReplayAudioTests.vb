@@ -35,9 +35,8 @@ Public Class ReplayAudioTests
         Return form
     End Function
 
-    ''' <summary>Camera 1, as the server's data set has it with the change, in the first tile of a view of 4, selected.</summary>
-    Private Function tile(ByVal change As Action(Of solrenoron.cServerDataSet.DEVICESRow)) As fLiveView
-        change(CType(servers(0).serverdataset.DEVICES.Select("id=1")(0), solrenoron.cServerDataSet.DEVICESRow))
+    ''' <summary>Camera 1 (with its microphone and its speaker on port 1) in the first tile of a view of 4, selected.</summary>
+    Private Function tile() As fLiveView
         system.data.RunOnce("INSERT INTO LIVEVIEWS VALUES(1, 'Gate', 4, 0, 0, 0)")
         system.data.RunOnce("INSERT INTO LIVEVIEWDEVICES VALUES(1, 0, 1, 1, 0, 0)")
         Dim form = liveview()
@@ -49,8 +48,7 @@ Public Class ReplayAudioTests
 
     <Fact>
     Public Sub ListenPlaysTheSoundOfTheCameraMicrophone()
-        ' The camera has a microphone of its own (an audio device).
-        Dim form = tile(Sub(device) device.audiodeviceid = 1)
+        Dim form = tile()
         Dim played = Interlocked.Read(atsaudio.CAudioPlayerClass.Played)
         userclick(named(Of Control)(form, "UcPanelButton4"))
         Assert.True(StandInSystem.waitfor(Function() Interlocked.Read(atsaudio.CAudioPlayerClass.Played) > played))
@@ -59,13 +57,7 @@ Public Class ReplayAudioTests
 
     <Fact>
     Public Sub PushToTalkSendsTheMicrophoneToTheCameraSpeaker()
-        ' A camera of brand 1 (PCM) with a speaker on its first port.
-        Dim form = tile(Sub(device)
-                            device.audiomode = 2 : device.port = 1
-                            Dim type = servers(0).serverdataset.DYNAMICTYPES.NewRow()
-                            type("id") = device.id : type("brandid") = 1 : type("audiomode") = 2
-                            servers(0).serverdataset.DYNAMICTYPES.Rows.Add(type)
-                        End Sub)
+        Dim form = tile()
         Dim talk = named(Of Control)(form, "UcPanelButton21")
         Assert.True(talk.Enabled)
         Dim speaker = system.standin.recorders(0).cameras(1)

@@ -32,21 +32,6 @@ Public Class StandInSystem
         File.Copy(Path.Combine(Path.GetDirectoryName(GetType(StandInSystem).Assembly.Location), "server.xml"), datafile)
         Dim adminport = FreePort(), serverport = FreePort()
         standin = New server.cStandInServer(datafile, adminport, serverport, "PROFESSIONAL")
-        ' Its video wall: 2 x 1 screens, the second in 4 submonitors; monitor settings for fMonitor.
-        With standin.administratordataset
-            For Each setting In {"VIDEOWALLCOLUMNS=2", "VIDEOWALLROWS=1", "VIDEOWALLUPSAMPLING=0", "VIDEOWALLASPECTRATIO=1", "VIDEOWALLFPS=0", "VIDEOWALLTEXTDELAY=3"}
-                Dim pair = setting.Split("="c)
-                For Each old In .SYSTEM2.Select("variable = '" & pair(0) & "'")
-                    old.Delete()
-                Next
-                .SYSTEM2.Rows.Add(pair)
-            Next
-            For id = 1 To 2
-                Dim monitor = .VIDEOWALL.NewVIDEOWALLRow()
-                monitor.id = id : monitor.userid = 0 : monitor.usermonitor = 0 : monitor.active = 1 : monitor.submode = id - 1
-                .VIDEOWALL.AddVIDEOWALLRow(monitor)
-            Next
-        End With
         standin.Start()
         WaitListening(adminport)
         WaitListening(serverport)

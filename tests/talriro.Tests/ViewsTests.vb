@@ -18,19 +18,8 @@ Public Class ViewsTests
         system.Dispose()
     End Sub
 
-    ''' <summary>Camera 1 as its type describes it to the client (outputs on its port 1, auto-tracking), then its tile chosen.</summary>
-    Private Sub choosecamera1(ByVal outputs As Integer, ByVal autotracking As Integer)
-        With servers(0).serverdataset
-            Dim type = .DYNAMICTYPES.NewDYNAMICTYPESRow()
-            type.id = 1 : type.outputs = outputs : type.autotracking = autotracking : type.patrolling = 0
-            .DYNAMICTYPES.AddDYNAMICTYPESRow(type)
-            CType(.DEVICES.Select("id=1")(0), solrenoron.cServerDataSet.DEVICESRow).port = 1
-            For output = 1 To outputs
-                Dim name = .SYMBOLICNAMES.NewSYMBOLICNAMESRow()
-                name.id = output : name.deviceid = 1 : name.group = "OUTPUT" : name.nameid = output : name.name = ""
-                .SYMBOLICNAMES.AddSYMBOLICNAMESRow(name)
-            Next
-        End With
+    ''' <summary>Camera 1 (outputs on its port 1, auto-tracking and patrol, as its type describes it to the client) chosen in its tile.</summary>
+    Private Sub choosecamera1()
         system.openview(form)
         userclick(viewer(form, 1))
     End Sub
@@ -87,15 +76,15 @@ Public Class ViewsTests
 
     <Fact>
     Public Sub CameraFunctionIsSwitchedOnInTheCamera()
-        ' The user's PTZ priority as the program takes it from the user's rights: 3 may use functions.
-        admin.ptzpriority2 = 3
-        choosecamera1(0, 1)
+        ' The user's PTZ priority as the program takes it from the user's row: 3 may use functions.
+        admin.ptzpriority2 = CType(administratordataset.USERS.Select("id=" & admin.userid)(0), solrenoron.cAdministratorDataSet.USERSRow).mptzpriority
+        choosecamera1()
         Dim pictures As New List(Of Byte())
         AddHandler form.SaveSnapshot, Sub(server, servername, device, devicename, time, bitmap, size) pictures.Add(CType(bitmap, Byte()))
         ' The camera writes its functions in yellow under its name: none yet.
         userclick(named(Of Control)(form, "UcPanelButton8"))
         Assert.Equal(0, yellow(pictures.Last()))
-        userclick(Input.All(Of atscontrols2.ucPanelButton)(named(Of Control)(form, "UcFunction1")).Single())
+        userclick(Input.All(Of atscontrols2.ucPanelButton)(named(Of Control)(form, "UcFunction1")).First())
         Assert.True(StandInSystem.waitfor(Function()
                                               userclick(named(Of Control)(form, "UcPanelButton8"))
                                               Return yellow(pictures.Last()) > 10
@@ -114,12 +103,12 @@ Public Class ViewsTests
 
     <Fact>
     Public Sub OutputOfTheChosenCameraIsPulsed()
-        choosecamera1(2, 0)
+        choosecamera1()
         Dim outputs = named(Of lanradex.ucoutputs)(form, "UcOutputs1")
         Input.Press(named(Of Label)(outputs, "Label1_1"), 2, 2)
-        ' The recorder tells the clients of the pulse.
-        Assert.Contains("output 2 pulsed for 5 ms", StandInSystem.expect(system.adminanswers, "eventex", "event"))
-        Assert.Equal("output 2 pulsed for 5 ms", system.standin.GetDeviceEvents(1, 1).Single().usermessage)
+        ' The recorder tells the clients of the pulse (the box's 5 s).
+        Assert.Contains("output 2 pulsed for 5 s", StandInSystem.expect(system.adminanswers, "eventex", "event"))
+        Assert.Equal("output 2 pulsed for 5 s", system.standin.GetDeviceEvents(1, 1).Single().usermessage)
     End Sub
 
 End Class

@@ -1,0 +1,107 @@
+Imports Xunit
+
+' The administrator server's answers as the program's own handlers take them (issue 23): an alarm
+' closed in the live window, and the log items that the spy window lists.
+<Collection("JobsTests")>
+Public Class AlarmLogTests
+
+    ' Runs the program (its events shown in live window 1) against the licensed stand-in with the
+    ' actions; returns the windows and steps shown.
+    Private Shared Function run(ByVal ParamArray actions() As String) As String()
+        Dim folder = JobsTests.installed(Sub(xml) Return)
+        Try
+            Dim db As New pelverex.cASQLData
+            Assert.True(db.Open(IO.Path.Combine(folder, "data", "observer.db")))
+            Assert.True(db.PrepareQuery(1, "UPDATE LOCAL SET value=? WHERE variable=?"))
+            Assert.True(db.RunOnce(1, "1", "EVENTFORM"))
+            Assert.True(db.Close())
+            Dim standin = JobsTests.licensed(folder)
+            Try
+                Return StartTests.start(folder, actions).Where(Function(w) w.StartsWith("f") AndAlso w <> "fObserver" OrElse w.StartsWith("closed=") OrElse w.StartsWith("log=")).ToArray()
+            Finally
+                standin.Close()
+            End Try
+        Finally
+            IO.Directory.Delete(folder, True)
+        End Try
+    End Function
+
+    ' The event of a manual recording, closed with a comment: the list marks it closed (image 3), and
+    ' no failure is told.
+    <Fact>
+    Public Sub ClosedAlarmLeavesTheListWithoutAFailureMessage()
+        Dim windows = run("fObserver=click:mlogin;login:admin:observer;menu;click:msharedlive;click:msharedlivegroup1;click:msharedliveview1", "fLiveView=+alarm", "fMsg=OK", "fCloseAlarm=+type:TextBox1:checked;click:SButton1", "fMsg=Yes")
+        Assert.Equal({"fLiveView", "fMsg", "fCloseAlarm", "closed=3", "fMsg"}, windows)
+    End Sub
+
+    ' A log item that a session sends comes back to the logged-in program, and the spy window lists it.
+    <Fact>
+    Public Sub SpyWindowListsTheLogItemsOfTheSystem()
+        Dim windows = run("fObserver=click:mlogin;login:admin:observer;menu;click:madmin;click:madmindevices", "fMsg=Yes", "fAdministration=+spy", "fSpy=+log", "fMsg=Yes")
+        Assert.Equal("log=1/1 | note | door open", windows.Single(Function(w) w.StartsWith("log=")))
+    End Sub
+
+End Class
+
+' In the program's process: the live window's alarm and the spy window's log.
+Public Module AlarmLogSteps
+
+    Private ReadOnly flags As Reflection.BindingFlags = Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance
+
+    Private Function field(ByVal form As Form, ByVal name As String) As Control
+        Return DirectCast(form.GetType().GetProperty(name, flags).GetValue(form), Control)
+    End Function
+
+    Private Sub click(ByVal form As Form, ByVal name As String)
+        GetType(Control).GetMethod("OnClick", flags).Invoke(form.Controls.Find(name, True)(0), {EventArgs.Empty})
+    End Sub
+
+    ' alarm: once a viewer shows a picture (at most 20 s), a manual recording of its camera; its
+    ' event, once listed, is closed (the dialog answered by its own action); a second after the list
+    ' marks it closed, its image and the end of the program.
+    ' spy: the administration's Log button.
+    ' log: a log item sent on the program's commander, as a live window sends one; once the spy
+    ' window lists it (at most 10 s), its user, action and data, and the end of the program.
+    Public Function run(ByVal form As Form, ByVal what As String) As Boolean
+        Dim until = Date.Now.AddSeconds(20)
+        Select Case what
+            Case "alarm"
+                Dim viewers = DirectCast(form.GetType().GetField("liveviewers", flags).GetValue(form), atscontrols2.ucLiveViewer2())
+                Dim list = DirectCast(form.Controls.Find("SListView1", True)(0), ListView)
+                Dim closed = Date.MaxValue
+                Steps.poll(Function() viewers.Any(Function(v) v IsNot Nothing AndAlso v.MediaStatusEx >= 2) OrElse Date.Now > until,
+                           Sub()
+                               form.GetType().GetMethod("liveviewerclickhandler", flags).Invoke(form, {viewers.First(Function(v) v IsNot Nothing AndAlso v.MediaStatusEx >= 2)})
+                               click(form, "UcPanelButton23")
+                               Steps.poll(Function() list.Items.Count > 0 OrElse Date.Now > until,
+                                          Sub()
+                                              list.Items(0).Selected = True
+                                              click(form, "UcPanelButton29")
+                                              Steps.poll(Function()
+                                                             If list.Items(0).ImageIndex = 3 AndAlso closed = Date.MaxValue Then closed = Date.Now
+                                                             Return closed < Date.MaxValue AndAlso Date.Now > closed.AddSeconds(1) OrElse Date.Now > until
+                                                         End Function,
+                                                         Sub()
+                                                             Console.WriteLine("closed=" & list.Items(0).ImageIndex)
+                                                             Application.OpenForms("fObserver").Close()
+                                                         End Sub)
+                                          End Sub)
+                           End Sub)
+            Case "spy"
+                ' The administration's Log button (its controls have no names).
+                GetType(Control).GetMethod("OnClick", flags).Invoke(field(form, "Button2"), {EventArgs.Empty})
+            Case "log"
+                Dim list = DirectCast(field(form, "ListView1"), ListView)
+                ixleza.ats.commander.SendCommand({"systemlog", CStr(ixleza.ats.admin.userid), CStr(ixleza.ats.admin.userinternalid), "note", "door open"}, 0)
+                Steps.poll(Function() list.Items.Count > 0 OrElse Date.Now > until,
+                           Sub()
+                               If list.Items.Count > 0 Then Console.WriteLine("log=" & String.Join(" | ", list.Items(0).SubItems.Cast(Of ListViewItem.ListViewSubItem)().Skip(1).Select(Function(s) s.Text)))
+                               Application.OpenForms("fObserver").Close()
+                           End Sub)
+            Case Else
+                Return False
+        End Select
+        Return True
+    End Function
+
+End Module
