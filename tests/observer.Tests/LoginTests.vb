@@ -15,7 +15,7 @@ Public Class LoginTests
     Private standin As server.cStandInServer
 
     ' The menu of an administrator logged in with the stand-in's data.
-    Private Const GROWN As String = "menu=msharedlive msharedlivegroup1 msharedliveview1 mprivatelive mrecordings msetup madmin madmindevices madminrecordings madminviews madminaddons madminusers madminexternal madminlicense mplayer mhelp mhelpoffline mhelponline mhelpateas mexit"
+    Private Const GROWN As String = "menu=msharedlive msharedlivegroup1 msharedliveview1 mprivatelive mrecordings mvideowall msetup madmin madmindevices madminrecordings madminviews madminaddons madminusers madminexternal madminlicense mplayer mhelp mhelpoffline mhelponline mhelpateas mexit"
 
     Private Shared Function freeport() As Integer
         Dim listener As New TcpListener(IPAddress.Loopback, 0)
