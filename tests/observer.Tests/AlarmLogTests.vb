@@ -57,8 +57,8 @@ Public Module AlarmLogSteps
     End Sub
 
     ' alarm: once a viewer shows a picture (at most 20 s), a manual recording of its camera; its
-    ' event, once listed, is closed (the dialog answered by its own action); a second after the list
-    ' marks it closed, its image and the end of the program.
+    ' event, once listed and the recording's message answered, is closed (the dialog answered by
+    ' its own action); a second after the list marks it closed, its image and the end of the program.
     ' spy: the administration's Log button.
     ' log: a log item sent on the program's commander, as a live window sends one; once the spy
     ' window lists it (at most 10 s), its user, action and data, and the end of the program.
@@ -68,12 +68,17 @@ Public Module AlarmLogSteps
             Case "alarm"
                 Dim viewers = DirectCast(form.GetType().GetField("liveviewers", flags).GetValue(form), atscontrols2.ucLiveViewer2())
                 Dim list = DirectCast(form.Controls.Find("SListView1", True)(0), ListView)
-                Dim closed = Date.MaxValue
+                Dim closed = Date.MaxValue, shown = False
                 Steps.poll(Function() viewers.Any(Function(v) v IsNot Nothing AndAlso v.MediaStatusEx >= 2) OrElse Date.Now > until,
                            Sub()
                                form.GetType().GetMethod("liveviewerclickhandler", flags).Invoke(form, {viewers.First(Function(v) v IsNot Nothing AndAlso v.MediaStatusEx >= 2)})
                                click(form, "UcPanelButton23")
-                               Steps.poll(Function() list.Items.Count > 0 OrElse Date.Now > until,
+                               ' Once the recording's message is answered and its event listed.
+                               Steps.poll(Function()
+                                              Dim message = Application.OpenForms.Cast(Of Form).Any(Function(f) f.GetType().Name = "fMsg")
+                                              shown = shown OrElse message
+                                              Return shown AndAlso Not message AndAlso list.Items.Count > 0 OrElse Date.Now > until
+                                          End Function,
                                           Sub()
                                               list.Items(0).Selected = True
                                               click(form, "UcPanelButton29")
