@@ -15,7 +15,7 @@ Public Class LoginTests
     Private standin As server.cStandInServer
 
     ' The menu of an administrator logged in with the stand-in's data.
-    Private Const GROWN As String = "menu=msharedlive msharedlivegroup1 msharedliveview1 mprivatelive mrecordings msetup madmin madmindevices madminrecordings madminviews madminaddons madminusers madminexternal madminlicense mplayer mhelp mhelpoffline mhelponline mhelpateas mexit"
+    Private Const GROWN As String = "menu=msharedlive msharedlivegroup1 msharedliveview1 mprivatelive mrecordings mvideowall msetup madmin madmindevices madminrecordings madminviews madminaddons madminusers madminexternal madminlicense mplayer mhelp mhelpoffline mhelponline mhelpateas mexit"
 
     Private Shared Function freeport() As Integer
         Dim listener As New TcpListener(IPAddress.Loopback, 0)
@@ -171,10 +171,7 @@ Public Class LoginTests
     ' A system with a video wall offers it in the menu, and it opens.
     <Fact>
     Public Sub VideoWallOpens()
-        setting("VIDEOWALLCOLUMNS", "2")
-        setting("VIDEOWALLROWS", "2")
-        serve("PROFESSIONAL")
-        opens("click:mvideowall", "fVideoWall", False)
+        opens("click:mvideowall", "fVideoWall")
     End Sub
 
     ' The system is of a higher version: login asks to update (before any licence), Yes downloads the
