@@ -48,6 +48,8 @@ Public Class PlayerTests
         Using player As New fATSPlayer()
             player.Show()
             Assert.Equal("Player", player.Text)
+            ' Mono's dialog opens on ~/Desktop and refuses any file while that folder is missing.
+            DirectCast(GetType(fATSPlayer).GetProperty("OpenFileDialog1", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).GetValue(player), FileDialog).InitialDirectory = folder
             ' The file dialog, once it shows: the archive's name typed, then its Open button.
             Dim timer As New Timer With {.Interval = 50}
             AddHandler timer.Tick, Sub()
