@@ -7,11 +7,15 @@ Public Class RecordingsTests
 
     <Fact>
     Public Sub RecordingsWindowListsTheRecordingsAndEventsAndReplaysARow()
-        Dim folder = JobsTests.installed(Sub(xml) xml.Descendants("USERPROFILES").First().Element("profile").Value = "DEFAULT")
+        Dim folder = JobsTests.installed(Sub(xml) Return)
         Try
             Dim standin = JobsTests.licensed(folder)
             Try
-                Threading.Thread.Sleep(3000)
+                ' The statistics mark two minutes that the camera recorded from their start on: the
+                ' test waits for the first two minutes that began after the stand-in.
+                Dim started = Date.Now
+                Dim whole = started.Date.AddMinutes(Math.Floor(started.TimeOfDay.TotalMinutes / 2) * 2 + 2)
+                Threading.Thread.Sleep(whole.AddSeconds(3) - started)
                 standin.AddDeviceEvent(standin.recorders(0), standin.recorders(0).cameras(1), "motion")
                 Dim windows = StartTests.start(folder, "fObserver=+login:admin:observer;recordings", "fReplay2=+rows", "fLiveView=+replaying", "fMsg=Yes")
                 Assert.Contains("Recordings 1", windows)
