@@ -8,22 +8,17 @@ Public Class AlarmLogTests
     ' Runs the program (its events shown in live window 1) against the licensed stand-in with the
     ' actions; returns the windows and steps shown.
     Private Shared Function run(ByVal ParamArray actions() As String) As String()
-        Dim folder = JobsTests.installed(Sub(xml) Return)
-        Try
-            Dim db As New pelverex.cASQLData
-            Assert.True(db.Open(IO.Path.Combine(folder, "data", "observer.db")))
-            Assert.True(db.PrepareQuery(1, "UPDATE LOCAL SET value=? WHERE variable=?"))
-            Assert.True(db.RunOnce(1, "1", "EVENTFORM"))
-            Assert.True(db.Close())
-            Dim standin = JobsTests.licensed(folder)
-            Try
-                Return StartTests.start(folder, actions).Where(Function(w) w.StartsWith("f") AndAlso w <> "fObserver" OrElse w.StartsWith("closed=") OrElse w.StartsWith("log=")).ToArray()
-            Finally
-                standin.Close()
-            End Try
-        Finally
-            IO.Directory.Delete(folder, True)
-        End Try
+        Dim windows As String() = Nothing
+        JobsTests.withstandin(Sub(xml) Return,
+            Sub(folder, standin)
+                Dim db As New pelverex.cASQLData
+                Assert.True(db.Open(IO.Path.Combine(folder, "data", "observer.db")))
+                Assert.True(db.PrepareQuery(1, "UPDATE LOCAL SET value=? WHERE variable=?"))
+                Assert.True(db.RunOnce(1, "1", "EVENTFORM"))
+                Assert.True(db.Close())
+                windows = StartTests.start(folder, actions).Where(Function(w) w.StartsWith("f") AndAlso w <> "fObserver" OrElse w.StartsWith("closed=") OrElse w.StartsWith("log=")).ToArray()
+            End Sub)
+        Return windows
     End Function
 
     ' The event of a manual recording, closed with a comment: the list marks it closed (image 3), and

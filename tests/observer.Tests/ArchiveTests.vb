@@ -7,56 +7,42 @@ Public Class ArchiveTests
 
     <Fact>
     Public Sub ArchiveDownloadedWithAPasswordPlaysFromTheCommandLine()
-        Dim folder = JobsTests.installed(Sub(xml) Return)
-        Try
-            IO.Directory.CreateDirectory(IO.Path.Combine(folder, "archive"))
-            Dim standin = JobsTests.licensed(folder)
-            Try
+        JobsTests.withstandin(Sub(xml) Return,
+            Sub(folder, standin)
+                IO.Directory.CreateDirectory(IO.Path.Combine(folder, "archive"))
                 ' The span asked for lies in what the stand-in has recorded since it started.
                 Threading.Thread.Sleep(4000)
                 Dim windows = StartTests.start(folder, "fObserver=+login:admin:observer;menu:mprivatelive", "fLiveView=+click:SButton1", "fDownloadManager=+pick:SComboBox1:0;pick:SComboBox2:1;span:1;archive;click:SButton10;click:UcPanelButton1;done", "fInput=+answer:secret", "fMsg=Yes")
                 Assert.Equal({"fObserver", "language=0 monitors=1", "fLiveView", "fDownloadManager", "fInput", "fMsg"}, windows)
-            Finally
-                standin.Close()
-            End Try
-            ' S<server>\<camera>\<date>\<HH_mm>.ats under the folder chosen, its samples encrypted.
-            Dim archive = IO.Directory.GetFiles(IO.Path.Combine(folder, "archive", "S1", "1"), "*.ats", IO.SearchOption.AllDirectories).Single()
-            Assert.Equal(1, IO.File.ReadAllBytes(archive)(0))
+            End Sub,
+            Sub(folder)
+                ' S<server>\<camera>\<date>\<HH_mm>.ats under the folder chosen, its samples encrypted.
+                Dim archive = IO.Directory.GetFiles(IO.Path.Combine(folder, "archive", "S1", "1"), "*.ats", IO.SearchOption.AllDirectories).Single()
+                Assert.Equal(1, IO.File.ReadAllBytes(archive)(0))
 
-            ' The player opens it from the command line, asks its password and shows its pictures.
-            IO.File.WriteAllLines(IO.Path.Combine(folder, "actions"), {"fATSPlayer=+picture", "fInput=+answer:secret", "fMsg=Yes"})
-            Dim played = StartTests.start(folder, "/player", archive)
-            Assert.Equal({"fATSPlayer", "fInput", "picture", "fMsg"}, played.Where(Function(w) w <> "fObserver"))
-        Finally
-            IO.Directory.Delete(folder, True)
-        End Try
+                ' The player opens it from the command line, asks its password and shows its pictures.
+                IO.File.WriteAllLines(IO.Path.Combine(folder, "actions"), {"fATSPlayer=+picture", "fInput=+answer:secret", "fMsg=Yes"})
+                Dim played = StartTests.start(folder, "/player", archive)
+                Assert.Equal({"fATSPlayer", "fInput", "picture", "fMsg"}, played.Where(Function(w) w <> "fObserver"))
+            End Sub)
     End Sub
 
     <Fact>
     Public Sub DeleteAndClearEmptyTheTaskList()
-        Dim folder = JobsTests.installed(Sub(xml) Return)
-        Try
-            Dim standin = JobsTests.licensed(folder)
-            Try
+        JobsTests.withstandin(Sub(xml) Return,
+            Sub(folder, standin)
                 ' All cameras queued to start now; the first task deleted, then the rest cleared
                 ' (confirmed).
                 Dim windows = StartTests.start(folder, "fObserver=+login:admin:observer;menu:mprivatelive", "fLiveView=+click:SButton1", "fDownloadManager=+pick:SComboBox1:0;pick:SComboBox2:0;span:1;click:UcPanelButton1;tasks;select:0;click:SButton3;tasks;click:SButton2;tasks;quit", "fMsg=Yes", "fMsg=Yes")
                 Dim cameras = standin.recorders(0).dataset.DEVICES.Count
                 Assert.Equal({"fObserver", "language=0 monitors=1", "fLiveView", "fDownloadManager", "tasks=" & cameras, "tasks=" & cameras - 1, "fMsg", "tasks=0", "fMsg"}, windows)
-            Finally
-                standin.Close()
-            End Try
-        Finally
-            IO.Directory.Delete(folder, True)
-        End Try
+            End Sub)
     End Sub
 
     <Fact>
     Public Sub DownloadWhoseRecorderWasDownIsRetried()
-        Dim folder = JobsTests.installed(Sub(xml) Return)
-        Try
-            Dim standin = JobsTests.licensed(folder)
-            Try
+        JobsTests.withstandin(Sub(xml) Return,
+            Sub(folder, standin)
                 Threading.Thread.Sleep(4000)
                 ' The program's steps ask, through the file "recorder" beside it, for the stand-in's
                 ' recorder to be closed or started; the file goes once that is done.
@@ -71,13 +57,10 @@ Public Class ArchiveTests
                     Threading.Thread.Sleep(100)
                 End While
                 Assert.Equal({"fObserver", "language=0 monitors=1", "fLiveView", "fDownloadManager", "retry in 5 min", "fMsg"}, run.Result)
-            Finally
-                standin.Close()
-            End Try
-            Assert.Equal(2, IO.Directory.GetFiles(IO.Path.Combine(folder, "record"), "001_001_*.da?").Length)
-        Finally
-            IO.Directory.Delete(folder, True)
-        End Try
+            End Sub,
+            Sub(folder)
+                Assert.Equal(2, IO.Directory.GetFiles(IO.Path.Combine(folder, "record"), "001_001_*.da?").Length)
+            End Sub)
     End Sub
 
 End Class

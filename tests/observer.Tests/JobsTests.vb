@@ -31,40 +31,29 @@ Public Class JobsTests
 
     <Fact>
     Public Sub DemoVersionShowsTheDemoReminder()
-        Dim folder = installed(Sub(xml) xml.Descendants("SYSTEM2").First(Function(e) e.Element("variable").Value = "VERSIONTYPE").Element("value").Value = "DEMO")
-        Try
-            Dim standin = licensed(folder)
-            Try
+        withstandin(Sub(xml) xml.Descendants("SYSTEM2").First(Function(e) e.Element("variable").Value = "VERSIONTYPE").Element("value").Value = "DEMO",
+            Sub(folder, standin)
                 Dim windows = StartTests.start(folder, "fObserver=+login:admin:observer;tick:demotimer", "fDemo=close", "fMsg=Yes")
                 Assert.Equal({"fObserver", "language=0 monitors=1", "fDemo", "fMsg"}, windows)
-            Finally
-                standin.Close()
-            End Try
-        Finally
-            IO.Directory.Delete(folder, True)
-        End Try
+            End Sub)
     End Sub
 
     <Fact>
     Public Sub CustomButtonRunsItsActionThroughTheServer()
         Dim page As New Net.Sockets.TcpListener(Net.IPAddress.Loopback, 0)
         page.Start()
-        Dim folder = installed(Sub(xml) xml.Descendants("httpaction").First().Value = "http://127.0.0.1:" & DirectCast(page.LocalEndpoint, Net.IPEndPoint).Port & "/button?text=%1")
         Try
-            Dim standin = licensed(folder)
-            Try
-                Dim request = Threading.Tasks.Task.Run(Function() serve(page, "done"))
-                ' The live window's custom buttons open fButtons; button 1 (Gate) with a text.
-                Dim windows = StartTests.start(folder, "fObserver=+login:admin:observer;menu:mprivatelive", "fLiveView=+click:UcPanelButton18", "fButtons=+type:TextBox1:north;press:1;quit", "fMsg=Yes")
-                Assert.True(request.Wait(10000), "the button's action was not run")
-                Assert.Equal("GET /button?text=north HTTP/1.1", request.Result)
-                Assert.Equal({"fObserver", "language=0 monitors=1", "fLiveView", "fButtons", "fMsg"}, windows)
-            Finally
-                standin.Close()
-            End Try
+            withstandin(Sub(xml) xml.Descendants("httpaction").First().Value = "http://127.0.0.1:" & DirectCast(page.LocalEndpoint, Net.IPEndPoint).Port & "/button?text=%1",
+                Sub(folder, standin)
+                    Dim request = Threading.Tasks.Task.Run(Function() serve(page, "done"))
+                    ' The live window's custom buttons open fButtons; button 1 (Gate) with a text.
+                    Dim windows = StartTests.start(folder, "fObserver=+login:admin:observer;menu:mprivatelive", "fLiveView=+click:UcPanelButton18", "fButtons=+type:TextBox1:north;press:1;quit", "fMsg=Yes")
+                    Assert.True(request.Wait(10000), "the button's action was not run")
+                    Assert.Equal("GET /button?text=north HTTP/1.1", request.Result)
+                    Assert.Equal({"fObserver", "language=0 monitors=1", "fLiveView", "fButtons", "fMsg"}, windows)
+                End Sub)
         Finally
             page.Stop()
-            IO.Directory.Delete(folder, True)
         End Try
     End Sub
 
@@ -88,6 +77,23 @@ Public Class JobsTests
         xml.Save(IO.Path.Combine(folder, "server.xml"))
         Return folder
     End Function
+
+    ' A copy of the program (installed, its server.xml given the edit) with the stand-in licensed on
+    ' it: body runs while the stand-in does, after (if any) once it is closed; then the copy goes.
+    Friend Shared Sub withstandin(ByVal edit As Action(Of XDocument), ByVal body As Action(Of String, server.cStandInServer), Optional ByVal after As Action(Of String) = Nothing)
+        Dim folder = installed(edit)
+        Try
+            Dim standin = licensed(folder)
+            Try
+                body(folder, standin)
+            Finally
+                standin.Close()
+            End Try
+            If after IsNot Nothing Then after(folder)
+        Finally
+            IO.Directory.Delete(folder, True)
+        End Try
+    End Sub
 
     ' The stand-in server, started licensed on the ports of the folder's SYSTEM rows.
     Friend Shared Function licensed(ByVal folder As String) As server.cStandInServer

@@ -8,18 +8,11 @@ Public Class JoystickTests
 
     <Fact>
     Public Sub JoystickMovesTheCameraOfTheActiveLiveWindow()
-        Dim folder = JobsTests.installed(Sub(xml) Return)
-        Try
-            Dim standin = JobsTests.licensed(folder)
-            Try
+        JobsTests.withstandin(Sub(xml) Return,
+            Sub(folder, standin)
                 Dim windows = StartTests.start(folder, "fObserver=click:mlogin;login:admin:observer;menu;click:msharedlive;click:msharedlivegroup1;click:msharedliveview1", "fLiveView=+joystick", "fMsg=Yes")
                 Assert.Equal({"fLiveView", "ptz lock 1", "fMsg"}, windows.Where(Function(w) w.StartsWith("f") AndAlso w <> "fObserver" OrElse w.StartsWith("ptz")))
-            Finally
-                standin.Close()
-            End Try
-        Finally
-            IO.Directory.Delete(folder, True)
-        End Try
+            End Sub)
     End Sub
 
 End Class

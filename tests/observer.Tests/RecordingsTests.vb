@@ -7,10 +7,8 @@ Public Class RecordingsTests
 
     <Fact>
     Public Sub RecordingsWindowListsTheRecordingsAndEventsAndReplaysARow()
-        Dim folder = JobsTests.installed(Sub(xml) Return)
-        Try
-            Dim standin = JobsTests.licensed(folder)
-            Try
+        JobsTests.withstandin(Sub(xml) Return,
+            Sub(folder, standin)
                 ' The statistics mark two minutes that the camera recorded from their start on: the
                 ' test waits for the first two minutes that began after the stand-in.
                 Dim started = Date.Now
@@ -21,12 +19,7 @@ Public Class RecordingsTests
                 Assert.Contains("Recordings 1", windows)
                 Assert.Contains("Events 1 motion", windows)
                 Assert.Equal({"fReplay2", "fLiveView", "replaying", "fMsg"}, windows.Where(Function(w) w.StartsWith("f") AndAlso w <> "fObserver" OrElse w = "replaying"))
-            Finally
-                standin.Close()
-            End Try
-        Finally
-            IO.Directory.Delete(folder, True)
-        End Try
+            End Sub)
     End Sub
 
 End Class

@@ -7,29 +7,24 @@ Public Class SnapshotTests
 
     <Fact>
     Public Sub SnapshotOfALiveCameraLandsInTheSnapshotWindow()
-        Dim folder = JobsTests.installed(Sub(xml) Return)
-        Try
-            Dim standin = JobsTests.licensed(folder)
-            Try
+        JobsTests.withstandin(Sub(xml) Return,
+            Sub(folder, standin)
                 Dim windows = StartTests.start(folder, "fObserver=click:mlogin;login:admin:observer;menu;click:msharedlive;click:msharedlivegroup1;click:msharedliveview1", "fLiveView=+snap", "fMsg=Yes")
                 Assert.Equal({"fLiveView", "snapshot", "fSnapshot", "fMsg"}, windows.Where(Function(w) w.StartsWith("f") AndAlso w <> "fObserver" OrElse w = "snapshot"))
-            Finally
-                standin.Close()
-            End Try
-            Dim db As New pelverex.cASQLData
-            Assert.True(db.Open(IO.Path.Combine(folder, "data", "observer.db")))
-            Dim rs = db.RunResult("SELECT filename, size FROM SNAPSHOTS")
-            Assert.True(rs.Read(), "no SNAPSHOTS row")
-            Dim file = IO.Path.Combine(folder, "snapshot", rs.Item(0))
-            Dim size = CLng(rs.Item(1))
-            db.Close()
-            Assert.Equal(size, New IO.FileInfo(file).Length)
-            Using picture = Drawing.Image.FromFile(file)
-                Assert.Equal(Drawing.Imaging.ImageFormat.Jpeg.Guid, picture.RawFormat.Guid)
-            End Using
-        Finally
-            IO.Directory.Delete(folder, True)
-        End Try
+            End Sub,
+            Sub(folder)
+                Dim db As New pelverex.cASQLData
+                Assert.True(db.Open(IO.Path.Combine(folder, "data", "observer.db")))
+                Dim rs = db.RunResult("SELECT filename, size FROM SNAPSHOTS")
+                Assert.True(rs.Read(), "no SNAPSHOTS row")
+                Dim file = IO.Path.Combine(folder, "snapshot", rs.Item(0))
+                Dim size = CLng(rs.Item(1))
+                db.Close()
+                Assert.Equal(size, New IO.FileInfo(file).Length)
+                Using picture = Drawing.Image.FromFile(file)
+                    Assert.Equal(Drawing.Imaging.ImageFormat.Jpeg.Guid, picture.RawFormat.Guid)
+                End Using
+            End Sub)
     End Sub
 
 End Class
