@@ -215,9 +215,10 @@ Public Class cRecorder
                 replay(values(6), values(7), values(9), 1, 1, 1, False, True, cConvert.ToInteger(values(10)), cConvert.ToLong(values(8)))
 
             Case "media loadstats"
-                ' media loadstats <usercontext> <sessionid> <extended> <devices> <recordlimits> <timezone>
+                ' media loadstats <usercontext> <sessionid> <extended> <devices> <recordlimits> <timezone>:
+                ' answered in the plain format (two-minute masks) whatever is asked, so flagged 0
                 Dim devices = values(7).Split(","c).Select(Function(d) cConvert.ToShort(d))
-                send(context, "media", "loadstats", values(4), values(5), recordstats(devices), values(6))
+                send(context, "media", "loadstats", values(4), values(5), recordstats(devices), "0")
 
             Case "media loadstats2"
                 ' media loadstats2 <devices> <usercontext> <sessionid> <recordlimits>

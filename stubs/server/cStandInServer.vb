@@ -183,11 +183,7 @@ Public Class cStandInServer
 
         If values(2) = "systemlog" Then
             ' systemlog <userid> <userinternalid> <action> <actiondata>
-            SyncLock datahandle
-                systemlog.Add(Date.Now.ToString("s") & " " & GetUserName(cConvert.ToInteger(values(3))) & " " & values(5) & " " & values(6))
-            End SyncLock
-            ' to the logged-in clients: systemlog item <timestamp> <userid> <userinternalid> <action> <actiondata>
-            commander.SendCommandToAll({"systemlog", "item", cConvert.ToString(Date.UtcNow.ToFileTimeUtc), values(3), values(4), values(5), values(6)})
+            log(cConvert.ToInteger(values(3)), cConvert.ToInteger(values(4)), values(5), values(6))
             Return
         End If
 
@@ -249,6 +245,7 @@ Public Class cStandInServer
 
             Case "user logout"
                 ' user logout <userid> <userinternalid>
+                log(userid, internalid, "logout", username)
                 endsession(context)
                 commander.SetUserData2(context, "", 0, 0)
                 commander.Close(context)
@@ -259,7 +256,7 @@ Public Class cStandInServer
                 SyncLock datahandle
                     rows = administratordataset.CUSTOMBUTTON.Select("id=" & cConvert.ToInteger(values(6)))
                 End SyncLock
-                If rows.Length > 0 Then runbutton(DirectCast(rows(0), cAdministratorDataSet.CUSTOMBUTTONRow), {values(7), values(8), values(9), values(10)})
+                If rows.Length > 0 Then runbutton(DirectCast(rows(0), cAdministratorDataSet.CUSTOMBUTTONRow), {values(7), values(8), values(9), values(10)}, userid, internalid)
 
             Case "eventex refresh"
                 Dim items() As cEvent
@@ -356,6 +353,16 @@ Public Class cStandInServer
             End If
         End SyncLock
         commander.SendCommand(reply, context)
+        If user IsNot Nothing Then log(user.id, user.internalid, "login", user.username)
+    End Sub
+
+    ''' <summary>Logs an entry of the system and sends it to the logged-in clients.</summary>
+    Private Sub log(ByVal userid As Integer, ByVal internalid As Integer, ByVal action As String, ByVal actiondata As String)
+        SyncLock datahandle
+            systemlog.Add(Date.Now.ToString("s") & " " & GetUserName(userid) & " " & action & " " & actiondata)
+        End SyncLock
+        ' systemlog item <timestamp> <userid> <userinternalid> <action> <actiondata>
+        commander.SendCommandToAll({"systemlog", "item", cConvert.ToString(Date.UtcNow.ToFileTimeUtc), cConvert.ToString(userid), cConvert.ToString(internalid), action, actiondata})
     End Sub
 
     ' The code of a user on this system: MD5 of the upper-case name, the control code and the
@@ -368,9 +375,9 @@ Public Class cStandInServer
 
     ''' <summary>
     ''' Runs a custom button: an HTTP GET of its action URL, with the user's four inputs put in for
-    ''' %1 .. %4 and the button's credentials, on a worker thread.
+    ''' %1 .. %4 and the button's credentials, on a worker thread; the call is logged for the user.
     ''' </summary>
-    Private Sub runbutton(ByVal button As cAdministratorDataSet.CUSTOMBUTTONRow, ByVal inputs() As String)
+    Private Sub runbutton(ByVal button As cAdministratorDataSet.CUSTOMBUTTONRow, ByVal inputs() As String, ByVal userid As Integer, ByVal internalid As Integer)
         Dim address As String = Text.RegularExpressions.Regex.Replace(button.httpaction, "%([1-4])", Function(m) Uri.EscapeDataString(inputs(CInt(m.Groups(1).Value) - 1)))
         Dim username As String = button.username, password As String = button.password
         Threading.ThreadPool.QueueUserWorkItem(
@@ -385,9 +392,7 @@ Public Class cStandInServer
                 Catch ex As Exception
                     result = ex.Message
                 End Try
-                SyncLock datahandle
-                    systemlog.Add(Date.Now.ToString("s") & " custombutton " & address & " " & result)
-                End SyncLock
+                log(userid, internalid, "custombutton", address & " " & result)
             End Sub)
     End Sub
 
@@ -461,7 +466,8 @@ Public Class cStandInServer
                     For monitor As Integer = 1 To 8
                         For submonitor As Integer = 1 To 9
                             Dim shown() As Short = Nothing
-                            If Not videowall.TryGetValue(monitor * 100 + submonitor, shown) Then shown = {0, 0}
+                            ' an undivided monitor's camera (submonitor 0) is listed as its first submonitor
+                            If Not videowall.TryGetValue(monitor * 100 + submonitor, shown) AndAlso Not (submonitor = 1 AndAlso videowall.TryGetValue(monitor * 100, shown)) Then shown = {0, 0}
                             fields.Add(cConvert.ToString(shown(1)))
                             fields.Add(cConvert.ToString(shown(0)))
                         Next

@@ -29,11 +29,12 @@ Public Class AlarmLogTests
         Assert.Equal({"fLiveView", "fMsg", "fCloseAlarm", "closed=3", "fMsg"}, windows)
     End Sub
 
-    ' A log item that a session sends comes back to the logged-in program, and the spy window lists it.
+    ' The server logs a second session's login and logout, and the spy window lists both, newest first.
     <Fact>
     Public Sub SpyWindowListsTheLogItemsOfTheSystem()
         Dim windows = run("fObserver=click:mlogin;login:admin:observer;menu;click:madmin;click:madmindevices", "fMsg=Yes", "fAdministration=+spy", "fSpy=+log", "fMsg=Yes")
-        Assert.Equal("log=1/1 | note | door open", windows.Single(Function(w) w.StartsWith("log=")))
+        Dim item = "\d\d\.\d\d\.\d{4} \d\d:\d\d:\d\d \| 1/1 \| "
+        Assert.Matches("^log=" & item & "logout \| admin \| " & item & "login \| admin$", windows.Single(Function(w) w.StartsWith("log=")))
     End Sub
 
 End Class
@@ -55,8 +56,9 @@ Public Module AlarmLogSteps
     ' event, once listed and the recording's message answered, is closed (the dialog answered by
     ' its own action); a second after the list marks it closed, its image and the end of the program.
     ' spy: the administration's Log button.
-    ' log: a log item sent on the program's commander, as a live window sends one; once the spy
-    ' window lists it (at most 10 s), its user, action and data, and the end of the program.
+    ' log: a second session of the administrator logs in and out on a commander of its own, as a
+    ' second program would; once the spy window lists two items (at most 20 s), their time, user,
+    ' action and data, and the end of the program.
     Public Function run(ByVal form As Form, ByVal what As String) As Boolean
         Dim until = Date.Now.AddSeconds(20)
         Select Case what
@@ -92,10 +94,15 @@ Public Module AlarmLogSteps
                 GetType(Control).GetMethod("OnClick", flags).Invoke(field(form, "Button2"), {EventArgs.Empty})
             Case "log"
                 Dim list = DirectCast(field(form, "ListView1"), ListView)
-                ixleza.ats.commander.SendCommand({"systemlog", CStr(ixleza.ats.admin.userid), CStr(ixleza.ats.admin.userinternalid), "note", "door open"}, 0)
-                Steps.poll(Function() list.Items.Count > 0 OrElse Date.Now > until,
+                Dim second As New solrenor.cCommander(1, "nortevio", "observer", 0)
+                second.SetConnectionParams(2, ixleza.ats.connectiondeskey, ixleza.ats.connectiondesiv, ixleza.ats.connectionaeskey, ixleza.ats.connectionaesiv)
+                AddHandler second.Status1, Sub() second.SendCommand({"user", "login", "admin", "observer", ixleza.ats.atssystem.version, "", "0", "WIN", "", "0"}, 0)
+                AddHandler second.Command, Sub(sender, values, c, s) If values(3) = "login" Then second.SendCommand({"user", "logout", values(5), values(6)}, 0)
+                second.Connect("127.0.0.1", ixleza.ats.atssystem.administratorport, "")
+                Steps.poll(Function() list.Items.Count > 1 OrElse Date.Now > until,
                            Sub()
-                               If list.Items.Count > 0 Then Console.WriteLine("log=" & String.Join(" | ", list.Items(0).SubItems.Cast(Of ListViewItem.ListViewSubItem)().Skip(1).Select(Function(s) s.Text)))
+                               Console.WriteLine("log=" & String.Join(" | ", list.Items.Cast(Of ListViewItem).SelectMany(Function(i) i.SubItems.Cast(Of ListViewItem.ListViewSubItem)()).Select(Function(s) s.Text)))
+                               second.Close()
                                Application.OpenForms("fObserver").Close()
                            End Sub)
             Case Else

@@ -26,7 +26,7 @@ Public Class FormsTests
     End Sub
 
     <Fact>
-    Public Sub VideoWallPutsACameraOnASubmonitor()
+    Public Sub VideoWallPutsCamerasOnASubmonitorAndAnUndividedMonitor()
         Dim form = open(New fVideoWall)
         Dim wall = named(Of atscontrols2.ucVideoWall)(form, "UcVideoWall1")
         ' Monitor 2 starts at 4 + 128 + 4; its lower left quarter is submonitor 3.
@@ -38,6 +38,14 @@ Public Class FormsTests
         Dim server, device As Short
         wall.GetDevice(2, 3, server, device)
         Assert.Equal({1S, 2S}, {server, device})
+        ' Monitor 1 is undivided: its camera goes to submonitor 0 and comes back in the refresh.
+        Input.Press(wall, 4 + 64, 4 + 36)
+        Input.Release(wall, 4 + 64, 4 + 36)
+        Assert.Equal({1, 0}, {wall.SelectedMonitor, wall.SelectedSubMonitor})
+        Input.Click(Input.All(Of lanradex.icDeviceLabel)(form).First(Function(l) l.Text = "1"))
+        showwall(form)
+        wall.GetDevice(1, 0, server, device)
+        Assert.Equal({1S, 1S}, {server, device})
     End Sub
 
     <Fact>
