@@ -84,7 +84,7 @@ Partial Public Module ats
         End Sub
     End Class
 
-    ''' <summary>An event of the event list; sorts newest first.</summary>
+    ''' <summary>An event of the event list; sorts oldest first (the live window inserts each at the top).</summary>
     Public Class cEvent
         Implements IComparable(Of cEvent)
 
@@ -102,8 +102,8 @@ Partial Public Module ats
 
         Public Function CompareTo(other As cEvent) As Integer Implements IComparable(Of cEvent).CompareTo
             If other Is Nothing Then Return -1
-            Dim result As Integer = other.time.CompareTo(time)
-            If result = 0 Then result = String.CompareOrdinal(other.eventid, eventid)
+            Dim result As Integer = time.CompareTo(other.time)
+            If result = 0 Then result = String.CompareOrdinal(eventid, other.eventid)
             Return result
         End Function
     End Class

@@ -82,6 +82,21 @@ Public Class LiveViewTests
     End Sub
 
     <Fact>
+    Public Sub EventWindowPreloadsTheProgramsEventsNewestFirst()
+        ' Events that the program registered before its event window (live window 2) opens.
+        atslocal.eventform = 2
+        For Each time In {"10:31:09", "10:45:13", "10:37:58"}
+            eventdictionary.Add(time, New cEvent With {.eventid = time, .time = Date.Parse("2026-12-15 " & time)})
+        Next
+        Dim events As New fLiveView With {.Tag = 2, .Size = New Size(800, 600)}
+        system.windows.Add(events)
+        events.Show()
+        events.SetWindow(2, "")
+        eventdictionary.Clear()
+        Assert.Equal({"10:45:13", "10:37:58", "10:31:09"}, named(Of ListView)(events, "SListView1").Items.Cast(Of ListViewItem)().Select(Function(item) item.SubItems(1).Text))
+    End Sub
+
+    <Fact>
     Public Sub PanTiltLocksTheCameraAndAPresetReleasesItAndTheLockButtonAsksForALock()
         openview()
         userclick(viewer(1))
