@@ -237,6 +237,13 @@ Public Class fSkin
         If e.Cancel = False Then closingflag = True
     End Sub
 
+    Protected Overrides Sub OnSizeChanged(ByVal e As EventArgs)
+        MyBase.OnSizeChanged(e)
+        ' Mono sends no WM_NCPAINT after a size change (maximize, restore, resize), so the frame is
+        ' painted here for the new size.
+        If IsHandleCreated And formstyleproperty <> FormStyle.NONE Then paintnonclientarea(Handle)
+    End Sub
+
 #End Region
 
 #Region "message processing"

@@ -52,6 +52,15 @@ Public Class SkinTests
         Return Win.Send(f.Handle, WM_NCHITTEST, IntPtr.Zero, New IntPtr((f.Top + y) << 16 Or (f.Left + x))).ToInt32()
     End Function
 
+    ''' <summary>The colour on the screen of the frame's point (x, y), found from the client area (3 in, 22 down).</summary>
+    Private Shared Function FramePixel(ByVal f As Form, ByVal x As Integer, ByVal y As Integer) As Integer
+        Dim spot = f.PointToScreen(New Point(x - 3, y - 22))
+        Using shot As New Bitmap(1, 1), g = Graphics.FromImage(shot)
+            g.CopyFromScreen(spot.X, spot.Y, 0, 0, New Size(1, 1))
+            Return shot.GetPixel(0, 0).ToArgb()
+        End Using
+    End Function
+
     Private Shared Sub PressCaptionButton(ByVal f As Form, ByVal x As Integer)
         ' As Mono's driver sends them: the point on the screen in lParam, the hit-test code in
         ' wParam of the press and the mouse keys (none) in wParam of the release.
@@ -88,11 +97,7 @@ Public Class SkinTests
             Pump(Function() Form.ActiveForm Is f)
             Pump(Function()
                      Win.Send(f.Handle, WM_NCPAINT, New IntPtr(1), IntPtr.Zero)
-                     Dim spot = f.PointToScreen(New Point(150 - 3, 10 - 22))
-                     Using shot As New Bitmap(1, 1), g = Graphics.FromImage(shot)
-                         g.CopyFromScreen(spot.X, spot.Y, 0, 0, New Size(1, 1))
-                         caption = shot.GetPixel(0, 0).ToArgb()
-                     End Using
+                     caption = FramePixel(f, 150, 10)
                      Return skin.Contains(caption)
                  End Function)
             Assert.Contains(caption, skin)
@@ -114,6 +119,8 @@ Public Class SkinTests
             PressCaptionButton(f, maxx)
             Pump(Function() f.Width >= screen.Width)
             Assert.Equal(screen, f.Size)
+            ' The caption is painted again across the new width (no WM_NCPAINT here).
+            Assert.Contains(FramePixel(f, f.Width - 400, 10), skin)
             ' On a maximized form the same button restores.
             PressCaptionButton(f, f.Width - 306 + maxx)
             Pump(Function() f.Width < screen.Width)
