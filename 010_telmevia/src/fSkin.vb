@@ -240,8 +240,13 @@ Public Class fSkin
     Protected Overrides Sub OnSizeChanged(ByVal e As EventArgs)
         MyBase.OnSizeChanged(e)
         ' Mono sends no WM_NCPAINT after a size change (maximize, restore, resize), so the frame is
-        ' painted here for the new size.
-        If IsHandleCreated And formstyleproperty <> FormStyle.NONE Then paintnonclientarea(Handle)
+        ' painted for the new size here; posted, as a size set by code reaches the window through
+        ' the window manager after this.
+        Dim hwnd As IntPtr
+        If IsHandleCreated And formstyleproperty <> FormStyle.NONE Then
+            hwnd = Handle
+            BeginInvoke(New Action(Sub() paintnonclientarea(hwnd)))
+        End If
     End Sub
 
 #End Region

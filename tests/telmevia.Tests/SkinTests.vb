@@ -120,6 +120,7 @@ Public Class SkinTests
             Pump(Function() f.Width >= screen.Width)
             Assert.Equal(screen, f.Size)
             ' The caption is painted again across the new width (no WM_NCPAINT here).
+            Pump(Function() skin.Contains(FramePixel(f, f.Width - 400, 10)))
             Assert.Contains(FramePixel(f, f.Width - 400, 10), skin)
             ' On a maximized form the same button restores.
             PressCaptionButton(f, f.Width - 306 + maxx)
