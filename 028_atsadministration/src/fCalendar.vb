@@ -21,7 +21,8 @@ Public Class fCalendar
     End Sub
 
     Private Sub InitializeComponent()
-        MonthCalendar1 = New MonthCalendar With {.Location = New Point(8, 8), .MaxSelectionCount = 1}
+        ' An explicit font: with the default one Mono's MonthCalendar draws no days and no weekday names.
+        MonthCalendar1 = New MonthCalendar With {.Location = New Point(8, 8), .MaxSelectionCount = 1, .Font = New Font(FontFamily.GenericSansSerif, 8)}
         Button1 = New Button With {.Location = New Point(8, 176), .Size = New Size(80, 26), .Text = "OK", .DialogResult = DialogResult.OK}
         Button2 = New Button With {.Location = New Point(94, 176), .Size = New Size(80, 26), .Text = "Cancel", .DialogResult = DialogResult.Cancel}
         SuspendLayout()
