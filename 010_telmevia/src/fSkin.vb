@@ -810,6 +810,12 @@ Public Class fSkin
         ' the frame active. Clearing the flag is left to WM_NCACTIVATE.
         If (m.WParam.ToInt32 And &HFFFF) > 0 Then isncactive = True
         MyBase.WndProc(m)
+        ' Mono sends no WM_NCPAINT to a window that a closed one uncovers, so the frame is painted
+        ' (posted, as for a size change) when the window comes back to the front.
+        If (m.WParam.ToInt32 And &HFFFF) > 0 And formstyleproperty <> FormStyle.NONE Then
+            Dim hwnd As IntPtr = m.HWnd
+            BeginInvoke(New Action(Sub() paintnonclientarea(hwnd)))
+        End If
     End Sub
 
 #End Region

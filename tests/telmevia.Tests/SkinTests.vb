@@ -61,6 +61,9 @@ Public Class SkinTests
         End Using
     End Function
 
+    ''' <summary>The caption's colours: active and inactive.</summary>
+    Private Shared ReadOnly skin As Integer() = {Color.FromArgb(48, 54, 66).ToArgb(), Color.FromArgb(68, 74, 86).ToArgb()}
+
     Private Shared Sub PressCaptionButton(ByVal f As Form, ByVal x As Integer)
         ' As Mono's driver sends them: the point on the screen in lParam, the hit-test code in
         ' wParam of the press and the mouse keys (none) in wParam of the release.
@@ -87,8 +90,6 @@ Public Class SkinTests
         Const minx As Integer = 210, maxx As Integer = 236
         Using f = Open(fSkin.FormStyle.SIZEABLE)
             Dim screen = Windows.Forms.Screen.FromControl(f).WorkingArea.Size
-            ' The caption is painted in the active or the inactive skin colour.
-            Dim skin = {Color.FromArgb(48, 54, 66).ToArgb(), Color.FromArgb(68, 74, 86).ToArgb()}
             Dim caption As Integer
             ' The frame painted as the form shows may not reach the screen, so once the form is
             ' active it is painted again through WM_NCPAINT, as an exposed window's frame would be.
@@ -127,6 +128,21 @@ Public Class SkinTests
             Pump(Function() f.Width < screen.Width)
             Application.DoEvents()
             Assert.Equal(New Size(306, 225), f.Size)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub CaptionIsPaintedAgainWhenAClosedFormUncoversIt()
+        Using f = Open(fSkin.FormStyle.SIZEABLE)
+            Dim top = f.PointToScreen(New Point(-3, -22))
+            ' A plain red form over the caption; once it is closed, Mono sends the form no WM_NCPAINT.
+            Using cover As New Form With {.FormBorderStyle = FormBorderStyle.None, .BackColor = Color.Red, .StartPosition = FormStartPosition.Manual, .Location = top, .Size = New Size(306, 40)}
+                cover.Show()
+                Pump(Function() FramePixel(f, 150, 10) = Color.Red.ToArgb())
+                Assert.Equal(Color.Red.ToArgb(), FramePixel(f, 150, 10))
+            End Using
+            Pump(Function() skin.Contains(FramePixel(f, 150, 10)))
+            Assert.Contains(FramePixel(f, 150, 10), skin)
         End Using
     End Sub
 
