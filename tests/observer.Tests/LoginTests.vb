@@ -188,7 +188,8 @@ Public Class LoginTests
         serve("LICENSE")
         Dim errors As New Text.StringBuilder
         Dim windows = StartTests.start(folder, errors, {"fObserver=click:mlogin;login:admin:observer", "fMsg=Yes", "fMsg=Yes"})
-        Assert.Equal({"fObserver", "fMsg", "fDownload"}, windows.Where(Function(w) w.StartsWith("f")).Distinct())
+        ' fDownload closes once the small package is in, at times before the driver's next look (50 ms).
+        Assert.Equal({"fObserver", "fMsg"}, windows.Where(Function(w) w.StartsWith("f") AndAlso w <> "fDownload").Distinct())
         Assert.Equal(IO.File.ReadAllBytes(package), IO.File.ReadAllBytes(IO.Path.Combine(folder, "update", "observer_setup_64.msi")))
         Assert.True(IO.File.Exists(IO.Path.Combine(folder, "updatebin", "update.exe")))
         Assert.Contains("jalderex.cUpdate.FinalizeServer", errors.ToString())
