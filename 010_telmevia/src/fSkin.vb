@@ -239,14 +239,18 @@ Public Class fSkin
 
     Protected Overrides Sub OnSizeChanged(ByVal e As EventArgs)
         MyBase.OnSizeChanged(e)
-        ' Mono sends no WM_NCPAINT after a size change (maximize, restore, resize), so the frame is
-        ' painted for the new size here; posted, as a size set by code reaches the window through
-        ' the window manager after this.
-        Dim hwnd As IntPtr
-        If IsHandleCreated And formstyleproperty <> FormStyle.NONE Then
-            hwnd = Handle
-            BeginInvoke(New Action(Sub() paintnonclientarea(hwnd)))
-        End If
+        ' Mono sends no WM_NCPAINT after a size change (maximize, restore, resize).
+        postframepaint()
+    End Sub
+
+    ''' <summary>
+    ''' Paints the frame where Mono sends no WM_NCPAINT; posted, as a size set by code reaches the
+    ''' window through the window manager after the size change.
+    ''' </summary>
+    Private Sub postframepaint()
+        If Not IsHandleCreated Or formstyleproperty = FormStyle.NONE Then Exit Sub
+        Dim hwnd As IntPtr = Handle
+        BeginInvoke(New Action(Sub() paintnonclientarea(hwnd)))
     End Sub
 
 #End Region
@@ -811,11 +815,8 @@ Public Class fSkin
         If (m.WParam.ToInt32 And &HFFFF) > 0 Then isncactive = True
         MyBase.WndProc(m)
         ' Mono sends no WM_NCPAINT to a window that a closed one uncovers, so the frame is painted
-        ' (posted, as for a size change) when the window comes back to the front.
-        If (m.WParam.ToInt32 And &HFFFF) > 0 And formstyleproperty <> FormStyle.NONE Then
-            Dim hwnd As IntPtr = m.HWnd
-            BeginInvoke(New Action(Sub() paintnonclientarea(hwnd)))
-        End If
+        ' when the window comes back to the front.
+        If (m.WParam.ToInt32 And &HFFFF) > 0 Then postframepaint()
     End Sub
 
 #End Region
