@@ -135,10 +135,15 @@ Public Class SkinTests
     Public Sub CaptionIsPaintedAgainWhenAClosedFormUncoversIt()
         Using f = Open(fSkin.FormStyle.SIZEABLE)
             Dim top = f.PointToScreen(New Point(-3, -22))
-            ' A plain red form over the caption; once it is closed, Mono sends the form no WM_NCPAINT.
+            ' The form is active, then a plain red form over its caption (active, as the window that
+            ' closes is); once that is closed, Mono sends the form no WM_NCPAINT. Openbox may not
+            ' give a new window the focus by itself, hence the Activate calls.
+            f.Activate()
+            Pump(Function() Form.ActiveForm Is f)
             Using cover As New Form With {.FormBorderStyle = FormBorderStyle.None, .BackColor = Color.Red, .StartPosition = FormStartPosition.Manual, .Location = top, .Size = New Size(306, 40)}
                 cover.Show()
-                Pump(Function() FramePixel(f, 150, 10) = Color.Red.ToArgb())
+                cover.Activate()
+                Pump(Function() Form.ActiveForm Is cover AndAlso FramePixel(f, 150, 10) = Color.Red.ToArgb())
                 Assert.Equal(Color.Red.ToArgb(), FramePixel(f, 150, 10))
             End Using
             Pump(Function() skin.Contains(FramePixel(f, 150, 10)))
