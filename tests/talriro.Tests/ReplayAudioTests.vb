@@ -111,6 +111,9 @@ Public Class ReplayAudioTests
         userclick(named(Of Control)(form, "UcPanelButton28"))
         Assert.Equal(Color.Orange, named(Of atscontrols2.ucRecStatViewer)(form, "UcRecStatViewer1").BaseColor)
         Assert.Equal("1", StandInSystem.expect(system.serveranswers, "media", "loadstats2")(4))
+        ' The switch reopens the viewer and asks for no picture; a Go to at the replay's time does.
+        whenshown(Of fGoto)(Sub(dialog) named(Of Button)(dialog, "SButton1").PerformClick())
+        popup(named(Of Control)(form, "UcRecStatViewer1").ContextMenu)(9).PerformClick()
         Assert.True(StandInSystem.waitfor(Function() viewer(form, 0).MediaStatusEx = 2))
     End Sub
 
