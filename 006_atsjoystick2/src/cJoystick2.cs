@@ -481,7 +481,6 @@ namespace atsjoystick2
 				int _x = _js.X / step - steps;
 				int _y = _js.Y / step - steps;
 				int _z = (int)(0.5 * FULLRANGE);
-				_js = mydevice2.GetCurrentState();
 				// A full-scale reading gives steps+1 (10000 / 2000 - 2 = 3), which is clamped so
 				// that both sides span -steps..steps.
 				if (_x == steps + 1)
