@@ -943,17 +943,17 @@ namespace melnevel
                                         if (audiopcmdatasize > 0)
                                         {
                                             // Ticks of source time not yet covered by written
-                                            // audio blocks. Block duration assumes 16 bytes of PCM
-                                            // per millisecond (16-bit mono at 8000 Hz), times
-                                            // 10000 ticks per millisecond. A 480-byte block is 30
+                                            // audio blocks. Block duration follows from 16-bit
+                                            // mono PCM at firstaudiosamplerate. At 8000 Hz a
+                                            // 480-byte block is 30
                                             // ms = 300000 ticks, so a 950000-tick gap gives 3
                                             // silent blocks.
-                                            x = sampletimestampabsolute - sampletimestampfirst - ((Int64)audioframecounterex * (audiopcmdatasize / 16) * 10000);
+                                            x = sampletimestampabsolute - sampletimestampfirst - ((Int64)audioframecounterex * audiopcmdatasize * 5000000 / firstaudiosamplerate);
                                             // Integer division drops a partial block, so silence
                                             // is only inserted for whole missing blocks. A
                                             // negative gap gives zero or fewer fillers, and the
                                             // loop below then writes nothing.
-                                            Int32 fillerframecount = (Int32)(x / ((audiopcmdatasize / 16) * 10000));
+                                            Int32 fillerframecount = (Int32)(x / ((Int64)audiopcmdatasize * 5000000 / firstaudiosamplerate));
 
                                             // The filler reuses the decode buffer, zeroed, as a
                                             // silent block. It is allocated here if no block has
@@ -1133,10 +1133,10 @@ namespace melnevel
                                                 {
                                                     // Same gap computation as the AVI audio path: a
                                                     // block of audiopcmdatasize bytes counts as
-                                                    // audiopcmdatasize / 16 ms. A 960-byte block counts
-                                                    // as 60 ms = 600000 ticks.
-                                                    x = sampletimestampabsolute - sampletimestampfirst - (Int64)audioframecounterex * (audiopcmdatasize / 16) * (Int64)10000;
-                                                    Int32 fillerframecount = (Int32)(x / ((Int64)(audiopcmdatasize / 16) * 10000));
+                                                    // audiopcmdatasize / 2 samples at firstaudiosamplerate.
+                                                    // At 8000 Hz a 960-byte block counts as 60 ms = 600000 ticks.
+                                                    x = sampletimestampabsolute - sampletimestampfirst - (Int64)audioframecounterex * audiopcmdatasize * (Int64)5000000 / firstaudiosamplerate;
+                                                    Int32 fillerframecount = (Int32)(x / ((Int64)audiopcmdatasize * 5000000 / firstaudiosamplerate));
 
                                                     if (fillerframecount > 0)
                                                     {
