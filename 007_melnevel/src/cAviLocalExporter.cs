@@ -648,11 +648,11 @@ namespace melnevel
 											// sample time and the audio already written, divided
 											// by one block's duration, gives the number of silent
 											// blocks to insert. A block's duration in ms is
-											// bytes/2/8, meaning 16-bit samples at 8 per
-											// millisecond. For example, 480 bytes gives 240
+											// bytes/2 divided by the samples per millisecond, for
+											// 16-bit samples. For example, at 8 kHz 480 bytes gives 240
 											// samples, or 30 ms, which is 300000 ticks.
-											tempspan = absolutetimestamp - destime - (long)audioframecounterex * (long)(audiopcmdatasize / 2 / 8) * 10000L;
-											tempinterval = tempspan / ((long)(audiopcmdatasize / 2 / 8) * 10000L);
+											tempspan = absolutetimestamp - destime - (long)audioframecounterex * (long)(audiopcmdatasize / 2 / (firstaudiosamplerate / 1000)) * 10000L;
+											tempinterval = tempspan / ((long)(audiopcmdatasize / 2 / (firstaudiosamplerate / 1000)) * 10000L);
 											if (tempinterval > 0)
 											{
 												// The previous decoded block is cleared to zeros and
@@ -768,8 +768,8 @@ namespace melnevel
 										{
 											if (audiopcmdatasize > 0)
 											{
-												tempspan = absolutetimestamp - destime - (long)audioframecounterex * (long)(audiopcmdatasize / 2 / 8) * 10000L;
-												tempinterval = tempspan / ((long)(audiopcmdatasize / 2 / 8) * 10000L);
+												tempspan = absolutetimestamp - destime - (long)audioframecounterex * (long)(audiopcmdatasize / 2 / (firstaudiosamplerate / 1000)) * 10000L;
+												tempinterval = tempspan / ((long)(audiopcmdatasize / 2 / (firstaudiosamplerate / 1000)) * 10000L);
 												if (tempinterval > 0)
 												{
 													if (audioa == null)
