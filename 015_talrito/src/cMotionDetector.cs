@@ -91,10 +91,16 @@ namespace talrito
         public void SetupMask(byte[] mask)
         {
             this.updatehandle.WaitOne();
+            try
+            {
             // Copies exactly MASKSIZE bytes, so the caller's array must be at least that long.
             for (int i=0; i<MASKSIZE; i++)
                 this.motionmask[i] = mask[i];
-            this.updatehandle.Set();
+            }
+            finally
+            {
+                this.updatehandle.Set();
+            }
         }
 
         public void Reset()
@@ -110,7 +116,8 @@ namespace talrito
         public void ProcessFrame(byte[] bitmapdata, long relativetimestamp)
         {
             // Reads width, height and bit depth from the BITMAPINFOHEADER that follows the 14-byte
-            // file header. Pixel data is taken to start right after both headers, at byte 54.
+            // file header. Pixel data starts at the file header's offset (byte 10), and right after
+            // both headers, at byte 54, where that offset is smaller.
             int width = BitConverter.ToInt32(bitmapdata, 18);
             int height = BitConverter.ToInt32(bitmapdata, 22);
             int depth = BitConverter.ToInt32(bitmapdata, 28);
@@ -125,7 +132,10 @@ namespace talrito
             else
                 orientation = 1;
             int channels = depth >> 3;
-            this.ProcessFrame(bitmapdata, 54, width, height, orientation, channels, relativetimestamp);
+            int offset = BitConverter.ToInt32(bitmapdata, 10);
+            if (offset < 54)
+                offset = 54;
+            this.ProcessFrame(bitmapdata, offset, width, height, orientation, channels, relativetimestamp);
         }
 
         public void ProcessFrame(byte[] bitmapdata, int offset, int width, int height, int orientation, int channels, long relativetimestamp)
@@ -142,6 +152,8 @@ namespace talrito
                 throw new ArgumentException("Bitmap data is too short for the given dimensions.", "bitmapdata");
 
             this.updatehandle.WaitOne();
+            try
+            {
 
             // reset detector algorithm with new video video/mask dimensions if needed
 
@@ -187,11 +199,18 @@ namespace talrito
                                     this.actualblockwidth, this.actualblockheight,
                                     (int)this.motionpixeladaptation, orientation);
 
-            this.updatehandle.Set();
+            }
+            finally
+            {
+                this.updatehandle.Set();
+            }
         }
 
         public Bitmap GetMotionBitmap(int colors)
         {
+            this.updatehandle.WaitOne();
+            try
+            {
             int offset = 54;
             // Each row of the 24-bit output is padded to 4 bytes. Example: 13 blocks give 39 bytes
             // plus 1 byte of padding.
@@ -270,6 +289,11 @@ namespace talrito
             ms.Close();
 
             return newbitmap;
+            }
+            finally
+            {
+                this.updatehandle.Set();
+            }
         }
 
         /// <summary>
