@@ -33,13 +33,17 @@ namespace talrito
 
             int channels = depth >> 3;
 
+            int pixeloffset = BitConverter.ToInt32(bitmap, 10);
+            if (pixeloffset < BITMAPHEADERSIZE)
+                pixeloffset = BITMAPHEADERSIZE;
+
             int realheight = Math.Abs(height);
 
             if (width > 0 && realheight > 0)
             {
                 long srcstride = ((long)width * channels + DIBALIGN) & ~(long)DIBALIGN;
                 // The same size rule as requiredbitmapsize: the last row needs no padding.
-                long required = (long)BITMAPHEADERSIZE + srcstride * (realheight - 1) + (long)width * channels;
+                long required = (long)pixeloffset + srcstride * (realheight - 1) + (long)width * channels;
                 if (required > bitmap.Length)
                     return null;
             }
@@ -47,7 +51,7 @@ namespace talrito
             // Destination rows are padded to 4 bytes. Example: width 10 gives a stride of 12.
             deststride = width + padcount(width, 1);
 
-            int si = BITMAPHEADERSIZE;
+            int si = pixeloffset;
             int ti = 0;
 
             byte[] dest = new byte[deststride * realheight];
