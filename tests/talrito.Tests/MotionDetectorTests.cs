@@ -1,5 +1,6 @@
 using System;
 using System.Drawing;
+using System.Threading.Tasks;
 using talrito;
 using Xunit;
 
@@ -61,6 +62,16 @@ namespace talrito.Tests
 			int threshold = 0, value = -1;
 			Assert.False(detector.GetMotionResults(ref threshold, ref value));
 			Assert.Equal(0, value);
+		}
+
+		[Fact]
+		public async Task FrameThatFailsLeavesDetectorUsable()
+		{
+			cMotionDetector detector = new cMotionDetector();
+			detector.SetupMotion(60, 20, 0);
+			Assert.Throws<DivideByZeroException>(() => detector.ProcessFrame(frame(-1), 0));
+			Task setup = Task.Run(() => detector.SetupMotion(60, 20, 30));
+			Assert.Same(setup, await Task.WhenAny(setup, Task.Delay(5000)));
 		}
 
 		/// <summary>A grey 24-bit bottom-up BMP with a white 16x16 square at (16, top) unless top is -1.</summary>
