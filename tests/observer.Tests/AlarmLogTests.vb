@@ -1,6 +1,6 @@
 Imports Xunit
 
-' The administrator server's answers as the program's own handlers take them (issue 23): an alarm
+' The administrator server's answers as the program's own handlers take them: an alarm
 ' closed in the live window, and the log items that the spy window lists.
 <Collection("JobsTests")>
 Public Class AlarmLogTests

@@ -1,6 +1,6 @@
 Imports Xunit
 
-' fDownloadManager's archive files and the player (issue 18): a camera's recording downloaded to
+' fDownloadManager's archive files and the player: a camera's recording downloaded to
 ' an archive with a password (cATSWriter), then played by fATSPlayer from `/player <file>`.
 <Collection("JobsTests")>
 Public Class ArchiveTests

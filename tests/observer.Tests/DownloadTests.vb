@@ -1,6 +1,6 @@
 Imports Xunit
 
-' fDownloadManager through the program (issue 18): a camera's recording downloaded to a local clip.
+' fDownloadManager through the program: a camera's recording downloaded to a local clip.
 '  Not beside JobsTests: run at the same time, the two made each other's windows fail.
 <Collection("JobsTests")>
 Public Class DownloadTests

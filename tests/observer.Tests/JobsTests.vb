@@ -1,6 +1,6 @@
 Imports Xunit
 
-' Observer's own jobs (issue 18, second half), each run through Main in a process of its own by
+' Observer's own jobs, each run through Main in a process of its own by
 ' StartTests' helpers, its windows answered by the Driver and the Steps below.
 <Collection("JobsTests")>
 Public Class JobsTests

@@ -1,6 +1,6 @@
 Imports Xunit
 
-' The joystick (issue 18): a controller that the test attaches (the DirectInput stand-in finds it)
+' The joystick: a controller that the test attaches (the DirectInput stand-in finds it)
 ' moves the PTZ camera of the active live window; the stand-in server, moving the camera, locks
 ' its PTZ for the user and tells the program so.
 <Collection("JobsTests")>

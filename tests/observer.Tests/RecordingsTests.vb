@@ -1,6 +1,6 @@
 Imports Xunit
 
-' The Recordings window (issue 24): fReplay2 asks the recorder for its statistics, bookmarks and
+' The Recordings window: fReplay2 asks the recorder for its statistics, bookmarks and
 ' events as it opens, fObserver hands it the answers, and a recording's row replays in a live window.
 <Collection("JobsTests")>
 Public Class RecordingsTests

@@ -1,6 +1,6 @@
 Imports Xunit
 
-' Observer's session jobs (issue 18): automatic login, logout, the administrator server's
+' Observer's session jobs: automatic login, logout, the administrator server's
 ' watchdog, the administration's offer to free a lock, and help; each through Main in a process
 ' of its own (StartTests' helpers), the stand-in server in this one.
 <Collection("JobsTests")>

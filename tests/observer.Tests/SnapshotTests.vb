@@ -1,6 +1,6 @@
 Imports Xunit
 
-' A snapshot taken in a live window of the stand-in's camera (issue 18): fLiveView raises
+' A snapshot taken in a live window of the stand-in's camera: fLiveView raises
 ' SaveSnapshot, fObserver hands it to fSnapshot, which stores a JPEG and its SNAPSHOTS row.
 <Collection("JobsTests")>
 Public Class SnapshotTests
