@@ -56,70 +56,69 @@ Partial Public Class fObserver
 
                     Case "detect"
 
-                        Dim host As String
-                        Dim port As Integer
-                        Dim port2 As Long
-                        Dim config As String
-                        host = values(4)
-                        port = solrenor.cConvert.ToInteger(values(5))
-                        port2 = solrenor.cConvert.ToLong(values(6))
-                        config = values(7)
+                        Dim result As String
+                        Dim typeid As Integer
+                        Dim dynamicid As Long
+                        Dim dynamictypename As String
+                        result = values(4)
+                        typeid = solrenor.cConvert.ToInteger(values(5))
+                        dynamicid = solrenor.cConvert.ToLong(values(6))
+                        dynamictypename = values(7)
 
-                        handledevicedetect(servercontext, host, port, port2, config)
+                        handledevicedetect(servercontext, result, typeid, dynamicid, dynamictypename)
 
                     Case "add"
 
-                        ' add a device with device id and ip source id
-                        Dim id As Short
-                        Dim hostid As String
+                        ' add a device with its device id
+                        Dim deviceid As Short
+                        Dim devicename As String
                         Dim intDeviceTypeID As Integer
-                        Dim description As String
-                        Dim intCaptureSourceID As Integer
-                        Dim objAddMask As String
-                        Dim strSourceID As String
-                        Dim intCamID, intSourceID, intLocationID, intdeviceid As Integer
-                        Dim strChannels As String
-                        ' id at index 4 is a Short, while intdeviceid at index 14 is a
-                        ' separate Integer field. Every index from 4 through 15 is required,
-                        ' and none has a default.
-                        id = solrenor.cConvert.ToShort(values(4))
-                        hostid = values(5)
+                        Dim address As String
+                        Dim port As Integer
+                        Dim username As String
+                        Dim password As String
+                        Dim ptz, mediatypeid, primaryframerate, secondaryframerate As Integer
+                        Dim token As String
+                        ' Every index from 4 through 15 is required, and none has a default.
+                        deviceid = solrenor.cConvert.ToShort(values(4))
+                        devicename = values(5)
                         intDeviceTypeID = solrenor.cConvert.ToInteger(values(6))
-                        description = values(7)
-                        intCaptureSourceID = solrenor.cConvert.ToInteger(values(8))
-                        objAddMask = values(9)
-                        strSourceID = values(ADAPTIVESPACER)
-                        intCamID = solrenor.cConvert.ToInteger(values(11))
-                        intSourceID = solrenor.cConvert.ToInteger(values(12))
-                        intLocationID = solrenor.cConvert.ToInteger(values(13))
-                        intdeviceid = solrenor.cConvert.ToInteger(values(14))
-                        strChannels = values(15)
-                        handledeviceadd(servercontext, id, hostid, intDeviceTypeID, description, intCaptureSourceID, objAddMask, strSourceID, intCamID, intSourceID, intLocationID, intdeviceid, strChannels)
+                        address = values(7)
+                        port = solrenor.cConvert.ToInteger(values(8))
+                        username = values(9)
+                        password = values(ADAPTIVESPACER)
+                        ptz = solrenor.cConvert.ToInteger(values(11))
+                        mediatypeid = solrenor.cConvert.ToInteger(values(12))
+                        primaryframerate = solrenor.cConvert.ToInteger(values(13))
+                        secondaryframerate = solrenor.cConvert.ToInteger(values(14))
+                        token = values(15)
+                        handledeviceadd(servercontext, deviceid, devicename, intDeviceTypeID, address, port, username, password, ptz, mediatypeid, primaryframerate, secondaryframerate, token)
 
                     Case "addresult"
 
-                        ' id was also declared in the add branch. Each Case is its own block
-                        ' scope, so the same name can be redeclared, even with another type.
-                        Dim id As Short
-                        Dim s As String
-                        id = solrenor.cConvert.ToShort(values(4))
-                        s = values(5)
-                        handledeviceaddresult(servercontext, id, s)
+                        ' deviceid was also declared in the add branch. Each Case is its own
+                        ' block scope, so the same name can be redeclared, even with another
+                        ' type.
+                        Dim deviceid As Short
+                        Dim result As String
+                        deviceid = solrenor.cConvert.ToShort(values(4))
+                        result = values(5)
+                        handledeviceaddresult(servercontext, deviceid, result)
 
                     Case "removebatch"
-                        Dim cspl As String
+                        Dim deviceids As String
                         ' The batch list is passed on as one undivided string.
-                        cspl = values(4)
-                        handleserverdeviceremovebatch(servercontext, cspl)
+                        deviceids = values(4)
+                        handleserverdeviceremovebatch(servercontext, deviceids)
 
                     Case "removebatchresult"
 
+                        Dim deviceids As String
                         Dim result As String
-                        Dim ref As String
-                        result = values(4)
-                        ref = values(5)
+                        deviceids = values(4)
+                        result = values(5)
 
-                        handleserverdeviceremovebatchresult(servercontext, result, ref)
+                        handleserverdeviceremovebatchresult(servercontext, deviceids, result)
 
                     Case "update"
 
@@ -128,88 +127,88 @@ Partial Public Class fObserver
                         Select Case values(4)
                             Case "videostream"
 
-                                Dim idx As Integer
-                                Dim strStreamSourceID As String
-                                Dim intWidth, intHeight, intRate, intDropRate, intFramerate As Integer
-                                Dim intMinSQ, intMaxSQ, intMinBitrate, intMaxBitrate, intAudioSource As Integer
-                                Dim strVideoConfig As String
-                                Dim intSaveLatency As Integer
-                                Dim intThroughput As Integer
+                                Dim mode As Integer
+                                Dim deviceids As String
+                                Dim framerate, mediatypeid, rotation, resolutionid, primaryframerate As Integer
+                                Dim bitratepriority, secondaryframerate, maxbitrate, bitrate, compression As Integer
+                                Dim profile As String
+                                Dim customstream As Integer
+                                Dim buffer As Integer
 
-                                idx = solrenor.cConvert.ToInteger(values(5))
-                                strStreamSourceID = values(6)
-                                ' The wire order is height, drop rate, width, then frame rate,
-                                ' which is not the Dim order above. The handler's parameters
-                                ' follow the wire order. All of these are Integer, so
-                                ' reordering only one side would still compile and silently
-                                ' swap the values.
-                                intHeight = solrenor.cConvert.ToInteger(values(7))
-                                intDropRate = solrenor.cConvert.ToInteger(values(8))
-                                intWidth = solrenor.cConvert.ToInteger(values(9))
-                                intFramerate = solrenor.cConvert.ToInteger(values(ADAPTIVESPACER))
-                                intMaxSQ = solrenor.cConvert.ToInteger(values(11))
-                                intAudioSource = solrenor.cConvert.ToInteger(values(12))
-                                strVideoConfig = values(13)
-                                intMaxBitrate = solrenor.cConvert.ToInteger(values(14))
-                                intMinBitrate = solrenor.cConvert.ToInteger(values(15))
-                                intMinSQ = solrenor.cConvert.ToInteger(values(16))
-                                intRate = solrenor.cConvert.ToInteger(values(17))
-                                intSaveLatency = solrenor.cConvert.ToInteger(values(18))
+                                mode = solrenor.cConvert.ToInteger(values(5))
+                                deviceids = values(6)
+                                ' The wire order is mediatypeid, resolutionid, framerate, then
+                                ' primaryframerate, which is not the Dim order above. The
+                                ' handler's parameters follow the wire order. All of these are
+                                ' Integer, so reordering only one side would still compile and
+                                ' silently swap the values.
+                                mediatypeid = solrenor.cConvert.ToInteger(values(7))
+                                resolutionid = solrenor.cConvert.ToInteger(values(8))
+                                framerate = solrenor.cConvert.ToInteger(values(9))
+                                primaryframerate = solrenor.cConvert.ToInteger(values(ADAPTIVESPACER))
+                                secondaryframerate = solrenor.cConvert.ToInteger(values(11))
+                                compression = solrenor.cConvert.ToInteger(values(12))
+                                profile = values(13)
+                                bitrate = solrenor.cConvert.ToInteger(values(14))
+                                maxbitrate = solrenor.cConvert.ToInteger(values(15))
+                                bitratepriority = solrenor.cConvert.ToInteger(values(16))
+                                rotation = solrenor.cConvert.ToInteger(values(17))
+                                customstream = solrenor.cConvert.ToInteger(values(18))
                                 ' intTmp and sTmp are the method-level scratch variables. Here
                                 ' they carry fields 19 and 20 unconverted by name straight to
                                 ' the handler.
                                 intTmp = solrenor.cConvert.ToInteger(values(19))
                                 sTmp = values(20)
-                                intThroughput = 0
-                                ' Throughput is optional, and a message ending at index 20
+                                buffer = 0
+                                ' buffer is optional, and a message ending at index 20
                                 ' yields 0.
-                                If UBound(values) >= 21 Then intThroughput = solrenor.cConvert.ToInteger(values(21))
-                                handledeviceupdatevideostream(servercontext, idx, strStreamSourceID, intHeight, intDropRate, intWidth, intFramerate, intMaxSQ, intAudioSource, strVideoConfig, intMaxBitrate, intMinBitrate, intMinSQ, intRate, intSaveLatency, intTmp, sTmp, intThroughput)
+                                If UBound(values) >= 21 Then buffer = solrenor.cConvert.ToInteger(values(21))
+                                handledeviceupdatevideostream(servercontext, mode, deviceids, mediatypeid, resolutionid, framerate, primaryframerate, secondaryframerate, compression, profile, bitrate, maxbitrate, bitratepriority, rotation, customstream, intTmp, sTmp, buffer)
 
                             Case "configuration"
 
-                                Dim idx1 As Integer
-                                Dim s1 As String
-                                Dim idx2 As Integer
-                                Dim strSource As String
-                                Dim intProtocol As Integer
-                                Dim strHost As String
-                                Dim intPort As Integer
-                                Dim intLocationx As Integer
-                                Dim intLocationy As Integer
-                                Dim intLocationz As Integer
-                                Dim intFielddelay As Integer
-                                Dim intStreamSourceID As Integer, intDisableStatic As Integer
-                                Dim intChannels As Integer
-                                Dim intDirectionAngle, intFieldOfViewAngle As Integer
+                                Dim mode As Integer
+                                Dim devicename As String
+                                Dim ptz As Integer
+                                Dim deviceids As String
+                                Dim audiomode As Integer
+                                Dim geofontset As String
+                                Dim geosymbol As Integer
+                                Dim audiodeviceid As Integer
+                                Dim detailoffset As Integer
+                                Dim recordoffset As Integer
+                                Dim recordingruleid As Integer
+                                Dim geocolor As Integer, usessl As Integer
+                                Dim persistent As Integer
+                                Dim encrypt, timesync As Integer
 
-                                idx1 = solrenor.cConvert.ToInteger(values(5))
-                                strSource = values(6)
-                                s1 = values(7)
-                                idx2 = solrenor.cConvert.ToInteger(values(8))
-                                intFielddelay = solrenor.cConvert.ToInteger(values(9))
-                                intProtocol = solrenor.cConvert.ToInteger(values(ADAPTIVESPACER))
-                                intChannels = solrenor.cConvert.ToInteger(values(11))
-                                strHost = values(12)
-                                intPort = solrenor.cConvert.ToInteger(values(13))
-                                intStreamSourceID = solrenor.cConvert.ToInteger(values(14))
-                                intDisableStatic = solrenor.cConvert.ToInteger(values(15))
-                                intLocationx = solrenor.cConvert.ToInteger(values(16))
-                                intLocationy = solrenor.cConvert.ToInteger(values(17))
-                                intLocationz = solrenor.cConvert.ToInteger(values(18))
-                                intDirectionAngle = 0
-                                intFieldOfViewAngle = 0
-                                ' The direction and field-of-view angles are optional and
-                                ' default to 0 when the message ends at index 18.
-                                If UBound(values) >= 19 Then intDirectionAngle = solrenor.cConvert.ToInteger(values(19))
-                                If UBound(values) >= 20 Then intFieldOfViewAngle = solrenor.cConvert.ToInteger(values(20))
-                                handledeviceupdateconfiguration(servercontext, idx1, strSource, s1, idx2, intFielddelay, intProtocol, intChannels, strHost, intPort, intStreamSourceID, intDisableStatic, intLocationx, intLocationy, intLocationz, intDirectionAngle, intFieldOfViewAngle)
+                                mode = solrenor.cConvert.ToInteger(values(5))
+                                deviceids = values(6)
+                                devicename = values(7)
+                                ptz = solrenor.cConvert.ToInteger(values(8))
+                                recordingruleid = solrenor.cConvert.ToInteger(values(9))
+                                audiomode = solrenor.cConvert.ToInteger(values(ADAPTIVESPACER))
+                                persistent = solrenor.cConvert.ToInteger(values(11))
+                                geofontset = values(12)
+                                geosymbol = solrenor.cConvert.ToInteger(values(13))
+                                geocolor = solrenor.cConvert.ToInteger(values(14))
+                                usessl = solrenor.cConvert.ToInteger(values(15))
+                                audiodeviceid = solrenor.cConvert.ToInteger(values(16))
+                                detailoffset = solrenor.cConvert.ToInteger(values(17))
+                                recordoffset = solrenor.cConvert.ToInteger(values(18))
+                                encrypt = 0
+                                timesync = 0
+                                ' encrypt and timesync are optional and default to 0 when the
+                                ' message ends at index 18.
+                                If UBound(values) >= 19 Then encrypt = solrenor.cConvert.ToInteger(values(19))
+                                If UBound(values) >= 20 Then timesync = solrenor.cConvert.ToInteger(values(20))
+                                handledeviceupdateconfiguration(servercontext, mode, deviceids, devicename, ptz, recordingruleid, audiomode, persistent, geofontset, geosymbol, geocolor, usessl, audiodeviceid, detailoffset, recordoffset, encrypt, timesync)
 
                             Case "eventsource"
 
-                                Dim idx0 As Short, idx1 As Integer
+                                Dim deviceid As Short, eventsourceid As Integer
                                 Dim intEventSourceBaseFlag As Integer
-                                Dim src0 As solrenoron.DeviceSource
+                                Dim source As solrenoron.DeviceSource
 
                                 Dim strEventSourcePort As String
                                 Dim strEventSourceConfig As String
@@ -226,12 +225,12 @@ Partial Public Class fObserver
                                 Dim intEventcategoryid As Integer
                                 Dim intEventitemgroup1id As Integer
 
-                                idx0 = solrenor.cConvert.ToShort(values(5))
+                                deviceid = solrenor.cConvert.ToShort(values(5))
                                 ' CType to an enum does not check that the integer is a
                                 ' defined DeviceSource member, so an unknown code reaches the
                                 ' handler as an undefined enum value.
-                                src0 = CType(solrenor.cConvert.ToInteger(values(6)), solrenoron.DeviceSource)
-                                idx1 = solrenor.cConvert.ToInteger(values(7))
+                                source = CType(solrenor.cConvert.ToInteger(values(6)), solrenoron.DeviceSource)
+                                eventsourceid = solrenor.cConvert.ToInteger(values(7))
                                 strEventSourcePort = values(8)
                                 strEventSourceConfig = values(9)
                                 strEventSourceUsername = values(ADAPTIVESPACER)
@@ -249,146 +248,145 @@ Partial Public Class fObserver
                                 ' The base flag is optional and defaults to 0 for messages
                                 ' ending at index 20.
                                 If UBound(values) >= 21 Then intEventSourceBaseFlag = solrenor.cConvert.ToInteger(values(21))
-                                handledeviceupdateeventsource(servercontext, idx0, src0, idx1, strEventSourcePort, strEventSourceConfig, strEventSourceUsername, strEventSourcePassword, strEventSourceSourceID, strEventSourceTripwireID, strCommandscript, strEventSourceOurPort, intwaitTime, intSavelatency, intseverityid, intEventcategoryid, intEventitemgroup1id, intEventSourceBaseFlag)
+                                handledeviceupdateeventsource(servercontext, deviceid, source, eventsourceid, strEventSourcePort, strEventSourceConfig, strEventSourceUsername, strEventSourcePassword, strEventSourceSourceID, strEventSourceTripwireID, strCommandscript, strEventSourceOurPort, intwaitTime, intSavelatency, intseverityid, intEventcategoryid, intEventitemgroup1id, intEventSourceBaseFlag)
 
                             Case "symbolicnames"
 
-                                Dim idx1 As Short
+                                Dim deviceid As Short
 
-                                Dim strRequestURL As String
-                                Dim strSymbolicNames As String
+                                Dim inputnames As String
+                                Dim outputnames As String
 
-                                idx1 = solrenor.cConvert.ToShort(values(5))
-                                strRequestURL = values(6)
-                                strSymbolicNames = values(7)
-                                handledeviceupdatesymbolicnames(servercontext, idx1, strRequestURL, strSymbolicNames)
+                                deviceid = solrenor.cConvert.ToShort(values(5))
+                                inputnames = values(6)
+                                outputnames = values(7)
+                                handledeviceupdatesymbolicnames(servercontext, deviceid, inputnames, outputnames)
 
                             Case "geolocation"
 
-                                Dim sN As Short = solrenor.cConvert.ToShort(values(5))
-                                Dim status As Integer = solrenor.cConvert.ToInteger(values(6))
-                                Dim dlat As Double = solrenor.cConvert.ToDouble(values(7))
-                                Dim dlong As Double = solrenor.cConvert.ToDouble(values(8))
-                                handledeviceupdategeolocation(servercontext, sN, status, dlat, dlong)
+                                Dim deviceid As Short = solrenor.cConvert.ToShort(values(5))
+                                Dim levelid As Integer = solrenor.cConvert.ToInteger(values(6))
+                                Dim mapcoorx As Double = solrenor.cConvert.ToDouble(values(7))
+                                Dim mapcoory As Double = solrenor.cConvert.ToDouble(values(8))
+                                handledeviceupdategeolocation(servercontext, deviceid, levelid, mapcoorx, mapcoory)
 
                             Case "geolocationresult"
-                                Dim sN As Short = solrenor.cConvert.ToShort(values(5))
+                                Dim deviceid As Short = solrenor.cConvert.ToShort(values(5))
                                 Dim result As String = values(6)
-                                handledeviceupdategeolocationresult(servercontext, sN, result)
+                                handledeviceupdategeolocationresult(servercontext, deviceid, result)
 
                             Case "address"
-                                Dim result As Short = solrenor.cConvert.ToShort(values(5))
-                                Dim s As String = values(6)
-                                ' lat and long are passed as Nothing, not as empty strings,
-                                ' when the message ends at index 6. long is bracketed because
-                                ' Long is a keyword.
-                                Dim lat As String = Nothing
-                                Dim [long] As String = Nothing
+                                Dim deviceid As Short = solrenor.cConvert.ToShort(values(5))
+                                Dim address As String = values(6)
+                                ' username and password are passed as Nothing, not as empty
+                                ' strings, when the message ends at index 6.
+                                Dim username As String = Nothing
+                                Dim password As String = Nothing
                                 If UBound(values) >= 7 Then
-                                    lat = values(7)
-                                    [long] = values(8)
+                                    username = values(7)
+                                    password = values(8)
                                 End If
-                                handledeviceupdateaddress(servercontext, result, s, lat, [long])
+                                handledeviceupdateaddress(servercontext, deviceid, address, username, password)
 
                             Case "addressresult"
-                                Dim result As Short = solrenor.cConvert.ToShort(values(5))
-                                Dim s As String = values(6)
-                                handledeviceupdateaddressresult(servercontext, result, s)
+                                Dim deviceid As Short = solrenor.cConvert.ToShort(values(5))
+                                Dim result As String = values(6)
+                                handledeviceupdateaddressresult(servercontext, deviceid, result)
 
                             Case "recordingrules"
-                                Dim aspl As String = values(5)
-                                Dim id As Integer = solrenor.cConvert.ToInteger(values(6))
-                                Dim s1 As Integer = solrenor.cConvert.ToInteger(values(7))
-                                Dim s2 As Integer = solrenor.cConvert.ToInteger(values(8))
-                                Dim s3 As Integer = solrenor.cConvert.ToInteger(values(9))
-                                handledeviceupdaterecordingrules(servercontext, aspl, id, s1, s2, s3)
+                                Dim deviceids As String = values(5)
+                                Dim recordingruleid2 As Integer = solrenor.cConvert.ToInteger(values(6))
+                                Dim recordingruleid3 As Integer = solrenor.cConvert.ToInteger(values(7))
+                                Dim recordingruleid4 As Integer = solrenor.cConvert.ToInteger(values(8))
+                                Dim recordingruleid5 As Integer = solrenor.cConvert.ToInteger(values(9))
+                                handledeviceupdaterecordingrules(servercontext, deviceids, recordingruleid2, recordingruleid3, recordingruleid4, recordingruleid5)
 
                         End Select
 
                     Case "updateresult"
 
-                        Dim s As String
+                        Dim deviceids As String
                         Dim result As String
-                        s = values(4)
+                        deviceids = values(4)
                         result = values(5)
-                        handledeviceupdateresult(servercontext, s, result)
+                        handledeviceupdateresult(servercontext, deviceids, result)
                     Case "updatesourceresult"
 
-                        Dim result As Short
-                        Dim s As String
-                        result = solrenor.cConvert.ToShort(values(4))
-                        s = values(5)
-                        handledeviceupdatesourceresult(servercontext, result, s)
+                        Dim deviceid As Short
+                        Dim result As String
+                        deviceid = solrenor.cConvert.ToShort(values(4))
+                        result = values(5)
+                        handledeviceupdatesourceresult(servercontext, deviceid, result)
                     Case "reattach"
 
-                        Dim s As String
-                        s = values(4)
-                        handledevicereattach(servercontext, s)
+                        Dim deviceids As String
+                        deviceids = values(4)
+                        handledevicereattach(servercontext, deviceids)
 
                     Case "manualrecordingstart"
-                        Dim result As Short = solrenor.cConvert.ToShort(values(4))
-                        Dim id As Integer = solrenor.cConvert.ToInteger(values(5))
-                        Dim groupid As String = values(6)
-                        handledevicemanualrecordingstart(servercontext, result, id, groupid)
+                        Dim deviceid As Short = solrenor.cConvert.ToShort(values(4))
+                        Dim livecontext As Integer = solrenor.cConvert.ToInteger(values(5))
+                        Dim result As String = values(6)
+                        handledevicemanualrecordingstart(servercontext, deviceid, livecontext, result)
 
                     Case "manualrecordingstop"
-                        Dim result As Short = solrenor.cConvert.ToShort(values(4))
-                        Dim id As Integer = solrenor.cConvert.ToInteger(values(5))
-                        Dim groupid As String = values(6)
-                        handledevicemanualrecordingstop(servercontext, result, id, groupid)
+                        Dim deviceid As Short = solrenor.cConvert.ToShort(values(4))
+                        Dim livecontext As Integer = solrenor.cConvert.ToInteger(values(5))
+                        Dim result As String = values(6)
+                        handledevicemanualrecordingstop(servercontext, deviceid, livecontext, result)
                     Case "motionconfiguration"
                         ' motionconfiguration and dynamicevent select again on values(4), so
                         ' their payload starts at index 5.
                         Select Case values(4)
                             Case "update"
-                                Dim result As Short = solrenor.cConvert.ToShort(values(5))
-                                Dim id As Integer = solrenor.cConvert.ToInteger(values(6))
-                                Dim vs As Integer = solrenor.cConvert.ToInteger(values(7))
-                                Dim blevel As Integer = solrenor.cConvert.ToInteger(values(8))
-                                Dim mdes As Integer = solrenor.cConvert.ToInteger(values(9))
-                                Dim areas As String = values(ADAPTIVESPACER)
-                                handledevicemotionconfigurationupdate(servercontext, result, id, vs, blevel, mdes, areas)
+                                Dim deviceid As Short = solrenor.cConvert.ToShort(values(5))
+                                Dim sensitivity As Integer = solrenor.cConvert.ToInteger(values(6))
+                                Dim history As Integer = solrenor.cConvert.ToInteger(values(7))
+                                Dim objectsize As Integer = solrenor.cConvert.ToInteger(values(8))
+                                Dim fpm As Integer = solrenor.cConvert.ToInteger(values(9))
+                                Dim mask As String = values(ADAPTIVESPACER)
+                                handledevicemotionconfigurationupdate(servercontext, deviceid, sensitivity, history, objectsize, fpm, mask)
                             Case "updateresult"
-                                Dim result As Short = solrenor.cConvert.ToShort(values(5))
-                                Dim id As String = values(6)
-                                handledevicemotionconfigurationupdateresult(servercontext, result, id)
+                                Dim deviceid As Short = solrenor.cConvert.ToShort(values(5))
+                                Dim result As String = values(6)
+                                handledevicemotionconfigurationupdateresult(servercontext, deviceid, result)
                         End Select
 
                     Case "dynamicevent"
                         Select Case values(4)
                             Case "load"
-                                Dim result As Short = solrenor.cConvert.ToShort(values(5))
-                                Dim timestamp As Long = solrenor.cConvert.ToLong(values(6))
-                                Dim id As String = values(7)
-                                handledevicedynamiceventload(servercontext, result, timestamp, id)
+                                Dim deviceid As Short = solrenor.cConvert.ToShort(values(5))
+                                Dim sessionid As Long = solrenor.cConvert.ToLong(values(6))
+                                Dim dynamiceventdata As String = values(7)
+                                handledevicedynamiceventload(servercontext, deviceid, sessionid, dynamiceventdata)
                             Case "add"
                                 Dim deviceid As Short = solrenor.cConvert.ToShort(values(5))
-                                Dim devicetypeid As Integer = solrenor.cConvert.ToInteger(values(6))
-                                Dim typeid As String = values(7)
-                                Dim firstday As String = values(8)
-                                Dim lastday As String = values(9)
-                                Dim timetable As String = values(ADAPTIVESPACER)
-                                Dim categoryid As Integer = solrenor.cConvert.ToInteger(values(11))
-                                handledevicedynamiceventadd(servercontext, deviceid, devicetypeid, typeid, firstday, lastday, timetable, categoryid)
+                                Dim sourceid As Integer = solrenor.cConvert.ToInteger(values(6))
+                                Dim name As String = values(7)
+                                Dim token As String = values(8)
+                                Dim sourcestartdata As String = values(9)
+                                Dim sourcestopdata As String = values(ADAPTIVESPACER)
+                                Dim include As Integer = solrenor.cConvert.ToInteger(values(11))
+                                handledevicedynamiceventadd(servercontext, deviceid, sourceid, name, token, sourcestartdata, sourcestopdata, include)
                             Case "addresult"
                                 Dim result As String = values(5)
                                 handledevicedynamiceventaddresult(servercontext, result)
                             Case "update"
                                 Dim deviceid As Short = solrenor.cConvert.ToShort(values(5))
-                                Dim id As Integer = solrenor.cConvert.ToInteger(values(6))
-                                Dim typeid As String = values(7)
-                                Dim timetable As String = values(8)
-                                Dim eventcategoryid As Integer = solrenor.cConvert.ToInteger(values(9))
-                                handledevicedynamiceventupdate(servercontext, deviceid, id, typeid, timetable, eventcategoryid)
+                                Dim sourceid As Integer = solrenor.cConvert.ToInteger(values(6))
+                                Dim sourcestartdata As String = values(7)
+                                Dim sourcestopdata As String = values(8)
+                                Dim include As Integer = solrenor.cConvert.ToInteger(values(9))
+                                handledevicedynamiceventupdate(servercontext, deviceid, sourceid, sourcestartdata, sourcestopdata, include)
 
                             Case "updateresult"
                                 Dim result As String = values(5)
                                 handledevicedynamiceventupdateresult(servercontext, result)
                             Case "remove"
                                 Dim deviceid As Short = solrenor.cConvert.ToShort(values(5))
-                                Dim typeid As Integer = solrenor.cConvert.ToInteger(values(6))
-                                Dim id As Integer = solrenor.cConvert.ToInteger(values(7))
-                                handledevicedynamiceventremove(servercontext, deviceid, typeid, id)
+                                Dim sourceid As Integer = solrenor.cConvert.ToInteger(values(6))
+                                Dim eventsourceid As Integer = solrenor.cConvert.ToInteger(values(7))
+                                handledevicedynamiceventremove(servercontext, deviceid, sourceid, eventsourceid)
                             Case "removeresult"
                                 Dim result As String = values(5)
                                 handledevicedynamiceventremoveresult(servercontext, result)
@@ -400,29 +398,29 @@ Partial Public Class fObserver
                 Select Case values(3)
                     Case "add"
 
-                        Dim result As Short = solrenor.cConvert.ToShort(values(4))
+                        Dim deviceid As Short = solrenor.cConvert.ToShort(values(4))
                         ' A dynamictype add requires every index from 4 through 22, and none
                         ' has a default.
-                        Dim icon As String = values(5)
-                        Dim fielddelay As Integer = solrenor.cConvert.ToInteger(values(6))
-                        Dim reseton As Integer = solrenor.cConvert.ToInteger(values(7))
+                        Dim typename As String = values(5)
+                        Dim autptz As Integer = solrenor.cConvert.ToInteger(values(6))
+                        Dim ports As Integer = solrenor.cConvert.ToInteger(values(7))
 
-                        Dim offstate As Integer = solrenor.cConvert.ToInteger(values(8))
-                        Dim db As Integer = solrenor.cConvert.ToInteger(values(9))
-                        Dim oscid As Integer = solrenor.cConvert.ToInteger(values(ADAPTIVESPACER))
-                        Dim lampsource As Integer = solrenor.cConvert.ToInteger(values(11))
-                        Dim id As Integer = solrenor.cConvert.ToInteger(values(12))
-                        Dim selectorid As String = values(13)
-                        Dim changeday As Integer = solrenor.cConvert.ToInteger(values(14))
-                        Dim categoryid As Integer = solrenor.cConvert.ToInteger(values(15))
-                        Dim blue As Integer = solrenor.cConvert.ToInteger(values(16))
-                        Dim warning As Integer = solrenor.cConvert.ToInteger(values(17))
-                        Dim active As Integer = solrenor.cConvert.ToInteger(values(18))
-                        Dim display As Integer = solrenor.cConvert.ToInteger(values(19))
-                        Dim parentid As Integer = solrenor.cConvert.ToInteger(values(20))
-                        Dim readpermit As Integer = solrenor.cConvert.ToInteger(values(21))
-                        Dim writepermit As Integer = solrenor.cConvert.ToInteger(values(22))
-                        handledynamictypeadd(servercontext, result, icon, fielddelay, reseton, offstate, db, oscid, lampsource, id, selectorid, changeday, categoryid, blue, warning, active, display, parentid, readpermit, writepermit)
+                        Dim brandid As Integer = solrenor.cConvert.ToInteger(values(8))
+                        Dim motiondetection As Integer = solrenor.cConvert.ToInteger(values(9))
+                        Dim inputs As Integer = solrenor.cConvert.ToInteger(values(ADAPTIVESPACER))
+                        Dim outputs As Integer = solrenor.cConvert.ToInteger(values(11))
+                        Dim audiomode As Integer = solrenor.cConvert.ToInteger(values(12))
+                        Dim friendname As String = values(13)
+                        Dim customstreams As Integer = solrenor.cConvert.ToInteger(values(14))
+                        Dim autotracking As Integer = solrenor.cConvert.ToInteger(values(15))
+                        Dim patrolling As Integer = solrenor.cConvert.ToInteger(values(16))
+                        Dim relativezoom As Integer = solrenor.cConvert.ToInteger(values(17))
+                        Dim fakevideo As Integer = solrenor.cConvert.ToInteger(values(18))
+                        Dim virtualports As Integer = solrenor.cConvert.ToInteger(values(19))
+                        Dim sharedtypeid As Integer = solrenor.cConvert.ToInteger(values(20))
+                        Dim analytics As Integer = solrenor.cConvert.ToInteger(values(21))
+                        Dim authtype As Integer = solrenor.cConvert.ToInteger(values(22))
+                        handledynamictypeadd(servercontext, deviceid, typename, autptz, ports, brandid, motiondetection, inputs, outputs, audiomode, friendname, customstreams, autotracking, patrolling, relativezoom, fakevideo, virtualports, sharedtypeid, analytics, authtype)
                 End Select
 
             Case "dynamicprofile"
@@ -431,82 +429,82 @@ Partial Public Class fObserver
 
                     Case "add"
 
-                        Dim result As Short = solrenor.cConvert.ToShort(values(4))
-                        Dim sid As Integer = solrenor.cConvert.ToInteger(values(5))
-                        Dim sname As String = values(6)
-                        Dim sstate As String = values(7)
-                        handledynamicprofileadd(servercontext, result, sid, sname, sstate)
+                        Dim deviceid As Short = solrenor.cConvert.ToShort(values(4))
+                        Dim profileid As Integer = solrenor.cConvert.ToInteger(values(5))
+                        Dim token As String = values(6)
+                        Dim name As String = values(7)
+                        handledynamicprofileadd(servercontext, deviceid, profileid, token, name)
 
                     Case "refresh"
 
-                        Dim result As Short = solrenor.cConvert.ToShort(values(4))
-                        Dim sidlist As String = values(5)
-                        Dim sresult As String = values(6)
-                        handledynamicprofilerefresh(servercontext, result, sidlist, sresult)
+                        Dim deviceid As Short = solrenor.cConvert.ToShort(values(4))
+                        Dim tokens As String = values(5)
+                        Dim names As String = values(6)
+                        handledynamicprofilerefresh(servercontext, deviceid, tokens, names)
 
                     Case "createresult"
 
-                        Dim result As Short = solrenor.cConvert.ToShort(values(4))
-                        Dim sname As String = values(5)
-                        Dim id As String = values(6)
-                        handledynamicprofilecreateresult(servercontext, result, sname, id)
+                        Dim deviceid As Short = solrenor.cConvert.ToShort(values(4))
+                        Dim uuid As String = values(5)
+                        Dim result As String = values(6)
+                        handledynamicprofilecreateresult(servercontext, deviceid, uuid, result)
 
                     Case "remove"
 
-                        Dim result As Short = solrenor.cConvert.ToShort(values(4))
-                        Dim id As String = values(5)
-                        handledynamicprofileremove(servercontext, result, id)
+                        Dim deviceid As Short = solrenor.cConvert.ToShort(values(4))
+                        Dim token As String = values(5)
+                        handledynamicprofileremove(servercontext, deviceid, token)
 
                     Case "removeresult"
 
-                        Dim result As Short = solrenor.cConvert.ToShort(values(4))
-                        Dim id As String = values(5)
-                        Dim s As String = values(6)
-                        handledynamicprofileremoveresult(servercontext, result, id, s)
+                        Dim deviceid As Short = solrenor.cConvert.ToShort(values(4))
+                        Dim uuid As String = values(5)
+                        Dim result As String = values(6)
+                        handledynamicprofileremoveresult(servercontext, deviceid, uuid, result)
 
                     Case "loadresult"
 
-                        Dim result As Short = solrenor.cConvert.ToShort(values(4))
-                        Dim id As String = values(5)
-                        Dim sid As String = values(6)
-                        Dim data As String = values(7)
-                        handledynamicprofileloadresult(servercontext, result, id, sid, data)
+                        Dim deviceid As Short = solrenor.cConvert.ToShort(values(4))
+                        Dim uuid As String = values(5)
+                        Dim result As String = values(6)
+                        Dim profiledata As String = values(7)
+                        handledynamicprofileloadresult(servercontext, deviceid, uuid, result, profiledata)
 
                     Case "listresult"
 
-                        Dim result As Short = solrenor.cConvert.ToShort(values(4))
-                        Dim id As String = values(5)
-                        Dim sid As String = values(6)
-                        Dim acl As String = values(7)
-                        Dim sdata As String = values(8)
-                        Dim options As String = values(9)
-                        handledynamicprofilelistresult(servercontext, result, id, sid, acl, sdata, options)
+                        Dim deviceid As Short = solrenor.cConvert.ToShort(values(4))
+                        Dim uuid As String = values(5)
+                        Dim token As String = values(6)
+                        Dim configuration As String = values(7)
+                        Dim result As String = values(8)
+                        Dim configurationdata As String = values(9)
+                        handledynamicprofilelistresult(servercontext, deviceid, uuid, token, configuration, result, configurationdata)
 
                     Case "updateresult"
 
-                        Dim result As Short = solrenor.cConvert.ToShort(values(4))
-                        Dim id As String = values(5)
-                        Dim resultdata As String = values(6)
-                        handledynamicprofileupdateresult(servercontext, result, id, resultdata)
+                        Dim deviceid As Short = solrenor.cConvert.ToShort(values(4))
+                        Dim uuid As String = values(5)
+                        Dim result As String = values(6)
+                        handledynamicprofileupdateresult(servercontext, deviceid, uuid, result)
 
                     Case "optionsresult"
 
-                        Dim result As Short = solrenor.cConvert.ToShort(values(4))
-                        Dim id As String = values(5)
-                        Dim sid As String = values(6)
-                        Dim readAcl As String = values(7)
-                        Dim writeAcl As String = values(8)
-                        Dim options As String = values(9)
-                        handledynamicprofileoptionsresult(servercontext, result, id, sid, readAcl, writeAcl, options)
+                        Dim deviceid As Short = solrenor.cConvert.ToShort(values(4))
+                        Dim uuid As String = values(5)
+                        Dim entity As String = values(6)
+                        Dim configurationtoken As String = values(7)
+                        Dim result As String = values(8)
+                        Dim optionsdata As String = values(9)
+                        handledynamicprofileoptionsresult(servercontext, deviceid, uuid, entity, configurationtoken, result, optionsdata)
 
                     Case "modifyresult"
 
-                        Dim result As Short = solrenor.cConvert.ToShort(values(4))
-                        Dim id As String = values(5)
-                        Dim sid As String = values(6)
-                        Dim sdata As String = values(7)
-                        Dim options As String = values(8)
-                        handledynamicprofilemodifyresult(servercontext, result, id, sid, sdata, options)
+                        Dim deviceid As Short = solrenor.cConvert.ToShort(values(4))
+                        Dim uuid As String = values(5)
+                        Dim entity As String = values(6)
+                        Dim configurationtoken As String = values(7)
+                        Dim result As String = values(8)
+                        handledynamicprofilemodifyresult(servercontext, deviceid, uuid, entity, configurationtoken, result)
 
                 End Select
 
@@ -515,9 +513,9 @@ Partial Public Class fObserver
                 Select Case values(3)
                     Case "getdrives"
 
-                        Dim s1 As String
-                        s1 = values(4)
-                        handlestoragegetdrives(servercontext, s1)
+                        Dim drivesdata As String
+                        drivesdata = values(4)
+                        handlestoragegetdrives(servercontext, drivesdata)
 
                 End Select
 
@@ -527,48 +525,48 @@ Partial Public Class fObserver
                 Select Case values(3)
                     Case "add"
 
-                        Dim id As Integer = solrenor.cConvert.ToInteger(values(4))
-                        Dim name As String = values(5)
-                        Dim triggeron As Integer = solrenor.cConvert.ToInteger(values(6))
-                        Dim enabled As Integer = solrenor.cConvert.ToInteger(values(7))
-                        Dim autoprotect As Integer = solrenor.cConvert.ToInteger(values(8))
-                        Dim channelmix As Integer = solrenor.cConvert.ToInteger(values(9))
-                        Dim ipstreams As String = values(ADAPTIVESPACER)
-                        Dim time As String = values(11)
-                        Dim preevent As String = values(12)
-                        Dim postevent As String = values(13)
-                        Dim updateevent As String = values(14)
-                        Dim usermessages As String = values(15)
-                        Dim conditionals As String = values(16)
-                        Dim mediastoreid As Integer = solrenor.cConvert.ToInteger(values(17))
-                        Dim datamediastoreid As Integer = solrenor.cConvert.ToInteger(values(18))
-                        Dim datadaysback As Integer = solrenor.cConvert.ToInteger(values(19))
-                        ' groupid defaults to 1, not 0, when the message ends at index 19.
-                        Dim groupid As Integer = 1
-                        If UBound(values) >= 20 Then groupid = solrenor.cConvert.ToInteger(values(20))
-                        handlerecordingruleadd(servercontext, id, name, triggeron, enabled, autoprotect, channelmix, ipstreams, time, preevent, postevent, updateevent, usermessages, conditionals, mediastoreid, datamediastoreid, datadaysback, groupid)
+                        Dim recordingruleid As Integer = solrenor.cConvert.ToInteger(values(4))
+                        Dim rulename As String = values(5)
+                        Dim fpslow As Integer = solrenor.cConvert.ToInteger(values(6))
+                        Dim fpsaverage As Integer = solrenor.cConvert.ToInteger(values(7))
+                        Dim fpshigh As Integer = solrenor.cConvert.ToInteger(values(8))
+                        Dim fpsspeedup As Integer = solrenor.cConvert.ToInteger(values(9))
+                        Dim schedule0 As String = values(ADAPTIVESPACER)
+                        Dim schedule1 As String = values(11)
+                        Dim schedule2 As String = values(12)
+                        Dim schedule3 As String = values(13)
+                        Dim schedule4 As String = values(14)
+                        Dim schedule5 As String = values(15)
+                        Dim schedule6 As String = values(16)
+                        Dim audio As Integer = solrenor.cConvert.ToInteger(values(17))
+                        Dim prealarm As Integer = solrenor.cConvert.ToInteger(values(18))
+                        Dim prealarmduration As Integer = solrenor.cConvert.ToInteger(values(19))
+                        ' prealarmrate defaults to 1, not 0, when the message ends at index 19.
+                        Dim prealarmrate As Integer = 1
+                        If UBound(values) >= 20 Then prealarmrate = solrenor.cConvert.ToInteger(values(20))
+                        handlerecordingruleadd(servercontext, recordingruleid, rulename, fpslow, fpsaverage, fpshigh, fpsspeedup, schedule0, schedule1, schedule2, schedule3, schedule4, schedule5, schedule6, audio, prealarm, prealarmduration, prealarmrate)
 
                     Case "addresult"
-                        Dim reason As String = values(4)
-                        Dim ref As String = values(5)
+                        Dim rulename As String = values(4)
+                        Dim result As String = values(5)
 
-                        handlerecordingruleaddresult(servercontext, reason, ref)
+                        handlerecordingruleaddresult(servercontext, rulename, result)
 
                     Case "remove"
-                        Dim id As Integer = solrenor.cConvert.ToInteger(values(4))
-                        handlerecordingruleremove(servercontext, id)
+                        Dim recordingruleid As Integer = solrenor.cConvert.ToInteger(values(4))
+                        handlerecordingruleremove(servercontext, recordingruleid)
 
                     Case "removeresult"
-                        Dim ref As String = values(4)
-                        handlerecordingruleremoveresult(servercontext, ref)
+                        Dim result As String = values(4)
+                        handlerecordingruleremoveresult(servercontext, result)
 
                     Case "exceptions"
-                        Dim id As String = values(4)
-                        handlerecordingruleexceptions(servercontext, id)
+                        Dim exceptionsdata As String = values(4)
+                        handlerecordingruleexceptions(servercontext, exceptionsdata)
 
                     Case "exceptionsresult"
-                        Dim id As String = values(4)
-                        handlerecordingruleexceptionsresult(servercontext, id)
+                        Dim result As String = values(4)
+                        handlerecordingruleexceptionsresult(servercontext, result)
 
                 End Select
 
@@ -577,37 +575,37 @@ Partial Public Class fObserver
                 Select Case values(3)
                     Case "create"
                         Dim strMediaStorePath As String
-                        Dim intMediaStoreID, intFree As Integer
-                        Dim lngExpectedMax As Long
+                        Dim intMediaStoreID, limit As Integer
+                        Dim size As Long
                         intMediaStoreID = solrenor.cConvert.ToInteger(values(4))
                         strMediaStorePath = values(5)
-                        lngExpectedMax = solrenor.cConvert.ToLong(values(6))
-                        intFree = solrenor.cConvert.ToInteger(values(7))
-                        Dim blnOverwrite As Boolean = False
-                        ' Overwrite stays False unless index 8 is present.
-                        If UBound(values) >= 8 Then blnOverwrite = solrenor.cConvert.ToBool(values(8))
-                        handlemediastorecreate(servercontext, intMediaStoreID, strMediaStorePath, lngExpectedMax, intFree, blnOverwrite)
+                        size = solrenor.cConvert.ToLong(values(6))
+                        limit = solrenor.cConvert.ToInteger(values(7))
+                        Dim encrypt As Boolean = False
+                        ' encrypt stays False unless index 8 is present.
+                        If UBound(values) >= 8 Then encrypt = solrenor.cConvert.ToBool(values(8))
+                        handlemediastorecreate(servercontext, intMediaStoreID, strMediaStorePath, size, limit, encrypt)
 
                     Case "createresult"
-                        Dim intMediaStoreID As Integer
-                        intMediaStoreID = solrenor.cConvert.ToInteger(values(4))
-                        handlemediastorecreateresult(servercontext, intMediaStoreID)
+                        Dim result As Integer
+                        result = solrenor.cConvert.ToInteger(values(4))
+                        handlemediastorecreateresult(servercontext, result)
 
                     Case "update"
-                        Dim intMediaStoreID, intFree As Integer
-                        Dim lngExpectedMax As Long
+                        Dim intMediaStoreID, limit As Integer
+                        Dim size As Long
                         intMediaStoreID = solrenor.cConvert.ToInteger(values(4))
-                        lngExpectedMax = solrenor.cConvert.ToLong(values(5))
-                        intFree = solrenor.cConvert.ToInteger(values(6))
-                        Dim blnGetDetails As Boolean = False
-                        ' blnGetDetails stays False unless index 7 is present.
-                        If UBound(values) >= 7 Then blnGetDetails = solrenor.cConvert.ToBool(values(7))
-                        handlemediastoreupdate(servercontext, intMediaStoreID, lngExpectedMax, intFree, blnGetDetails)
+                        size = solrenor.cConvert.ToLong(values(5))
+                        limit = solrenor.cConvert.ToInteger(values(6))
+                        Dim encrypt As Boolean = False
+                        ' encrypt stays False unless index 7 is present.
+                        If UBound(values) >= 7 Then encrypt = solrenor.cConvert.ToBool(values(7))
+                        handlemediastoreupdate(servercontext, intMediaStoreID, size, limit, encrypt)
 
                     Case "updateresult"
-                        Dim intMediaStoreID As Integer
-                        intMediaStoreID = solrenor.cConvert.ToInteger(values(4))
-                        handlemediastoreupdateresult(servercontext, intMediaStoreID)
+                        Dim result As Integer
+                        result = solrenor.cConvert.ToInteger(values(4))
+                        handlemediastoreupdateresult(servercontext, result)
 
                     Case "remove"
                         Dim intMediaStoreID As Integer
@@ -615,45 +613,45 @@ Partial Public Class fObserver
                         handlemediastoreremove(servercontext, intMediaStoreID)
 
                     Case "removeresult"
-                        Dim intMediaStoreID As Integer
-                        intMediaStoreID = solrenor.cConvert.ToInteger(values(4))
-                        handlemediastoreremoveresult(servercontext, intMediaStoreID)
+                        Dim result As Integer
+                        result = solrenor.cConvert.ToInteger(values(4))
+                        handlemediastoreremoveresult(servercontext, result)
 
                     Case "map"
-                        Dim intMediaStoreMap As String
-                        intMediaStoreMap = values(4)
-                        handlemediastoremap(servercontext, intMediaStoreMap)
+                        Dim mapstring As String
+                        mapstring = values(4)
+                        handlemediastoremap(servercontext, mapstring)
 
                     Case "mapresult"
-                        Dim intMediaStoreMapResult As String
-                        intMediaStoreMapResult = values(4)
-                        handlemediastoremapresult(servercontext, intMediaStoreMapResult)
+                        Dim result As String
+                        result = values(4)
+                        handlemediastoremapresult(servercontext, result)
 
                     Case "stats"
                         Dim intMediaStoreID As Integer
-                        Dim lngMediaStoreMax, lngMediaStoreFree As Long
-                        Dim strMediaStorePath As String
+                        Dim allocated, sessionid As Long
+                        Dim day As String
                         intMediaStoreID = solrenor.cConvert.ToInteger(values(4))
-                        strMediaStorePath = values(5)
-                        ' Free space comes before the maximum in the message, and the handler
-                        ' receives them in the same free-then-max order.
-                        lngMediaStoreFree = solrenor.cConvert.ToLong(values(6))
-                        lngMediaStoreMax = solrenor.cConvert.ToLong(values(7))
-                        Dim strMediaStoreSerial As String = values(8)
-                        handlemediastorestats(servercontext, intMediaStoreID, strMediaStorePath, lngMediaStoreFree, lngMediaStoreMax, strMediaStoreSerial)
+                        day = values(5)
+                        ' sessionid comes before allocated in the message, and the handler
+                        ' receives them in the same order.
+                        sessionid = solrenor.cConvert.ToLong(values(6))
+                        allocated = solrenor.cConvert.ToLong(values(7))
+                        Dim statsdata As String = values(8)
+                        handlemediastorestats(servercontext, intMediaStoreID, day, sessionid, allocated, statsdata)
                 End Select
 
             Case "ptzconfig"
 
                 Select Case values(3)
                     Case "setpreset"
-                        Dim result As Short = solrenor.cConvert.ToShort(values(4))
-                        Dim preset As Short = solrenor.cConvert.ToShort(values(5))
-                        Dim setting As Short = solrenor.cConvert.ToShort(values(6))
-                        Dim name As String = values(7)
-                        Dim number As Integer = solrenor.cConvert.ToInteger(values(8))
-                        Dim context As Integer = solrenor.cConvert.ToInteger(values(9))
-                        handleptzconfigsetpreset(servercontext, result, preset, setting, name, number, context)
+                        Dim deviceid As Short = solrenor.cConvert.ToShort(values(4))
+                        Dim presetid As Short = solrenor.cConvert.ToShort(values(5))
+                        Dim presettype As Short = solrenor.cConvert.ToShort(values(6))
+                        Dim presetname As String = values(7)
+                        Dim userid As Integer = solrenor.cConvert.ToInteger(values(8))
+                        Dim userinternalid As Integer = solrenor.cConvert.ToInteger(values(9))
+                        handleptzconfigsetpreset(servercontext, deviceid, presetid, presettype, presetname, userid, userinternalid)
                 End Select
 
             Case "motiondetection"
@@ -663,22 +661,22 @@ Partial Public Class fObserver
                     Case "add"
 
                         Dim deviceid As Short = solrenor.cConvert.ToShort(values(4))
-                        Dim zone As Integer = solrenor.cConvert.ToInteger(values(5))
-                        Dim x1 As Integer = solrenor.cConvert.ToInteger(values(6))
-                        Dim y1 As Integer = solrenor.cConvert.ToInteger(values(7))
-                        Dim x2 As Integer = solrenor.cConvert.ToInteger(values(8))
-                        Dim y2 As Integer = solrenor.cConvert.ToInteger(values(9))
-                        Dim points As Integer = solrenor.cConvert.ToInteger(values(ADAPTIVESPACER))
-                        Dim stepx As Integer = solrenor.cConvert.ToInteger(values(11))
-                        Dim stepy As Integer = solrenor.cConvert.ToInteger(values(12))
-                        handlemotiondetectionadd(servercontext, deviceid, zone, x1, y1, x2, y2, points, stepx, stepy)
+                        Dim windowid As Integer = solrenor.cConvert.ToInteger(values(5))
+                        Dim left As Integer = solrenor.cConvert.ToInteger(values(6))
+                        Dim top As Integer = solrenor.cConvert.ToInteger(values(7))
+                        Dim right As Integer = solrenor.cConvert.ToInteger(values(8))
+                        Dim bottom As Integer = solrenor.cConvert.ToInteger(values(9))
+                        Dim sensitivity As Integer = solrenor.cConvert.ToInteger(values(ADAPTIVESPACER))
+                        Dim history As Integer = solrenor.cConvert.ToInteger(values(11))
+                        Dim objectsize As Integer = solrenor.cConvert.ToInteger(values(12))
+                        handlemotiondetectionadd(servercontext, deviceid, windowid, left, top, right, bottom, sensitivity, history, objectsize)
 
                     Case "addresult"
 
                         Dim deviceid As Short = solrenor.cConvert.ToShort(values(4))
-                        Dim zone As Integer = solrenor.cConvert.ToInteger(values(5))
-                        Dim host As String = values(6)
-                        handlemotiondetectionaddresult(servercontext, deviceid, zone, host)
+                        Dim windowid As Integer = solrenor.cConvert.ToInteger(values(5))
+                        Dim result As String = values(6)
+                        handlemotiondetectionaddresult(servercontext, deviceid, windowid, result)
 
                     Case "reset"
 
@@ -694,30 +692,30 @@ Partial Public Class fObserver
                     Case "update"
 
                         Dim deviceid As Short = solrenor.cConvert.ToShort(values(4))
-                        Dim id As Integer = solrenor.cConvert.ToInteger(values(5))
-                        Dim minx As Integer = solrenor.cConvert.ToInteger(values(6))
-                        ' The wire order is minx, maxy, maxx, miny, and the handler takes them
+                        Dim windowid As Integer = solrenor.cConvert.ToInteger(values(5))
+                        Dim left As Integer = solrenor.cConvert.ToInteger(values(6))
+                        ' The wire order is left, top, right, bottom, and the handler takes them
                         ' in that same order. All are Integer, so a mismatch would compile and
                         ' swap coordinates without any error.
-                        Dim maxy As Integer = solrenor.cConvert.ToInteger(values(7))
-                        Dim maxx As Integer = solrenor.cConvert.ToInteger(values(8))
-                        Dim miny As Integer = solrenor.cConvert.ToInteger(values(9))
-                        Dim visible As Integer = solrenor.cConvert.ToInteger(values(ADAPTIVESPACER))
-                        Dim stepxstep As Integer = solrenor.cConvert.ToInteger(values(11))
-                        Dim stepystep As Integer = solrenor.cConvert.ToInteger(values(12))
-                        handlemotiondetectionupdate(servercontext, deviceid, id, minx, maxy, maxx, miny, visible, stepxstep, stepystep)
+                        Dim top As Integer = solrenor.cConvert.ToInteger(values(7))
+                        Dim right As Integer = solrenor.cConvert.ToInteger(values(8))
+                        Dim bottom As Integer = solrenor.cConvert.ToInteger(values(9))
+                        Dim sensitivity As Integer = solrenor.cConvert.ToInteger(values(ADAPTIVESPACER))
+                        Dim history As Integer = solrenor.cConvert.ToInteger(values(11))
+                        Dim objectsize As Integer = solrenor.cConvert.ToInteger(values(12))
+                        handlemotiondetectionupdate(servercontext, deviceid, windowid, left, top, right, bottom, sensitivity, history, objectsize)
 
                     Case "remove"
 
                         Dim deviceid As Short = solrenor.cConvert.ToShort(values(4))
-                        Dim id As Integer = solrenor.cConvert.ToInteger(values(5))
-                        handlemotiondetectionremove(servercontext, deviceid, id)
+                        Dim windowid As Integer = solrenor.cConvert.ToInteger(values(5))
+                        handlemotiondetectionremove(servercontext, deviceid, windowid)
 
                     Case "removeresult"
                         Dim deviceid As Short = solrenor.cConvert.ToShort(values(4))
-                        Dim id As Integer = solrenor.cConvert.ToInteger(values(5))
+                        Dim windowid As Integer = solrenor.cConvert.ToInteger(values(5))
                         Dim result As String = values(6)
-                        handlemotiondetectionremoveresult(servercontext, deviceid, id, result)
+                        handlemotiondetectionremoveresult(servercontext, deviceid, windowid, result)
 
                 End Select
 
@@ -726,55 +724,55 @@ Partial Public Class fObserver
 
                 Select Case values(3)
                     Case "restrict"
-                        Dim cat As Integer = solrenor.cConvert.ToInteger(values(4))
-                        Dim res As Integer = solrenor.cConvert.ToInteger(values(5))
-                        Dim s As String = values(6)
-                        Dim s3 As String = values(7)
-                        Dim s4 As String = values(8)
-                        Dim info As String = ""
-                        ' info stays an empty string when the message ends at index 8.
-                        If UBound(values) >= 9 Then info = values(9)
-                        handlesystemrestrict(servercontext, cat, res, s, s3, s4, info)
+                        Dim userid As Integer = solrenor.cConvert.ToInteger(values(4))
+                        Dim userinternalid As Integer = solrenor.cConvert.ToInteger(values(5))
+                        Dim devices As String = values(6)
+                        Dim permissions As String = values(7)
+                        Dim ptzpriorities As String = values(8)
+                        Dim recordlimits As String = ""
+                        ' recordlimits stays an empty string when the message ends at index 8.
+                        If UBound(values) >= 9 Then recordlimits = values(9)
+                        handlesystemrestrict(servercontext, userid, userinternalid, devices, permissions, ptzpriorities, recordlimits)
                     Case "restrictresult"
-                        Dim cat As Integer = solrenor.cConvert.ToInteger(values(4))
-                        Dim res As Integer = solrenor.cConvert.ToInteger(values(5))
-                        Dim s As String = values(6)
-                        handlesystemrestrictresult(servercontext, cat, res, s)
+                        Dim userid As Integer = solrenor.cConvert.ToInteger(values(4))
+                        Dim userinternalid As Integer = solrenor.cConvert.ToInteger(values(5))
+                        Dim result As String = values(6)
+                        handlesystemrestrictresult(servercontext, userid, userinternalid, result)
                 End Select
 
             Case "media"
 
                 Select Case values(3)
                     Case "loadevents"
-                        Dim result As Short = solrenor.cConvert.ToShort(values(4))
-                        Dim start As Long = solrenor.cConvert.ToLong(values(5))
-                        Dim length As Long = solrenor.cConvert.ToLong(values(6))
-                        Dim list As String = values(7)
-                        handlemedialoadevents(servercontext, result, start, length, list)
+                        Dim deviceid As Short = solrenor.cConvert.ToShort(values(4))
+                        Dim firststamp As Long = solrenor.cConvert.ToLong(values(5))
+                        Dim laststamp As Long = solrenor.cConvert.ToLong(values(6))
+                        Dim eventdata As String = values(7)
+                        handlemedialoadevents(servercontext, deviceid, firststamp, laststamp, eventdata)
                     Case "loadbookmarks"
-                        Dim result As Short = solrenor.cConvert.ToShort(values(4))
-                        Dim starttime As Long = solrenor.cConvert.ToLong(values(5))
-                        Dim endtime As Long = solrenor.cConvert.ToLong(values(6))
-                        Dim list As String = values(7)
-                        handlemedialoadbookmarks(servercontext, result, starttime, endtime, list)
+                        Dim deviceid As Short = solrenor.cConvert.ToShort(values(4))
+                        Dim firststamp As Long = solrenor.cConvert.ToLong(values(5))
+                        Dim laststamp As Long = solrenor.cConvert.ToLong(values(6))
+                        Dim bookmarkdata As String = values(7)
+                        handlemedialoadbookmarks(servercontext, deviceid, firststamp, laststamp, bookmarkdata)
                     Case "loadstats"
-                        Dim deviceid As Integer = solrenor.cConvert.ToInteger(values(4))
-                        Dim time As Long = solrenor.cConvert.ToLong(values(5))
-                        Dim details As String = values(6)
-                        ' live stays False unless index 7 is present.
-                        Dim live As Boolean = False
-                        If UBound(values) >= 7 Then live = solrenor.cConvert.ToBool(values(7))
-                        handlemedialoadstats(servercontext, deviceid, time, details, live)
+                        Dim usercontext As Integer = solrenor.cConvert.ToInteger(values(4))
+                        Dim sessionid As Long = solrenor.cConvert.ToLong(values(5))
+                        Dim readdata As String = values(6)
+                        ' extended stays False unless index 7 is present.
+                        Dim extended As Boolean = False
+                        If UBound(values) >= 7 Then extended = solrenor.cConvert.ToBool(values(7))
+                        handlemedialoadstats(servercontext, usercontext, sessionid, readdata, extended)
                     Case "loadstats2"
-                        Dim context As Short = solrenor.cConvert.ToShort(values(4))
-                        Dim deviceid As Integer = solrenor.cConvert.ToInteger(values(5))
-                        Dim id As Long = solrenor.cConvert.ToLong(values(6))
-                        Dim data As String = values(7)
-                        ' In loadstats2 the live flag sits one index later than in loadstats,
-                        ' at 8, because the context field comes first.
-                        Dim live As Boolean = False
-                        If UBound(values) >= 8 Then live = solrenor.cConvert.ToBool(values(8))
-                        handlemedialoadstats2(servercontext, context, deviceid, id, data, live)
+                        Dim deviceid As Short = solrenor.cConvert.ToShort(values(4))
+                        Dim usercontext As Integer = solrenor.cConvert.ToInteger(values(5))
+                        Dim sessionid As Long = solrenor.cConvert.ToLong(values(6))
+                        Dim readdata As String = values(7)
+                        ' In loadstats2 the extended flag sits one index later than in
+                        ' loadstats, at 8, because the deviceid field comes first.
+                        Dim extended As Boolean = False
+                        If UBound(values) >= 8 Then extended = solrenor.cConvert.ToBool(values(8))
+                        handlemedialoadstats2(servercontext, deviceid, usercontext, sessionid, readdata, extended)
 
                 End Select
 
@@ -788,49 +786,49 @@ Partial Public Class fObserver
             Case "metadata"
                 Select Case values(3)
                     Case "data"
-                        Dim context As Short = solrenor.cConvert.ToShort(values(4))
-                        Dim data As String = values(5)
-                        handlemetadatadata(servercontext, context, data)
+                        Dim deviceid As Short = solrenor.cConvert.ToShort(values(4))
+                        Dim metadata As String = values(5)
+                        handlemetadatadata(servercontext, deviceid, metadata)
                     Case "loadstats"
-                        Dim startid As Long = solrenor.cConvert.ToLong(values(4))
-                        Dim direction As Integer = solrenor.cConvert.ToInteger(values(5))
-                        Dim count As Integer = solrenor.cConvert.ToInteger(values(6))
-                        Dim total As Integer = solrenor.cConvert.ToInteger(values(7))
-                        Dim data As String = values(8)
-                        ' flags defaults to -1 rather than 0 when index 9 is missing, which
+                        Dim sessionid As Long = solrenor.cConvert.ToLong(values(4))
+                        Dim year As Integer = solrenor.cConvert.ToInteger(values(5))
+                        Dim month As Integer = solrenor.cConvert.ToInteger(values(6))
+                        Dim day As Integer = solrenor.cConvert.ToInteger(values(7))
+                        Dim readdata As String = values(8)
+                        ' initial defaults to -1 rather than 0 when index 9 is missing, which
                         ' keeps an absent field distinct from an explicit 0.
-                        Dim flags As Integer = -1
-                        If UBound(values) >= 9 Then flags = solrenor.cConvert.ToInteger(values(9))
-                        handlemetadataloadstats(servercontext, startid, direction, count, total, data, flags)
+                        Dim initial As Integer = -1
+                        If UBound(values) >= 9 Then initial = solrenor.cConvert.ToInteger(values(9))
+                        handlemetadataloadstats(servercontext, sessionid, year, month, day, readdata, initial)
                     Case "loaddetails"
-                        Dim id As Long = solrenor.cConvert.ToLong(values(4))
-                        Dim context As Short = solrenor.cConvert.ToShort(values(5))
-                        Dim data As String = values(6)
-                        handlemetadataloaddetails(servercontext, id, context, data)
+                        Dim sessionid As Long = solrenor.cConvert.ToLong(values(4))
+                        Dim deviceid As Short = solrenor.cConvert.ToShort(values(5))
+                        Dim readdata As String = values(6)
+                        handlemetadataloaddetails(servercontext, sessionid, deviceid, readdata)
                 End Select
 
             Case "ptztour"
 
                 Select Case values(3)
                     Case "add"
-                        Dim deviceid As Integer = solrenor.cConvert.ToInteger(values(4))
-                        Dim id As Short = solrenor.cConvert.ToShort(values(5))
-                        Dim sdata As String = values(6)
-                        Dim result As Integer = solrenor.cConvert.ToInteger(values(7))
-                        handleptztouradd(servercontext, deviceid, id, sdata, result)
+                        Dim tourid As Integer = solrenor.cConvert.ToInteger(values(4))
+                        Dim deviceid As Short = solrenor.cConvert.ToShort(values(5))
+                        Dim name As String = values(6)
+                        Dim tourresumetime As Integer = solrenor.cConvert.ToInteger(values(7))
+                        handleptztouradd(servercontext, tourid, deviceid, name, tourresumetime)
                     Case "remove"
-                        Dim deviceid As Integer = solrenor.cConvert.ToInteger(values(4))
-                        Dim id As Short = solrenor.cConvert.ToShort(values(5))
-                        handleptztourremove(servercontext, deviceid, id)
+                        Dim tourid As Integer = solrenor.cConvert.ToInteger(values(4))
+                        Dim deviceid As Short = solrenor.cConvert.ToShort(values(5))
+                        handleptztourremove(servercontext, tourid, deviceid)
                     Case "update"
-                        Dim deviceid As Integer = solrenor.cConvert.ToInteger(values(4))
-                        Dim id As Short = solrenor.cConvert.ToShort(values(5))
-                        Dim sdata As String = values(6)
-                        Dim context As Integer = solrenor.cConvert.ToInteger(values(7))
-                        ' result stays 0 when the message ends at index 7.
-                        Dim result As Integer = 0
-                        If UBound(values) >= 8 Then result = solrenor.cConvert.ToInteger(values(8))
-                        handleptztourupdate(servercontext, deviceid, id, sdata, context, result)
+                        Dim tourid As Integer = solrenor.cConvert.ToInteger(values(4))
+                        Dim deviceid As Short = solrenor.cConvert.ToShort(values(5))
+                        Dim tourdata As String = values(6)
+                        Dim tourresumetime As Integer = solrenor.cConvert.ToInteger(values(7))
+                        ' tourrandom stays 0 when the message ends at index 7.
+                        Dim tourrandom As Integer = 0
+                        If UBound(values) >= 8 Then tourrandom = solrenor.cConvert.ToInteger(values(8))
+                        handleptztourupdate(servercontext, tourid, deviceid, tourdata, tourresumetime, tourrandom)
                 End Select
 
 
@@ -840,19 +838,19 @@ Partial Public Class fObserver
                     Case "runtour"
                         Dim deviceid As Short = solrenor.cConvert.ToShort(values(4))
                         Dim tourid As Integer = solrenor.cConvert.ToInteger(values(5))
-                        Dim x As Integer = solrenor.cConvert.ToInteger(values(6))
-                        Dim userid As Integer = solrenor.cConvert.ToInteger(values(7))
-                        handleptzruntour(servercontext, deviceid, tourid, x, userid)
+                        Dim userid As Integer = solrenor.cConvert.ToInteger(values(6))
+                        Dim userinternalid As Integer = solrenor.cConvert.ToInteger(values(7))
+                        handleptzruntour(servercontext, deviceid, tourid, userid, userinternalid)
                     Case "lock"
                         Dim deviceid As Short = solrenor.cConvert.ToShort(values(4))
-                        Dim userid As Integer = solrenor.cConvert.ToInteger(values(5))
-                        handleptzlock(servercontext, deviceid, userid)
+                        Dim userinternalid As Integer = solrenor.cConvert.ToInteger(values(5))
+                        handleptzlock(servercontext, deviceid, userinternalid)
                     Case "unlock"
                         Dim deviceid As Short = solrenor.cConvert.ToShort(values(4))
                         handleptzunlock(servercontext, deviceid)
                     Case "lockall"
-                        Dim sdata As String = values(4)
-                        handleptzlockall(servercontext, sdata)
+                        Dim lockdata As String = values(4)
+                        handleptzlockall(servercontext, lockdata)
 
                 End Select
 
@@ -871,17 +869,17 @@ Partial Public Class fObserver
 
                                 Select Case values(5)
                                     Case "read"
-                                        Dim enable As Integer = solrenor.cConvert.ToInteger(values(6))
-                                        Dim channel As Integer = solrenor.cConvert.ToInteger(values(7))
-                                        Dim resolution As Integer = solrenor.cConvert.ToInteger(values(8))
-                                        Dim frequency As Integer = solrenor.cConvert.ToInteger(values(9))
-                                        Dim enableall As Integer = solrenor.cConvert.ToInteger(values(ADAPTIVESPACER))
-                                        Dim timeout As Integer = solrenor.cConvert.ToInteger(values(11))
-                                        Dim countries As String = values(12)
-                                        ' mode stays 0 when the message ends at index 12.
-                                        Dim mode As Integer = 0
-                                        If UBound(values) >= 13 Then mode = solrenor.cConvert.ToInteger(values(13))
-                                        handleaddonlprconfigurationread(servercontext, enable, channel, resolution, frequency, enableall, timeout, countries, mode)
+                                        Dim license As Integer = solrenor.cConvert.ToInteger(values(6))
+                                        Dim threshold As Integer = solrenor.cConvert.ToInteger(values(7))
+                                        Dim badchars As Integer = solrenor.cConvert.ToInteger(values(8))
+                                        Dim selections As Integer = solrenor.cConvert.ToInteger(values(9))
+                                        Dim squareplates As Integer = solrenor.cConvert.ToInteger(values(ADAPTIVESPACER))
+                                        Dim blackbackground As Integer = solrenor.cConvert.ToInteger(values(11))
+                                        Dim systems As String = values(12)
+                                        ' grammarfilter stays 0 when the message ends at index 12.
+                                        Dim grammarfilter As Integer = 0
+                                        If UBound(values) >= 13 Then grammarfilter = solrenor.cConvert.ToInteger(values(13))
+                                        handleaddonlprconfigurationread(servercontext, license, threshold, badchars, selections, squareplates, blackbackground, systems, grammarfilter)
 
                                     Case "save"
                                         Dim result As String = values(6)
@@ -911,9 +909,9 @@ Partial Public Class fObserver
 
                                     Case "options"
                                         Dim deviceid As Short = solrenor.cConvert.ToShort(values(6))
-                                        Dim highspeed As Integer = solrenor.cConvert.ToInteger(values(7))
-                                        Dim show As Integer = solrenor.cConvert.ToInteger(values(8))
-                                        handleaddonlprdeviceoptions(servercontext, deviceid, highspeed, show)
+                                        Dim framerate As Integer = solrenor.cConvert.ToInteger(values(7))
+                                        Dim repeat As Integer = solrenor.cConvert.ToInteger(values(8))
+                                        handleaddonlprdeviceoptions(servercontext, deviceid, framerate, repeat)
 
                                     Case "optionsresult"
                                         Dim result As String = values(6)
@@ -927,23 +925,23 @@ Partial Public Class fObserver
 
                                     Case "test"
                                         Dim plate As String = values(6)
-                                        Dim countries As String = values(7)
-                                        handleaddonlprplatetest(servercontext, plate, countries)
+                                        Dim result As String = values(7)
+                                        handleaddonlprplatetest(servercontext, plate, result)
 
                                     Case "addresult"
                                         Dim result As String = values(6)
                                         handleaddonlprplateaddresult(servercontext, result)
 
                                     Case "updateresult"
-                                        Dim list As Integer = solrenor.cConvert.ToInteger(values(6))
-                                        Dim id As String = values(7)
+                                        Dim source As Integer = solrenor.cConvert.ToInteger(values(6))
+                                        Dim uuid As String = values(7)
                                         Dim result As String = values(8)
-                                        handleaddonlprplateupdateresult(servercontext, list, id, result)
+                                        handleaddonlprplateupdateresult(servercontext, source, uuid, result)
 
                                     Case "importresult"
-                                        Dim added As Long = solrenor.cConvert.ToLong(values(6))
+                                        Dim sessionid As Long = solrenor.cConvert.ToLong(values(6))
                                         Dim result As String = values(7)
-                                        handleaddonlprplateimportresult(servercontext, added, result)
+                                        handleaddonlprplateimportresult(servercontext, sessionid, result)
                                     Case "removeresult"
                                         Dim result As String = values(6)
                                         handleaddonlprplateremoveresult(servercontext, result)
@@ -954,14 +952,14 @@ Partial Public Class fObserver
                                 End Select
 
                             Case "list"
-                                Dim total As Long = solrenor.cConvert.ToLong(values(5))
-                                Dim list As String = values(6)
-                                handleaddonlprlist(servercontext, total, list)
+                                Dim sessionid As Long = solrenor.cConvert.ToLong(values(5))
+                                Dim readdata As String = values(6)
+                                handleaddonlprlist(servercontext, sessionid, readdata)
 
                             Case "export"
-                                Dim total As Long = solrenor.cConvert.ToLong(values(5))
-                                Dim file As String = values(6)
-                                handleaddonlprexport(servercontext, total, file)
+                                Dim sessionid As Long = solrenor.cConvert.ToLong(values(5))
+                                Dim readdata As String = values(6)
+                                handleaddonlprexport(servercontext, sessionid, readdata)
 
                         End Select
 
@@ -974,27 +972,27 @@ Partial Public Class fObserver
                     Case "add"
 
                         Dim id As Integer = solrenor.cConvert.ToInteger(values(4))
-                        Dim active As String = values(5)
-                        Dim email As String = values(6)
-                        Dim events As String = values(7)
-                        Dim unlockcode As String = values(8)
-                        Dim frequency As String = values(9)
-                        handleadminemailadd(servercontext, id, active, email, events, unlockcode, frequency)
+                        Dim server As String = values(5)
+                        Dim addressfrom As String = values(6)
+                        Dim addressto As String = values(7)
+                        Dim username As String = values(8)
+                        Dim password As String = values(9)
+                        handleadminemailadd(servercontext, id, server, addressfrom, addressto, username, password)
 
                     Case "addresult"
 
-                        Dim name As String = values(4)
-                        handleadminemailaddresult(servercontext, name)
+                        Dim result As String = values(4)
+                        handleadminemailaddresult(servercontext, result)
 
                     Case "update"
 
                         Dim id As Integer = solrenor.cConvert.ToInteger(values(4))
-                        Dim active As String = values(5)
-                        Dim email As String = values(6)
-                        Dim events As String = values(7)
-                        Dim unlockcode As String = values(8)
-                        Dim frequency As String = values(9)
-                        handleadminemailupdate(servercontext, id, active, email, events, unlockcode, frequency)
+                        Dim server As String = values(5)
+                        Dim addressfrom As String = values(6)
+                        Dim addressto As String = values(7)
+                        Dim username As String = values(8)
+                        Dim password As String = values(9)
+                        handleadminemailupdate(servercontext, id, server, addressfrom, addressto, username, password)
 
                     Case "updateresult"
 
@@ -1013,8 +1011,8 @@ Partial Public Class fObserver
 
                     Case "testresult"
 
-                        Dim email As String = values(4)
-                        handleadminemailtestresult(servercontext, email)
+                        Dim result As String = values(4)
+                        handleadminemailtestresult(servercontext, result)
 
                 End Select
 
@@ -1024,8 +1022,8 @@ Partial Public Class fObserver
 
                     Case "define"
 
-                        Dim list As String = values(4)
-                        handlenotificationdefine(servercontext, list)
+                        Dim emails As String = values(4)
+                        handlenotificationdefine(servercontext, emails)
 
                     Case "defineresult"
 
@@ -1040,15 +1038,15 @@ Partial Public Class fObserver
 
                     Case "set"
 
-                        Dim id As String = values(4)
-                        Dim result As String = values(5)
-                        handlesystem2set(servercontext, id, result)
+                        Dim variable As String = values(4)
+                        Dim value As String = values(5)
+                        handlesystem2set(servercontext, variable, value)
 
                     Case "setresult"
 
-                        Dim id As String = values(4)
+                        Dim variable As String = values(4)
                         Dim result As String = values(5)
-                        handlesystem2setresult(servercontext, id, result)
+                        handlesystem2setresult(servercontext, variable, result)
 
                 End Select
 
@@ -1058,13 +1056,13 @@ Partial Public Class fObserver
 
                     Case "recording"
 
-                        Dim value As String = values(4)
-                        handlestatesrecording(servercontext, value)
+                        Dim statesdata As String = values(4)
+                        handlestatesrecording(servercontext, statesdata)
 
                     Case "live"
 
-                        Dim value As String = values(4)
-                        handlestateslive(servercontext, value)
+                        Dim statesdata As String = values(4)
+                        handlestateslive(servercontext, statesdata)
 
                 End Select
 
@@ -1075,46 +1073,46 @@ Partial Public Class fObserver
                     Case "add"
 
                         Dim id As Integer = solrenor.cConvert.ToInteger(values(4))
-                        Dim ip As String = values(5)
-                        Dim lastsynchronisation As Date = solrenor.cConvert.ToDate(values(6))
-                        Dim s1 As Integer = solrenor.cConvert.ToInteger(values(7))
-                        Dim s2 As Integer = solrenor.cConvert.ToInteger(values(8))
-                        Dim available As Integer = solrenor.cConvert.ToInteger(values(9))
-                        Dim drift As Integer = 0
-                        ' drift is read only when the message reaches index ADAPTIVESPACER,
+                        Dim name As String = values(5)
+                        Dim basedate As Date = solrenor.cConvert.ToDate(values(6))
+                        Dim period As Integer = solrenor.cConvert.ToInteger(values(7))
+                        Dim significancy As Integer = solrenor.cConvert.ToInteger(values(8))
+                        Dim duration As Integer = solrenor.cConvert.ToInteger(values(9))
+                        Dim extendedhandling As Integer = 0
+                        ' extendedhandling is read only when the message reaches index ADAPTIVESPACER,
                         ' and is 0 otherwise. The update case below applies the same test.
-                        If UBound(values) >= ADAPTIVESPACER Then drift = solrenor.cConvert.ToInteger(values(ADAPTIVESPACER))
-                        handletimesourceadd(servercontext, id, ip, lastsynchronisation, s1, s2, available, drift)
+                        If UBound(values) >= ADAPTIVESPACER Then extendedhandling = solrenor.cConvert.ToInteger(values(ADAPTIVESPACER))
+                        handletimesourceadd(servercontext, id, name, basedate, period, significancy, duration, extendedhandling)
 
                     Case "addresult"
 
-                        Dim result As Integer = solrenor.cConvert.ToInteger(values(4))
-                        Dim ref As String = values(5)
-                        handletimesourceaddresult(servercontext, result, ref)
+                        Dim id As Integer = solrenor.cConvert.ToInteger(values(4))
+                        Dim result As String = values(5)
+                        handletimesourceaddresult(servercontext, id, result)
 
                     Case "update"
 
                         Dim id As Integer = solrenor.cConvert.ToInteger(values(4))
-                        Dim s1 As String = values(5)
-                        Dim lastsynchronisation As Date = solrenor.cConvert.ToDate(values(6))
-                        Dim i As Integer = solrenor.cConvert.ToInteger(values(7))
-                        Dim j2 As Integer = solrenor.cConvert.ToInteger(values(8))
-                        Dim j3 As Integer = solrenor.cConvert.ToInteger(values(9))
-                        Dim drift As Integer = 0
-                        If UBound(values) >= ADAPTIVESPACER Then drift = solrenor.cConvert.ToInteger(values(ADAPTIVESPACER))
-                        handletimesourceupdate(servercontext, id, s1, lastsynchronisation, i, j2, j3, drift)
+                        Dim name As String = values(5)
+                        Dim basedate As Date = solrenor.cConvert.ToDate(values(6))
+                        Dim period As Integer = solrenor.cConvert.ToInteger(values(7))
+                        Dim significancy As Integer = solrenor.cConvert.ToInteger(values(8))
+                        Dim duration As Integer = solrenor.cConvert.ToInteger(values(9))
+                        Dim extendedhandling As Integer = 0
+                        If UBound(values) >= ADAPTIVESPACER Then extendedhandling = solrenor.cConvert.ToInteger(values(ADAPTIVESPACER))
+                        handletimesourceupdate(servercontext, id, name, basedate, period, significancy, duration, extendedhandling)
 
                     Case "updateresult"
 
-                        Dim j1 As Integer = solrenor.cConvert.ToInteger(values(4))
+                        Dim id As Integer = solrenor.cConvert.ToInteger(values(4))
                         ' values is already a String array, so CStr makes no conversion here.
-                        Dim j2 As String = CStr(values(5))
-                        handletimesourceupdateresult(servercontext, j1, j2)
+                        Dim result As String = CStr(values(5))
+                        handletimesourceupdateresult(servercontext, id, result)
 
                     Case "remove"
 
-                        Dim j1 As Integer = solrenor.cConvert.ToInteger(values(4))
-                        handleservertimesourceremove(servercontext, j1)
+                        Dim id As Integer = solrenor.cConvert.ToInteger(values(4))
+                        handleservertimesourceremove(servercontext, id)
 
                     Case "removeresult"
 
@@ -1129,54 +1127,54 @@ Partial Public Class fObserver
             ' zero.
             Case "event"
 
-                Dim i As Integer
-                Dim j As Integer
-                Dim lasttimestamp As Date
-                Dim name As String
-                Dim severity As Integer
-                Dim itemgroup1 As Integer
-                Dim sitemgroup1 As String
-                Dim sitemgroup2 As String
-                Dim sdevicetypeid As String
+                Dim eventsourceid As Integer
+                Dim significancy As Integer
+                Dim time As Date
+                Dim usermessage As String
+                Dim duration As Integer
+                Dim resettime As Integer
+                Dim servername As String
+                Dim devicename As String
+                Dim data As String
                 Dim sattachedid As String
-                Dim sdata As String
-                Dim therecordingruleid As Integer
+                Dim eventid As String
+                Dim extendedhandling As Integer
 
 
-                i = solrenor.cConvert.ToInteger(values(3)) ' sourceid
-                lasttimestamp = solrenor.cConvert.ToDate(values(4))
+                eventsourceid = solrenor.cConvert.ToInteger(values(3)) ' sourceid
+                time = solrenor.cConvert.ToDate(values(4))
                 ' The value at index 5 decides whether item fields follow.
-                j = solrenor.cConvert.ToInteger(values(5))
+                significancy = solrenor.cConvert.ToInteger(values(5))
 
-                name = ""
-                severity = 0
-                itemgroup1 = 0
-                sitemgroup1 = ""
-                sitemgroup2 = ""
-                sdevicetypeid = ""
+                usermessage = ""
+                duration = 0
+                resettime = 0
+                servername = ""
+                devicename = ""
+                data = ""
                 sattachedid = ""
-                sdata = ""
-                therecordingruleid = 0
-                ' When j is zero or negative, only indexes 3 to 5 are read, and the handler
-                ' gets empty strings and zeros for the rest. So a message ending at index 5 is
-                ' valid in that case. When j is above zero, indexes 6 through 11 are required
-                ' and 12 to 14 are optional.
-                If j > 0 Then
+                eventid = ""
+                extendedhandling = 0
+                ' When significancy is zero or negative, only indexes 3 to 5 are read, and the
+                ' handler gets empty strings and zeros for the rest. So a message ending at index
+                ' 5 is valid in that case. When significancy is above zero, indexes 6 through 11
+                ' are required and 12 to 14 are optional.
+                If significancy > 0 Then
                     ' items can also be skipped
-                    name = values(6)
-                    severity = solrenor.cConvert.ToInteger(values(7))
-                    itemgroup1 = solrenor.cConvert.ToInteger(values(8))
-                    sitemgroup1 = values(9)
-                    sitemgroup2 = values(ADAPTIVESPACER)
-                    sdevicetypeid = values(11)
+                    usermessage = values(6)
+                    duration = solrenor.cConvert.ToInteger(values(7))
+                    resettime = solrenor.cConvert.ToInteger(values(8))
+                    servername = values(9)
+                    devicename = values(ADAPTIVESPACER)
+                    data = values(11)
                     If UBound(values) >= 12 Then sattachedid = values(12)
-                    ' sdata and the recording rule id are optional and stay "" and 0 when the
+                    ' eventid and extendedhandling are optional and stay "" and 0 when the
                     ' message is shorter.
-                    If UBound(values) >= 13 Then sdata = values(13)
-                    If UBound(values) >= 14 Then therecordingruleid = solrenor.cConvert.ToInteger(values(14))
+                    If UBound(values) >= 13 Then eventid = values(13)
+                    If UBound(values) >= 14 Then extendedhandling = solrenor.cConvert.ToInteger(values(14))
                 End If
 
-                handleserverevent(servercontext, i, lasttimestamp, j, name, severity, itemgroup1, sitemgroup1, sitemgroup2, sdevicetypeid, sdata, therecordingruleid)
+                handleserverevent(servercontext, eventsourceid, time, significancy, usermessage, duration, resettime, servername, devicename, data, eventid, extendedhandling)
 
             Case "discovery"
 
@@ -1184,9 +1182,9 @@ Partial Public Class fObserver
 
                     Case "getall"
 
-                        Dim strCameras As String
-                        strCameras = values(4)
-                        handlediscoverygetall(servercontext, strCameras)
+                        Dim discoverydata As String
+                        discoverydata = values(4)
+                        handlediscoverygetall(servercontext, discoverydata)
 
                 End Select
 
@@ -1194,10 +1192,10 @@ Partial Public Class fObserver
 
                 Select Case values(3)
                     Case "createresult"
-                        Dim id As Integer = solrenor.cConvert.ToInteger(values(4))
+                        Dim context As Integer = solrenor.cConvert.ToInteger(values(4))
                         Dim result As String = values(5)
 
-                        handlebookmarkcreateresult(servercontext, id, result)
+                        handlebookmarkcreateresult(servercontext, context, result)
 
                     Case "deleteresult"
 
@@ -1211,42 +1209,36 @@ Partial Public Class fObserver
                         Dim intBackupTaskID As Integer = solrenor.cConvert.ToInteger(values(4))
                         Dim szBackupTaskName As String = CStr(values(5))
                         Dim szBackupTaskLocation As String = CStr(values(6))
-                        ' Despite the int and dtm prefixes, the media store id and start date
-                        ' are passed on as unconverted strings.
-                        Dim intBackupTaskMediaStoreID As String = CStr(values(7))
-                        Dim dtmBackupTaskStartDate As String = CStr(values(8))
-                        Dim ing24HoursPeriod As Integer = solrenor.cConvert.ToInteger(values(9))
+                        Dim taskpassword As String = CStr(values(7))
+                        Dim deviceids As String = CStr(values(8))
+                        Dim storage As Integer = solrenor.cConvert.ToInteger(values(9))
                         ' Indexes 4 through 15 are all required for create, with no optional
                         ' trailing fields.
-                        Dim dtmBackupAutoStop As Date = solrenor.cConvert.ToDate(values(ADAPTIVESPACER))
-                        Dim intBackupStopMedia As Integer = solrenor.cConvert.ToInteger(values(11))
-                        ' In create, index 12 is converted as a Date, whereas the update
-                        ' message carries an Integer at index 13 for bookmarks.
-                        Dim bookmarks As Date = solrenor.cConvert.ToDate(values(12))
-                        Dim intBackupEvents As Integer = solrenor.cConvert.ToInteger(values(13))
-                        Dim intBackupMotion As Integer = solrenor.cConvert.ToInteger(values(14))
-                        Dim intBackupAlarm As Integer = solrenor.cConvert.ToInteger(values(15))
-                        handlebackuptaskcreate(servercontext, intBackupTaskID, szBackupTaskName, szBackupTaskLocation, intBackupTaskMediaStoreID, dtmBackupTaskStartDate, ing24HoursPeriod, dtmBackupAutoStop, intBackupStopMedia, bookmarks, intBackupEvents, intBackupMotion, intBackupAlarm)
+                        Dim downloadstart As Date = solrenor.cConvert.ToDate(values(ADAPTIVESPACER))
+                        Dim downloadduration As Integer = solrenor.cConvert.ToInteger(values(11))
+                        Dim taskstart As Date = solrenor.cConvert.ToDate(values(12))
+                        Dim taskperiod As Integer = solrenor.cConvert.ToInteger(values(13))
+                        Dim framerate As Integer = solrenor.cConvert.ToInteger(values(14))
+                        Dim daylimit As Integer = solrenor.cConvert.ToInteger(values(15))
+                        handlebackuptaskcreate(servercontext, intBackupTaskID, szBackupTaskName, szBackupTaskLocation, taskpassword, deviceids, storage, downloadstart, downloadduration, taskstart, taskperiod, framerate, daylimit)
                     Case "createresult"
                         Dim szResult As String = CStr(values(4))
                         handlebackuptaskcreateresult(servercontext, szResult)
-                    ' The update layout differs from create. Index 12 is the last backup date,
-                    ' index 13 is bookmarks as an Integer, and there is no alarm field. The
-                    ' two cases cannot share one parser.
+                    ' update carries the same fields at the same indexes as create.
                     Case "update"
                         Dim intBackupTaskID As Integer = solrenor.cConvert.ToInteger(values(4))
                         Dim szBackupTaskName As String = CStr(values(5))
                         Dim szBackupTaskLocation As String = CStr(values(6))
-                        Dim intBackupTaskMediaStoreID As String = CStr(values(7))
-                        Dim dtmBackupTaskStartDate As String = CStr(values(8))
-                        Dim ing24HoursPeriod As Integer = solrenor.cConvert.ToInteger(values(9))
-                        Dim dtmBackupAutoStop As Date = solrenor.cConvert.ToDate(values(ADAPTIVESPACER))
-                        Dim intBackupStopMedia As Integer = solrenor.cConvert.ToInteger(values(11))
-                        Dim lastbackup As Date = solrenor.cConvert.ToDate(values(12))
-                        Dim bookmarks As Integer = solrenor.cConvert.ToInteger(values(13))
-                        Dim intBackupEvents As Integer = solrenor.cConvert.ToInteger(values(14))
-                        Dim intBackupMotion As Integer = solrenor.cConvert.ToInteger(values(15))
-                        handlebackuptaskupdate(servercontext, intBackupTaskID, szBackupTaskName, szBackupTaskLocation, intBackupTaskMediaStoreID, dtmBackupTaskStartDate, ing24HoursPeriod, dtmBackupAutoStop, intBackupStopMedia, lastbackup, bookmarks, intBackupEvents, intBackupMotion)
+                        Dim taskpassword As String = CStr(values(7))
+                        Dim deviceids As String = CStr(values(8))
+                        Dim storage As Integer = solrenor.cConvert.ToInteger(values(9))
+                        Dim downloadstart As Date = solrenor.cConvert.ToDate(values(ADAPTIVESPACER))
+                        Dim downloadduration As Integer = solrenor.cConvert.ToInteger(values(11))
+                        Dim taskstart As Date = solrenor.cConvert.ToDate(values(12))
+                        Dim taskperiod As Integer = solrenor.cConvert.ToInteger(values(13))
+                        Dim framerate As Integer = solrenor.cConvert.ToInteger(values(14))
+                        Dim daylimit As Integer = solrenor.cConvert.ToInteger(values(15))
+                        handlebackuptaskupdate(servercontext, intBackupTaskID, szBackupTaskName, szBackupTaskLocation, taskpassword, deviceids, storage, downloadstart, downloadduration, taskstart, taskperiod, framerate, daylimit)
 
                     Case "updateresult"
                         Dim result As String = CStr(values(4))
@@ -1267,10 +1259,10 @@ Partial Public Class fObserver
             ' every timezone message reaches the handler.
             Case "timezone"
 
-                Dim ctx As Integer
-                ctx = solrenor.cConvert.ToInteger(values(3))
-                Dim gmtdatetime As String = values(4)
-                handletimezone(servercontext, ctx, gmtdatetime)
+                Dim baseutcoffset As Integer
+                baseutcoffset = solrenor.cConvert.ToInteger(values(3))
+                Dim daylightinfodata As String = values(4)
+                handletimezone(servercontext, baseutcoffset, daylightinfodata)
 
         End Select
 
