@@ -30,7 +30,7 @@ Partial Public Class fObserver
 
                 Select Case values(3)
 
-                    ' dataset get administrator <password> <returnid>
+                    ' dataset get administrator <administratorxml> <returnid>
                     Case "get"
 
                         ' Only the "administrator" item of "dataset get" is handled; any other
@@ -39,12 +39,12 @@ Partial Public Class fObserver
 
                             Case "administrator"
 
-                                Dim password As String = values(5)
-                                ' values(6) is read here, so a message that ends at the password
+                                Dim administratorxml As String = values(5)
+                                ' values(6) is read here, so a message that ends at administratorxml
                                 ' throws before the handler runs.
                                 Dim returnid As String = values(6)
 
-                                handledatasetgetadministrator(password)
+                                handledatasetgetadministrator(administratorxml)
 
                         End Select
 
@@ -112,241 +112,240 @@ Partial Public Class fObserver
 
                         handleuserlogin(username, major, minor, clientnetworkaddress, clientcomputer, clientarchitecture, clientuser, clientmemory, clientprocessors, clientprocessortype, clientprocessorspeed, clientos, clientosversion, clientosmajor, clientosminor, clientostype, clientoscpulevel, clientoscpucount, clientosmemorypageavailable, clientosmemoryphysicalavailable, clientremote)
 
-                        'user add <returnid> <id> <username> <name> <password> <status> <rights> <adminsection> <computeraddress>
-                        'userresult add <password> [<id>]
+                        'user add <id> <internalid> <username> <password> <group> <videowall> <groupid> <permission> <ptzpriority>
+                        'userresult add <result> [<id>]
                     Case "add"
 
-                        Dim returnid As Integer = solrenor.cConvert.ToInteger(values(4))
-                        Dim accountid As Integer = solrenor.cConvert.ToInteger(values(5))
+                        Dim id As Integer = solrenor.cConvert.ToInteger(values(4))
+                        Dim internalid As Integer = solrenor.cConvert.ToInteger(values(5))
                         Dim username As String = values(6)
-                        Dim name As String = values(7)
-                        Dim password As String = values(8)
-                        Dim status As Integer = solrenor.cConvert.ToInteger(values(9))
-                        Dim rights As Integer = solrenor.cConvert.ToInteger(values(10))
-                        Dim adminsection As String = values(11)
-                        Dim computeraddress As Integer = solrenor.cConvert.ToInteger(values(12))
+                        Dim password As String = values(7)
+                        Dim group As String = values(8)
+                        Dim videowall As Integer = solrenor.cConvert.ToInteger(values(9))
+                        Dim groupid As Integer = solrenor.cConvert.ToInteger(values(10))
+                        Dim permission As String = values(11)
+                        Dim ptzpriority As Integer = solrenor.cConvert.ToInteger(values(12))
 
-                        handleuseradd(returnid, accountid, username, name, password, status, rights, adminsection, computeraddress)
+                        handleuseradd(id, internalid, username, password, group, videowall, groupid, permission, ptzpriority)
 
-                        'user addgroup <returnid> <id> <status> <name>
-                        'userresult addgroup <name> [<id>]
+                        'user addgroup <id> <internalid> <name> <group>
+                        'userresult addgroup <result> [<id>]
                     Case "addgroup"
 
-                        Dim returnid As Integer = solrenor.cConvert.ToInteger(values(4))
-                        Dim accountid As Integer = solrenor.cConvert.ToInteger(values(5))
-                        Dim status As String = values(6)
-                        Dim name As String = values(7)
+                        Dim id As Integer = solrenor.cConvert.ToInteger(values(4))
+                        Dim internalid As Integer = solrenor.cConvert.ToInteger(values(5))
+                        Dim name As String = values(6)
+                        Dim group As String = values(7)
 
-                        handleuseraddgroup(returnid, accountid, status, name)
+                        handleuseraddgroup(id, internalid, name, group)
 
                     Case "addresult"
 
-                        Dim password As String = values(4)
+                        Dim result As String = values(4)
 
-                        handleuseraddresult(password)
+                        handleuseraddresult(result)
 
                     Case "addgroupresult"
 
-                        Dim name As String = values(4)
+                        Dim result As String = values(4)
 
-                        handleuseraddgroupresult(name)
+                        handleuseraddgroupresult(result)
 
-                        ' user remove <id>
+                        ' user remove <userid>
                     Case "remove"
 
-                        Dim accountid As Integer = solrenor.cConvert.ToInteger(values(4))
+                        Dim userid As Integer = solrenor.cConvert.ToInteger(values(4))
 
-                        handleuserremove(accountid)
+                        handleuserremove(userid)
 
-                        ' user removegroup <id>
+                        ' user removegroup <groupid>
                     Case "removegroup"
 
-                        Dim accountid As Integer = solrenor.cConvert.ToInteger(values(4))
+                        Dim groupid As Integer = solrenor.cConvert.ToInteger(values(4))
 
-                        handleuserremovegroup(accountid)
+                        handleuserremovegroup(groupid)
 
-                        ' userresult removeresult <name>
+                        ' userresult removeresult <result>
                     Case "removeresult"
 
-                        Dim name As String = values(4)
+                        Dim result As String = values(4)
 
-                        handleuserremoveresult(name)
+                        handleuserremoveresult(result)
 
-                        ' userresult removegroupresult <name>
+                        ' userresult removegroupresult <result>
                     Case "removegroupresult"
 
-                        Dim name As String = values(4)
+                        Dim result As String = values(4)
 
-                        handleuserremovegroupresult(name)
+                        handleuserremovegroupresult(result)
 
-                        ' user resetpasswordresult <password>
+                        ' user resetpasswordresult <result>
                     Case "resetpasswordresult"
 
-                        Dim name As String = values(4)
+                        Dim result As String = values(4)
 
-                        handleuserresetpasswordresult(name)
+                        handleuserresetpasswordresult(result)
 
-                        ' userresult updatepasswordresult <id> <password>
+                        ' userresult updatepasswordresult <userid> <result>
                     Case "updatepasswordresult"
 
-                        Dim id As Integer = solrenor.cConvert.ToInteger(values(4))
-                        Dim name As String = values(5)
+                        Dim userid As Integer = solrenor.cConvert.ToInteger(values(4))
+                        Dim result As String = values(5)
 
-                        handleuserupdatepasswordresult(id, name)
+                        handleuserupdatepasswordresult(userid, result)
 
-                        'user profile <id> <name> <profilename>
-                        ' user profileresult <id> <profilename>
+                        'user profile <userid> <serverids> <profile>
+                        ' user profileresult <userid> <result>
                     Case "profile"
 
-                        Dim id As Integer = solrenor.cConvert.ToInteger(values(4))
-                        Dim name As String = values(5)
-                        Dim profilename As String = values(6)
+                        Dim userid As Integer = solrenor.cConvert.ToInteger(values(4))
+                        Dim serverids As String = values(5)
+                        Dim profile As String = values(6)
 
-                        handleuserprofile(id, name, profilename)
+                        handleuserprofile(userid, serverids, profile)
 
                     Case "profileresult"
 
-                        Dim returnid As Integer = solrenor.cConvert.ToInteger(values(4))
-                        Dim profilename As String = values(5)
+                        Dim userid As Integer = solrenor.cConvert.ToInteger(values(4))
+                        Dim result As String = values(5)
 
-                        handleuserprofileresult(returnid, profilename)
+                        handleuserprofileresult(userid, result)
 
-                        ' user rights <id> <profile> <adminsectionstring> <serverprivilege> [<rightstring>]
+                        ' user rights <userid> <userinternalid> <permission> <ptzpriority> [<recordlimit>]
                     Case "rights"
 
-                        Dim id As Integer = solrenor.cConvert.ToInteger(values(4))
-                        Dim returnid As Integer = solrenor.cConvert.ToInteger(values(5))
-                        Dim adminsectionstring As String = values(6)
-                        Dim serverprivilege As Integer = solrenor.cConvert.ToInteger(values(7))
-                        Dim rightstring As Integer = 0
-                        ' The last field is optional. It stays 0 when the message ends at the
-                        ' server privilege (UBound 7), and despite its name it is converted to an
-                        ' integer.
-                        If UBound(values) >= 8 Then rightstring = solrenor.cConvert.ToInteger(values(8))
+                        Dim userid As Integer = solrenor.cConvert.ToInteger(values(4))
+                        Dim userinternalid As Integer = solrenor.cConvert.ToInteger(values(5))
+                        Dim permission As String = values(6)
+                        Dim ptzpriority As Integer = solrenor.cConvert.ToInteger(values(7))
+                        Dim recordlimit As Integer = 0
+                        ' The last field is optional. It stays 0 when the message ends at
+                        ' ptzpriority (UBound 7).
+                        If UBound(values) >= 8 Then recordlimit = solrenor.cConvert.ToInteger(values(8))
 
-                        handleuserrights(id, returnid, adminsectionstring, serverprivilege, rightstring)
+                        handleuserrights(userid, userinternalid, permission, ptzpriority, recordlimit)
 
-                        ' user rightsgroup <id> <profile> <adminsectionstring> <serverprivilege> [<rightstring>]
+                        ' user rightsgroup <groupid> <groupinternalid> <permission> <ptzpriority> [<recordlimit>]
                     Case "rightsgroup"
 
-                        Dim id As Integer = solrenor.cConvert.ToInteger(values(4))
-                        Dim returnid As Integer = solrenor.cConvert.ToInteger(values(5))
-                        Dim adminsectionstring As String = values(6)
-                        Dim serverprivilege As Integer = solrenor.cConvert.ToInteger(values(7))
-                        Dim rightstring As Integer = 0
+                        Dim groupid As Integer = solrenor.cConvert.ToInteger(values(4))
+                        Dim groupinternalid As Integer = solrenor.cConvert.ToInteger(values(5))
+                        Dim permission As String = values(6)
+                        Dim ptzpriority As Integer = solrenor.cConvert.ToInteger(values(7))
+                        Dim recordlimit As Integer = 0
                         ' Same optional rule as "user rights": the value stays 0 when the message
                         ' has only eight elements.
-                        If UBound(values) >= 8 Then rightstring = solrenor.cConvert.ToInteger(values(8))
+                        If UBound(values) >= 8 Then recordlimit = solrenor.cConvert.ToInteger(values(8))
 
-                        handleuserrightsgroup(id, returnid, adminsectionstring, serverprivilege, rightstring)
+                        handleuserrightsgroup(groupid, groupinternalid, permission, ptzpriority, recordlimit)
 
-                        ' user rightsresult <id> <profile>
+                        ' user rightsresult <userid> <result>
                     Case "rightsresult"
 
-                        Dim returnid As Integer = solrenor.cConvert.ToInteger(values(4))
-                        Dim profilename As String = values(5)
+                        Dim userid As Integer = solrenor.cConvert.ToInteger(values(4))
+                        Dim result As String = values(5)
 
-                        handleuserrightsresult(returnid, profilename)
+                        handleuserrightsresult(userid, result)
 
-                        ' user rightsgroupresult <id> <profile>
+                        ' user rightsgroupresult <userid> <result>
                     Case "rightsgroupresult"
 
-                        Dim returnid As Integer = solrenor.cConvert.ToInteger(values(4))
-                        Dim name As String = values(5)
+                        Dim userid As Integer = solrenor.cConvert.ToInteger(values(4))
+                        Dim result As String = values(5)
 
-                        handleuserrightsgroupresult(returnid, name)
+                        handleuserrightsgroupresult(userid, result)
 
-                        '  user describegroup <describeid> <itemid>
+                        '  user describegroup <groupid> <description>
                     Case "describegroup"
 
-                        Dim describeid As Integer = solrenor.cConvert.ToInteger(values(4))
-                        Dim itemid As String = values(5)
+                        Dim groupid As Integer = solrenor.cConvert.ToInteger(values(4))
+                        Dim description As String = values(5)
 
-                        handleuserdescribegroup(describeid, itemid)
+                        handleuserdescribegroup(groupid, description)
 
-                        ' user describegroupresult <describeid> <items>
+                        ' user describegroupresult <groupid> <result>
                     Case "describegroupresult"
 
-                        Dim describeid As Integer = solrenor.cConvert.ToInteger(values(4))
-                        Dim items As String = values(5)
+                        Dim groupid As Integer = solrenor.cConvert.ToInteger(values(4))
+                        Dim result As String = values(5)
 
-                        handleuserdescribegroupresult(describeid, items)
+                        handleuserdescribegroupresult(groupid, result)
 
-                        'user adminsection <id> <itemid> <adminsectionstring>
-                        'user adminsectionresult <id> <name>
+                        'user adminsection <userid> <userinternalid> <adminsection>
+                        'user adminsectionresult <userid> <result>
                     Case "adminsection"
 
-                        Dim id As Integer = solrenor.cConvert.ToInteger(values(4))
-                        Dim itemid As Integer = solrenor.cConvert.ToInteger(values(5))
+                        Dim userid As Integer = solrenor.cConvert.ToInteger(values(4))
+                        Dim userinternalid As Integer = solrenor.cConvert.ToInteger(values(5))
                         Dim adminsection As String = values(6)
 
-                        handleuseradminsection(id, itemid, adminsection)
+                        handleuseradminsection(userid, userinternalid, adminsection)
 
                     Case "adminsectionresult"
 
-                        Dim returnid As Integer = solrenor.cConvert.ToInteger(values(4))
-                        Dim name As String = values(5)
+                        Dim userid As Integer = solrenor.cConvert.ToInteger(values(4))
+                        Dim result As String = values(5)
 
-                        handleuseradminsectionresult(returnid, name)
+                        handleuseradminsectionresult(userid, result)
 
-                        ' user updategroup <id> <itemid> <parentitemid> <status> <name>
-                        ' user updategroupresult <itemid> <name>
+                        ' user updategroup <userid> <userinternalid> <staticgroupid> <dynamicgroupids> <dynamicgroupschedule>
+                        ' user updategroupresult <userid> <result>
                     Case "updategroup"
 
-                        Dim returnid As Integer = solrenor.cConvert.ToInteger(values(4))
-                        Dim itemid As Integer = solrenor.cConvert.ToInteger(values(5))
-                        Dim parentitemid As Integer = solrenor.cConvert.ToInteger(values(6))
-                        Dim status As String = values(7)
-                        Dim name As String = values(8)
+                        Dim userid As Integer = solrenor.cConvert.ToInteger(values(4))
+                        Dim userinternalid As Integer = solrenor.cConvert.ToInteger(values(5))
+                        Dim staticgroupid As Integer = solrenor.cConvert.ToInteger(values(6))
+                        Dim dynamicgroupids As String = values(7)
+                        Dim dynamicgroupschedule As String = values(8)
 
-                        handleuserupdategroup(returnid, itemid, parentitemid, status, name)
+                        handleuserupdategroup(userid, userinternalid, staticgroupid, dynamicgroupids, dynamicgroupschedule)
 
                     Case "updategroupresult"
 
-                        Dim itemid As Integer = solrenor.cConvert.ToInteger(values(4))
-                        Dim name As String = values(5)
+                        Dim userid As Integer = solrenor.cConvert.ToInteger(values(4))
+                        Dim result As String = values(5)
 
-                        handleuserupdategroupresult(itemid, name)
+                        handleuserupdategroupresult(userid, result)
 
-                        ' user dynamicgroup <id> <itemid> <accountid>
+                        ' user dynamicgroup <groupid> <userid> <userinternalid>
                     Case "dynamicgroup"
 
-                        Dim returnid As Integer = solrenor.cConvert.ToInteger(values(4))
-                        Dim itemid As Integer = solrenor.cConvert.ToInteger(values(5))
-                        Dim accountid As Integer = solrenor.cConvert.ToInteger(values(6))
+                        Dim groupid As Integer = solrenor.cConvert.ToInteger(values(4))
+                        Dim userid As Integer = solrenor.cConvert.ToInteger(values(5))
+                        Dim userinternalid As Integer = solrenor.cConvert.ToInteger(values(6))
 
-                        handleuserdynamicgroup(returnid, itemid, accountid)
+                        handleuserdynamicgroup(groupid, userid, userinternalid)
 
-                        ' user logoff <id> <userid>
+                        ' user logoff <userid> <userinternalid>
                     Case "logoff"
 
-                        Dim accountid As Integer = solrenor.cConvert.ToInteger(values(4))
-                        Dim userid As Integer = solrenor.cConvert.ToInteger(values(5))
+                        Dim userid As Integer = solrenor.cConvert.ToInteger(values(4))
+                        Dim userinternalid As Integer = solrenor.cConvert.ToInteger(values(5))
 
-                        handleuserlogoff(accountid, userid)
+                        handleuserlogoff(userid, userinternalid)
 
-                        ' user logstats <stats>
+                        ' user logstats <logdata>
                     Case "logstats"
 
-                        Dim stats As String = values(4)
+                        Dim logdata As String = values(4)
 
-                        handleuserlogstats(stats)
+                        handleuserlogstats(logdata)
 
-                        ' user message <sourceid> <destinationid> <type> <millisecondstart> <millisecondfinish> <starttime> <length> <message>
+                        ' user message <userid> <username> <target> <id> <internalid> <group> <level> <text>
                     Case "message"
 
-                        Dim sourceid As Integer = solrenor.cConvert.ToInteger(values(4))
-                        Dim destinationid As String = values(5)
-                        Dim messagetype As Integer = CInt(solrenor.cConvert.ToString(values(6)))
-                        Dim millisecondstart As Integer = solrenor.cConvert.ToInteger(values(7))
-                        Dim millisecondfinish As Integer = solrenor.cConvert.ToInteger(values(8))
-                        Dim starttime As String = values(9)
-                        Dim length As Integer = solrenor.cConvert.ToInteger(values(10))
-                        Dim message As String = values(11)
+                        Dim userid As Integer = solrenor.cConvert.ToInteger(values(4))
+                        Dim username As String = values(5)
+                        Dim target As Integer = CInt(solrenor.cConvert.ToString(values(6)))
+                        Dim id As Integer = solrenor.cConvert.ToInteger(values(7))
+                        Dim internalid As Integer = solrenor.cConvert.ToInteger(values(8))
+                        Dim group As String = values(9)
+                        Dim level As Integer = solrenor.cConvert.ToInteger(values(10))
+                        Dim text As String = values(11)
 
                         ' This is the only handler in the dispatcher that receives the caller's
                         ' clientcontext.
-                        handleusermessage(clientcontext, sourceid, destinationid, messagetype, millisecondstart, millisecondfinish, starttime, length, message)
+                        handleusermessage(clientcontext, userid, username, target, id, internalid, group, level, text)
 
                 End Select
 
@@ -360,9 +359,9 @@ Partial Public Class fObserver
                     ' system lockresult <error>
                     Case "lockresult"
 
-                        Dim message As String = values(4)
+                        Dim result As String = values(4)
 
-                        handlesystemlockresult(message)
+                        handlesystemlockresult(result)
 
                         ' system license <customernumber> <name> <data1> <data2>
                         ' system licenseresult <error>
@@ -395,24 +394,24 @@ Partial Public Class fObserver
 
                 Select Case values(3)
 
-                        ' device removebatch <batchcount> <batch>
-                        ' device removebatchresult <batchcount> <batch> <batchresult>
+                        ' device removebatch <serverid> <deviceids>
+                        ' device removebatchresult <serverid> <deviceids> <result>
                     Case "removebatch"
 
-                        ' batchcount goes through ToShort, so it must fit in -32768 to 32767. The
-                        ' batch itself stays a raw string for the handler.
-                        Dim batchcount As Short = solrenor.cConvert.ToShort(values(4))
-                        Dim batch As String = values(5)
+                        ' serverid goes through ToShort, so it must fit in -32768 to 32767. The
+                        ' deviceids list itself stays a raw string for the handler.
+                        Dim serverid As Short = solrenor.cConvert.ToShort(values(4))
+                        Dim deviceids As String = values(5)
 
-                        handleadmindeviceremovebatch(batchcount, batch)
+                        handleadmindeviceremovebatch(serverid, deviceids)
 
                     Case "removebatchresult"
 
-                        Dim batchcount As Short = solrenor.cConvert.ToShort(values(4))
-                        Dim batch As String = values(5)
-                        Dim batchresult As String = values(6)
+                        Dim serverid As Short = solrenor.cConvert.ToShort(values(4))
+                        Dim deviceids As String = values(5)
+                        Dim result As String = values(6)
 
-                        handleadmindeviceremovebatchresult(batchcount, batch, batchresult)
+                        handleadmindeviceremovebatchresult(serverid, deviceids, result)
 
                 End Select
 
@@ -421,97 +420,98 @@ Partial Public Class fObserver
                 ' ##########################################################################################################
             Case "eventdevice"
 
-                ' The ptz, output, mail and url actions share a common prefix of accountid, index
-                ' and devicetype at values(4) to values(6), with action-specific fields after it.
+                ' The ptz, output, mail and url actions share a common prefix of eventsourceid,
+                ' serverid and deviceid at values(4) to values(6), with action-specific fields after
+                ' it.
                 Select Case values(3)
 
                     Case "remove"
 
-                        ' eventdevice remove <accountid>
-                        Dim accountid As Integer = solrenor.cConvert.ToInteger(values(4))
+                        ' eventdevice remove <eventsourceid>
+                        Dim eventsourceid As Integer = solrenor.cConvert.ToInteger(values(4))
 
-                        handleeventdeviceremove(accountid)
+                        handleeventdeviceremove(eventsourceid)
 
                     Case "ptz"
 
-                        ' eventdevice ptz <accountid> <index> <devicetype> <pan>
-                        Dim accountid As Integer = solrenor.cConvert.ToInteger(values(4))
-                        Dim index As Short = solrenor.cConvert.ToShort(values(5))
-                        Dim devicetype As Short = solrenor.cConvert.ToShort(values(6))
-                        Dim pan As Integer = solrenor.cConvert.ToInteger(values(7))
+                        ' eventdevice ptz <eventsourceid> <serverid> <deviceid> <presetid>
+                        Dim eventsourceid As Integer = solrenor.cConvert.ToInteger(values(4))
+                        Dim serverid As Short = solrenor.cConvert.ToShort(values(5))
+                        Dim deviceid As Short = solrenor.cConvert.ToShort(values(6))
+                        Dim presetid As Integer = solrenor.cConvert.ToInteger(values(7))
 
-                        handleeventdeviceptz(accountid, index, devicetype, pan)
+                        handleeventdeviceptz(eventsourceid, serverid, deviceid, presetid)
 
                     Case "output"
 
-                        ' eventdevice output <accountid> <index> <devicetype> <output> <time> <pulse> <state> <timerid>
-                        Dim accountid As Integer = solrenor.cConvert.ToInteger(values(4))
-                        Dim index As Short = solrenor.cConvert.ToShort(values(5))
-                        Dim devicetype As Short = solrenor.cConvert.ToShort(values(6))
+                        ' eventdevice output <eventsourceid> <serverid> <deviceid> <output> <pulse1> <pulse2> <objectid> <elementid>
+                        Dim eventsourceid As Integer = solrenor.cConvert.ToInteger(values(4))
+                        Dim serverid As Short = solrenor.cConvert.ToShort(values(5))
+                        Dim deviceid As Short = solrenor.cConvert.ToShort(values(6))
                         Dim output As Short = solrenor.cConvert.ToShort(values(7))
-                        Dim time As Integer = solrenor.cConvert.ToInteger(values(8))
-                        Dim pulse As Integer = solrenor.cConvert.ToInteger(values(9))
-                        Dim state As Integer = solrenor.cConvert.ToInteger(values(10))
-                        Dim timerid As Integer = solrenor.cConvert.ToInteger(values(11))
+                        Dim pulse1 As Integer = solrenor.cConvert.ToInteger(values(8))
+                        Dim pulse2 As Integer = solrenor.cConvert.ToInteger(values(9))
+                        Dim objectid As Integer = solrenor.cConvert.ToInteger(values(10))
+                        Dim elementid As Integer = solrenor.cConvert.ToInteger(values(11))
 
-                        handleeventdeviceoutput(accountid, index, devicetype, output, time, pulse, state, timerid)
+                        handleeventdeviceoutput(eventsourceid, serverid, deviceid, output, pulse1, pulse2, objectid, elementid)
 
                     Case "mail"
 
-                        ' eventdevice mail <accountid> <index> <devicetype> <to> <attachdata> <attachcamera> <subject> <message> <attachsnapshot> <attachscreenshot>
-                        Dim accountid As Integer = solrenor.cConvert.ToInteger(values(4))
-                        Dim index As Short = solrenor.cConvert.ToShort(values(5))
-                        Dim devicetype As Short = solrenor.cConvert.ToShort(values(6))
-                        Dim mailto As String = values(7)
-                        Dim attachdata As Short = solrenor.cConvert.ToShort(values(8))
-                        Dim attachcamera As Short = solrenor.cConvert.ToShort(values(9))
-                        Dim subject As String = values(10)
-                        Dim message As String = values(11)
-                        Dim attachsnapshot As String = values(12)
-                        Dim attachscreenshot As String = values(13)
+                        ' eventdevice mail <eventsourceid> <serverid> <deviceid> <addressto> <snapshotnumber> <snapshotdelay> <smtpserver> <addressfrom> <username> <password>
+                        Dim eventsourceid As Integer = solrenor.cConvert.ToInteger(values(4))
+                        Dim serverid As Short = solrenor.cConvert.ToShort(values(5))
+                        Dim deviceid As Short = solrenor.cConvert.ToShort(values(6))
+                        Dim addressto As String = values(7)
+                        Dim snapshotnumber As Short = solrenor.cConvert.ToShort(values(8))
+                        Dim snapshotdelay As Short = solrenor.cConvert.ToShort(values(9))
+                        Dim smtpserver As String = values(10)
+                        Dim addressfrom As String = values(11)
+                        Dim username As String = values(12)
+                        Dim password As String = values(13)
 
-                        handleeventdevicemail(accountid, index, devicetype, mailto, attachdata, attachcamera, subject, message, attachsnapshot, attachscreenshot)
+                        handleeventdevicemail(eventsourceid, serverid, deviceid, addressto, snapshotnumber, snapshotdelay, smtpserver, addressfrom, username, password)
 
                     Case "url"
 
-                        ' eventdevice url <accountid> <index> <devicetype> <url> <referer> <postdata> <method> <cookies> <attachdata> <attachcamera> <attachsnapshot> <attachscreenshot> <listresult>
-                        Dim accountid As Integer = solrenor.cConvert.ToInteger(values(4))
-                        Dim index As Short = solrenor.cConvert.ToShort(values(5))
-                        Dim devicetype As Short = solrenor.cConvert.ToShort(values(6))
-                        Dim url As String = values(7)
-                        Dim referer As String = values(8)
-                        Dim postdata As String = values(9)
-                        Dim method As String = values(10)
-                        Dim cookies As String = values(11)
-                        Dim attachdata As String = values(12)
-                        Dim attachcamera As String = values(13)
-                        Dim attachsnapshot As String = values(14)
-                        Dim attachscreenshot As String = values(15)
-                        Dim listresult As String = values(16)
+                        ' eventdevice url <eventsourceid> <serverid> <deviceid> <url0> <url1> <url2> <url3> <url4> <url5> <url6> <url7> <url8> <url9>
+                        Dim eventsourceid As Integer = solrenor.cConvert.ToInteger(values(4))
+                        Dim serverid As Short = solrenor.cConvert.ToShort(values(5))
+                        Dim deviceid As Short = solrenor.cConvert.ToShort(values(6))
+                        Dim url0 As String = values(7)
+                        Dim url1 As String = values(8)
+                        Dim url2 As String = values(9)
+                        Dim url3 As String = values(10)
+                        Dim url4 As String = values(11)
+                        Dim url5 As String = values(12)
+                        Dim url6 As String = values(13)
+                        Dim url7 As String = values(14)
+                        Dim url8 As String = values(15)
+                        Dim url9 As String = values(16)
 
-                        handleeventdeviceurl(accountid, index, devicetype, url, referer, postdata, method, cookies, attachdata, attachcamera, attachsnapshot, attachscreenshot, listresult)
+                        handleeventdeviceurl(eventsourceid, serverid, deviceid, url0, url1, url2, url3, url4, url5, url6, url7, url8, url9)
 
                     Case "add"
 
-                        'eventdevice add <accountid> <name> <devicetype> <index> <input>
-                        Dim accountid As Integer = solrenor.cConvert.ToInteger(values(4))
-                        Dim name As String = values(5)
-                        ' Unlike the ptz, output, mail and url actions, add passes devicetype and
-                        ' index on as raw strings.
-                        Dim devicetype As String = values(6)
-                        Dim index As String = values(7)
-                        Dim input As String = values(8)
+                        'eventdevice add <eventsourceid> <servers> <devices> <alarmviews> <recordviews>
+                        Dim eventsourceid As Integer = solrenor.cConvert.ToInteger(values(4))
+                        Dim servers As String = values(5)
+                        ' add does not share the ptz, output, mail and url prefix. Its fields after
+                        ' eventsourceid are passed on as raw strings.
+                        Dim devices As String = values(6)
+                        Dim alarmviews As String = values(7)
+                        Dim recordviews As String = values(8)
 
-                        handleeventdeviceadd(accountid, name, devicetype, index, input)
+                        handleeventdeviceadd(eventsourceid, servers, devices, alarmviews, recordviews)
 
                     Case "updateresult"
 
-                        'eventdevice updateresult <name> <id> <accountid>
-                        Dim name As String = values(4)
+                        'eventdevice updateresult <context> <id> <result>
+                        Dim context As String = values(4)
                         Dim id As Integer = solrenor.cConvert.ToInteger(values(5))
-                        Dim accountid As String = values(6)
+                        Dim result As String = values(6)
 
-                        handleeventdeviceupdateresult(name, id, accountid)
+                        handleeventdeviceupdateresult(context, id, result)
 
                 End Select
 
@@ -520,28 +520,28 @@ Partial Public Class fObserver
                 ' ##########################################################################################################
             Case "event"
 
-                ' event <id> <datetime> <hundredth> <computer> <devicetype> <index> <priority> <name> <message> <image> [<objecttype>]
-                Dim id As Integer = solrenor.cConvert.ToInteger(values(3))
+                ' event <eventsourceid> <time> <significancy> <usermessage> <duration> <resettime> <name1> <name2> <data> <eventid> [<extendedhandling>]
+                Dim eventsourceid As Integer = solrenor.cConvert.ToInteger(values(3))
 
                 ' Unlike every other group, "event" has no subcommand keyword. values(3) is
-                ' already the event id read above, so each field sits one position earlier than in
-                ' "eventex event".
-                Dim datetime As Date = solrenor.cConvert.ToDate(values(4))
-                Dim hundredth As Integer = solrenor.cConvert.ToInteger(values(5))
-                Dim computer As String = values(6)
-                Dim devicetype As Integer = solrenor.cConvert.ToInteger(values(7))
-                Dim index As Integer = solrenor.cConvert.ToInteger(values(8))
-                Dim priority As String = values(9)
-                Dim name As String = values(10)
-                Dim message As String = values(11)
-                Dim image As String = values(12)
-                Dim objecttype As Integer = 0
+                ' already the eventsourceid read above, so each field sits one position earlier
+                ' than in "eventex event".
+                Dim time As Date = solrenor.cConvert.ToDate(values(4))
+                Dim significancy As Integer = solrenor.cConvert.ToInteger(values(5))
+                Dim usermessage As String = values(6)
+                Dim duration As Integer = solrenor.cConvert.ToInteger(values(7))
+                Dim resettime As Integer = solrenor.cConvert.ToInteger(values(8))
+                Dim name1 As String = values(9)
+                Dim name2 As String = values(10)
+                Dim data As String = values(11)
+                Dim eventid As String = values(12)
+                Dim extendedhandling As Integer = 0
 
-                ' objecttype is optional and defaults to 0 when the message ends at the image
-                ' field (UBound 12).
-                If UBound(values) >= 13 Then objecttype = solrenor.cConvert.ToInteger(values(13))
+                ' extendedhandling is optional and defaults to 0 when the message ends at the
+                ' eventid field (UBound 12).
+                If UBound(values) >= 13 Then extendedhandling = solrenor.cConvert.ToInteger(values(13))
 
-                handleadminevent(id, datetime, hundredth, computer, devicetype, index, priority, name, message, image, objecttype)
+                handleadminevent(eventsourceid, time, significancy, usermessage, duration, resettime, name1, name2, data, eventid, extendedhandling)
 
                 ' ##########################################################################################################
                 ' eventex commands
@@ -551,23 +551,23 @@ Partial Public Class fObserver
                 Select Case values(3)
 
                     ' The fields match the plain "event" message but are shifted one place right
-                    ' by the "event" keyword, so the id is values(4) and the image is values(13).
-                    ' There is no optional objecttype in this form.
+                    ' by the "event" keyword, so eventsourceid is values(4) and eventid is
+                    ' values(13). There is no optional extendedhandling in this form.
                     Case "event"
 
-                        ' eventex event <id> <datetime> <hundredth> <computer> <devicetype> <index> <priority> <name> <message> <image>
-                        Dim rid As Integer = solrenor.cConvert.ToInteger(values(4))
-                        Dim rdatetime As Date = solrenor.cConvert.ToDate(values(5))
-                        Dim rhundredth As Integer = solrenor.cConvert.ToInteger(values(6))
-                        Dim rcomputer As String = values(7)
-                        Dim rdevicetype As Integer = solrenor.cConvert.ToInteger(values(8))
-                        Dim rindex As Integer = solrenor.cConvert.ToInteger(values(9))
-                        Dim rpriority As String = values(10)
-                        Dim rname As String = values(11)
-                        Dim rmessage As String = values(12)
-                        Dim rimage As String = values(13)
+                        ' eventex event <eventsourceid> <time> <significancy> <usermessage> <duration> <resettime> <name1> <name2> <data> <eventid>
+                        Dim eventsourceid As Integer = solrenor.cConvert.ToInteger(values(4))
+                        Dim time As Date = solrenor.cConvert.ToDate(values(5))
+                        Dim significancy As Integer = solrenor.cConvert.ToInteger(values(6))
+                        Dim usermessage As String = values(7)
+                        Dim duration As Integer = solrenor.cConvert.ToInteger(values(8))
+                        Dim resettime As Integer = solrenor.cConvert.ToInteger(values(9))
+                        Dim name1 As String = values(10)
+                        Dim name2 As String = values(11)
+                        Dim data As String = values(12)
+                        Dim eventid As String = values(13)
 
-                        handleeventexevent(rid, rdatetime, rhundredth, rcomputer, rdevicetype, rindex, rpriority, rname, rmessage, rimage)
+                        handleeventexevent(eventsourceid, time, significancy, usermessage, duration, resettime, name1, name2, data, eventid)
 
                     Case "eventall"
 
@@ -577,44 +577,44 @@ Partial Public Class fObserver
 
                     Case "close"
 
-                        ' eventex close <objectid> <objecttype> <status> <comment> <accountid>
-                        Dim objectid As String = values(4)
-                        Dim objecttype As Integer = solrenor.cConvert.ToInteger(values(5))
-                        Dim status As Integer = solrenor.cConvert.ToInteger(values(6))
+                        ' eventex close <eventid> <userid> <userinternalid> <comment> <context>
+                        Dim eventid As String = values(4)
+                        Dim userid As Integer = solrenor.cConvert.ToInteger(values(5))
+                        Dim userinternalid As Integer = solrenor.cConvert.ToInteger(values(6))
                         Dim comment As String = values(7)
-                        Dim accountid As Integer = solrenor.cConvert.ToInteger(values(8))
+                        Dim context As Integer = solrenor.cConvert.ToInteger(values(8))
 
-                        handleeventexclose(objectid, objecttype, status, comment, accountid)
+                        handleeventexclose(eventid, userid, userinternalid, comment, context)
 
                     Case "closeresult"
 
-                        ' eventex closeresult <closeid>
-                        Dim closeid As String = values(4)
-                        Dim objecttype As Integer = solrenor.cConvert.ToInteger(values(5))
-                        Dim comment As String = values(5)
+                        ' eventex closeresult <eventid>
+                        Dim eventid As String = values(4)
+                        Dim context As Integer = solrenor.cConvert.ToInteger(values(5))
+                        Dim result As String = values(5)
 
-                        handleeventexcloseresult(closeid, objecttype, comment)
+                        handleeventexcloseresult(eventid, context, result)
 
                     Case "load"
 
-                        ' eventex load <start> <finish> <count> <data>
-                        Dim start As Long = solrenor.cConvert.ToLong(values(4))
-                        Dim finish As Long = solrenor.cConvert.ToLong(values(5))
-                        Dim count As Long = solrenor.cConvert.ToLong(values(6))
-                        Dim data As String = values(7)
+                        ' eventex load <sessionid> <firststamp> <laststamp> <readdata>
+                        Dim sessionid As Long = solrenor.cConvert.ToLong(values(4))
+                        Dim firststamp As Long = solrenor.cConvert.ToLong(values(5))
+                        Dim laststamp As Long = solrenor.cConvert.ToLong(values(6))
+                        Dim readdata As String = values(7)
 
-                        handleeventexload(start, finish, count, data)
+                        handleeventexload(sessionid, firststamp, laststamp, readdata)
 
                     Case "addcomment"
 
-                        ' eventex addcomment <closeid> <comment> <objectid> <objecttype> <data>
-                        Dim closeid As Long = solrenor.cConvert.ToLong(values(4))
-                        Dim comment As String = values(5)
-                        Dim objectid As Integer = solrenor.cConvert.ToInteger(values(6))
-                        Dim objecttype As Integer = solrenor.cConvert.ToInteger(values(7))
-                        Dim data As String = values(8)
+                        ' eventex addcomment <sessionid> <eventid> <userid> <userinternalid> <comment>
+                        Dim sessionid As Long = solrenor.cConvert.ToLong(values(4))
+                        Dim eventid As String = values(5)
+                        Dim userid As Integer = solrenor.cConvert.ToInteger(values(6))
+                        Dim userinternalid As Integer = solrenor.cConvert.ToInteger(values(7))
+                        Dim comment As String = values(8)
 
-                        handleeventexaddcomment(closeid, comment, objectid, objecttype, data)
+                        handleeventexaddcomment(sessionid, eventid, userid, userinternalid, comment)
 
                 End Select
 
@@ -630,60 +630,60 @@ Partial Public Class fObserver
 
                     Case "add"
 
-                        ' server add <id> <name> <address> <porttype> <port> <status> <options>
+                        ' server add <id> <name> <lanaddress> <wanaddress> <devices> <availableoffline> <replicatedata1>
                         Dim id As Short = solrenor.cConvert.ToShort(values(4))
                         Dim name As String = values(5)
-                        Dim address As String = values(6)
-                        Dim porttype As String = values(7)
-                        Dim port As Integer = solrenor.cConvert.ToInteger(values(8))
-                        Dim status As Integer = solrenor.cConvert.ToInteger(values(9))
-                        Dim options As Integer = solrenor.cConvert.ToInteger(values(10))
+                        Dim lanaddress As String = values(6)
+                        Dim wanaddress As String = values(7)
+                        Dim devices As Integer = solrenor.cConvert.ToInteger(values(8))
+                        Dim availableoffline As Integer = solrenor.cConvert.ToInteger(values(9))
+                        Dim replicatedata1 As Integer = solrenor.cConvert.ToInteger(values(10))
 
-                        handleserveradd(id, name, address, porttype, port, status, options)
+                        handleserveradd(id, name, lanaddress, wanaddress, devices, availableoffline, replicatedata1)
 
                     Case "addresult"
 
-                        ' server addresult <id> <name>
-                        Dim id As Short = solrenor.cConvert.ToShort(values(4))
-                        Dim name As String = values(5)
+                        ' server addresult <serverid> <result>
+                        Dim serverid As Short = solrenor.cConvert.ToShort(values(4))
+                        Dim result As String = values(5)
 
-                        handleserveraddresult(id, name)
+                        handleserveraddresult(serverid, result)
 
                     Case "remove"
 
-                        ' server remove <id>
-                        Dim id As Short = solrenor.cConvert.ToShort(values(4))
+                        ' server remove <serverid>
+                        Dim serverid As Short = solrenor.cConvert.ToShort(values(4))
 
-                        handleserverremove(id)
+                        handleserverremove(serverid)
 
                     Case "removeresult"
 
-                        ' server removeresult <id> <name>
-                        Dim id As Short = solrenor.cConvert.ToShort(values(4))
-                        Dim name As String = values(5)
+                        ' server removeresult <serverid> <result>
+                        Dim serverid As Short = solrenor.cConvert.ToShort(values(4))
+                        Dim result As String = values(5)
 
-                        handleserverremoveresult(id, name)
+                        handleserverremoveresult(serverid, result)
 
                     Case "update"
 
-                        ' server update <id> <name> <address> <porttype> <port> <status> <options>
+                        ' server update <id> <name> <lanaddress> <wanaddress> <devices> <availableoffline> <replicatedata1>
                         Dim id As Integer = solrenor.cConvert.ToInteger(values(4))
                         Dim name As String = values(5)
-                        Dim address As String = values(6)
-                        Dim porttype As String = values(7)
-                        Dim portnumber As Integer = solrenor.cConvert.ToInteger(values(8))
-                        Dim status As Integer = solrenor.cConvert.ToInteger(values(9))
-                        Dim options As Integer = solrenor.cConvert.ToInteger(values(10))
+                        Dim lanaddress As String = values(6)
+                        Dim wanaddress As String = values(7)
+                        Dim devices As Integer = solrenor.cConvert.ToInteger(values(8))
+                        Dim availableoffline As Integer = solrenor.cConvert.ToInteger(values(9))
+                        Dim replicatedata1 As Integer = solrenor.cConvert.ToInteger(values(10))
 
-                        handleserverupdate(id, name, address, porttype, portnumber, status, options)
+                        handleserverupdate(id, name, lanaddress, wanaddress, devices, availableoffline, replicatedata1)
 
                     Case "updateresult"
 
-                        ' server updateresult <server> <name>
-                        Dim server As Short = solrenor.cConvert.ToShort(values(4))
-                        Dim name As String = values(5)
+                        ' server updateresult <serverid> <result>
+                        Dim serverid As Short = solrenor.cConvert.ToShort(values(4))
+                        Dim result As String = values(5)
 
-                        handleserverupdateresult(server, name)
+                        handleserverupdateresult(serverid, result)
 
                 End Select
 
@@ -694,72 +694,72 @@ Partial Public Class fObserver
 
                 Select Case values(3)
 
-                        'views add <id> <name> <type> <adminsection> <propertyid> <keywords> [<createtime>]
-                        'views addresult <name>
+                        'views add <viewid> <name> <mode> <presets> <groupid> <viewdata> [<dynamic>]
+                        'views addresult <result>
                     Case "add"
 
-                        Dim returnid As Integer = solrenor.cConvert.ToInteger(values(4))
+                        Dim viewid As Integer = solrenor.cConvert.ToInteger(values(4))
                         Dim name As String = values(5)
-                        Dim viewtype As Integer = solrenor.cConvert.ToInteger(values(6))
-                        Dim adminsection As Integer = solrenor.cConvert.ToInteger(values(7))
-                        Dim propertyid As Integer = solrenor.cConvert.ToInteger(values(8))
-                        Dim keywords As String = values(9)
+                        Dim mode As Integer = solrenor.cConvert.ToInteger(values(6))
+                        Dim presets As Integer = solrenor.cConvert.ToInteger(values(7))
+                        Dim groupid As Integer = solrenor.cConvert.ToInteger(values(8))
+                        Dim viewdata As String = values(9)
 
-                        Dim createtime As Integer = 0
-                        ' createtime defaults to 0 when the message ends at the keywords field
+                        Dim dynamic As Integer = 0
+                        ' dynamic defaults to 0 when the message ends at the viewdata field
                         ' (ten elements).
-                        If UBound(values) >= 10 Then createtime = solrenor.cConvert.ToInteger(values(10))
+                        If UBound(values) >= 10 Then dynamic = solrenor.cConvert.ToInteger(values(10))
 
-                        handleviewsadd(returnid, name, viewtype, adminsection, propertyid, keywords, createtime)
+                        handleviewsadd(viewid, name, mode, presets, groupid, viewdata, dynamic)
 
                     Case "addresult"
 
-                        Dim name As String = values(4)
+                        Dim result As String = values(4)
 
-                        handleviewsaddresult(name)
+                        handleviewsaddresult(result)
 
-                        'views remove <id>
-                        'views removeresult <name>
+                        'views remove <viewid>
+                        'views removeresult <result>
                     Case "remove"
 
-                        Dim accountid As Integer = solrenor.cConvert.ToInteger(values(4))
+                        Dim viewid As Integer = solrenor.cConvert.ToInteger(values(4))
 
-                        handleviewsremove(accountid)
+                        handleviewsremove(viewid)
 
                     Case "removeresult"
 
-                        Dim name As String = values(4)
+                        Dim result As String = values(4)
 
-                        handleviewsremoveresult(name)
+                        handleviewsremoveresult(result)
 
-                        'views addgroup <id> <name>
-                        'views addgroupresult <name>
+                        'views addgroup <groupid> <groupname>
+                        'views addgroupresult <result>
                     Case "addgroup"
 
-                        Dim returnid As Integer = solrenor.cConvert.ToInteger(values(4))
-                        Dim name As String = values(5)
+                        Dim groupid As Integer = solrenor.cConvert.ToInteger(values(4))
+                        Dim groupname As String = values(5)
 
-                        handleviewsaddgroup(returnid, name)
+                        handleviewsaddgroup(groupid, groupname)
 
                     Case "addgroupresult"
 
-                        Dim name As String = values(4)
+                        Dim result As String = values(4)
 
-                        handleviewsaddgroupresult(name)
+                        handleviewsaddgroupresult(result)
 
-                        'views removegroup <id>
-                        'views removegroupresult <name>
+                        'views removegroup <groupid>
+                        'views removegroupresult <result>
                     Case "removegroup"
 
-                        Dim accountid As Integer = solrenor.cConvert.ToInteger(values(4))
+                        Dim groupid As Integer = solrenor.cConvert.ToInteger(values(4))
 
-                        handleviewsremovegroup(accountid)
+                        handleviewsremovegroup(groupid)
 
                     Case "removegroupresult"
 
-                        Dim name As String = values(4)
+                        Dim result As String = values(4)
 
-                        handleviewsremovegroupresult(name)
+                        handleviewsremovegroupresult(result)
 
                 End Select
 
@@ -770,35 +770,35 @@ Partial Public Class fObserver
 
                 Select Case values(3)
 
-                        'deviceeventsource add <accountid> <name> <options>
-                        'deviceeventsource addresult <id>
+                        'deviceeventsource add <id> <eventcode> <eventdescription>
+                        'deviceeventsource addresult <result>
                     Case "add"
 
-                        Dim accountid As Integer = solrenor.cConvert.ToInteger(values(4))
-                        Dim name As String = values(5)
-                        Dim options As String = values(6)
+                        Dim id As Integer = solrenor.cConvert.ToInteger(values(4))
+                        Dim eventcode As String = values(5)
+                        Dim eventdescription As String = values(6)
 
-                        handledeviceeventsourceadd(accountid, name, options)
+                        handledeviceeventsourceadd(id, eventcode, eventdescription)
 
                     Case "addresult"
 
-                        Dim id As String = values(4)
+                        Dim result As String = values(4)
 
-                        handledeviceeventsourceaddresult(id)
+                        handledeviceeventsourceaddresult(result)
 
-                        'deviceeventsource remove <accountid>
-                        'deviceeventsource removeresult <accountid>
+                        'deviceeventsource remove <id>
+                        'deviceeventsource removeresult <result>
                     Case "remove"
 
-                        Dim accountid As Integer = solrenor.cConvert.ToInteger(values(4))
+                        Dim id As Integer = solrenor.cConvert.ToInteger(values(4))
 
-                        handledeviceeventsourceremove(accountid)
+                        handledeviceeventsourceremove(id)
 
                     Case "removeresult"
 
-                        Dim accountid As String = values(4)
+                        Dim result As String = values(4)
 
-                        handledeviceeventsourceremoveresult(accountid)
+                        handledeviceeventsourceremoveresult(result)
 
                 End Select
 
@@ -811,93 +811,93 @@ Partial Public Class fObserver
 
                     Case "opensnmp"
 
-                        'eventchannel opensnmp <accountid>
-                        Dim accountid As Integer = solrenor.cConvert.ToInteger(values(4))
+                        'eventchannel opensnmp <id>
+                        Dim id As Integer = solrenor.cConvert.ToInteger(values(4))
 
-                        handleeventchannelopensnmp(accountid)
+                        handleeventchannelopensnmp(id)
 
                     Case "opensnmpresult"
 
-                        'eventchannel opensnmpresult <id>
-                        Dim id As String = values(4)
+                        'eventchannel opensnmpresult <result>
+                        Dim result As String = values(4)
 
-                        handleeventchannelopensnmpresult(id)
+                        handleeventchannelopensnmpresult(result)
 
                     Case "closesnmp"
 
-                        'eventchannel closesnmp <accountid>
-                        Dim accountid As Integer = solrenor.cConvert.ToInteger(values(4))
+                        'eventchannel closesnmp <id>
+                        Dim id As Integer = solrenor.cConvert.ToInteger(values(4))
 
-                        handleeventchannelclosesnmp(accountid)
+                        handleeventchannelclosesnmp(id)
 
                     Case "closesnmpresult"
 
-                        'eventchannel closesnmpresult <id>
-                        Dim id As String = values(4)
+                        'eventchannel closesnmpresult <result>
+                        Dim result As String = values(4)
 
-                        handleeventchannelclosesnmpresult(id)
+                        handleeventchannelclosesnmpresult(result)
 
                     Case "opennetwork"
 
-                        'eventchannel opennetwork <channelid> <accountid>
-                        Dim channelid As Integer = solrenor.cConvert.ToInteger(values(4))
-                        Dim accountid As Integer = solrenor.cConvert.ToInteger(values(5))
+                        'eventchannel opennetwork <id> <codepage>
+                        Dim id As Integer = solrenor.cConvert.ToInteger(values(4))
+                        Dim codepage As Integer = solrenor.cConvert.ToInteger(values(5))
 
-                        handleeventchannelopennetwork(channelid, accountid)
+                        handleeventchannelopennetwork(id, codepage)
 
                     Case "opennetworkresult"
 
-                        'eventchannel opennetworkresult <id>
-                        Dim id As String = values(4)
+                        'eventchannel opennetworkresult <result>
+                        Dim result As String = values(4)
 
-                        handleeventchannelopennetworkresult(id)
+                        handleeventchannelopennetworkresult(result)
 
                     Case "closenetwork"
 
-                        'eventchannel closenetwork <channelid>
-                        Dim channelid As Integer = solrenor.cConvert.ToInteger(values(4))
+                        'eventchannel closenetwork <id>
+                        Dim id As Integer = solrenor.cConvert.ToInteger(values(4))
 
-                        handleeventchannelclosenetwork(channelid)
+                        handleeventchannelclosenetwork(id)
 
                     Case "closenetworkresult"
 
-                        'eventchannel closenetworkresult <id> 
-                        Dim id As String = values(4)
+                        'eventchannel closenetworkresult <result> 
+                        Dim result As String = values(4)
 
-                        handleeventchannelclosenetworkresult(id)
+                        handleeventchannelclosenetworkresult(result)
 
                     Case "openserial"
 
-                        'eventchannel openserial <channelid> <accountid> <port> <baud> <parity> <stopbits>
-                        Dim channelid As Integer = solrenor.cConvert.ToInteger(values(4))
-                        Dim accountid As Integer = solrenor.cConvert.ToInteger(values(5))
-                        Dim port As Integer = solrenor.cConvert.ToInteger(values(6))
-                        Dim baudrate As String = values(7)
-                        Dim parity As Integer = solrenor.cConvert.ToInteger(values(8))
+                        'eventchannel openserial <id> <codepage> <baudrate> <parity> <databits> <stopbits>
+                        Dim id As Integer = solrenor.cConvert.ToInteger(values(4))
+                        Dim codepage As Integer = solrenor.cConvert.ToInteger(values(5))
+                        Dim baudrate As Integer = solrenor.cConvert.ToInteger(values(6))
+                        Dim parity As String = values(7)
+                        Dim databits As Integer = solrenor.cConvert.ToInteger(values(8))
                         Dim stopbits As String = values(9)
 
-                        handleeventchannelopenserial(channelid, accountid, port, baudrate, parity, stopbits)
+                        handleeventchannelopenserial(id, codepage, baudrate, parity, databits, stopbits)
 
                     Case "openserialresult"
 
-                        'eventchannel openserialresult <id>
-                        Dim id As String = values(4)
+                        'eventchannel openserialresult <result>
+                        Dim result As String = values(4)
 
-                        handleeventchannelopenserialresult(id)
+                        handleeventchannelopenserialresult(result)
 
                     Case "closeserial"
 
-                        'eventchannel closeserial <channelid> 
-                        Dim channelid As Integer = solrenor.cConvert.ToInteger(values(4))
+                        'eventchannel closeserial <id> 
+                        Dim id As Integer = solrenor.cConvert.ToInteger(values(4))
 
-                        handleeventchannelcloseserial(channelid)
+                        handleeventchannelcloseserial(id)
 
                     Case "closeserialresult"
 
-                        'eventchannel closeserialresult <id> 
-                        Dim id As String = values(4)
+                        'eventchannel closeserialresult <result> 
+                        Dim result As String = values(4)
 
-                        handleeventchannelcloseserialresult(id)
+                        handleeventchannelcloseserialresult(result)
 
                     Case "ipfilter"
 
@@ -907,36 +907,36 @@ Partial Public Class fObserver
 
                             Case "add"
                                 '*************************************************************************
-                                ' eventchannel ipfilter add <filterid> <address>
+                                ' eventchannel ipfilter add <id> <ipaddress>
 
-                                Dim filterid As Integer = solrenor.cConvert.ToInteger(values(5))
-                                Dim address As String = values(6)
+                                Dim id As Integer = solrenor.cConvert.ToInteger(values(5))
+                                Dim ipaddress As String = values(6)
 
-                                handleeventchannelipfilteradd(filterid, address)
+                                handleeventchannelipfilteradd(id, ipaddress)
 
                             Case "addresult"
                                 '*************************************************************************
-                                ' eventchannel ipfilter addresult <filterid>
+                                ' eventchannel ipfilter addresult <result>
 
-                                Dim filterid As String = values(5)
+                                Dim result As String = values(5)
 
-                                handleeventchannelipfilteraddresult(filterid)
+                                handleeventchannelipfilteraddresult(result)
 
                             Case "remove"
                                 '*************************************************************************
-                                ' eventchannel ipfilter remove <filterid>
+                                ' eventchannel ipfilter remove <ipaddress>
 
-                                Dim filterid As String = values(5)
+                                Dim ipaddress As String = values(5)
 
-                                handleeventchannelipfilterremove(filterid)
+                                handleeventchannelipfilterremove(ipaddress)
 
                             Case "removeresult"
                                 '*************************************************************************
-                                ' eventchannel ipfilter removeresult <filterid>
+                                ' eventchannel ipfilter removeresult <result>
 
-                                Dim filterid As String = values(5)
+                                Dim result As String = values(5)
 
-                                handleeventchannelipfilterremoveresult(filterid)
+                                handleeventchannelipfilterremoveresult(result)
 
                             Case "removeall"
                                 '*************************************************************************
@@ -946,11 +946,11 @@ Partial Public Class fObserver
 
                             Case "removeallresult"
                                 '*************************************************************************
-                                ' eventchannel ipfilter removeallresult <id>
+                                ' eventchannel ipfilter removeallresult <result>
 
-                                Dim id As String = values(5)
+                                Dim result As String = values(5)
 
-                                handleeventchannelipfilterremoveallresult(id)
+                                handleeventchannelipfilterremoveallresult(result)
 
                         End Select
 
@@ -963,29 +963,29 @@ Partial Public Class fObserver
 
                 Select Case values(3)
 
-                        'object add <accountid> <name> <type> <options> <description> <data> <login>
-                        'object addresult <id> <name>
+                        'object add <id> <name> <snmptype> <snmpid> <address> <username> <password>
+                        'object addresult <id> <result>
                     Case "add"
 
-                        Dim accountid As Integer = solrenor.cConvert.ToInteger(values(4))
+                        Dim id As Integer = solrenor.cConvert.ToInteger(values(4))
                         Dim name As String = values(5)
-                        Dim objecttype As Integer = solrenor.cConvert.ToInteger(values(6))
-                        Dim options As String = values(7)
-                        Dim description As String = values(8)
-                        Dim data As String = values(9)
-                        Dim login As String = values(10)
+                        Dim snmptype As Integer = solrenor.cConvert.ToInteger(values(6))
+                        Dim snmpid As String = values(7)
+                        Dim address As String = values(8)
+                        Dim username As String = values(9)
+                        Dim password As String = values(10)
 
-                        handleobjectadd(accountid, name, objecttype, options, description, data, login)
+                        handleobjectadd(id, name, snmptype, snmpid, address, username, password)
 
                     Case "addresult"
 
                         Dim id As Integer = solrenor.cConvert.ToInteger(values(4))
-                        Dim name As String = values(5)
+                        Dim result As String = values(5)
 
-                        handleobjectaddresult(id, name)
+                        handleobjectaddresult(id, result)
 
                         'object remove <id>
-                        'object removeresult <id> <name>
+                        'object removeresult <id> <result>
                     Case "remove"
 
                         Dim id As Integer = solrenor.cConvert.ToInteger(values(4))
@@ -995,30 +995,30 @@ Partial Public Class fObserver
                     Case "removeresult"
 
                         Dim id As Integer = solrenor.cConvert.ToInteger(values(4))
-                        Dim name As String = values(5)
+                        Dim result As String = values(5)
 
-                        handleobjectremoveresult(id, name)
+                        handleobjectremoveresult(id, result)
 
-                        'object update <id> <name> <type> <options> <description> <data> <login>
-                        'object updateresult <id> <name>
+                        'object update <id> <name> <snmptype> <snmpid> <address> <username> <password>
+                        'object updateresult <id> <result>
                     Case "update"
 
                         Dim id As Integer = solrenor.cConvert.ToInteger(values(4))
                         Dim name As String = values(5)
-                        Dim objecttype As Integer = solrenor.cConvert.ToInteger(values(6))
-                        Dim options As String = values(7)
-                        Dim description As String = values(8)
-                        Dim data As String = values(9)
-                        Dim login As String = values(10)
+                        Dim snmptype As Integer = solrenor.cConvert.ToInteger(values(6))
+                        Dim snmpid As String = values(7)
+                        Dim address As String = values(8)
+                        Dim username As String = values(9)
+                        Dim password As String = values(10)
 
-                        handleobjectupdate(id, name, objecttype, options, description, data, login)
+                        handleobjectupdate(id, name, snmptype, snmpid, address, username, password)
 
                     Case "updateresult"
 
                         Dim id As Integer = solrenor.cConvert.ToInteger(values(4))
-                        Dim name As String = values(5)
+                        Dim result As String = values(5)
 
-                        handleobjectupdateresult(id, name)
+                        handleobjectupdateresult(id, result)
 
                 End Select
 
@@ -1031,80 +1031,81 @@ Partial Public Class fObserver
 
                     Case "add"
 
-                        'objectelement add <accountid> <objectid> <type> <options> <size> <page> <index> <data> [<id>] [<reserved>]
-                        Dim accountid As Integer = solrenor.cConvert.ToInteger(values(4))
-                        Dim objectid As Integer = solrenor.cConvert.ToInteger(values(5))
-                        Dim elementtype As String = values(6)
-                        Dim options As Integer = solrenor.cConvert.ToInteger(values(7))
-                        Dim size As String = values(8)
-                        Dim page As Integer = solrenor.cConvert.ToInteger(values(9))
-                        Dim index As Integer = solrenor.cConvert.ToInteger(values(10))
-                        Dim data As String = values(11)
-                        ' When the optional id is missing it falls back to objectid, whereas
-                        ' "objectelement update" falls back to 0. Keep the two defaults apart when
-                        ' changing either case.
-                        Dim id As Integer = objectid
-                        Dim reserved As Integer = 0
+                        'objectelement add <objectid> <elementid> <name> <eventduration> <snmpclass> <snmpnumber> <dynamicsource> <dynamicname2> [<id>] [<extendedhandling>]
+                        Dim objectid As Integer = solrenor.cConvert.ToInteger(values(4))
+                        Dim elementid As Integer = solrenor.cConvert.ToInteger(values(5))
+                        Dim name As String = values(6)
+                        Dim eventduration As Integer = solrenor.cConvert.ToInteger(values(7))
+                        Dim snmpclass As String = values(8)
+                        Dim snmpnumber As Integer = solrenor.cConvert.ToInteger(values(9))
+                        Dim dynamicsource As Integer = solrenor.cConvert.ToInteger(values(10))
+                        Dim dynamicname2 As String = values(11)
+                        ' When the optional id is missing it falls back to elementid, whereas the
+                        ' optional extendedhandling of "objectelement update" falls back to 0. Keep
+                        ' the two defaults apart when changing either case.
+                        Dim id As Integer = elementid
+                        Dim extendedhandling As Integer = 0
 
                         If UBound(values) >= 12 Then id = solrenor.cConvert.ToInteger(values(12))
-                        ' reserved stays 0 unless the id is also sent, because it can only appear
-                        ' after the id at values(12).
-                        If UBound(values) >= 13 Then reserved = solrenor.cConvert.ToInteger(values(13))
+                        ' extendedhandling stays 0 unless the id is also sent, because it can only
+                        ' appear after the id at values(12).
+                        If UBound(values) >= 13 Then extendedhandling = solrenor.cConvert.ToInteger(values(13))
 
-                        handleobjectelementadd(accountid, objectid, elementtype, options, size, page, index, data, id, reserved)
+                        handleobjectelementadd(objectid, elementid, name, eventduration, snmpclass, snmpnumber, dynamicsource, dynamicname2, id, extendedhandling)
 
                     Case "addresult"
 
-                        'objectelement addresult <accountid> <objectid> <name>
-                        Dim accountid As Integer = solrenor.cConvert.ToInteger(values(4))
-                        Dim objectid As Integer = solrenor.cConvert.ToInteger(values(5))
-                        Dim name As String = values(6)
+                        'objectelement addresult <objectid> <elementid> <result>
+                        Dim objectid As Integer = solrenor.cConvert.ToInteger(values(4))
+                        Dim elementid As Integer = solrenor.cConvert.ToInteger(values(5))
+                        Dim result As String = values(6)
 
-                        handleobjectelementaddresult(accountid, objectid, name)
+                        handleobjectelementaddresult(objectid, elementid, result)
 
                     Case "remove"
 
-                        'objectelement remove <accountid> <objectid>
-                        Dim accountid As Integer = solrenor.cConvert.ToInteger(values(4))
-                        Dim objectid As Integer = solrenor.cConvert.ToInteger(values(5))
+                        'objectelement remove <objectid> <elementid>
+                        Dim objectid As Integer = solrenor.cConvert.ToInteger(values(4))
+                        Dim elementid As Integer = solrenor.cConvert.ToInteger(values(5))
 
-                        handleobjectelementremove(accountid, objectid)
+                        handleobjectelementremove(objectid, elementid)
 
                     Case "removeresult"
 
-                        'objectelement removeresult <accountid> <objectid> <name>
-                        Dim accountid As Integer = solrenor.cConvert.ToInteger(values(4))
-                        Dim objectid As Integer = solrenor.cConvert.ToInteger(values(5))
-                        Dim name As String = values(6)
+                        'objectelement removeresult <objectid> <elementid> <result>
+                        Dim objectid As Integer = solrenor.cConvert.ToInteger(values(4))
+                        Dim elementid As Integer = solrenor.cConvert.ToInteger(values(5))
+                        Dim result As String = values(6)
 
-                        handleobjectelementremoveresult(accountid, objectid, name)
+                        handleobjectelementremoveresult(objectid, elementid, result)
 
                     Case "update"
 
-                        'objectelement update <accountid> <objectid> <type> <options> <size> <page> <index> <data> [<id>]
-                        Dim accountid As Integer = solrenor.cConvert.ToInteger(values(4))
-                        Dim objectid As Integer = solrenor.cConvert.ToInteger(values(5))
-                        Dim elementtype As String = values(6)
-                        Dim options As Integer = solrenor.cConvert.ToInteger(values(7))
-                        Dim size As String = values(8)
-                        Dim page As Integer = solrenor.cConvert.ToInteger(values(9))
-                        Dim index As Integer = solrenor.cConvert.ToInteger(values(10))
-                        Dim data As String = values(11)
-                        ' Defaults to 0 when absent, not to objectid as in "objectelement add".
-                        Dim id As Integer = 0
+                        'objectelement update <objectid> <elementid> <name> <eventduration> <snmpclass> <snmpnumber> <dynamicsource> <dynamicname2> [<extendedhandling>]
+                        Dim objectid As Integer = solrenor.cConvert.ToInteger(values(4))
+                        Dim elementid As Integer = solrenor.cConvert.ToInteger(values(5))
+                        Dim name As String = values(6)
+                        Dim eventduration As Integer = solrenor.cConvert.ToInteger(values(7))
+                        Dim snmpclass As String = values(8)
+                        Dim snmpnumber As Integer = solrenor.cConvert.ToInteger(values(9))
+                        Dim dynamicsource As Integer = solrenor.cConvert.ToInteger(values(10))
+                        Dim dynamicname2 As String = values(11)
+                        ' Defaults to 0 when absent, not to elementid as the id in "objectelement add"
+                        ' does.
+                        Dim extendedhandling As Integer = 0
 
-                        If UBound(values) >= 12 Then id = solrenor.cConvert.ToInteger(values(12))
+                        If UBound(values) >= 12 Then extendedhandling = solrenor.cConvert.ToInteger(values(12))
 
-                        handleobjectelementupdate(accountid, objectid, elementtype, options, size, page, index, data, id)
+                        handleobjectelementupdate(objectid, elementid, name, eventduration, snmpclass, snmpnumber, dynamicsource, dynamicname2, extendedhandling)
 
                     Case "updateresult"
 
-                        'objectelement updateresult <accountid> <objectid> <name>
-                        Dim accountid As Integer = solrenor.cConvert.ToInteger(values(4))
-                        Dim objectid As Integer = solrenor.cConvert.ToInteger(values(5))
-                        Dim name As String = values(6)
+                        'objectelement updateresult <objectid> <elementid> <result>
+                        Dim objectid As Integer = solrenor.cConvert.ToInteger(values(4))
+                        Dim elementid As Integer = solrenor.cConvert.ToInteger(values(5))
+                        Dim result As String = values(6)
 
-                        handleobjectelementupdateresult(accountid, objectid, name)
+                        handleobjectelementupdateresult(objectid, elementid, result)
 
                 End Select
 
@@ -1117,21 +1118,21 @@ Partial Public Class fObserver
 
                     Case "set"
 
-                        'system2 set <parameters> <values>
-                        Dim parameters As String = values(4)
-                        Dim valuestring As String = values(5)
+                        'system2 set <variable> <value>
+                        Dim variable As String = values(4)
+                        Dim value As String = values(5)
 
-                        ' Parameters and values arrive as two raw strings. Any pairing between
-                        ' their entries is left to the handler.
-                        handlesystem2set(parameters, valuestring)
+                        ' variable and value arrive as two raw strings and are passed on as they
+                        ' are.
+                        handlesystem2set(variable, value)
 
                     Case "setresult"
 
-                        'system2 setresult <parameters> <values>
-                        Dim parameters As String = values(4)
-                        Dim valuestring As String = values(5)
+                        'system2 setresult <variable> <result>
+                        Dim variable As String = values(4)
+                        Dim result As String = values(5)
 
-                        handlesystem2setresult(parameters, valuestring)
+                        handlesystem2setresult(variable, result)
 
                 End Select
 
@@ -1144,22 +1145,22 @@ Partial Public Class fObserver
 
                     Case "list"
 
-                        'systemlog list <dataid> <itemcount>
-                        Dim dataid As Long = solrenor.cConvert.ToLong(values(4))
-                        Dim itemcount As String = values(5)
+                        'systemlog list <sessionid> <logdata>
+                        Dim sessionid As Long = solrenor.cConvert.ToLong(values(4))
+                        Dim logdata As String = values(5)
 
-                        handlesystemloglist(dataid, itemcount)
+                        handlesystemloglist(sessionid, logdata)
 
                     Case "item"
 
-                        'systemlog item <dataid> <item> <count> <datetime> <message>
-                        Dim dataid As Long = solrenor.cConvert.ToLong(values(4))
-                        Dim item As Integer = solrenor.cConvert.ToInteger(values(5))
-                        Dim count As Integer = solrenor.cConvert.ToInteger(values(6))
-                        Dim datetime As String = values(7)
-                        Dim message As String = values(8)
+                        'systemlog item <timestamp> <userid> <userinternalid> <action> <actiondata>
+                        Dim timestamp As Long = solrenor.cConvert.ToLong(values(4))
+                        Dim userid As Integer = solrenor.cConvert.ToInteger(values(5))
+                        Dim userinternalid As Integer = solrenor.cConvert.ToInteger(values(6))
+                        Dim action As String = values(7)
+                        Dim actiondata As String = values(8)
 
-                        handlesystemlogitem(dataid, item, count, datetime, message)
+                        handlesystemlogitem(timestamp, userid, userinternalid, action, actiondata)
 
                 End Select
 
@@ -1172,101 +1173,98 @@ Partial Public Class fObserver
 
                     Case "dimension"
 
-                        'videowall dimension <monitorwidth> <monitorheight>
-                        Dim monitorwidth As Integer = solrenor.cConvert.ToInteger(values(4))
-                        Dim monitorheight As Integer = solrenor.cConvert.ToInteger(values(5))
+                        'videowall dimension <columns> <rows>
+                        Dim columns As Integer = solrenor.cConvert.ToInteger(values(4))
+                        Dim rows As Integer = solrenor.cConvert.ToInteger(values(5))
 
-                        handlevideowalldimension(monitorwidth, monitorheight)
+                        handlevideowalldimension(columns, rows)
 
                     Case "dimensionresult"
 
                         'videowall dimensionresult <error>
-                        Dim message As String = values(4)
+                        Dim result As String = values(4)
 
-                        handlevideowalldimensionresult(message)
+                        handlevideowalldimensionresult(result)
 
                     Case "video"
 
-                        'videowall video <monitorindex> <windowindex> <left> <top> <right>
-                        Dim monitorindex As Integer = solrenor.cConvert.ToInteger(values(4))
-                        Dim windowindex As Integer = solrenor.cConvert.ToInteger(values(5))
-                        Dim left As Integer = solrenor.cConvert.ToInteger(values(6))
-                        Dim top As Integer = solrenor.cConvert.ToInteger(values(7))
-                        Dim right As Integer = solrenor.cConvert.ToInteger(values(8))
+                        'videowall video <upsampling> <aspectratio> <framerate> <textdelay> <nomessage>
+                        Dim upsampling As Integer = solrenor.cConvert.ToInteger(values(4))
+                        Dim aspectratio As Integer = solrenor.cConvert.ToInteger(values(5))
+                        Dim framerate As Integer = solrenor.cConvert.ToInteger(values(6))
+                        Dim textdelay As Integer = solrenor.cConvert.ToInteger(values(7))
+                        Dim nomessage As Integer = solrenor.cConvert.ToInteger(values(8))
 
-                        handlevideowallvideo(monitorindex, windowindex, left, top, right)
+                        handlevideowallvideo(upsampling, aspectratio, framerate, textdelay, nomessage)
 
                     Case "videoresult"
 
                         'videowall videoresult <error>
-                        Dim message As String = values(4)
+                        Dim result As String = values(4)
 
-                        handlevideowallvideoresult(message)
+                        handlevideowallvideoresult(result)
 
                     Case "monitor"
 
-                        'videowall monitor <sourceindex> <destinationindex> <left> <top> <right>
-                        Dim sourceindex As Integer = solrenor.cConvert.ToInteger(values(4))
-                        Dim destinationindex As Integer = solrenor.cConvert.ToInteger(values(5))
-                        Dim left As Integer = solrenor.cConvert.ToInteger(values(6))
-                        Dim top As Integer = solrenor.cConvert.ToInteger(values(7))
-                        Dim right As Integer = solrenor.cConvert.ToInteger(values(8))
+                        'videowall monitor <monitor> <active> <userid> <usermonitor> <submode>
+                        Dim monitor As Integer = solrenor.cConvert.ToInteger(values(4))
+                        Dim active As Integer = solrenor.cConvert.ToInteger(values(5))
+                        Dim userid As Integer = solrenor.cConvert.ToInteger(values(6))
+                        Dim usermonitor As Integer = solrenor.cConvert.ToInteger(values(7))
+                        Dim submode As Integer = solrenor.cConvert.ToInteger(values(8))
 
-                        handlevideowallmonitor(sourceindex, destinationindex, left, top, right)
+                        handlevideowallmonitor(monitor, active, userid, usermonitor, submode)
 
                     Case "monitorresult"
 
-                        'videowall monitorresult <destinationindex> <error>
-                        Dim destinationindex As Integer = solrenor.cConvert.ToInteger(values(4))
-                        Dim message As String = values(5)
+                        'videowall monitorresult <monitor> <error>
+                        Dim monitor As Integer = solrenor.cConvert.ToInteger(values(4))
+                        Dim result As String = values(5)
 
-                        handlevideowallmonitorresult(destinationindex, message)
+                        handlevideowallmonitorresult(monitor, result)
 
                     Case "media"
 
-                        ' values(4) is the media action, so the window fields start at values(5),
-                        ' one position later than in "videowall video".
+                        ' values(4) is the media action, so its fields start at values(5).
                         Select Case values(4)
 
                             Case "open"
 
-                                'videowall media open <monitorindex> <windowindex> <left> <top> <right> [<framerate>]
-                                Dim monitorindex As Integer = solrenor.cConvert.ToInteger(values(5))
-                                Dim windowindex As Integer = solrenor.cConvert.ToInteger(values(6))
-                                ' In media open, left and top are converted with ToShort, while
-                                ' the same fields in "videowall video" and "videowall monitor" use
-                                ' ToInteger.
-                                Dim left As Short = solrenor.cConvert.ToShort(values(7))
-                                Dim top As Short = solrenor.cConvert.ToShort(values(8))
-                                Dim right As Integer = solrenor.cConvert.ToInteger(values(9))
-                                Dim framerate As Integer = 0
+                                'videowall media open <usermonitor> <submonitor> <serverid> <deviceid> <eventsourceid> [<mode>]
+                                Dim usermonitor As Integer = solrenor.cConvert.ToInteger(values(5))
+                                Dim submonitor As Integer = solrenor.cConvert.ToInteger(values(6))
+                                ' In media open, serverid and deviceid are converted with ToShort.
+                                Dim serverid As Short = solrenor.cConvert.ToShort(values(7))
+                                Dim deviceid As Short = solrenor.cConvert.ToShort(values(8))
+                                Dim eventsourceid As Integer = solrenor.cConvert.ToInteger(values(9))
+                                Dim mode As Integer = 0
 
-                                ' framerate defaults to 0 when the open message ends at the right
-                                ' field.
-                                If UBound(values) >= 10 Then framerate = solrenor.cConvert.ToInteger(values(10))
+                                ' mode defaults to 0 when the open message ends at the
+                                ' eventsourceid field.
+                                If UBound(values) >= 10 Then mode = solrenor.cConvert.ToInteger(values(10))
 
-                                handlevideowallmediaopen(monitorindex, windowindex, left, top, right, framerate)
+                                handlevideowallmediaopen(usermonitor, submonitor, serverid, deviceid, eventsourceid, mode)
 
                             Case "close"
 
-                                'videowall media close <monitorindex> <windowindex> 
-                                Dim monitorindex As Integer = solrenor.cConvert.ToInteger(values(5))
-                                Dim windowindex As Integer = solrenor.cConvert.ToInteger(values(6))
+                                'videowall media close <usermonitor> <submonitor> 
+                                Dim usermonitor As Integer = solrenor.cConvert.ToInteger(values(5))
+                                Dim submonitor As Integer = solrenor.cConvert.ToInteger(values(6))
 
-                                handlevideowallmediaclose(monitorindex, windowindex)
+                                handlevideowallmediaclose(usermonitor, submonitor)
 
                             Case "refresh"
 
-                                'videowall media refresh <windowinvokedata> [<impersonationid>]
-                                Dim serializeddata As String = values(5)
-                                Dim impersonationid As Integer = 0
+                                'videowall media refresh <viewdata> [<version>]
+                                Dim viewdata As String = values(5)
+                                Dim version As Integer = 0
 
-                                ' impersonationid defaults to 0 when only the serialized window
-                                ' data is sent. That data string is passed on without being parsed
+                                ' version defaults to 0 when only the serialized viewdata is
+                                ' sent. That data string is passed on without being parsed
                                 ' here.
-                                If UBound(values) >= 6 Then impersonationid = solrenor.cConvert.ToInteger(values(6))
+                                If UBound(values) >= 6 Then version = solrenor.cConvert.ToInteger(values(6))
 
-                                handlevideowallmediarefresh(serializeddata, impersonationid)
+                                handlevideowallmediarefresh(viewdata, version)
 
                         End Select
 
@@ -1281,21 +1279,21 @@ Partial Public Class fObserver
 
                     Case "remove"
 
-                        'dynamicschedule remove <databaseindex> <itemindex>
-                        Dim databaseindex As Short = solrenor.cConvert.ToShort(values(4))
-                        Dim itemindex As Short = solrenor.cConvert.ToShort(values(5))
+                        'dynamicschedule remove <serverid> <deviceid>
+                        Dim serverid As Short = solrenor.cConvert.ToShort(values(4))
+                        Dim deviceid As Short = solrenor.cConvert.ToShort(values(5))
 
-                        handledynamicscheduleremove(databaseindex, itemindex)
+                        handledynamicscheduleremove(serverid, deviceid)
 
                     Case "add"
 
-                        'dynamicschedule add <taskindex> <databaseindex> <itemindex> <starttime>
-                        Dim taskindex As Integer = solrenor.cConvert.ToInteger(values(4))
-                        Dim databaseindex As Short = solrenor.cConvert.ToShort(values(5))
-                        Dim itemindex As Short = solrenor.cConvert.ToShort(values(6))
-                        Dim starttime As String = values(7)
+                        'dynamicschedule add <eventsourceid> <serverid> <deviceid> <name>
+                        Dim eventsourceid As Integer = solrenor.cConvert.ToInteger(values(4))
+                        Dim serverid As Short = solrenor.cConvert.ToShort(values(5))
+                        Dim deviceid As Short = solrenor.cConvert.ToShort(values(6))
+                        Dim name As String = values(7)
 
-                        handledynamicscheduleadd(taskindex, databaseindex, itemindex, starttime)
+                        handledynamicscheduleadd(eventsourceid, serverid, deviceid, name)
 
                 End Select
 
@@ -1308,32 +1306,32 @@ Partial Public Class fObserver
 
                     Case "add"
 
-                        'cluster add <index> <name>
-                        Dim index As Integer = solrenor.cConvert.ToInteger(values(4))
+                        'cluster add <id> <name>
+                        Dim id As Integer = solrenor.cConvert.ToInteger(values(4))
                         Dim name As String = values(5)
 
-                        handleclusteradd(index, name)
+                        handleclusteradd(id, name)
 
                     Case "addresult"
 
-                        'cluster addresult <name>
-                        Dim name As String = values(4)
+                        'cluster addresult <result>
+                        Dim result As String = values(4)
 
-                        handleclusteraddresult(name)
+                        handleclusteraddresult(result)
 
                     Case "remove"
 
-                        'cluster remove <index>
-                        Dim index As Integer = solrenor.cConvert.ToInteger(values(4))
+                        'cluster remove <id>
+                        Dim id As Integer = solrenor.cConvert.ToInteger(values(4))
 
-                        handleclusterremove(index)
+                        handleclusterremove(id)
 
                     Case "removeresult"
 
-                        'cluster removeresult <name>
-                        Dim name As String = values(4)
+                        'cluster removeresult <result>
+                        Dim result As String = values(4)
 
-                        handleclusterremoveresult(name)
+                        handleclusterremoveresult(result)
 
                     Case "server"
 
@@ -1343,68 +1341,68 @@ Partial Public Class fObserver
 
                             Case "add"
 
-                                'cluster server add <clusterindex> <itemindex> <state> <reserved>
-                                Dim clusterindex As Integer = solrenor.cConvert.ToInteger(values(5))
-                                Dim itemindex As Short = solrenor.cConvert.ToShort(values(6))
-                                Dim state As Integer = solrenor.cConvert.ToInteger(values(7))
-                                Dim reserved As Integer = solrenor.cConvert.ToInteger(values(8))
+                                'cluster server add <clusterid> <serverid> <clusterparam1> <clusterparam2>
+                                Dim clusterid As Integer = solrenor.cConvert.ToInteger(values(5))
+                                Dim serverid As Short = solrenor.cConvert.ToShort(values(6))
+                                Dim clusterparam1 As Integer = solrenor.cConvert.ToInteger(values(7))
+                                Dim clusterparam2 As Integer = solrenor.cConvert.ToInteger(values(8))
 
-                                handleclusterserveradd(clusterindex, itemindex, state, reserved)
+                                handleclusterserveradd(clusterid, serverid, clusterparam1, clusterparam2)
 
                             Case "addresult"
 
-                                'cluster server addresult <name>
-                                Dim name As String = values(5)
+                                'cluster server addresult <result>
+                                Dim result As String = values(5)
 
-                                handleclusterserveraddresult(name)
+                                handleclusterserveraddresult(result)
 
                             Case "remove"
 
-                                'cluster server remove <itemindex>
-                                Dim itemindex As Short = solrenor.cConvert.ToShort(values(5))
+                                'cluster server remove <serverid>
+                                Dim serverid As Short = solrenor.cConvert.ToShort(values(5))
 
-                                handleclusterserverremove(itemindex)
+                                handleclusterserverremove(serverid)
 
                             Case "removeresult"
 
-                                'cluster server removeresult <name>
-                                Dim name As String = values(5)
+                                'cluster server removeresult <result>
+                                Dim result As String = values(5)
 
-                                handleclusterserverremoveresult(name)
+                                handleclusterserverremoveresult(result)
 
                             Case "options"
 
-                                'cluster server options <itemindex> <state> <reserved>
-                                Dim itemindex As Short = solrenor.cConvert.ToShort(values(5))
-                                Dim state As Integer = solrenor.cConvert.ToInteger(values(6))
-                                Dim reserved As Integer = solrenor.cConvert.ToInteger(values(7))
+                                'cluster server options <serverid> <clusterparam1> <clusterparam2>
+                                Dim serverid As Short = solrenor.cConvert.ToShort(values(5))
+                                Dim clusterparam1 As Integer = solrenor.cConvert.ToInteger(values(6))
+                                Dim clusterparam2 As Integer = solrenor.cConvert.ToInteger(values(7))
 
-                                handleclusterserveroptions(itemindex, state, reserved)
+                                handleclusterserveroptions(serverid, clusterparam1, clusterparam2)
 
                             Case "optionsresult"
 
-                                'cluster server optionsresult <name>
-                                Dim name As String = values(5)
+                                'cluster server optionsresult <result>
+                                Dim result As String = values(5)
 
-                                handleclusterserveroptionsresult(name)
+                                handleclusterserveroptionsresult(result)
 
                         End Select
 
                     Case "failover"
 
-                        'cluster failover <clusterindex> <source> <destination>
-                        Dim itemindex As Short = solrenor.cConvert.ToShort(values(4))
-                        Dim source As String = values(5)
-                        Dim destination As String = values(6)
+                        'cluster failover <serverid> <serverxml> <groups>
+                        Dim serverid As Short = solrenor.cConvert.ToShort(values(4))
+                        Dim serverxml As String = values(5)
+                        Dim groups As String = values(6)
 
-                        handleclusterfailover(itemindex, source, destination)
+                        handleclusterfailover(serverid, serverxml, groups)
 
                     Case "resume"
 
-                        'cluster resume <clusterindex>
-                        Dim itemindex As Short = solrenor.cConvert.ToShort(values(4))
+                        'cluster resume <serverid>
+                        Dim serverid As Short = solrenor.cConvert.ToShort(values(4))
 
-                        handleclusterresume(itemindex)
+                        handleclusterresume(serverid)
 
                 End Select
 
@@ -1417,20 +1415,20 @@ Partial Public Class fObserver
 
                     Case "remove"
 
-                        'timesource remove <server> <accountid>
-                        Dim server As Short = solrenor.cConvert.ToShort(values(4))
-                        Dim accountid As Integer = solrenor.cConvert.ToInteger(values(5))
+                        'timesource remove <serverid> <timeid>
+                        Dim serverid As Short = solrenor.cConvert.ToShort(values(4))
+                        Dim timeid As Integer = solrenor.cConvert.ToInteger(values(5))
 
-                        handleadmintimesourceremove(server, accountid)
+                        handleadmintimesourceremove(serverid, timeid)
 
                     Case "removeresult"
 
-                        'timesource removeresult <server> <accountid> <name>
-                        Dim server As Short = solrenor.cConvert.ToShort(values(4))
-                        Dim accountid As Integer = solrenor.cConvert.ToInteger(values(5))
-                        Dim name As String = values(6)
+                        'timesource removeresult <serverid> <timeid> <result>
+                        Dim serverid As Short = solrenor.cConvert.ToShort(values(4))
+                        Dim timeid As Integer = solrenor.cConvert.ToInteger(values(5))
+                        Dim result As String = values(6)
 
-                        handleadmintimesourceremoveresult(server, accountid, name)
+                        handleadmintimesourceremoveresult(serverid, timeid, result)
 
                 End Select
 
@@ -1443,36 +1441,36 @@ Partial Public Class fObserver
 
                     Case "dimension"
 
-                        ' custombutton dimension <monitorindex>
-                        Dim monitorindex As Integer = solrenor.cConvert.ToInteger(values(4))
+                        ' custombutton dimension <rows>
+                        Dim rows As Integer = solrenor.cConvert.ToInteger(values(4))
 
-                        handlecustombuttondimension(monitorindex)
+                        handlecustombuttondimension(rows)
 
                     Case "dimensionresult"
 
                         ' custombutton dimensionresult <error>
-                        Dim message As String = values(4)
+                        Dim result As String = values(4)
 
-                        handlecustombuttondimensionresult(message)
+                        handlecustombuttondimensionresult(result)
 
                     Case "setup"
 
-                        ' custombutton setup <buttonindex> <buttonstyle> <buttonname> <buttoninvokedata> <buttoncaption>
-                        Dim buttonindex As Integer = solrenor.cConvert.ToInteger(values(4))
-                        Dim buttonstyle As String = values(5)
-                        Dim buttonname As String = values(6)
-                        Dim buttoninvokedata As String = values(7)
-                        Dim buttoncaption As String = values(8)
+                        ' custombutton setup <id> <action> <description> <username> <password>
+                        Dim id As Integer = solrenor.cConvert.ToInteger(values(4))
+                        Dim action As String = values(5)
+                        Dim description As String = values(6)
+                        Dim username As String = values(7)
+                        Dim password As String = values(8)
 
-                        handlecustombuttonsetup(buttonindex, buttonstyle, buttonname, buttoninvokedata, buttoncaption)
+                        handlecustombuttonsetup(id, action, description, username, password)
 
                     Case "setupresult"
 
-                        ' custombutton setupresult <buttonindex> <error>
-                        Dim buttonindex As Integer = solrenor.cConvert.ToInteger(values(4))
-                        Dim message As String = values(5)
+                        ' custombutton setupresult <id> <error>
+                        Dim id As Integer = solrenor.cConvert.ToInteger(values(4))
+                        Dim result As String = values(5)
 
-                        handlecustombuttonsetupresult(buttonindex, message)
+                        handlecustombuttonsetupresult(id, result)
 
                 End Select
 
@@ -1492,21 +1490,21 @@ Partial Public Class fObserver
                         ' policy action and its arguments start at values(5).
                         Select Case values(4)
 
-                                ' policy user update <index> <optionindex> <optionvalue>
+                                ' policy user update <param1> <param2> <param3>
                             Case "update"
 
-                                Dim index As Integer = solrenor.cConvert.ToInteger(values(5))
-                                Dim optionindex As Integer = solrenor.cConvert.ToInteger(values(6))
-                                Dim optionvalue As Integer = solrenor.cConvert.ToInteger(values(7))
+                                Dim param1 As Integer = solrenor.cConvert.ToInteger(values(5))
+                                Dim param2 As Integer = solrenor.cConvert.ToInteger(values(6))
+                                Dim param3 As Integer = solrenor.cConvert.ToInteger(values(7))
 
-                                handlepolicyuserupdate(index, optionindex, optionvalue)
+                                handlepolicyuserupdate(param1, param2, param3)
 
                             Case "updateresult"
 
                                 ' policy user updateresult <error>
-                                Dim message As String = values(5)
+                                Dim result As String = values(5)
 
-                                handlepolicyuserupdateresult(message)
+                                handlepolicyuserupdateresult(result)
 
                         End Select
 
