@@ -86,7 +86,7 @@ Partial Public Class fObserver
                         address = values(7)
                         port = solrenor.cConvert.ToInteger(values(8))
                         username = values(9)
-                        password = values(ADAPTIVESPACER)
+                        password = values(10)
                         ptz = solrenor.cConvert.ToInteger(values(11))
                         mediatypeid = solrenor.cConvert.ToInteger(values(12))
                         primaryframerate = solrenor.cConvert.ToInteger(values(13))
@@ -145,7 +145,7 @@ Partial Public Class fObserver
                                 mediatypeid = solrenor.cConvert.ToInteger(values(7))
                                 resolutionid = solrenor.cConvert.ToInteger(values(8))
                                 framerate = solrenor.cConvert.ToInteger(values(9))
-                                primaryframerate = solrenor.cConvert.ToInteger(values(ADAPTIVESPACER))
+                                primaryframerate = solrenor.cConvert.ToInteger(values(10))
                                 secondaryframerate = solrenor.cConvert.ToInteger(values(11))
                                 compression = solrenor.cConvert.ToInteger(values(12))
                                 profile = values(13)
@@ -187,7 +187,7 @@ Partial Public Class fObserver
                                 devicename = values(7)
                                 ptz = solrenor.cConvert.ToInteger(values(8))
                                 recordingruleid = solrenor.cConvert.ToInteger(values(9))
-                                audiomode = solrenor.cConvert.ToInteger(values(ADAPTIVESPACER))
+                                audiomode = solrenor.cConvert.ToInteger(values(10))
                                 persistent = solrenor.cConvert.ToInteger(values(11))
                                 geofontset = values(12)
                                 geosymbol = solrenor.cConvert.ToInteger(values(13))
@@ -233,7 +233,7 @@ Partial Public Class fObserver
                                 eventsourceid = solrenor.cConvert.ToInteger(values(7))
                                 strEventSourcePort = values(8)
                                 strEventSourceConfig = values(9)
-                                strEventSourceUsername = values(ADAPTIVESPACER)
+                                strEventSourceUsername = values(10)
                                 strEventSourcePassword = values(11)
                                 strEventSourceSourceID = values(12)
                                 strEventSourceTripwireID = values(13)
@@ -344,7 +344,7 @@ Partial Public Class fObserver
                                 Dim history As Integer = solrenor.cConvert.ToInteger(values(7))
                                 Dim objectsize As Integer = solrenor.cConvert.ToInteger(values(8))
                                 Dim fpm As Integer = solrenor.cConvert.ToInteger(values(9))
-                                Dim mask As String = values(ADAPTIVESPACER)
+                                Dim mask As String = values(10)
                                 handledevicemotionconfigurationupdate(servercontext, deviceid, sensitivity, history, objectsize, fpm, mask)
                             Case "updateresult"
                                 Dim deviceid As Short = solrenor.cConvert.ToShort(values(5))
@@ -365,7 +365,7 @@ Partial Public Class fObserver
                                 Dim name As String = values(7)
                                 Dim token As String = values(8)
                                 Dim sourcestartdata As String = values(9)
-                                Dim sourcestopdata As String = values(ADAPTIVESPACER)
+                                Dim sourcestopdata As String = values(10)
                                 Dim include As Integer = solrenor.cConvert.ToInteger(values(11))
                                 handledevicedynamiceventadd(servercontext, deviceid, sourceid, name, token, sourcestartdata, sourcestopdata, include)
                             Case "addresult"
@@ -407,7 +407,7 @@ Partial Public Class fObserver
 
                         Dim brandid As Integer = solrenor.cConvert.ToInteger(values(8))
                         Dim motiondetection As Integer = solrenor.cConvert.ToInteger(values(9))
-                        Dim inputs As Integer = solrenor.cConvert.ToInteger(values(ADAPTIVESPACER))
+                        Dim inputs As Integer = solrenor.cConvert.ToInteger(values(10))
                         Dim outputs As Integer = solrenor.cConvert.ToInteger(values(11))
                         Dim audiomode As Integer = solrenor.cConvert.ToInteger(values(12))
                         Dim friendname As String = values(13)
@@ -531,7 +531,7 @@ Partial Public Class fObserver
                         Dim fpsaverage As Integer = solrenor.cConvert.ToInteger(values(7))
                         Dim fpshigh As Integer = solrenor.cConvert.ToInteger(values(8))
                         Dim fpsspeedup As Integer = solrenor.cConvert.ToInteger(values(9))
-                        Dim schedule0 As String = values(ADAPTIVESPACER)
+                        Dim schedule0 As String = values(10)
                         Dim schedule1 As String = values(11)
                         Dim schedule2 As String = values(12)
                         Dim schedule3 As String = values(13)
@@ -666,7 +666,7 @@ Partial Public Class fObserver
                         Dim top As Integer = solrenor.cConvert.ToInteger(values(7))
                         Dim right As Integer = solrenor.cConvert.ToInteger(values(8))
                         Dim bottom As Integer = solrenor.cConvert.ToInteger(values(9))
-                        Dim sensitivity As Integer = solrenor.cConvert.ToInteger(values(ADAPTIVESPACER))
+                        Dim sensitivity As Integer = solrenor.cConvert.ToInteger(values(10))
                         Dim history As Integer = solrenor.cConvert.ToInteger(values(11))
                         Dim objectsize As Integer = solrenor.cConvert.ToInteger(values(12))
                         handlemotiondetectionadd(servercontext, deviceid, windowid, left, top, right, bottom, sensitivity, history, objectsize)
@@ -700,7 +700,7 @@ Partial Public Class fObserver
                         Dim top As Integer = solrenor.cConvert.ToInteger(values(7))
                         Dim right As Integer = solrenor.cConvert.ToInteger(values(8))
                         Dim bottom As Integer = solrenor.cConvert.ToInteger(values(9))
-                        Dim sensitivity As Integer = solrenor.cConvert.ToInteger(values(ADAPTIVESPACER))
+                        Dim sensitivity As Integer = solrenor.cConvert.ToInteger(values(10))
                         Dim history As Integer = solrenor.cConvert.ToInteger(values(11))
                         Dim objectsize As Integer = solrenor.cConvert.ToInteger(values(12))
                         handlemotiondetectionupdate(servercontext, deviceid, windowid, left, top, right, bottom, sensitivity, history, objectsize)
@@ -873,7 +873,7 @@ Partial Public Class fObserver
                                         Dim threshold As Integer = solrenor.cConvert.ToInteger(values(7))
                                         Dim badchars As Integer = solrenor.cConvert.ToInteger(values(8))
                                         Dim selections As Integer = solrenor.cConvert.ToInteger(values(9))
-                                        Dim squareplates As Integer = solrenor.cConvert.ToInteger(values(ADAPTIVESPACER))
+                                        Dim squareplates As Integer = solrenor.cConvert.ToInteger(values(10))
                                         Dim blackbackground As Integer = solrenor.cConvert.ToInteger(values(11))
                                         Dim systems As String = values(12)
                                         ' grammarfilter stays 0 when the message ends at index 12.
@@ -1079,9 +1079,9 @@ Partial Public Class fObserver
                         Dim significancy As Integer = solrenor.cConvert.ToInteger(values(8))
                         Dim duration As Integer = solrenor.cConvert.ToInteger(values(9))
                         Dim extendedhandling As Integer = 0
-                        ' extendedhandling is read only when the message reaches index ADAPTIVESPACER,
-                        ' and is 0 otherwise. The update case below applies the same test.
-                        If UBound(values) >= ADAPTIVESPACER Then extendedhandling = solrenor.cConvert.ToInteger(values(ADAPTIVESPACER))
+                        ' extendedhandling is read only when the message reaches index 10, and is
+                        ' 0 otherwise. The update case below applies the same test.
+                        If UBound(values) >= 10 Then extendedhandling = solrenor.cConvert.ToInteger(values(10))
                         handletimesourceadd(servercontext, id, name, basedate, period, significancy, duration, extendedhandling)
 
                     Case "addresult"
@@ -1099,7 +1099,7 @@ Partial Public Class fObserver
                         Dim significancy As Integer = solrenor.cConvert.ToInteger(values(8))
                         Dim duration As Integer = solrenor.cConvert.ToInteger(values(9))
                         Dim extendedhandling As Integer = 0
-                        If UBound(values) >= ADAPTIVESPACER Then extendedhandling = solrenor.cConvert.ToInteger(values(ADAPTIVESPACER))
+                        If UBound(values) >= 10 Then extendedhandling = solrenor.cConvert.ToInteger(values(10))
                         handletimesourceupdate(servercontext, id, name, basedate, period, significancy, duration, extendedhandling)
 
                     Case "updateresult"
@@ -1165,7 +1165,7 @@ Partial Public Class fObserver
                     duration = solrenor.cConvert.ToInteger(values(7))
                     resettime = solrenor.cConvert.ToInteger(values(8))
                     servername = values(9)
-                    devicename = values(ADAPTIVESPACER)
+                    devicename = values(10)
                     data = values(11)
                     If UBound(values) >= 12 Then sattachedid = values(12)
                     ' eventid and extendedhandling are optional and stay "" and 0 when the
@@ -1214,7 +1214,7 @@ Partial Public Class fObserver
                         Dim storage As Integer = solrenor.cConvert.ToInteger(values(9))
                         ' Indexes 4 through 15 are all required for create, with no optional
                         ' trailing fields.
-                        Dim downloadstart As Date = solrenor.cConvert.ToDate(values(ADAPTIVESPACER))
+                        Dim downloadstart As Date = solrenor.cConvert.ToDate(values(10))
                         Dim downloadduration As Integer = solrenor.cConvert.ToInteger(values(11))
                         Dim taskstart As Date = solrenor.cConvert.ToDate(values(12))
                         Dim taskperiod As Integer = solrenor.cConvert.ToInteger(values(13))
@@ -1232,7 +1232,7 @@ Partial Public Class fObserver
                         Dim taskpassword As String = CStr(values(7))
                         Dim deviceids As String = CStr(values(8))
                         Dim storage As Integer = solrenor.cConvert.ToInteger(values(9))
-                        Dim downloadstart As Date = solrenor.cConvert.ToDate(values(ADAPTIVESPACER))
+                        Dim downloadstart As Date = solrenor.cConvert.ToDate(values(10))
                         Dim downloadduration As Integer = solrenor.cConvert.ToInteger(values(11))
                         Dim taskstart As Date = solrenor.cConvert.ToDate(values(12))
                         Dim taskperiod As Integer = solrenor.cConvert.ToInteger(values(13))
