@@ -1105,8 +1105,7 @@ Partial Public Class fObserver
                     Case "updateresult"
 
                         Dim id As Integer = solrenor.cConvert.ToInteger(values(4))
-                        ' values is already a String array, so CStr makes no conversion here.
-                        Dim result As String = CStr(values(5))
+                        Dim result As String = values(5)
                         handletimesourceupdateresult(servercontext, id, result)
 
                     Case "remove"
@@ -1199,7 +1198,7 @@ Partial Public Class fObserver
 
                     Case "deleteresult"
 
-                        Dim result As String = CStr(values(4))
+                        Dim result As String = values(4)
                         handlebookmarkdeleteresult(servercontext, result)
 
                 End Select
@@ -1207,10 +1206,10 @@ Partial Public Class fObserver
                 Select Case values(3)
                     Case "create"
                         Dim intBackupTaskID As Integer = solrenor.cConvert.ToInteger(values(4))
-                        Dim szBackupTaskName As String = CStr(values(5))
-                        Dim szBackupTaskLocation As String = CStr(values(6))
-                        Dim taskpassword As String = CStr(values(7))
-                        Dim deviceids As String = CStr(values(8))
+                        Dim szBackupTaskName As String = values(5)
+                        Dim szBackupTaskLocation As String = values(6)
+                        Dim taskpassword As String = values(7)
+                        Dim deviceids As String = values(8)
                         Dim storage As Integer = solrenor.cConvert.ToInteger(values(9))
                         ' Indexes 4 through 15 are all required for create, with no optional
                         ' trailing fields.
@@ -1222,15 +1221,15 @@ Partial Public Class fObserver
                         Dim daylimit As Integer = solrenor.cConvert.ToInteger(values(15))
                         handlebackuptaskcreate(servercontext, intBackupTaskID, szBackupTaskName, szBackupTaskLocation, taskpassword, deviceids, storage, downloadstart, downloadduration, taskstart, taskperiod, framerate, daylimit)
                     Case "createresult"
-                        Dim szResult As String = CStr(values(4))
+                        Dim szResult As String = values(4)
                         handlebackuptaskcreateresult(servercontext, szResult)
                     ' update carries the same fields at the same indexes as create.
                     Case "update"
                         Dim intBackupTaskID As Integer = solrenor.cConvert.ToInteger(values(4))
-                        Dim szBackupTaskName As String = CStr(values(5))
-                        Dim szBackupTaskLocation As String = CStr(values(6))
-                        Dim taskpassword As String = CStr(values(7))
-                        Dim deviceids As String = CStr(values(8))
+                        Dim szBackupTaskName As String = values(5)
+                        Dim szBackupTaskLocation As String = values(6)
+                        Dim taskpassword As String = values(7)
+                        Dim deviceids As String = values(8)
                         Dim storage As Integer = solrenor.cConvert.ToInteger(values(9))
                         Dim downloadstart As Date = solrenor.cConvert.ToDate(values(10))
                         Dim downloadduration As Integer = solrenor.cConvert.ToInteger(values(11))
@@ -1241,7 +1240,7 @@ Partial Public Class fObserver
                         handlebackuptaskupdate(servercontext, intBackupTaskID, szBackupTaskName, szBackupTaskLocation, taskpassword, deviceids, storage, downloadstart, downloadduration, taskstart, taskperiod, framerate, daylimit)
 
                     Case "updateresult"
-                        Dim result As String = CStr(values(4))
+                        Dim result As String = values(4)
                         handlebackuptaskupdateresult(servercontext, result)
 
                     Case "remove"
@@ -1249,7 +1248,7 @@ Partial Public Class fObserver
                         handlebackuptaskremove(servercontext, intBackupTaskID)
 
                     Case "removeresult"
-                        Dim result As String = CStr(values(4))
+                        Dim result As String = values(4)
                         handlebackuptaskremoveresult(servercontext, result)
 
                 End Select
