@@ -363,7 +363,7 @@ Partial Public Class fObserver
             If Not statethread.extended Then
                 ' A usercontext of 10 is the replay window, as in showmediadata. It receives the
                 ' hour values exactly as sent. Live windows 1 to 4 take the other branch.
-                If statethread.usercontext = ADAPTIVESPACER Then
+                If statethread.usercontext = 10 Then
                     'Retrieve record rows unchanged
                     For e = 0 To 23
                         Dim extid As UInteger

@@ -497,11 +497,11 @@ Partial Public Class fObserver
 
 			' Each parent key ("madmin", "mhelp") is added before the items that name it as
 			' parent.
-			mainmenu.AddItem("root", "madmin", 0, ats.GetText(Me.Name, ADAPTIVESPACER), Nothing)
+			mainmenu.AddItem("root", "madmin", 0, ats.GetText(Me.Name, 10), Nothing)
 			mainmenu.AddItem("madmin", "madmindevices", 11, ats.GetText(Me.Name, 11), Nothing)
 			mainmenu.AddItem("madmin", "madminrecordings", 12, ats.GetText(Me.Name, 12), Nothing)
 			mainmenu.AddItem("madmin", "madminviews", 2, ats.GetText(Me.Name, 34), Nothing)
-			mainmenu.AddItem("madmin", "madminaddons", 23, ats.GetText(Me.Name, MAXWORKSPACES), Nothing)
+			mainmenu.AddItem("madmin", "madminaddons", 23, ats.GetText(Me.Name, 50), Nothing)
 			mainmenu.AddItem("madmin", "madminusers", 14, ats.GetText(Me.Name, 13), Nothing)
 			mainmenu.AddItem("madmin", "madminexternal", 20, ats.GetText(Me.Name, 42), Nothing)
 			mainmenu.AddItem("madmin", "madminlicense", 6, ats.GetText(Me.Name, 29), Nothing)

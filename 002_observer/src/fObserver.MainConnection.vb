@@ -112,8 +112,8 @@ Partial Public Class fObserver
     Private Sub mainconnectedhandler2(ByVal result As Integer, ByVal servercontext As Short) 'connection to observer established second part
         Dim textindex As Integer
 
-        ' ADAPTIVESPACER = 10 gives indices 0..9, which the login command fills exactly.
-        Dim commandstring(ADAPTIVESPACER - 1) As String
+        ' Indices 0..9, which the login command fills exactly.
+        Dim commandstring(9) As String
 
         If result = 0 Then 'connected
             commandstring(0) = "user"

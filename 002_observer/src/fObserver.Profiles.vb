@@ -505,7 +505,7 @@ Partial Public Class fObserver
 				MsgBox2(Me, GetText(Name, 63), MsgBoxStyle.Exclamation, "NORTEVIO Security")
 				Return
 			End If
-			If Not GetCommonPermission(ADAPTIVESPACER) Then
+			If Not GetCommonPermission(ats.CommonPermissions.CustomButton) Then
 				MsgBox2(Me, noaccesstext, MsgBoxStyle.Exclamation, "NORTEVIO Security")
 				Return
 			End If

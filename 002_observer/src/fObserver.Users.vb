@@ -203,9 +203,9 @@ Partial Public Class fObserver
             Return
         End If
 
-        ' The history holds at most ADAPTIVESPACER (10) rows. With 9 rows a new name is inserted.
+        ' The history holds at most 10 rows. With 9 rows a new name is inserted.
         ' With 10 rows, the row with the oldest "used" time is overwritten instead.
-        If (recordcount < ADAPTIVESPACER) Then
+        If (recordcount < 10) Then
             recordid = ats.GetNewValue("LOGIN", "id")
             observerdata.RunOnce("INSERT INTO LOGIN(id,administrator,used) VALUES(" & cConvert.ToString(recordid) & ",'" & administrator.Replace("'", "''") & "'," & cConvert.ToString(ASQLSaveDate(DateTime.UtcNow)) & ")")
             Return
