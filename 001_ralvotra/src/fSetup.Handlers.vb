@@ -176,18 +176,18 @@ Partial Public Class fSetup
     End Select
   End Sub
   Private Sub loadlocalviews()
-    Dim lvie As New List(Of Integer)
+    Dim viewids As New List(Of Integer)
     observerset = observerdata.RunResult("SELECT * FROM LIVEVIEWS")
     ' Sorting happens before reading, so the names and localviewids come out in the same order.
     observerset.TextSort(1)
     SComboBox1.Items.Clear()
     While observerset.Read
-      lvie.Add(ToInteger(observerset.Item(0)))
+      viewids.Add(ToInteger(observerset.Item(0)))
       SComboBox1.Items.Add(observerset.Item(1))
     End While
     ' localviewids lines up with the SComboBox1 items index for index. Both must be rebuilt
     ' together.
-    localviewids = lvie.ToArray
+    localviewids = viewids.ToArray
   End Sub
   Private Sub SComboBox1_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles SComboBox1.SelectedIndexChanged
     If SComboBox1.SelectedIndex = -1 Then Exit Sub

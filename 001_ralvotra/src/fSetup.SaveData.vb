@@ -542,7 +542,7 @@ Partial Public Class fSetup
     End Sub
 
     ' Refresh joystick basic configuration
-    Private Sub Button23_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SButton9.Click
+    Private Sub SButton9_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SButton9.Click
         refreshjoystickbase()
     End Sub
 
