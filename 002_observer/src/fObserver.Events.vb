@@ -160,10 +160,10 @@ Partial Public Class fObserver
     Private Sub handleeventdeviceadd(ByVal eventsourceid As Integer, ByVal servers As String, ByVal devices As String, ByVal alarmviews As String, ByVal recordviews As String)
         Dim i As Integer
 
-        Dim a() As String
-        Dim d() As String
-        Dim v() As String
-        Dim w() As String
+        Dim serverlist() As String
+        Dim devicelist() As String
+        Dim alarmviewlist() As String
+        Dim recordviewlist() As String
 
         Dim serverid As Short
         Dim deviceid As Short
@@ -173,16 +173,16 @@ Partial Public Class fObserver
 
         Dim r As solrenoron.cAdministratorDataSet.EVENTDEVICESRow
 
-        a = ASplit(0, servers)
-        d = ASplit(0, devices)
-        v = ASplit(0, alarmviews)
-        w = ASplit(0, recordviews)
+        serverlist = ASplit(0, servers)
+        devicelist = ASplit(0, devices)
+        alarmviewlist = ASplit(0, alarmviews)
+        recordviewlist = ASplit(0, recordviews)
 
-        For i = 0 To UBound(a)
-            serverid = cConvert.ToShort(a(i))
-            deviceid = cConvert.ToShort(d(i))
-            alarmview = cConvert.ToInteger(v(i))
-            recordview = cConvert.ToInteger(w(i))
+        For i = 0 To UBound(serverlist)
+            serverid = cConvert.ToShort(serverlist(i))
+            deviceid = cConvert.ToShort(devicelist(i))
+            alarmview = cConvert.ToInteger(alarmviewlist(i))
+            recordview = cConvert.ToInteger(recordviewlist(i))
 
             r = administratordataset.EVENTDEVICES.NewEVENTDEVICESRow
             With r
@@ -236,16 +236,16 @@ Partial Public Class fObserver
     Private Sub handledeviceupdatesymbolicnames(ByVal servercontext As Short, ByVal deviceid As Short, ByVal inputnames As String, ByVal outputnames As String)
         Dim i, j As Integer
 
-        Dim du1() As String
-        Dim du2() As String
+        Dim inputnamelist() As String
+        Dim outputnamelist() As String
         Dim dr() As solrenoron.cServerDataSet.SYMBOLICNAMESRow
 
-        du1 = ASplit(0, inputnames)
-        du2 = ASplit(0, outputnames)
+        inputnamelist = ASplit(0, inputnames)
+        outputnamelist = ASplit(0, outputnames)
 
         dr = ats.servers(servercontext).serverdataset.SYMBOLICNAMES.Select("deviceid=" & cConvert.ToString(deviceid) & " AND [group]='INPUT'", "nameid")
         For i = 0 To UBound(dr)
-            dr(i).name = du1(i)
+            dr(i).name = inputnamelist(i)
             ' AcceptChanges leaves the renamed row unchanged, so the rename does not show up as a
             ' pending change in the dataset.
             dr(i).AcceptChanges()
@@ -253,7 +253,7 @@ Partial Public Class fObserver
 
         dr = ats.servers(servercontext).serverdataset.SYMBOLICNAMES.Select("deviceid=" & cConvert.ToString(deviceid) & " AND [group]='OUTPUT'", "nameid")
         For j = 0 To UBound(dr)
-            dr(j).name = du2(j)
+            dr(j).name = outputnamelist(j)
             dr(j).AcceptChanges()
         Next
 
@@ -542,23 +542,23 @@ Partial Public Class fObserver
 #Region "Actions"
 
     Private Sub handleeventdevicemail(ByVal eventsourceid As Integer, ByVal serverid As Short, ByVal deviceid As Short, ByVal addressto As String, ByVal snapshotnumber As Short, ByVal snapshotdelay As Short, ByVal smtpserver As String, ByVal addressfrom As String, ByVal username As String, ByVal password As String)
-        Dim dr4() As solrenoron.cAdministratorDataSet.EVENTMAILRow
+        Dim mailrows() As solrenoron.cAdministratorDataSet.EVENTMAILRow
         Dim id As Integer
-        Dim r4 As solrenoron.cAdministratorDataSet.EVENTMAILRow
-        Dim dr6() As solrenoron.cAdministratorDataSet.SMTPRow
-        Dim r6 As solrenoron.cAdministratorDataSet.SMTPRow
+        Dim mailrow As solrenoron.cAdministratorDataSet.EVENTMAILRow
+        Dim smtprows() As solrenoron.cAdministratorDataSet.SMTPRow
+        Dim smtprow As solrenoron.cAdministratorDataSet.SMTPRow
 
         ' The id is the last returned id plus 1, or 1 when empty, the same as the other event
         ' tables.
-        dr4 = administratordataset.EVENTMAIL.Select
-        If UBound(dr4) = -1 Then
+        mailrows = administratordataset.EVENTMAIL.Select
+        If UBound(mailrows) = -1 Then
             id = 1
         Else
-            id = dr4(UBound(dr4)).id + 1
+            id = mailrows(UBound(mailrows)).id + 1
         End If
 
-        r4 = administratordataset.EVENTMAIL.NewEVENTMAILRow
-        With r4
+        mailrow = administratordataset.EVENTMAIL.NewEVENTMAILRow
+        With mailrow
             .id = id
             .eventsourceid = eventsourceid
             .serverid = serverid
@@ -567,26 +567,26 @@ Partial Public Class fObserver
             .snapshotnumber = snapshotnumber
             .snapshotdelay = snapshotdelay
         End With
-        administratordataset.EVENTMAIL.AddEVENTMAILRow(r4)
+        administratordataset.EVENTMAIL.AddEVENTMAILRow(mailrow)
 
         ' SMTP settings are stored per server id, one row each. A later mail setting for the same
         ' server overwrites that row's server, sender, user and password for every mail rule of
         ' that server.
-        dr6 = administratordataset.SMTP.Select("id=" & cConvert.ToString(serverid))
-        If UBound(dr6) = -1 Then
-            r6 = administratordataset.SMTP.NewSMTPRow
-            r6.id = serverid
-            r6.server = smtpserver
-            r6.addressfrom = addressfrom
-            r6.username = username
-            r6.password = password
-            administratordataset.SMTP.AddSMTPRow(r6)
+        smtprows = administratordataset.SMTP.Select("id=" & cConvert.ToString(serverid))
+        If UBound(smtprows) = -1 Then
+            smtprow = administratordataset.SMTP.NewSMTPRow
+            smtprow.id = serverid
+            smtprow.server = smtpserver
+            smtprow.addressfrom = addressfrom
+            smtprow.username = username
+            smtprow.password = password
+            administratordataset.SMTP.AddSMTPRow(smtprow)
         Else
-            dr6(0).server = smtpserver
-            dr6(0).addressfrom = addressfrom
-            dr6(0).username = username
-            dr6(0).password = password
-            dr6(0).AcceptChanges()
+            smtprows(0).server = smtpserver
+            smtprows(0).addressfrom = addressfrom
+            smtprows(0).username = username
+            smtprows(0).password = password
+            smtprows(0).AcceptChanges()
         End If
 
     End Sub
@@ -631,23 +631,23 @@ Partial Public Class fObserver
         Dim wanaddress2 As String
         Dim wanport2 As Integer
         Dim serverid As Short
-        Dim r4 As solrenoron.cAdministratorDataSet.SERVERSRow
-        Dim dr4() As solrenoron.cAdministratorDataSet.SERVERSRow
-        Dim i3 As Integer
-        Dim r5 As solrenoron.cAdministratorDataSet.USERPROFILESRow
+        Dim serverrow As solrenoron.cAdministratorDataSet.SERVERSRow
+        Dim serverrows() As solrenoron.cAdministratorDataSet.SERVERSRow
+        Dim i As Integer
+        Dim profilerow As solrenoron.cAdministratorDataSet.USERPROFILESRow
 
         ' When the new server carries replicatedata1, the flag is cleared on every existing row
         ' first. That leaves the new row as the only one with it set.
         If replicatedata1 = 1 Then
-            dr4 = administratordataset.SERVERS.Select
-            For i3 = 0 To UBound(dr4)
-                dr4(i3).replicatedata1 = 0
-                dr4(i3).AcceptChanges()
+            serverrows = administratordataset.SERVERS.Select
+            For i = 0 To UBound(serverrows)
+                serverrows(i).replicatedata1 = 0
+                serverrows(i).AcceptChanges()
             Next
         End If
 
-        r4 = administratordataset.SERVERS.NewSERVERSRow
-        With r4
+        serverrow = administratordataset.SERVERS.NewSERVERSRow
+        With serverrow
             .id = id
             .name = name
             .lanaddress = lanaddress
@@ -659,14 +659,14 @@ Partial Public Class fObserver
             .availableoffline = CShort(availableoffline)
             .replicatedata1 = CShort(replicatedata1)
         End With
-        administratordataset.SERVERS.AddSERVERSRow(r4)
+        administratordataset.SERVERS.AddSERVERSRow(serverrow)
 
         '+ Add "DEFAULT" profile for the new server
-        r5 = administratordataset.USERPROFILES.NewUSERPROFILESRow
-        r5.userid = 1
-        r5.serverid = id
-        r5.profile = "DEFAULT"
-        administratordataset.USERPROFILES.AddUSERPROFILESRow(r5)
+        profilerow = administratordataset.USERPROFILES.NewUSERPROFILESRow
+        profilerow.userid = 1
+        profilerow.serverid = id
+        profilerow.profile = "DEFAULT"
+        administratordataset.USERPROFILES.AddUSERPROFILESRow(profilerow)
 
         ' For users other than user 1 (or 0), only the dataset is updated. No live server entry is
         ' created and no connection is opened.

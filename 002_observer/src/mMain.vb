@@ -497,19 +497,19 @@ goonobserver:
             ixleza.ats.observerdata.EnsureAtomicStart()
 
             ' encrypt updatepassword
-            Dim passglobfsel As String
+            Dim updatepassword As String
             Dim tempobserverset = ixleza.ats.observerdata.RunResult("SELECT value FROM LOCAL WHERE variable='UPDATEPASSWORD'")
-            passglobfsel = ""
+            updatepassword = ""
             If tempobserverset.Read Then
-                passglobfsel = tempobserverset.Item(0, False)
+                updatepassword = tempobserverset.Item(0, False)
             End If
 
-            If passglobfsel <> "" Then
+            If updatepassword <> "" Then
                 ' Encrypted once during this step, because readlocal decrypts UPDATEPASSWORD on
                 ' every start. An empty password is left as an empty string.
-                passglobfsel = solrenoron.cCrypt.EncryptString(passglobfsel)
+                updatepassword = solrenoron.cCrypt.EncryptString(updatepassword)
                 ' Single quotes are doubled for the SQL literal.
-                ixleza.ats.observerdata.RunOnce("UPDATE LOCAL SET value='" & passglobfsel.Replace("'", "''") & "' WHERE variable='UPDATEPASSWORD'")
+                ixleza.ats.observerdata.RunOnce("UPDATE LOCAL SET value='" & updatepassword.Replace("'", "''") & "' WHERE variable='UPDATEPASSWORD'")
             End If
 
             ' The new columns must exist before the seven-column copy below, or the INSERT would
