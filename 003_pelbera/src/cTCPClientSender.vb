@@ -164,9 +164,9 @@ Public Class cTCPClientSender
             ' Example: reads of 10 and 20 bytes copy 10 and then 14.
             If controloffset < CONTROLSIZE Then
                 Dim remaining As Integer = CONTROLSIZE - controloffset
-                Dim total As Integer = Math.Min(remaining, receiveret)
-                Buffer.BlockCopy(receivebuffer, 0, controlbytes, controloffset, total)
-                controloffset = controloffset + total
+                Dim bytecopy As Integer = Math.Min(remaining, receiveret)
+                Buffer.BlockCopy(receivebuffer, 0, controlbytes, controloffset, bytecopy)
+                controloffset = controloffset + bytecopy
                 If controloffset = CONTROLSIZE Then
                     ' Bytes 16..23 hold the id, read by BitConverter in machine byte order.
                     connection = BitConverter.ToInt64(controlbytes, RANDOMSIZE)

@@ -34,13 +34,13 @@ Friend Class cUDPSender
 
         Try
             socket.SetSocketOption(SocketOptionLevel.Socket, SocketOptionName.SendBuffer, 256000)
-            socket.SetSocketOption(SocketOptionLevel.IP, SocketOptionName.MulticastTimeToLive, HEADERSIZE)
+            socket.SetSocketOption(SocketOptionLevel.IP, SocketOptionName.MulticastTimeToLive, 16)
         Catch ex As Exception
         End Try
 
         Dim now As DateTime = DateTime.UtcNow
-        Dim midnight As New DateTime(now.Year, 1, 1, 0, 0, 0, 0)
-        sampleid = CLng((now - midnight).TotalMilliseconds)
+        Dim yearstart As New DateTime(now.Year, 1, 1, 0, 0, 0, 0)
+        sampleid = CLng((now - yearstart).TotalMilliseconds)
 
         sendsocket = socket
 
