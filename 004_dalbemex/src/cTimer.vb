@@ -129,7 +129,7 @@ Public Class cTimer
         d = Now.DayOfWeek
         d = d - 1
         ' Monday is 0 and Sunday is 6.
-        If (d = -1) Then d = DayOfWeek.Saturday
+        If (d = -1) Then d = 6
         Return CType(d, Integer)
     End Function
 
