@@ -6,20 +6,20 @@ Public Class fProgress
     End Sub
 
     Private Sub Label1_Paint(ByVal sender As Object, ByVal e As System.Windows.Forms.PaintEventArgs) Handles Label1.Paint
-        Dim p3, p6 As Pen
+        Dim darkpen, lightpen As Pen
 
-        p6 = New Pen(Color.FromArgb(180, 180, 180))
-        p3 = New Pen(Color.FromArgb(35, 35, 35))
+        lightpen = New Pen(Color.FromArgb(180, 180, 180))
+        darkpen = New Pen(Color.FromArgb(35, 35, 35))
 
         ' Light top and left lines with dark bottom and right lines draw a raised bevel.
-        e.Graphics.DrawLine(p6, 0, 0, Label1.Width - 2, 0)
-        e.Graphics.DrawLine(p6, 0, 0, 0, 0 + Label1.Height - 2)
+        e.Graphics.DrawLine(lightpen, 0, 0, Label1.Width - 2, 0)
+        e.Graphics.DrawLine(lightpen, 0, 0, 0, 0 + Label1.Height - 2)
 
-        e.Graphics.DrawLine(p3, 0, Label1.Height - 1, Label1.Width - 1, Label1.Height - 1)
-        e.Graphics.DrawLine(p3, 0 + Label1.Width - 1, 0, Label1.Width - 1, Label1.Height - 1)
+        e.Graphics.DrawLine(darkpen, 0, Label1.Height - 1, Label1.Width - 1, Label1.Height - 1)
+        e.Graphics.DrawLine(darkpen, 0 + Label1.Width - 1, 0, Label1.Width - 1, Label1.Height - 1)
 
-        p6.Dispose()
-        p3.Dispose()
+        lightpen.Dispose()
+        darkpen.Dispose()
 
 
     End Sub

@@ -150,12 +150,12 @@ Module mUpdate
 
         ' spuštění observeru
         If cst = "OBSERVER" Then
-            Dim startarg, startpath As String
+            Dim observerpath, startpath As String
 
             startpath = Reflection.Assembly.GetExecutingAssembly.Location
-            startarg = startpath.Substring(0, startpath.Length - "updatebin\update.exe".Length) & "observer.exe"
+            observerpath = startpath.Substring(0, startpath.Length - "updatebin\update.exe".Length) & "observer.exe"
             Try
-                Process.Start(startarg)
+                Process.Start(observerpath)
             Catch ex As Exception
             End Try
         End If
