@@ -187,7 +187,7 @@ donefunction:
     End Sub
     Public Sub FinalizeServer()
         Dim antsservice As New ServiceController()
-        Dim hasstopped As Boolean = False
+        Dim stoptimedout As Boolean = False
 
         Try
             antsservice.ServiceName = "NORTEVIO Server"
@@ -212,12 +212,12 @@ donefunction:
         Try
             antsservice.WaitForStatus(ServiceProcess.ServiceControllerStatus.Stopped, New TimeSpan(0, 0, SERVICEWAIT))
         Catch ex As Exception
-            hasstopped = True
+            stoptimedout = True
         End Try
 
         'if the service is still alive after the timeout, but the application terminated by ts
         'then terminate the process
-        If hasstopped Then
+        If stoptimedout Then
             Dim processes() As System.Diagnostics.Process
 
             If EventLog.SourceExists("NORTEVIO Server service") Then
@@ -277,15 +277,15 @@ donefunction:
             Exit Sub
         End Try
 
-        Dim p As Boolean = False
+        Dim failed As Boolean = False
 
         Try
             responsestream = response.GetResponseStream()
         Catch ex As Exception
-            p = True
+            failed = True
         End Try
 
-        If p Then
+        If failed Then
             Try
                 response.Close()
             Catch ex As Exception
@@ -297,10 +297,10 @@ donefunction:
         Try
             localfile = New IO.FileStream(downloadpath, IO.FileMode.Create, IO.FileAccess.ReadWrite, IO.FileShare.None)
         Catch ex As Exception
-            p = True
+            failed = True
         End Try
 
-        If p Then
+        If failed Then
             Try
                 responsestream.Close()
             Catch ex As Exception
