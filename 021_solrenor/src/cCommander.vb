@@ -698,16 +698,16 @@ Public Class cCommander
 
             If (protocolrole = 1) AndAlso (confirmoffset < RANDOMSIZE) Then
 
-                Dim tcount As Integer
-                Dim intcount As Integer
+                Dim remaining As Integer
+                Dim copycount As Integer
 
-                tcount = RANDOMSIZE - confirmoffset
+                remaining = RANDOMSIZE - confirmoffset
 
-                intcount = Math.Min(tcount, count)
-                Buffer.BlockCopy(state.commanddata, 0, randomdata, confirmoffset, intcount)
+                copycount = Math.Min(remaining, count)
+                Buffer.BlockCopy(state.commanddata, 0, randomdata, confirmoffset, copycount)
 
-                confirmoffset = confirmoffset + intcount
-                cpoint = cpoint + intcount
+                confirmoffset = confirmoffset + copycount
+                cpoint = cpoint + copycount
                 If confirmoffset = RANDOMSIZE Then
 
                     Select Case connectiongroup
@@ -800,10 +800,10 @@ Public Class cCommander
     Private Function getstatecontext() As Short
         Dim result As Short = -1
         Dim ct As cCommState
-        Dim ctlocal As DateTime
+        Dim nowutc As DateTime
         Dim chkcontext As Integer
 
-        ctlocal = Date.UtcNow
+        nowutc = Date.UtcNow
 
         For chkcontext = 0 To UBound(stateclients)
             ct = stateclients(chkcontext)
@@ -813,7 +813,7 @@ Public Class cCommander
 
                 Exit For
             Else
-                If (ct.reuseflag) AndAlso (ctlocal >= ct.reusetime) Then
+                If (ct.reuseflag) AndAlso (nowutc >= ct.reusetime) Then
                     result = chkcontext
 
                     Exit For

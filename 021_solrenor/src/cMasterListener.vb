@@ -117,7 +117,7 @@ Public Class cMasterListener
         randomfillinplace(newstate.randomdata, 0, RANDOMSIZE)
 
         'Send Data
-        Dim sendret As Boolean
+        Dim receivefailed As Boolean
         Try
             newsocket.BeginSend(newstate.randomdata, 0, RANDOMSIZE, Net.Sockets.SocketFlags.None, AddressOf sendcallback, newstate)
         Catch ex As Exception
@@ -130,11 +130,11 @@ Public Class cMasterListener
             newsocket.BeginReceive(newstate.receivedata, 0, (RANDOMSIZE + 1), Net.Sockets.SocketFlags.None, AddressOf receivecallback, newstate)
         Catch ex As Exception
             closecore(newstate)
-            sendret = True
+            receivefailed = True
         End Try
 
         'Set Timeout If Necessary
-        If sendret = False Then
+        If receivefailed = False Then
             Threading.ThreadPool.RegisterWaitForSingleObject(newstate.confirmhandle, AddressOf statetimercallback, newstate, CONFIRMTIME, True)
         End If
 

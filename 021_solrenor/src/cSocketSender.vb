@@ -180,9 +180,9 @@ Public Class cSocketSender
         'Send Async Call
         specialhandle.WaitOne()
         e.SetBuffer(asyncdata, asyncoffset, asynccount)
-        Dim completedsynchronously As Boolean
+        Dim pending As Boolean
         Try
-            completedsynchronously = coresocket.SendAsync(e)
+            pending = coresocket.SendAsync(e)
         Catch ex As Exception
             'we are done sending here so release lock
             specialhandle.Set()
@@ -194,7 +194,7 @@ Public Class cSocketSender
         specialhandle.Set()
 
         'Check if we are done
-        If completedsynchronously = False Then
+        If pending = False Then
             socketasynccallback(e)
         End If
 

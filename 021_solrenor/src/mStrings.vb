@@ -15,14 +15,14 @@ Public Module mStrings
         Dim stub As String
         Dim result As System.Text.StringBuilder
 
-        Dim upperbound As Integer = UBound(svalues) + 1
-        If upperbound > 0 Then
-            result = New System.Text.StringBuilder(upperbound * 32)
+        Dim count As Integer = UBound(svalues) + 1
+        If count > 0 Then
+            result = New System.Text.StringBuilder(count * 32)
         Else
             result = Nothing
         End If
 
-        For loopindex As Integer = 0 To (upperbound - 1)
+        For loopindex As Integer = 0 To (count - 1)
             If loopindex > 0 Then
                 result = result.Append(limiter)
             End If
@@ -39,7 +39,7 @@ Public Module mStrings
             result = result.Append(stub)
         Next
 
-        If upperbound = 0 Then
+        If count = 0 Then
             Return ESCAPESTRING
         Else
             Return (result.ToString)
