@@ -33,8 +33,7 @@ Public Class cASQLResultSet
     Public Shared Function [Error]() As cASQLResultSet
 
         ' With zero columns and no rows, the first Read returns False.
-        Dim myresult As New cASQLResultSet(0)
-        Return myresult
+        Return New cASQLResultSet(0)
 
     End Function
 
@@ -142,7 +141,7 @@ Public Class cASQLResultSet
 
         ' Changes are made in place on the array stored as the last row. The record passed in must
         ' have at least as many elements as that row.
-        For x As Integer = startindex To CInt(UBound(myrecord))
+        For x As Integer = startindex To UBound(myrecord)
 
             Select Case operation
 
@@ -213,7 +212,7 @@ Public Class cASQLResultSet
             Throw New NullReferenceException("NORTEVIO: The item was not initialized.")
         End If
 
-        If column > CInt(UBound(corelist(coreindex))) Then
+        If column > UBound(corelist(coreindex)) Then
             Throw New IndexOutOfRangeException("NORTEVIO: The index is too high. " & cConvert.ToString(column) & " " & cConvert.ToString(UBound(corelist(coreindex))))
         End If
 

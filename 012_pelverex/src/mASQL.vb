@@ -11,10 +11,8 @@ Public Module mASQL
 
     Public Function ASQLRestoreDate(ByVal value As Int64) As Date
 
-        Dim mydate As New DateTime(value)
-
         ' Ticks give an Unspecified kind, which is treated as UTC here.
-        Return mydate.ToLocalTime()
+        Return New DateTime(value).ToLocalTime()
 
     End Function
 
