@@ -308,16 +308,16 @@ Public Class fDownloadManager
 
             ' The Tag values carry the typed sort value of each column for the list's custom
             ' sorting.
-            .SubItems(0).Tag = CInt(0) 'another detail of the nested creation rule
+            .SubItems(0).Tag = 0 'another detail of the nested creation rule
             .SubItems.Add(Format(task.start2, "dd.MM.yyyy HH:mm:ss")).Tag = task.start2
             ' The server column is 1-based for display.
-            .SubItems.Add(cConvert.ToString(task.servercontext + 1)).Tag = CInt(task.servercontext + 1)
+            .SubItems.Add(cConvert.ToString(task.servercontext + 1)).Tag = task.servercontext + 1
             .SubItems.Add(ixleza.ats.GetServerName(task.servercontext))
             .SubItems.Add(cConvert.ToString(task.deviceid)).Tag = task.deviceid
             .SubItems.Add(ixleza.ats.GetDeviceName(task.servercontext, task.deviceid))
             .SubItems.Add(Format(firstdate, "dd.MM.yyyy HH:mm:ss")).Tag = firstdate
             .SubItems.Add(tmpduration)
-            .SubItems.Add("0.0 (0)").Tag = CInt(0)
+            .SubItems.Add("0.0 (0)").Tag = 0
         End With
         SListView1.Items.Add(listitem)
 
