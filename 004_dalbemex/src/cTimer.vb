@@ -137,8 +137,7 @@ Public Class cTimer
         Dim current As DateTime = Now
         Dim q As Integer = current.Hour * 60 + current.Minute
         ' The result is in 0..95. For example, 13:37 is 817 minutes, which gives 54.
-        Dim qq As Integer = CInt(Int(q / 15))
-        Return qq
+        Return CInt(Int(q / 15))
     End Function
 
     ''' <summary>
