@@ -172,7 +172,6 @@ Public Class cIPPing
 
     Private Sub pingstatus(ByVal status As Integer)
         Dim ajmessage As String
-        Dim m As String
 
         Dim mlist As New List(Of String)
 
@@ -182,14 +181,12 @@ Public Class cIPPing
             'failure
             pingsfailed += 1
             If pingsfailed >= PINGTHRESHOLD Then
-                m = AJoin(0, metadatacode, "1", "0")
-                mlist.Add(m)
+                mlist.Add(AJoin(0, metadatacode, "1", "0"))
             End If
         Else
             'success
             pingsfailed = 0
-            m = AJoin(0, metadatacode, "1", "1")
-            mlist.Add(m)
+            mlist.Add(AJoin(0, metadatacode, "1", "1"))
         End If
 
         'send ajoin
