@@ -191,7 +191,7 @@ Public Class cCommander
 
 
         Try
-            stateclients(context).commandsocket.BeginReceive(stateclients(context).commanddata, 0, 204800, SocketFlags.None, AddressOf receivecallback, stateclients(context))
+            stateclients(context).commandsocket.BeginReceive(stateclients(context).commanddata, 0, cCommState.BUFFERSIZE, SocketFlags.None, AddressOf receivecallback, stateclients(context))
         Catch ex As Exception
             destroystate(stateclients(context))
         End Try
@@ -634,7 +634,7 @@ Public Class cCommander
         End If
 
         Try
-            stateserver.commandsocket.BeginReceive(stateserver.commanddata, 0, 204800, SocketFlags.None, New AsyncCallback(AddressOf receivecallback), stateserver)
+            stateserver.commandsocket.BeginReceive(stateserver.commanddata, 0, cCommState.BUFFERSIZE, SocketFlags.None, New AsyncCallback(AddressOf receivecallback), stateserver)
         Catch ex As Exception
             failure = True
         End Try
@@ -776,7 +776,7 @@ Public Class cCommander
             receivehandle.Set()
 
             Try
-                state.commandsocket.BeginReceive(state.commanddata, 0, 204800, SocketFlags.None, New AsyncCallback(AddressOf receivecallback), state)
+                state.commandsocket.BeginReceive(state.commanddata, 0, cCommState.BUFFERSIZE, SocketFlags.None, New AsyncCallback(AddressOf receivecallback), state)
             Catch ex As Exception
                 failure = True
             End Try
