@@ -59,7 +59,7 @@ Public Class cReplayMediaCache
         renderthread.Join()
         ' Set after Join so that an InsertSample blocked on bufferhandle returns.
         bufferhandle.Set()
-        resettimer.Change(-1, -1)
+        resettimer.Change(Timeout.Infinite, Timeout.Infinite)
         resettimer.Dispose()
         Return
     End Sub

@@ -223,7 +223,7 @@ fail:
 
         While True
             ' WaitAny returns the lowest signalled index, so Close wins over queued data.
-            number = Threading.WaitHandle.WaitAny([handles], -1, False)
+            number = Threading.WaitHandle.WaitAny([handles], Threading.Timeout.Infinite, False)
             If number = 0 Then Exit While
 
             If number = 1 Then

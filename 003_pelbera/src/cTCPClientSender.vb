@@ -210,7 +210,7 @@ Public Class cTCPClientSender
     Private Sub sendthreadwork()
         Dim index As Integer
         While True
-            index = WaitHandle.WaitAny(waithandles, -1, False)
+            index = WaitHandle.WaitAny(waithandles, Timeout.Infinite, False)
             ' Index 0 wins over pending data, so a close stops sending even with samples queued.
             If index = 0 Then Exit While
             Try

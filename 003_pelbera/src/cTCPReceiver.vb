@@ -35,7 +35,7 @@ Friend Class cTCPReceiver
     Private controloffset As Integer
     Private controlsent As Integer
     '
-    Private sampleheader(28 - 1) As Byte
+    Private sampleheader(cSample.HEADERSIZE - 1) As Byte
     Private sample As cSample
     Private isheader As Boolean
     Private buffered As Integer
@@ -200,13 +200,13 @@ Friend Class cTCPReceiver
         buffered = bytestotal - bytesoffset
         Do
             If isheader Then
-                bytes = 28 - offset
+                bytes = cSample.HEADERSIZE - offset
                 If bytes > buffered Then bytes = buffered
                 ' bytestotal - buffered is the read position, which advances as buffered falls.
                 Buffer.BlockCopy(receivebuffer, bytestotal - buffered, sampleheader, offset, bytes)
                 buffered = buffered - bytes
                 offset = offset + bytes
-                If offset = 28 Then
+                If offset = cSample.HEADERSIZE Then
                     isheader = False
                     If cSample.IsZeroHeader(sampleheader) Then
                         ' Пустые данные.

@@ -131,7 +131,7 @@ Public Class cTCPServerReceiver
             Exit Sub
         End If
 
-        keepalivetimer.Change(-1, -1)
+        keepalivetimer.Change(Timeout.Infinite, Timeout.Infinite)
         keepalivetimer.Dispose()
 
         Try

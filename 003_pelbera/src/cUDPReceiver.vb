@@ -59,7 +59,7 @@ Friend Class cUDPReceiver
         maintimer = timer
 
         referencetimer = New Timer(AddressOf referencetimerelapsed, Nothing, REFERENCEINTERVAL, REFERENCEINTERVAL)
-        publishtimer = New Timer(AddressOf publishtimercallback, Nothing, -1, -1)
+        publishtimer = New Timer(AddressOf publishtimercallback, Nothing, Timeout.Infinite, Timeout.Infinite)
     End Sub
 
     Public Overrides Sub Connect(ByVal connectiongroup As Integer)
@@ -112,7 +112,7 @@ Friend Class cUDPReceiver
         referencetimer.Dispose()
 
         timerhandle.WaitOne()
-        publishtimer.Change(-1, -1)
+        publishtimer.Change(Timeout.Infinite, Timeout.Infinite)
         publishtimer.Dispose()
         publishtimer = Nothing
         timerhandle.Set()
@@ -244,7 +244,7 @@ Friend Class cUDPReceiver
             Exit Sub
         End If
 
-        publishtimer.Change(30L, -1L)
+        publishtimer.Change(30L, Timeout.Infinite)
         timerhandle.Set()
     End Sub
 
