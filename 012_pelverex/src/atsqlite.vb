@@ -140,7 +140,7 @@ Public Class cASQLData
         End If
         ' Stopping the timer first prevents new ticks; a tick already waiting on the lock will
         ' find internalclosed set and exit.
-        transactiontimer.Change(-1, -1)
+        transactiontimer.Change(Threading.Timeout.Infinite, Threading.Timeout.Infinite)
         transactiontimer.Dispose()
         ' Pending writes are committed before the statements are finalized and the connection is
         ' closed.
