@@ -565,7 +565,7 @@ Partial Public Class fSetup
         NumericUpDown2.Enabled = CheckBox3.Checked
         If Not CheckBox3.Checked Then
             ' Unchecking restores the symbol size to 24, which savedata then stores.
-            NumericUpDown2.Value = 24
+            NumericUpDown2.Value = DEFAULTSYMBOLSIZE
         End If
     End Sub
 
