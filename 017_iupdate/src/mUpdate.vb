@@ -56,7 +56,7 @@ Module mUpdate
             progressform.Refresh()
         End If
 
-        supdatemutex = solrenoron.cCommon.CreateNeutralMutex("Global\NORTEVIO_UPDATE_MUTEX")
+        supdatemutex = solrenoron.cCommon.CreateNeutralMutex(cUpdate.UPDATEMUTEXNAME)
         Try
             ' The global mutex lets only one update run at a time across all sessions; a failed
             ' wait ends the run before anything is removed.
@@ -78,7 +78,7 @@ Module mUpdate
         Select Case cst
             Case "SERVER"
                 ' The install below runs whatever this removal returns; the result is only logged.
-                rslt = update.RemoveProductByCode("{3C4ED9EA-82A5-4C20-9D7F-D6F516F622FF}")
+                rslt = update.RemoveProductByCode(cUpdate.SERVERPRODUCTCODE)
                 ' Logging is skipped when the source is missing and write errors are swallowed, so
                 ' logging never stops the update.
                 If EventLog.SourceExists("NORTEVIO Server service") Then
@@ -89,7 +89,7 @@ Module mUpdate
                 End If
 
             Case "OBSERVER"
-                rslt = update.RemoveProductByCode("{D570C5C4-2A27-4E04-BFA8-260C36F3F08F}")
+                rslt = update.RemoveProductByCode(cUpdate.OBSERVERPRODUCTCODEACTUAL)
                 If EventLog.SourceExists("NORTEVIO Observer client") Then
                     Try
                         EventLog.WriteEntry("NORTEVIO Observer client", "Uninstall " & cst & " result: " & rslt, EventLogEntryType.Information)
