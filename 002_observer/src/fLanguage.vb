@@ -10,7 +10,7 @@ Public Class fLanguage
 
 
     Protected Overrides Sub WndProc(ByRef m As System.Windows.Forms.Message)
-        Dim WM_CLOSEAPP As Integer = 32769
+        Dim WM_CLOSEAPP As Integer = jalderex.cUpdate.MASTERCLOSEMESSAGE1
         If m.Msg = WM_CLOSEAPP Then
             ' Set the flag before Close so code run while closing already sees the application as
             ' closing. The message is not passed on to the base handler.

@@ -12,7 +12,7 @@ Public Class fMonitors
 
         ' This one message closes the form and is not passed on to the base class. The flag is set
         ' before Close, so anything that runs during closing already sees it.
-        If m.Msg = 32769 Then
+        If m.Msg = jalderex.cUpdate.MASTERCLOSEMESSAGE1 Then
             mastercloseflag = True
             Close()
         Else

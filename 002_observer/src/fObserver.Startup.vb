@@ -101,7 +101,7 @@ Partial Public Class fObserver
         Select Case m.Msg
             ' &H8001 and &H8002 are in the application-defined message range. All other messages
             ' must still reach the base handler.
-            Case &H8001
+            Case jalderex.cUpdate.MASTERCLOSEMESSAGE1
                 closeallwindows()
 
             Case &H8002

@@ -281,15 +281,15 @@ goonobserver:
             ' monitors, then language. Once the main window has a handle, the dialogs are never
             ' posted to. The same message id goes to all three windows. PostMessage does not wait,
             ' so the timer thread never blocks on the UI thread.
-            ats.PostMessageA(observerhandle, 32769UI, IntPtr.Zero, IntPtr.Zero)
+            ats.PostMessageA(observerhandle, jalderex.cUpdate.MASTERCLOSEMESSAGE1, IntPtr.Zero, IntPtr.Zero)
 
             ' if observer is not running send close message to monitors selection.
         ElseIf monitorshandle <> IntPtr.Zero Then
-            ats.PostMessageA(monitorshandle, 32769UI, IntPtr.Zero, IntPtr.Zero)
+            ats.PostMessageA(monitorshandle, jalderex.cUpdate.MASTERCLOSEMESSAGE1, IntPtr.Zero, IntPtr.Zero)
 
             ' if monitors is not running send close message to language selection.
         ElseIf languagehandle <> IntPtr.Zero Then
-            ats.PostMessageA(languagehandle, 32769UI, IntPtr.Zero, IntPtr.Zero)
+            ats.PostMessageA(languagehandle, jalderex.cUpdate.MASTERCLOSEMESSAGE1, IntPtr.Zero, IntPtr.Zero)
         End If
 
 goonobserver:
@@ -604,11 +604,11 @@ goonobserver:
     End Sub
 
     ''' <summary>
-    ''' Change(-1, -1) stops further ticks. A callback that is already running is not waited for.
+    ''' Change(Timeout.Infinite, Timeout.Infinite) stops further ticks. A callback that is already running is not waited for.
     ''' </summary>
     Private Sub releasemasterclosetimer()
         ' This should terminate waiting for timer callback.
-        masterclosetimer.Change(-1, -1)
+        masterclosetimer.Change(Timeout.Infinite, Timeout.Infinite)
         ' Release the timer.
         masterclosetimer.Dispose()
     End Sub
