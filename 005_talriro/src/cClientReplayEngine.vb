@@ -514,9 +514,8 @@ Public Class cClientReplayEngine
         '--------------------------------------------------------------------------------------------------------------------------
     End Sub
     Private Sub mediainvoker()
-        Dim mediamarker As Short = -1
-        ' This local hides the field that holds the media timer registration.
-        Dim mediacontext As Short
+        Dim audiomarkerserver As Short = -1
+        Dim audiomarkerdevice As Short
         Dim replaysystemrelativecurrent As Long
         '----------------------------------------------------
         '------------------------------------------------------------------------------------------------------------------------
@@ -555,11 +554,11 @@ Public Class cClientReplayEngine
         'CLOCK SYNC: ASSIGNS THE TIMEMARKER OF THE ADVACED DEVICE
 
         If audioservercontext > -1 AndAlso replaydirection = 1 AndAlso speednumerator = 1 AndAlso speeddenominator = 1 Then
-            mediamarker = audioservercontext
-            mediacontext = audiodeviceid
+            audiomarkerserver = audioservercontext
+            audiomarkerdevice = audiodeviceid
             'VOLUMECONTROL
         End If
-        syncmediacore(replaytimestamp, Nothing, Nothing, False, mediamarker, mediacontext, False)
+        syncmediacore(replaytimestamp, Nothing, Nothing, False, audiomarkerserver, audiomarkerdevice, False)
         replayhandle.Set()
     End Sub
     ''' <summary>
@@ -571,10 +570,10 @@ Public Class cClientReplayEngine
         '---------------------------
         'PROTOCOL COMMAND VARIABLES
 
-        Dim playcommand(8) As String
+        Dim servercommand(8) As String
         ' Ten slots, indices 0 to 9, are filled below. The length follows MEDIATIMERESOLUTION1, so
         ' that constant cannot change without resizing this array.
-        Dim pausecommand(MEDIATIMERESOLUTION1 - 1) As String
+        Dim edgecommand(MEDIATIMERESOLUTION1 - 1) As String
         Dim commandpacket() As String
 
         '----------------------
@@ -625,30 +624,30 @@ Public Class cClientReplayEngine
 
                     'SENDS LOADSAMPLE
                     If storageproperty = StorageEnum.ServerHDD Then
-                        playcommand(0) = "media"
-                        playcommand(1) = "loadsample"
-                        playcommand(2) = cConvert.ToString(replaydevices(i).deviceid)
-                        playcommand(3) = cConvert.ToString(timestamp)
-                        playcommand(4) = cConvert.ToString(replaydevices(i).connectionid)
+                        servercommand(0) = "media"
+                        servercommand(1) = "loadsample"
+                        servercommand(2) = cConvert.ToString(replaydevices(i).deviceid)
+                        servercommand(3) = cConvert.ToString(timestamp)
+                        servercommand(4) = cConvert.ToString(replaydevices(i).connectionid)
 
-                        playcommand(5) = cConvert.ToString(deviceoptions)
-                        playcommand(6) = cConvert.ToString(direction)
-                        playcommand(7) = cConvert.ToString(replaydevices(i).recordlimit)
-                        playcommand(8) = cConvert.ToString(engineoptions)
+                        servercommand(5) = cConvert.ToString(deviceoptions)
+                        servercommand(6) = cConvert.ToString(direction)
+                        servercommand(7) = cConvert.ToString(replaydevices(i).recordlimit)
+                        servercommand(8) = cConvert.ToString(engineoptions)
 
-                        commandpacket = playcommand
+                        commandpacket = servercommand
                     Else
-                        pausecommand(0) = "media"
-                        pausecommand(1) = "loadsample2"
-                        pausecommand(2) = cConvert.ToString(replaydevices(i).deviceid)
-                        pausecommand(3) = cConvert.ToString(timestamp) 'EDGE DOES NOT USES DATETIME
-                        pausecommand(4) = cConvert.ToString(replaydevices(i).connectionid)
-                        pausecommand(5) = cConvert.ToString(replaydirection)
-                        pausecommand(6) = cConvert.ToString(speednumerator)
-                        pausecommand(7) = cConvert.ToString(speeddenominator)
-                        pausecommand(8) = cConvert.ToString(paused)
-                        pausecommand(9) = cConvert.ToString(replaydevices(i).recordlimit)
-                        commandpacket = pausecommand
+                        edgecommand(0) = "media"
+                        edgecommand(1) = "loadsample2"
+                        edgecommand(2) = cConvert.ToString(replaydevices(i).deviceid)
+                        edgecommand(3) = cConvert.ToString(timestamp) 'EDGE DOES NOT USES DATETIME
+                        edgecommand(4) = cConvert.ToString(replaydevices(i).connectionid)
+                        edgecommand(5) = cConvert.ToString(replaydirection)
+                        edgecommand(6) = cConvert.ToString(speednumerator)
+                        edgecommand(7) = cConvert.ToString(speeddenominator)
+                        edgecommand(8) = cConvert.ToString(paused)
+                        edgecommand(9) = cConvert.ToString(replaydevices(i).recordlimit)
+                        commandpacket = edgecommand
                     End If
                     commanders(replaydevices(i).servercontext).SendCommand(commandpacket, 0, True, -1, False)
                 End If

@@ -54,18 +54,18 @@ Public Class fAutoMode
         Me.SListBox2.EndUpdate()
     End Sub
     Private Sub SComboBox2_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles SComboBox2.SelectedIndexChanged
-        Dim servercount As Short
+        Dim servercontext As Short
         If Me.SComboBox2.SelectedIndex = -1 Then Exit Sub
         ' Server ids are 1-based and the servers array is 0-based, so server 1 is servers(0).
-        servercount = galvefen.ParseID(Me.SComboBox2.SelectedItem) - 1
+        servercontext = galvefen.ParseID(Me.SComboBox2.SelectedItem) - 1
         Dim devices() As solrenoron.cServerDataSet.DEVICESRow, request As String
-        request = galvefen.GetRestrictionString(False, servercount, galvefen.CameraPermissions.None)
+        request = galvefen.GetRestrictionString(False, servercontext, galvefen.CameraPermissions.None)
         ' "ALL" means no camera restriction. Any other value is placed inside IN (...) as the
         ' allowed ids.
         If request = "ALL" Then
-            devices = galvefen.servers(servercount).serverdataset.DEVICES.Select()
+            devices = galvefen.servers(servercontext).serverdataset.DEVICES.Select()
         Else
-            devices = galvefen.servers(servercount).serverdataset.DEVICES.Select("id IN (" & request & ")")
+            devices = galvefen.servers(servercontext).serverdataset.DEVICES.Select("id IN (" & request & ")")
         End If
         Me.SComboBox1.Items.Clear()
         Me.SComboBox1.BeginUpdate()

@@ -70,11 +70,11 @@ Partial Public Class fLiveView
         End If
 
         If cCommon.IsEventSourceDevice(eventsourceid) Then
-            Dim servercontext As Short
+            Dim serverid As Short
             Dim deviceid As Short
             Dim devicesource As DeviceSource
-            cCommon.ParseDeviceEventSource(eventsourceid, servercontext, deviceid, devicesource)
-            If Not GetCameraPermission(False, servercontext - 1S, deviceid, CameraPermissions.ALARMREACT) Then
+            cCommon.ParseDeviceEventSource(eventsourceid, serverid, deviceid, devicesource)
+            If Not GetCameraPermission(False, serverid - 1S, deviceid, CameraPermissions.ALARMREACT) Then
                 If messagelevel = 1 Then
                     MsgBox2(Me, noaccesstext, MsgBoxStyle.Critical, "NORTEVIO Security", 0)
                 End If

@@ -450,7 +450,7 @@ Partial Public Class fLiveView
 
     Private Sub mapsynchronizeevent(ByVal eventsourceid As Integer, ByVal addevent As Boolean)
 
-        Dim servercontext As Short
+        Dim serverid As Short
         Dim deviceid As Short
         Dim devicerow() As solrenoron.cServerDataSet.DEVICESRow
         Dim devicesource As solrenoron.DeviceSource
@@ -458,10 +458,10 @@ Partial Public Class fLiveView
 
         If solrenoron.cCommon.IsEventSourceDevice(eventsourceid) Then
 
-            solrenoron.cCommon.ParseDeviceEventSource(eventsourceid, servercontext, deviceid, devicesource)
+            solrenoron.cCommon.ParseDeviceEventSource(eventsourceid, serverid, deviceid, devicesource)
             ' Event sources carry 1-based servers, while the servers array is 0-based.
-            If Not servers(servercontext - 1) Is Nothing Then
-                devicerow = servers(servercontext - 1).serverdataset.DEVICES.Select("id=" & deviceid)
+            If Not servers(serverid - 1) Is Nothing Then
+                devicerow = servers(serverid - 1).serverdataset.DEVICES.Select("id=" & deviceid)
                 If UBound(devicerow) > -1 Then
                     ' Only devices placed on a map, with geolevel above 0, are synchronised.
                     If devicerow(0).geolevel > 0 Then
@@ -469,7 +469,7 @@ Partial Public Class fLiveView
                         If atslocal.mapsynchronization > 1 Then
                             ' The format is "dev <geolevel> <server> <device>" with the server
                             ' 1-based. It is sent only when mapsynchronization is above 1.
-                            pmsg = "dev " & devicerow(0).geolevel & " " & servercontext & " " & deviceid
+                            pmsg = "dev " & devicerow(0).geolevel & " " & serverid & " " & deviceid
                             RaiseEvent MapSynchroEvent(pmsg)
                         End If
 

@@ -43,7 +43,7 @@ Partial Public Class fLiveView
         Dim starttime, endtime As Date
         Dim servercontext, deviceid As Short
         Dim diff, spos, epos As Long
-        Dim localflag As Boolean
+        Dim clustered As Boolean
         'check that textboxes have dates
         If Label19.Text.StartsWith("(") Or Label18.Text.StartsWith("(") Then
             Exit Sub
@@ -77,15 +77,15 @@ Partial Public Class fLiveView
             ' subtracted to get the servers() index.
             servercontext = CType(liveviewbaseservers(liveviewindex) - 1, Short)
             deviceid = liveviewbasedevices(liveviewindex)
-            localflag = (liveviewclusterservers(liveviewindex) > 0)
+            clustered = (liveviewclusterservers(liveviewindex) > 0)
         End If
         ' Permission is checked against the base server and device before the cluster server and
         ' device replace them for the download.
-        If GetCameraPermission(localflag, servercontext, deviceid, CameraPermissions.Pictures) = False Then
+        If GetCameraPermission(clustered, servercontext, deviceid, CameraPermissions.Pictures) = False Then
             MsgBox2(Me, noaccesstext, MsgBoxStyle.Critical, "NORTEVIO Security", 0)
             Exit Sub
         End If
-        If localflag Then
+        If clustered Then
             servercontext = CType(liveviewclusterservers(liveviewindex) - 1, Short)
             deviceid = liveviewclusterdevices(liveviewindex)
         End If
@@ -97,28 +97,28 @@ Partial Public Class fLiveView
     End Sub
 
     Private Sub liveviewersnapshothandler(ByVal snapshotbitmap() As Byte, ByVal snapshotbitmapsize As Integer, ByVal snapshottimestamp As Long)
-        Dim servercontext, deviceid As Short
+        Dim serverid, deviceid As Short
         Dim devicename As String
         Dim servername As String
-        Dim display As solrenoron.cServerDataSet.DEVICESRow()
+        Dim devicerows As solrenoron.cServerDataSet.DEVICESRow()
         Dim viewtime As Date
 
         ' Here the 1-based server number is kept for the SaveSnapshot event, and servers() is
         ' indexed with it minus 1.
-        servercontext = liveviewbaseservers(liveviewindex)
-        servername = servers(servercontext - 1).name
+        serverid = liveviewbaseservers(liveviewindex)
+        servername = servers(serverid - 1).name
         deviceid = liveviewbasedevices(liveviewindex)
         ' If the device row is not found, the snapshot is saved with an empty device name.
         devicename = ""
-        display = servers(servercontext - 1).serverdataset.DEVICES.Select("id=" + cConvert.ToString(deviceid))
-        If UBound(display) > -1 Then
-            devicename = display(0).name
+        devicerows = servers(serverid - 1).serverdataset.DEVICES.Select("id=" + cConvert.ToString(deviceid))
+        If UBound(devicerows) > -1 Then
+            devicename = devicerows(0).name
         End If
 
         ' The snapshot timestamp is a UTC file time. It is shown in local time, and only its date
         ' feeds the custom filter.
         viewtime = Date.FromFileTimeUtc(snapshottimestamp).ToLocalTime
-        RaiseEvent SaveSnapshot(servercontext, servername, deviceid, devicename, viewtime, snapshotbitmap, snapshotbitmapsize)
+        RaiseEvent SaveSnapshot(serverid, servername, deviceid, devicename, viewtime, snapshotbitmap, snapshotbitmapsize)
 
         RaiseEvent SetCustomFilter(viewtime.Date)
 
@@ -174,7 +174,7 @@ Partial Public Class fLiveView
         If audioflag Then Exit Sub
         audioservercontext = CType(liveviewbaseservers(liveviewindex) - 1, Short)
         audiodeviceid = liveviewbasedevices(liveviewindex)
-        Dim servername As String = servers(audioservercontext).profile
+        Dim profile As String = servers(audioservercontext).profile
         Dim serverip As String
         Dim device As cServerDataSet.DEVICESRow()
         device = servers(audioservercontext).serverdataset.DEVICES.Select("id=" + cConvert.ToString(audiodeviceid))
@@ -217,7 +217,7 @@ Partial Public Class fLiveView
         ' The route depends on the server profile. LOCAL and DEFAULT use the LAN address on
         ' atssystem.serverport, and REMOTE uses wanaddress2 on the server's wanport. Other
         ' profiles do not talk.
-        Select Case servername
+        Select Case profile
             Case "LOCAL", "DEFAULT"
                 serverip = servers(audioservercontext).lanaddress
                 nicIP = New System.Net.IPEndPoint(System.Net.IPAddress.Any, atssystem.serverport)
@@ -329,20 +329,20 @@ Partial Public Class fLiveView
     End Function
 
     Private Sub setupdevicecontext(ByVal index As Integer, ByVal context As DEVICECONTEXT)
-        Dim localflag As Boolean
+        Dim clustered As Boolean
         Dim servercontext As Short
         Dim deviceid As Short
         servercontext = liveviewbaseservers(index) - 1
         deviceid = liveviewbasedevices(index)
-        localflag = (liveviewclusterservers(index) > 0)
+        clustered = (liveviewclusterservers(index) > 0)
         'ptz
         If (context And DEVICECONTEXT.PTZ) > DEVICECONTEXT.NONE Then
-            If GetCameraPermission(localflag, servercontext, deviceid, CameraPermissions.PTZ) Then
-                setupptzcontext(index, localflag, servercontext, deviceid)
+            If GetCameraPermission(clustered, servercontext, deviceid, CameraPermissions.PTZ) Then
+                setupptzcontext(index, clustered, servercontext, deviceid)
             End If
         End If
         'outputs
-        If Not localflag Then
+        If Not clustered Then
             If (context And DEVICECONTEXT.OUTPUTS) > DEVICECONTEXT.NONE Then
                 If GetCameraPermission(False, servercontext, deviceid, CameraPermissions.Outputs) Then
                     setupoutputscontext(index, servercontext, deviceid)
@@ -506,16 +506,16 @@ Partial Public Class fLiveView
     End Sub
 
     Private Sub IcImageBox6_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles IcImageBox6.Click
-        Dim localflag As Boolean
+        Dim clustered As Boolean
         Dim servercontext As Short
         Dim deviceid As Short
 
         If verifydevicecontext(liveviewindex) = False Then Exit Sub
         servercontext = liveviewbaseservers(liveviewindex) - 1
         deviceid = liveviewbasedevices(liveviewindex)
-        localflag = (liveviewclusterservers(liveviewindex) > 0)
-        If GetCameraPermission(localflag, servercontext, deviceid, CameraPermissions.PTZ) Then
-            setupptzcontext(liveviewindex, localflag, servercontext, deviceid)
+        clustered = (liveviewclusterservers(liveviewindex) > 0)
+        If GetCameraPermission(clustered, servercontext, deviceid, CameraPermissions.PTZ) Then
+            setupptzcontext(liveviewindex, clustered, servercontext, deviceid)
         End If
     End Sub
 

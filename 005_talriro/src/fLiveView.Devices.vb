@@ -228,7 +228,7 @@ Partial Public Class fLiveView
         Dim switchcontext As Boolean
         Dim iscluster As Boolean
         Dim clustercontext As Short
-        Dim storage As Integer
+        Dim stream As Integer
         Dim automodeactive As Boolean
         Dim checkindex As Integer
 
@@ -294,7 +294,7 @@ Partial Public Class fLiveView
         liveviewpresetids(index) = 0
 
         ' This is called after the slot ids are set, because it receives only the slot index.
-        storage = getlivestream(index)
+        stream = getlivestream(index)
 
         If liveviewbaseservers(index) > 0 Then
             ' check if id has a cluster master other than itself
@@ -310,7 +310,7 @@ Partial Public Class fLiveView
             End If
 
             liveviewers(index).Open() ' allocate decoder
-            liveviewers(index).OpenMedia(liveviewbaseservers(index) - 1, clustercontext, deviceid, storage, -1, -1)
+            liveviewers(index).OpenMedia(liveviewbaseservers(index) - 1, clustercontext, deviceid, stream, -1, -1)
 
             ' Only the selected viewer gets map synchronization, audio, digital I/O and PTZ
             ' context.

@@ -145,7 +145,7 @@ Partial Public Class fLiveView
         Dim mediaservercontext As Short
         Dim deviceclusterserver As Short
         Dim deviceid As Short
-        Dim mediaserver As Integer
+        Dim openresult As Integer
         Dim mediaids As List(Of Short) = Nothing
         Dim mediadevices As List(Of Short) = Nothing
         Dim mediapresetids As List(Of Integer) = Nothing
@@ -160,10 +160,10 @@ Partial Public Class fLiveView
                 deviceid = devicerows(index).deviceid
                 If mediaservercontext > -1 Then
                     deviceclusterserver = galvefen.GetClusterContext(mediaservercontext, deviceid)
-                    mediaserver = liveviewers(0).TryOpenMedia(mediaservercontext, deviceclusterserver, deviceid, 0)
+                    openresult = liveviewers(0).TryOpenMedia(mediaservercontext, deviceclusterserver, deviceid, 0)
                     ' A positive result or the codes -2 and -4 count as usable. Any other result
                     ' drops the camera from the dynamic layout.
-                    If (mediaserver > 0) Or (mediaserver = -2) Or (mediaserver = -4) Then
+                    If (openresult > 0) Or (openresult = -2) Or (openresult = -4) Then
                         mediaids.Add(mediaservercontext + 1)
                         mediadevices.Add(deviceid)
                         mediapresetids.Add(devicerows(index).presetid)

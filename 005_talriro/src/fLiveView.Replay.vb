@@ -13,14 +13,14 @@ Partial Public Class fLiveView
 #Region "Methods"
 #Region "Preset"
   Private Sub UcPresets1_Preset(ByVal presetid As Integer, ByVal editmode As Boolean, ByVal button As MouseButtons) Handles UcPresets1.Preset
-    Dim retgacp As Boolean
+    Dim clustered As Boolean
     Dim presetname As String
     ' Server numbers are stored 1-based with 0 meaning an empty slot, so subtract 1 for the
     ' servers and commanders index. A cluster server above 0 replaces the base server and device.
     Dim servercontext As Short = CShort(liveviewbaseservers(liveviewindex) - 1)
     Dim deviceid As Short = liveviewbasedevices(liveviewindex)
-    retgacp = liveviewclusterservers(liveviewindex) > 0
-    If retgacp Then
+    clustered = liveviewclusterservers(liveviewindex) > 0
+    If clustered Then
       servercontext = CShort(liveviewclusterservers(liveviewindex) - 1)
       deviceid = liveviewclusterdevices(liveviewindex)
     End If
@@ -295,7 +295,7 @@ Partial Public Class fLiveView
 
 #Region "Audio interface"
   Private Sub UcPanelButton4_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles UcPanelButton4.Click
-    Dim gacp As Boolean
+    Dim clustered As Boolean
     Dim deviceid As Short
 
     If liveviewindex = -1 Then
@@ -309,9 +309,9 @@ Partial Public Class fLiveView
 
     Dim servercontext As Short = CShort(liveviewbaseservers(liveviewindex) - 1)
     deviceid = liveviewbasedevices(liveviewindex)
-    gacp = liveviewclusterservers(liveviewindex) > 0
+    clustered = liveviewclusterservers(liveviewindex) > 0
     ' The view permission is only checked in live mode.
-    If Not recordviewopen AndAlso Not GetCameraPermission(gacp, servercontext, deviceid, CameraPermissions.view) Then
+    If Not recordviewopen AndAlso Not GetCameraPermission(clustered, servercontext, deviceid, CameraPermissions.view) Then
       MsgBox2(Me, noaccesstext, MsgBoxStyle.Critical)
       Return
     End If
@@ -324,17 +324,17 @@ Partial Public Class fLiveView
 #End Region
 
   Private Sub UcPanelButton12_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles UcPanelButton12.Click
-    Dim retfloor As Boolean = True
-    Dim fLayout As fOrganizer
+    Dim block As Boolean = True
+    Dim organizerform As fOrganizer
 
-    If Not GetCommonPermission(CommonPermissions.modify, retfloor) Then
+    If Not GetCommonPermission(CommonPermissions.modify, block) Then
       MsgBox2(Me, noaccesstext, MsgBoxStyle.Critical)
       Return
     End If
 
-    fLayout = New fOrganizer
-    fLayout.ShowDialog(Me)
-    fLayout.Dispose()
+    organizerform = New fOrganizer
+    organizerform.ShowDialog(Me)
+    organizerform.Dispose()
     RaiseEvent LiveChanged()
   End Sub
 

@@ -486,8 +486,8 @@ Partial Public Class fLiveView
 
     Private Sub ContextMenu2_Popup(ByVal sender As Object, ByVal e As System.EventArgs) Handles ContextMenu2.Popup
         Dim eventsource As Integer
-        Dim deviceid As solrenoron.DeviceSource
-        Dim camera As Short
+        Dim devicesource As solrenoron.DeviceSource
+        Dim deviceid As Short
         Dim index As Integer
         Dim data As String
 
@@ -516,10 +516,10 @@ Partial Public Class fLiveView
 
 
             'get the deviceid by parsing combined eventsource
-            solrenoron.cCommon.ParseDeviceEventSource(eventsource, contextmenuserverid, camera, deviceid)
+            solrenoron.cCommon.ParseDeviceEventSource(eventsource, contextmenuserverid, deviceid, devicesource)
             contextmenudata = data
 
-            Select Case deviceid
+            Select Case devicesource
 
                 Case solrenoron.DeviceSource.LPR
                     ContextMenu2.MenuItems.Clear()
@@ -559,10 +559,10 @@ Partial Public Class fLiveView
         Dim baseserver As Short
         Dim clusterserver As Boolean
         Dim basedevice As Short
-        Dim newaudio As Boolean
-        Dim newptz As Boolean
-        Dim newoutput As Boolean
-        Dim newtalk As Boolean
+        Dim audiounchanged As Boolean
+        Dim ptzunchanged As Boolean
+        Dim outputunchanged As Boolean
+        Dim talkunchanged As Boolean
         Dim newcontext As DEVICECONTEXT
 
         If index = -1 Then
@@ -586,21 +586,21 @@ Partial Public Class fLiveView
         End If
 
         ' check audio permissions
-        newaudio = attachedaudio(index) = (recordviewopen Or GetCameraPermission(clusterserver, baseserver, basedevice, CameraPermissions.AllowAudio))
+        audiounchanged = attachedaudio(index) = (recordviewopen Or GetCameraPermission(clusterserver, baseserver, basedevice, CameraPermissions.AllowAudio))
 
         ' ptz/output/talk
-        newptz = attachedptz(index) = GetCameraPermission(clusterserver, baseserver, basedevice, CameraPermissions.AllowPTZControl)
+        ptzunchanged = attachedptz(index) = GetCameraPermission(clusterserver, baseserver, basedevice, CameraPermissions.AllowPTZControl)
         ' Outputs and talk are never offered on cluster views, whatever the permissions say.
-        newoutput = attachedoutputs(index) = (clusterserver = False AndAlso GetCameraPermission(False, baseserver, basedevice, CameraPermissions.AllowOutputControl))
-        newtalk = attachedtalk(index) = (clusterserver = False AndAlso GetCameraPermission(False, baseserver, basedevice, CameraPermissions.AllowOneWayAudio))
+        outputunchanged = attachedoutputs(index) = (clusterserver = False AndAlso GetCameraPermission(False, baseserver, basedevice, CameraPermissions.AllowOutputControl))
+        talkunchanged = attachedtalk(index) = (clusterserver = False AndAlso GetCameraPermission(False, baseserver, basedevice, CameraPermissions.AllowOneWayAudio))
 
         ' update context
-        If newptz = False Then newcontext = newcontext Or DEVICECONTEXT.PTZ
-        If newoutput = False Then newcontext = newcontext Or DEVICECONTEXT.OUTPUTS
-        If newtalk = False Then newcontext = newcontext Or DEVICECONTEXT.TALK
+        If ptzunchanged = False Then newcontext = newcontext Or DEVICECONTEXT.PTZ
+        If outputunchanged = False Then newcontext = newcontext Or DEVICECONTEXT.OUTPUTS
+        If talkunchanged = False Then newcontext = newcontext Or DEVICECONTEXT.TALK
 
         ' handle attached streams (audio only) else reference other 'reset
-        If newaudio = False Then
+        If audiounchanged = False Then
             resetaudio(index)
         End If
 
@@ -608,7 +608,7 @@ Partial Public Class fLiveView
         resetdevicecontext(index, newcontext)
 
         ' setup new state
-        If newaudio = False Then
+        If audiounchanged = False Then
             ' A mismatch can mean the permission was granted or revoked. Audio is reopened only
             ' when it is allowed now.
             If recordviewopen = True Or GetCameraPermission(clusterserver, baseserver, basedevice, CameraPermissions.AllowAudio) Then
@@ -621,7 +621,7 @@ Partial Public Class fLiveView
 
         ' The PTZ priority is read only when the PTZ state was unchanged and is attached after
         ' setupdevicecontext.
-        If newptz = True Then
+        If ptzunchanged = True Then
             If attachedptz(index) = True Then
                 activeptzpriority = GetCameraPTZPriority(clusterserver, baseserver, basedevice)
             End If
@@ -723,8 +723,8 @@ Partial Public Class fLiveView
         Dim command(7) As String
         Dim btext As String
         Dim bname As String
-        Dim fb As fBookmark
-        Dim ft As Long
+        Dim bookmarkdialog As fBookmark
+        Dim filetime As Long
         Dim bsttime As Date
 
         'maybe not so much is selected
@@ -754,19 +754,19 @@ Partial Public Class fLiveView
         End If
 
         'get time to book
-        ft = bsttime.ToUniversalTime.ToFileTimeUtc
+        filetime = bsttime.ToUniversalTime.ToFileTimeUtc
 
         'enter name
-        fb = New fBookmark
+        bookmarkdialog = New fBookmark
         bname = ""
         btext = ""
-        If fb.ShowDialog(Me) = Windows.Forms.DialogResult.OK Then
-            bname = fb.TextBox2.Text.Trim
-            btext = fb.TextBox1.Text.Trim
+        If bookmarkdialog.ShowDialog(Me) = Windows.Forms.DialogResult.OK Then
+            bname = bookmarkdialog.TextBox2.Text.Trim
+            btext = bookmarkdialog.TextBox1.Text.Trim
         End If
         ' A form shown with ShowDialog is not disposed when it closes, so it is disposed here
         ' after its text is read.
-        fb.Dispose()
+        bookmarkdialog.Dispose()
         ' A cancelled dialog or a blank name aborts. The description may be empty.
         If bname = "" Then
             Exit Sub
@@ -776,7 +776,7 @@ Partial Public Class fLiveView
         command(0) = "bookmark"
         command(1) = "create"
         command(2) = cConvert.ToString(basedevice)
-        command(3) = cConvert.ToString(ft)
+        command(3) = cConvert.ToString(filetime)
         command(4) = cConvert.ToString(admin.userinternalid)
         command(5) = bname
         command(6) = btext

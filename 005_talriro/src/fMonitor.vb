@@ -263,8 +263,8 @@ Public Class fMonitor
 
     Private Sub adjustviewers()
         Dim index As Integer
-        Dim quadwidth As Integer
-        Dim quadheight As Integer
+        Dim tilewidth As Integer
+        Dim tileheight As Integer
 
         For index = 0 To NUMLIVEVIEWERS - 1
             ' Hide all nine tiles first so that tiles from a larger previous layout do not stay on
@@ -281,44 +281,44 @@ Public Class fMonitor
             Case LiveViewMonitorModes.QuadView
                 ' CInt rounds the division, so leftover pixels stay uncovered, e.g. 1000 / 3 gives
                 ' 333 and the tiles span 999.
-                quadwidth = CInt(Width / 2)
-                quadheight = CInt(Height / 2)
+                tilewidth = CInt(Width / 2)
+                tileheight = CInt(Height / 2)
 
                 liveviewers(0).Location = New Drawing.Point(0, 0)
-                liveviewers(0).Size = New Drawing.Size(quadwidth, quadheight)
-                liveviewers(1).Location = New Drawing.Point(quadwidth, 0)
-                liveviewers(1).Size = New Drawing.Size(quadwidth, quadheight)
-                liveviewers(2).Location = New Drawing.Point(0, quadheight)
-                liveviewers(2).Size = New Drawing.Size(quadwidth, quadheight)
-                liveviewers(3).Location = New Drawing.Point(quadwidth, quadheight)
-                liveviewers(3).Size = New Drawing.Size(quadwidth, quadheight)
+                liveviewers(0).Size = New Drawing.Size(tilewidth, tileheight)
+                liveviewers(1).Location = New Drawing.Point(tilewidth, 0)
+                liveviewers(1).Size = New Drawing.Size(tilewidth, tileheight)
+                liveviewers(2).Location = New Drawing.Point(0, tileheight)
+                liveviewers(2).Size = New Drawing.Size(tilewidth, tileheight)
+                liveviewers(3).Location = New Drawing.Point(tilewidth, tileheight)
+                liveviewers(3).Size = New Drawing.Size(tilewidth, tileheight)
 
                 For index = 0 To 3
                     liveviewers(index).Visible = True
                 Next
 
             Case LiveViewMonitorModes.NineView
-                quadwidth = CInt(Width / 3)
-                quadheight = CInt(Height / 3)
+                tilewidth = CInt(Width / 3)
+                tileheight = CInt(Height / 3)
 
                 liveviewers(0).Location = New Drawing.Point(0, 0)
-                liveviewers(0).Size = New Drawing.Size(quadwidth, quadheight)
-                liveviewers(1).Location = New Drawing.Point(quadwidth, 0)
-                liveviewers(1).Size = New Drawing.Size(quadwidth, quadheight)
-                liveviewers(2).Location = New Drawing.Point(2 * quadwidth, 0)
-                liveviewers(2).Size = New Drawing.Size(quadwidth, quadheight)
-                liveviewers(3).Location = New Drawing.Point(0, quadheight)
-                liveviewers(3).Size = New Drawing.Size(quadwidth, quadheight)
-                liveviewers(4).Location = New Drawing.Point(quadwidth, quadheight)
-                liveviewers(4).Size = New Drawing.Size(quadwidth, quadheight)
-                liveviewers(5).Location = New Drawing.Point(2 * quadwidth, quadheight)
-                liveviewers(5).Size = New Drawing.Size(quadwidth, quadheight)
-                liveviewers(6).Location = New Drawing.Point(0, 2 * quadheight)
-                liveviewers(6).Size = New Drawing.Size(quadwidth, quadheight)
-                liveviewers(7).Location = New Drawing.Point(quadwidth, 2 * quadheight)
-                liveviewers(7).Size = New Drawing.Size(quadwidth, quadheight)
-                liveviewers(8).Location = New Drawing.Point(2 * quadwidth, 2 * quadheight)
-                liveviewers(8).Size = New Drawing.Size(quadwidth, quadheight)
+                liveviewers(0).Size = New Drawing.Size(tilewidth, tileheight)
+                liveviewers(1).Location = New Drawing.Point(tilewidth, 0)
+                liveviewers(1).Size = New Drawing.Size(tilewidth, tileheight)
+                liveviewers(2).Location = New Drawing.Point(2 * tilewidth, 0)
+                liveviewers(2).Size = New Drawing.Size(tilewidth, tileheight)
+                liveviewers(3).Location = New Drawing.Point(0, tileheight)
+                liveviewers(3).Size = New Drawing.Size(tilewidth, tileheight)
+                liveviewers(4).Location = New Drawing.Point(tilewidth, tileheight)
+                liveviewers(4).Size = New Drawing.Size(tilewidth, tileheight)
+                liveviewers(5).Location = New Drawing.Point(2 * tilewidth, tileheight)
+                liveviewers(5).Size = New Drawing.Size(tilewidth, tileheight)
+                liveviewers(6).Location = New Drawing.Point(0, 2 * tileheight)
+                liveviewers(6).Size = New Drawing.Size(tilewidth, tileheight)
+                liveviewers(7).Location = New Drawing.Point(tilewidth, 2 * tileheight)
+                liveviewers(7).Size = New Drawing.Size(tilewidth, tileheight)
+                liveviewers(8).Location = New Drawing.Point(2 * tilewidth, 2 * tileheight)
+                liveviewers(8).Size = New Drawing.Size(tilewidth, tileheight)
 
                 For index = 0 To 8
                     liveviewers(index).Visible = True

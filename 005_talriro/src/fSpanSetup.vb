@@ -48,7 +48,7 @@ Public Class fSpanSetup
     ''' Handles RadioButton5 only: the count and unit inputs start disabled and are usable only
     ''' while it is checked.
     ''' </summary>
-    Private Sub RadioButton4_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles RadioButton5.CheckedChanged
+    Private Sub RadioButton5_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles RadioButton5.CheckedChanged
         NumericUpDown1.Enabled = RadioButton5.Checked
         SComboBox1.Enabled = RadioButton5.Checked
     End Sub

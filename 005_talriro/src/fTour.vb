@@ -194,7 +194,7 @@ Public Class fTour
     Private Sub SButton1_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles SButton1.Click
 
         Dim tourid As Integer
-        Dim tourmatches() As cServerDataSet.TOURACTIONSRow
+        Dim actionmatches() As cServerDataSet.TOURACTIONSRow
         Dim args(6) As String
 
         If SListBox1.SelectedIndex = -1 Then
@@ -205,8 +205,8 @@ Public Class fTour
             ' Tour id 0 skips the action check and is sent as-is to run no tour; a real tour needs
             ' at least one action.
             If tourid > 0 Then
-                tourmatches = servers(servercontext).serverdataset.TOURACTIONS.Select("tourid=" & tourid)
-                If UBound(tourmatches) = -1 Then
+                actionmatches = servers(servercontext).serverdataset.TOURACTIONS.Select("tourid=" & tourid)
+                If UBound(actionmatches) = -1 Then
                     MsgBox2(Me, GetText(Name, 10), MsgBoxStyle.Critical, "NORTEVIO Security", 0)
                     Exit Sub
                 End If

@@ -219,11 +219,11 @@ Public Class fVideoWall
             Return
         End If
 
-        Dim tserverid As Short = UcDeviceViewer1.servercontext
+        Dim tservercontext As Short = UcDeviceViewer1.servercontext
         Dim tdeviceid As Short = UcDeviceViewer1.GetDevice(index)
         ' The viewer's servercontext is 0-based, with -1 meaning none. The wall uses 1-based
         ' server ids, where 0 means empty, so 1 is added here.
-        Dim retval As Integer = videowallmediaswitch(UcVideoWall1.SelectedMonitor, UcVideoWall1.SelectedSubMonitor, tserverid + 1, tdeviceid)
+        Dim retval As Integer = videowallmediaswitch(UcVideoWall1.SelectedMonitor, UcVideoWall1.SelectedSubMonitor, tservercontext + 1, tdeviceid)
         If retval < 0 Then
             galvefen.MsgBox2(Me, galvefen.GetText("common", 1), MsgBoxStyle.Critical, "NORTEVIO Security", Nothing)
             Return
@@ -234,20 +234,20 @@ Public Class fVideoWall
     End Sub
 
     Private Sub UcDeviceViewer1_ServerList() Handles UcDeviceViewer1.ServerList
-        Dim tserverid As Short
+        Dim tservercontext As Short
         Dim fSV As New fServers
         fSV.Setup()
 
         If fSV.ShowDialog(Me) = Windows.Forms.DialogResult.OK Then
-            tserverid = fSV.servercontext
+            tservercontext = fSV.servercontext
         Else
-            tserverid = -1
+            tservercontext = -1
         End If
         fSV.Dispose()
 
         ' -1 means the server dialog was cancelled.
-        If tserverid > -1 Then
-            UcDeviceViewer1.OpenServer(tserverid, False, False)
+        If tservercontext > -1 Then
+            UcDeviceViewer1.OpenServer(tservercontext, False, False)
         End If
         Return
     End Sub
