@@ -63,7 +63,7 @@ Public Class cClientReplayEngine
     ''' <summary>
     ''' One wrap of the counter, in the units of replaytimestamp.
     ''' </summary>
-    Const MAXDWORDSTAMP As Long = 4294967295 * 10000
+    Const MAXDWORDSTAMP As Long = MAXDWORD * 10000
     Const MINDATE As Date = #1/1/2000#
     Const MAXDATE As Date = #1/1/5000#
     Private replaysystemabsolutereference As Long

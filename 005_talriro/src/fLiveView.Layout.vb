@@ -267,7 +267,7 @@ Partial Public Class fLiveView
 
         selector.Visible = False
 
-        For c = 0 To 99
+        For c = 0 To MAXVIEWERS - 1
             liveviewers(c).Visible = False
         Next
 
@@ -370,8 +370,8 @@ Partial Public Class fLiveView
             ' Cell size is the panel minus one 2 px gap before, between and after the cells, split
             ' evenly and floored. Example: 800 px wide with 4 columns gives Int((800 - 10) / 4) =
             ' 197, and the remainder of 2 px stays unused at the right.
-            itemsize.Width = Int((Panel2.Width - (orientationx + 1) * 2) / orientationx)
-            itemsize.Height = Int((Panel2.Height - (orientationy + 1) * 2) / orientationy)
+            itemsize.Width = Int((Panel2.Width - (orientationx + 1) * VIEWSPACER) / orientationx)
+            itemsize.Height = Int((Panel2.Height - (orientationy + 1) * VIEWSPACER) / orientationy)
         End If
 
 
@@ -383,7 +383,7 @@ Partial Public Class fLiveView
                 With liveviewers(idx + y * orientationx + x)
                     ' Each cell starts after x + 1 gaps and x cells. Example: with 197 px cells, x
                     ' = 1 starts at 2 * 2 + 197 = 201.
-                    loc = New Point(2 * (x + 1) + itemsize.Width * x, 2 * (y + 1) + itemsize.Height * y)
+                    loc = New Point(VIEWSPACER * (x + 1) + itemsize.Width * x, VIEWSPACER * (y + 1) + itemsize.Height * y)
                     .Location = loc
                 End With
                 liveviewers(idx + y * orientationx + x).Size = itemsize

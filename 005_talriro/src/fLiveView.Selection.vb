@@ -650,7 +650,7 @@ Partial Public Class fLiveView
             Return deviceoutputpulsetimes(globalid)
         End If
         ' A device with no stored pulse time gets 5.
-        Return 5
+        Return DEFAULTPULSETIME
     End Function
 #End Region
 

@@ -137,15 +137,15 @@ Public Class fMonitor
 
 #Region "   Members"
     ''' <summary>
-    ''' The slot arrays below are declared (8), which gives 9 elements, one per viewer.
+    ''' The slot arrays below are declared (NUMLIVEVIEWERS - 1), which gives 9 elements, one per viewer.
     ''' </summary>
     Private Const NUMLIVEVIEWERS As Integer = 9
     Private liveviewmode As Integer
-    Private liveviewbaseservers(8) As Short
-    Private liveviewbasedevices(8) As Short
-    Private liveviewclusterservers(8) As Short
-    Private liveviewclusterdevices(8) As Short
-    Private livevieweventsourceids(8) As Integer
+    Private liveviewbaseservers(NUMLIVEVIEWERS - 1) As Short
+    Private liveviewbasedevices(NUMLIVEVIEWERS - 1) As Short
+    Private liveviewclusterservers(NUMLIVEVIEWERS - 1) As Short
+    Private liveviewclusterdevices(NUMLIVEVIEWERS - 1) As Short
+    Private livevieweventsourceids(NUMLIVEVIEWERS - 1) As Integer
     Private videoupsampling As Integer
     Private videoaspectratio As Integer
     Private videoframerate As Integer
@@ -320,7 +320,7 @@ Public Class fMonitor
                 liveviewers(8).Location = New Drawing.Point(2 * tilewidth, 2 * tileheight)
                 liveviewers(8).Size = New Drawing.Size(tilewidth, tileheight)
 
-                For index = 0 To 8
+                For index = 0 To NUMLIVEVIEWERS - 1
                     liveviewers(index).Visible = True
                 Next
 
