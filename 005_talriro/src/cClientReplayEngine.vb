@@ -571,9 +571,8 @@ Public Class cClientReplayEngine
         'PROTOCOL COMMAND VARIABLES
 
         Dim servercommand(8) As String
-        ' Ten slots, indices 0 to 9, are filled below. The length follows MEDIATIMERESOLUTION1, so
-        ' that constant cannot change without resizing this array.
-        Dim edgecommand(MEDIATIMERESOLUTION1 - 1) As String
+        ' Ten slots, indices 0 to 9, are filled below.
+        Dim edgecommand(9) As String
         Dim commandpacket() As String
 
         '----------------------

@@ -343,7 +343,7 @@ Partial Public Class fLiveView
         'C1
         '
         Me.C1.Text = ""
-        Me.C1.Width = MAXAUDIOVOLUMELEVEL
+        Me.C1.Width = 20
         '
         'C2
         '
@@ -362,7 +362,7 @@ Partial Public Class fLiveView
         'C5
         '
         Me.C5.Text = "C5"
-        Me.C5.Width = MAXVIEWERS
+        Me.C5.Width = 100
         '
         'C6
         '
@@ -468,7 +468,7 @@ Partial Public Class fLiveView
         Me.IcImageBox11.ImageMode = ixleza.icImageBox.ImageModeEnum.Normal
         Me.IcImageBox11.Location = New System.Drawing.Point(8, 44)
         Me.IcImageBox11.Name = "IcImageBox11"
-        Me.IcImageBox11.Size = New System.Drawing.Size(MAXAUDIOVOLUMELEVEL, MAXAUDIOVOLUMELEVEL)
+        Me.IcImageBox11.Size = New System.Drawing.Size(20, 20)
         Me.IcImageBox11.TabIndex = 0
         Me.IcImageBox11.TabStop = False
         Me.IcImageBox11.Text = "IcImageBox11"
@@ -479,7 +479,7 @@ Partial Public Class fLiveView
         Me.IcImageBox10.ImageMode = ixleza.icImageBox.ImageModeEnum.Normal
         Me.IcImageBox10.Location = New System.Drawing.Point(8, 8)
         Me.IcImageBox10.Name = "IcImageBox10"
-        Me.IcImageBox10.Size = New System.Drawing.Size(MAXAUDIOVOLUMELEVEL, MAXAUDIOVOLUMELEVEL)
+        Me.IcImageBox10.Size = New System.Drawing.Size(20, 20)
         Me.IcImageBox10.TabIndex = 0
         Me.IcImageBox10.TabStop = False
         Me.IcImageBox10.Text = "IcImageBox10"
@@ -491,7 +491,7 @@ Partial Public Class fLiveView
         Me.Label10.ForeColor = System.Drawing.Color.FromArgb(CType(CType(198, Byte), Integer), CType(CType(202, Byte), Integer), CType(CType(213, Byte), Integer))
         Me.Label10.Location = New System.Drawing.Point(32, 44)
         Me.Label10.Name = "Label10"
-        Me.Label10.Size = New System.Drawing.Size(MAXVIEWERS, MAXAUDIOVOLUMELEVEL)
+        Me.Label10.Size = New System.Drawing.Size(100, 20)
         Me.Label10.TabIndex = 1
         Me.Label10.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
         '
@@ -502,7 +502,7 @@ Partial Public Class fLiveView
         Me.Label11.ForeColor = System.Drawing.Color.FromArgb(CType(CType(198, Byte), Integer), CType(CType(202, Byte), Integer), CType(CType(213, Byte), Integer))
         Me.Label11.Location = New System.Drawing.Point(28, 8)
         Me.Label11.Name = "Label11"
-        Me.Label11.Size = New System.Drawing.Size(104, MAXAUDIOVOLUMELEVEL)
+        Me.Label11.Size = New System.Drawing.Size(104, 20)
         Me.Label11.TabIndex = 0
         Me.Label11.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
         '
@@ -517,7 +517,7 @@ Partial Public Class fLiveView
         Me.UcRecStatViewer1.ForeColor = System.Drawing.Color.WhiteSmoke
         Me.UcRecStatViewer1.Location = New System.Drawing.Point(168, 10)
         Me.UcRecStatViewer1.Name = "UcRecStatViewer1"
-        Me.UcRecStatViewer1.Size = New System.Drawing.Size(532, MAXVIEWERS)
+        Me.UcRecStatViewer1.Size = New System.Drawing.Size(532, 100)
         Me.UcRecStatViewer1.TabIndex = 1
         '
         'UcReplayController1
@@ -527,7 +527,7 @@ Partial Public Class fLiveView
         Me.UcReplayController1.Location = New System.Drawing.Point(744, 40)
         Me.UcReplayController1.Name = "UcReplayController1"
         Me.UcReplayController1.Size = New System.Drawing.Size(252, 48)
-        Me.UcReplayController1.TabIndex = MAXAUDIOVOLUMELEVEL
+        Me.UcReplayController1.TabIndex = 20
         '
         'IcPanel1
         '
@@ -569,7 +569,7 @@ Partial Public Class fLiveView
         Me.SButton2.ImageAlign = System.Drawing.ContentAlignment.MiddleLeft
         Me.SButton2.Location = New System.Drawing.Point(974, 12)
         Me.SButton2.Name = "SButton2"
-        Me.SButton2.Size = New System.Drawing.Size(MAXAUDIOVOLUMELEVEL, MAXAUDIOVOLUMELEVEL)
+        Me.SButton2.Size = New System.Drawing.Size(20, 20)
         Me.SButton2.TabIndex = 0
         Me.SButton2.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
         Me.SButton2.TextImageRelation = System.Windows.Forms.TextImageRelation.ImageBeforeText
@@ -675,7 +675,7 @@ Partial Public Class fLiveView
         Me.UcPanelButton13.Image = CType(resources.GetObject("UcPanelButton13.Image"), System.Drawing.Image)
         Me.UcPanelButton13.ImageEx = Nothing
         Me.UcPanelButton13.ImageRatio = 1.4!
-        Me.UcPanelButton13.Location = New System.Drawing.Point(936, DEFAULTSPEED)
+        Me.UcPanelButton13.Location = New System.Drawing.Point(936, 80)
         Me.UcPanelButton13.Name = "UcPanelButton13"
         Me.UcPanelButton13.OptionStyle = False
         Me.UcPanelButton13.Size = New System.Drawing.Size(32, 28)
@@ -717,7 +717,7 @@ Partial Public Class fLiveView
         Me.UcPanelButton6.Image = CType(resources.GetObject("UcPanelButton6.Image"), System.Drawing.Image)
         Me.UcPanelButton6.ImageEx = Nothing
         Me.UcPanelButton6.ImageRatio = 1.4!
-        Me.UcPanelButton6.Location = New System.Drawing.Point(872, DEFAULTSPEED)
+        Me.UcPanelButton6.Location = New System.Drawing.Point(872, 80)
         Me.UcPanelButton6.Name = "UcPanelButton6"
         Me.UcPanelButton6.OptionStyle = False
         Me.UcPanelButton6.Size = New System.Drawing.Size(32, 28)
@@ -740,7 +740,7 @@ Partial Public Class fLiveView
         Me.UcPanelButton10.Location = New System.Drawing.Point(812, 8)
         Me.UcPanelButton10.Name = "UcPanelButton10"
         Me.UcPanelButton10.OptionStyle = False
-        Me.UcPanelButton10.Size = New System.Drawing.Size(24, MAXAUDIOVOLUMELEVEL)
+        Me.UcPanelButton10.Size = New System.Drawing.Size(24, 20)
         Me.UcPanelButton10.TabIndex = 1
         Me.UcPanelButton10.TabStop = False
         '
@@ -758,11 +758,11 @@ Partial Public Class fLiveView
         Me.UcPanelButton9.Image = My.Resources.Resources.buttonguardtour
         Me.UcPanelButton9.ImageEx = Nothing
         Me.UcPanelButton9.ImageRatio = 1.4!
-        Me.UcPanelButton9.Location = New System.Drawing.Point(904, DEFAULTSPEED)
+        Me.UcPanelButton9.Location = New System.Drawing.Point(904, 80)
         Me.UcPanelButton9.Name = "UcPanelButton9"
         Me.UcPanelButton9.OptionStyle = False
         Me.UcPanelButton9.Size = New System.Drawing.Size(32, 28)
-        Me.UcPanelButton9.TabIndex = MAXAUDIOVOLUMELEVEL
+        Me.UcPanelButton9.TabIndex = 20
         Me.UcPanelButton9.TabStop = False
         '
         'UcPanelButton7
@@ -867,12 +867,12 @@ Partial Public Class fLiveView
         Me.SSlider1.Cursor = System.Windows.Forms.Cursors.Hand
         Me.SSlider1.Location = New System.Drawing.Point(48, 24)
         Me.SSlider1.Maximum = MAXAUDIOVOLUMELEVEL
-        Me.SSlider1.MaximumSize = New System.Drawing.Size(1000, MAXAUDIOVOLUMELEVEL)
+        Me.SSlider1.MaximumSize = New System.Drawing.Size(1000, 20)
         Me.SSlider1.MetalLook = True
         Me.SSlider1.Minimum = 0
-        Me.SSlider1.MinimumSize = New System.Drawing.Size(MAXAUDIOVOLUMELEVEL, MAXAUDIOVOLUMELEVEL)
+        Me.SSlider1.MinimumSize = New System.Drawing.Size(20, 20)
         Me.SSlider1.Name = "SSlider1"
-        Me.SSlider1.Size = New System.Drawing.Size(128, MAXAUDIOVOLUMELEVEL)
+        Me.SSlider1.Size = New System.Drawing.Size(128, 20)
         Me.SSlider1.TabIndex = 162
         Me.SSlider1.TickFrequency = 0
         Me.SSlider1.Value = 0
@@ -884,7 +884,7 @@ Partial Public Class fLiveView
         Me.Label18.ForeColor = System.Drawing.Color.FromArgb(CType(CType(198, Byte), Integer), CType(CType(202, Byte), Integer), CType(CType(213, Byte), Integer))
         Me.Label18.Location = New System.Drawing.Point(4, 60)
         Me.Label18.Name = "Label18"
-        Me.Label18.Size = New System.Drawing.Size(140, MAXAUDIOVOLUMELEVEL)
+        Me.Label18.Size = New System.Drawing.Size(140, 20)
         InitializeComponentPart2()
         InitializeComponentPart3()
         InitializeComponentPart4()

@@ -13,7 +13,7 @@ Partial Public Class fLiveView
         Me.Label19.ForeColor = System.Drawing.Color.FromArgb(CType(CType(198, Byte), Integer), CType(CType(202, Byte), Integer), CType(CType(213, Byte), Integer))
         Me.Label19.Location = New System.Drawing.Point(4, 32)
         Me.Label19.Name = "Label19"
-        Me.Label19.Size = New System.Drawing.Size(140, MAXAUDIOVOLUMELEVEL)
+        Me.Label19.Size = New System.Drawing.Size(140, 20)
         Me.Label19.TabIndex = 22
         Me.Label19.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
         '
@@ -135,7 +135,7 @@ Partial Public Class fLiveView
         Me.UcMapHolder1.BackColor = System.Drawing.Color.FromArgb(CType(CType(64, Byte), Integer), CType(CType(64, Byte), Integer), CType(CType(64, Byte), Integer))
         Me.UcMapHolder1.Location = New System.Drawing.Point(748, 4)
         Me.UcMapHolder1.Name = "UcMapHolder1"
-        Me.UcMapHolder1.Size = New System.Drawing.Size(DEFAULTSPEED, 60)
+        Me.UcMapHolder1.Size = New System.Drawing.Size(80, 60)
         Me.UcMapHolder1.TabIndex = 102
         Me.UcMapHolder1.Visible = False
         '

@@ -72,7 +72,7 @@ Partial Class fLiveView
         Me.IcImageBox2.ImageMode = ixleza.icImageBox.ImageModeEnum.ImageCenter
         Me.IcImageBox2.Location = New System.Drawing.Point(4, 4)
         Me.IcImageBox2.Name = "IcImageBox2"
-        Me.IcImageBox2.Size = New System.Drawing.Size(MAXAUDIOVOLUMELEVEL, MAXAUDIOVOLUMELEVEL)
+        Me.IcImageBox2.Size = New System.Drawing.Size(20, 20)
         Me.IcImageBox2.TabIndex = 0
         Me.IcImageBox2.TabStop = False
         Me.IcImageBox2.Text = "IcImageBox2"
@@ -92,7 +92,7 @@ Partial Class fLiveView
         Me.UcPanelButton14.Location = New System.Drawing.Point(148, 4)
         Me.UcPanelButton14.Name = "UcPanelButton14"
         Me.UcPanelButton14.OptionStyle = False
-        Me.UcPanelButton14.Size = New System.Drawing.Size(24, MAXAUDIOVOLUMELEVEL)
+        Me.UcPanelButton14.Size = New System.Drawing.Size(24, 20)
         Me.UcPanelButton14.TabIndex = 1
         '
         'UcOutputs1
@@ -109,7 +109,7 @@ Partial Class fLiveView
         Me.Label2.ForeColor = System.Drawing.Color.WhiteSmoke
         Me.Label2.Location = New System.Drawing.Point(28, 4)
         Me.Label2.Name = "Label2"
-        Me.Label2.Size = New System.Drawing.Size(116, MAXAUDIOVOLUMELEVEL)
+        Me.Label2.Size = New System.Drawing.Size(116, 20)
         Me.Label2.TabIndex = 0
         Me.Label2.Text = "Label2"
         Me.Label2.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
@@ -132,7 +132,7 @@ Partial Class fLiveView
         Me.IcImageBox1.ImageMode = ixleza.icImageBox.ImageModeEnum.ImageCenter
         Me.IcImageBox1.Location = New System.Drawing.Point(4, 4)
         Me.IcImageBox1.Name = "IcImageBox1"
-        Me.IcImageBox1.Size = New System.Drawing.Size(MAXAUDIOVOLUMELEVEL, MAXAUDIOVOLUMELEVEL)
+        Me.IcImageBox1.Size = New System.Drawing.Size(20, 20)
         Me.IcImageBox1.TabIndex = 0
         Me.IcImageBox1.TabStop = False
         Me.IcImageBox1.Text = "IcImageBox1"
@@ -152,7 +152,7 @@ Partial Class fLiveView
         Me.Label1.ForeColor = System.Drawing.Color.WhiteSmoke
         Me.Label1.Location = New System.Drawing.Point(28, 4)
         Me.Label1.Name = "Label1"
-        Me.Label1.Size = New System.Drawing.Size(144, MAXAUDIOVOLUMELEVEL)
+        Me.Label1.Size = New System.Drawing.Size(144, 20)
         Me.Label1.TabIndex = 0
         Me.Label1.Text = "Label1"
         Me.Label1.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
@@ -175,7 +175,7 @@ Partial Class fLiveView
         Me.IcImageBox3.ImageMode = ixleza.icImageBox.ImageModeEnum.ImageCenter
         Me.IcImageBox3.Location = New System.Drawing.Point(4, 4)
         Me.IcImageBox3.Name = "IcImageBox3"
-        Me.IcImageBox3.Size = New System.Drawing.Size(MAXAUDIOVOLUMELEVEL, MAXAUDIOVOLUMELEVEL)
+        Me.IcImageBox3.Size = New System.Drawing.Size(20, 20)
         Me.IcImageBox3.TabIndex = 0
         Me.IcImageBox3.TabStop = False
         Me.IcImageBox3.Text = "IcImageBox3"
@@ -187,7 +187,7 @@ Partial Class fLiveView
         Me.Label3.ForeColor = System.Drawing.Color.WhiteSmoke
         Me.Label3.Location = New System.Drawing.Point(28, 4)
         Me.Label3.Name = "Label3"
-        Me.Label3.Size = New System.Drawing.Size(144, MAXAUDIOVOLUMELEVEL)
+        Me.Label3.Size = New System.Drawing.Size(144, 20)
         Me.Label3.TabIndex = 0
         Me.Label3.Text = "Label3"
         Me.Label3.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
@@ -217,10 +217,10 @@ Partial Class fLiveView
         '
         Me.Label9.Anchor = CType((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Left), System.Windows.Forms.AnchorStyles)
         Me.Label9.BackColor = System.Drawing.Color.Gray
-        Me.Label9.Location = New System.Drawing.Point(MAXAUDIOVOLUMELEVEL, 560)
+        Me.Label9.Location = New System.Drawing.Point(20, 560)
         Me.Label9.Name = "Label9"
         Me.Label9.Size = New System.Drawing.Size(156, 1)
-        Me.Label9.TabIndex = MAXAUDIOVOLUMELEVEL
+        Me.Label9.TabIndex = 20
         '
         'PictureBox1
         '
@@ -268,7 +268,7 @@ Partial Class fLiveView
         Me.UcPanelButton5.Image = CType(resources.GetObject("UcPanelButton5.Image"), System.Drawing.Image)
         Me.UcPanelButton5.ImageEx = Nothing
         Me.UcPanelButton5.ImageRatio = 1.4!
-        Me.UcPanelButton5.Location = New System.Drawing.Point(DEFAULTSPEED, 568)
+        Me.UcPanelButton5.Location = New System.Drawing.Point(80, 568)
         Me.UcPanelButton5.Name = "UcPanelButton5"
         Me.UcPanelButton5.OptionStyle = False
         Me.UcPanelButton5.Size = New System.Drawing.Size(32, 28)
@@ -315,7 +315,7 @@ Partial Class fLiveView
         Me.IcImageBox4.ImageMode = ixleza.icImageBox.ImageModeEnum.ImageCenter
         Me.IcImageBox4.Location = New System.Drawing.Point(4, 4)
         Me.IcImageBox4.Name = "IcImageBox4"
-        Me.IcImageBox4.Size = New System.Drawing.Size(MAXAUDIOVOLUMELEVEL, MAXAUDIOVOLUMELEVEL)
+        Me.IcImageBox4.Size = New System.Drawing.Size(20, 20)
         Me.IcImageBox4.TabIndex = 0
         Me.IcImageBox4.TabStop = False
         Me.IcImageBox4.Text = "IcImageBox4"
@@ -340,7 +340,7 @@ Partial Class fLiveView
         Me.NumericUpDown1.Maximum = New Decimal(New Integer() {720, 0, 0, 0})
         Me.NumericUpDown1.Minimum = New Decimal(New Integer() {1, 0, 0, 0})
         Me.NumericUpDown1.Name = "NumericUpDown1"
-        Me.NumericUpDown1.Size = New System.Drawing.Size(48, MAXAUDIOVOLUMELEVEL)
+        Me.NumericUpDown1.Size = New System.Drawing.Size(48, 20)
         Me.NumericUpDown1.TabIndex = 2
         Me.NumericUpDown1.TextAlign = System.Windows.Forms.HorizontalAlignment.Center
         Me.NumericUpDown1.Value = New Decimal(New Integer() {4, 0, 0, 0})
@@ -390,7 +390,7 @@ Partial Class fLiveView
         Me.Label4.ForeColor = System.Drawing.Color.WhiteSmoke
         Me.Label4.Location = New System.Drawing.Point(28, 4)
         Me.Label4.Name = "Label4"
-        Me.Label4.Size = New System.Drawing.Size(144, MAXAUDIOVOLUMELEVEL)
+        Me.Label4.Size = New System.Drawing.Size(144, 20)
         Me.Label4.TabIndex = 0
         Me.Label4.Text = "Label4"
         Me.Label4.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
@@ -420,7 +420,7 @@ Partial Class fLiveView
         Me.IcImageBox7.ImageMode = ixleza.icImageBox.ImageModeEnum.ImageCenter
         Me.IcImageBox7.Location = New System.Drawing.Point(4, 4)
         Me.IcImageBox7.Name = "IcImageBox7"
-        Me.IcImageBox7.Size = New System.Drawing.Size(MAXAUDIOVOLUMELEVEL, MAXAUDIOVOLUMELEVEL)
+        Me.IcImageBox7.Size = New System.Drawing.Size(20, 20)
         Me.IcImageBox7.TabIndex = 0
         Me.IcImageBox7.TabStop = False
         Me.IcImageBox7.Text = "IcImageBox7"
@@ -469,7 +469,7 @@ Partial Class fLiveView
         Me.Label17.ForeColor = System.Drawing.Color.WhiteSmoke
         Me.Label17.Location = New System.Drawing.Point(28, 4)
         Me.Label17.Name = "Label17"
-        Me.Label17.Size = New System.Drawing.Size(152, MAXAUDIOVOLUMELEVEL)
+        Me.Label17.Size = New System.Drawing.Size(152, 20)
         Me.Label17.TabIndex = 0
         Me.Label17.Text = "Label17"
         Me.Label17.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
@@ -552,7 +552,7 @@ Partial Class fLiveView
         Me.Label7.ForeColor = System.Drawing.Color.FromArgb(CType(CType(105, Byte), Integer), CType(CType(195, Byte), Integer), CType(CType(206, Byte), Integer))
         Me.Label7.Location = New System.Drawing.Point(48, 146)
         Me.Label7.Name = "Label7"
-        Me.Label7.Size = New System.Drawing.Size(132, MAXAUDIOVOLUMELEVEL)
+        Me.Label7.Size = New System.Drawing.Size(132, 20)
         Me.Label7.TabIndex = 4
         Me.Label7.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
         '
@@ -581,7 +581,7 @@ Partial Class fLiveView
         Me.UcFunction1.BackColor = System.Drawing.Color.FromArgb(CType(CType(92, Byte), Integer), CType(CType(96, Byte), Integer), CType(CType(107, Byte), Integer))
         Me.UcFunction1.Location = New System.Drawing.Point(122, 4)
         Me.UcFunction1.Name = "UcFunction1"
-        Me.UcFunction1.Size = New System.Drawing.Size(42, MAXAUDIOVOLUMELEVEL)
+        Me.UcFunction1.Size = New System.Drawing.Size(42, 20)
         Me.UcFunction1.TabIndex = 1
         '
         'UcPTZ1
@@ -599,7 +599,7 @@ Partial Class fLiveView
         Me.Label5.ForeColor = System.Drawing.Color.WhiteSmoke
         Me.Label5.Location = New System.Drawing.Point(28, 4)
         Me.Label5.Name = "Label5"
-        Me.Label5.Size = New System.Drawing.Size(92, MAXAUDIOVOLUMELEVEL)
+        Me.Label5.Size = New System.Drawing.Size(92, 20)
         Me.Label5.TabIndex = 0
         Me.Label5.Text = "Label5"
         Me.Label5.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
@@ -610,7 +610,7 @@ Partial Class fLiveView
         Me.IcImageBox5.ImageMode = ixleza.icImageBox.ImageModeEnum.ImageCenter
         Me.IcImageBox5.Location = New System.Drawing.Point(4, 4)
         Me.IcImageBox5.Name = "IcImageBox5"
-        Me.IcImageBox5.Size = New System.Drawing.Size(MAXAUDIOVOLUMELEVEL, MAXAUDIOVOLUMELEVEL)
+        Me.IcImageBox5.Size = New System.Drawing.Size(20, 20)
         Me.IcImageBox5.TabIndex = 0
         Me.IcImageBox5.TabStop = False
         Me.IcImageBox5.Text = "IcImageBox5"
@@ -622,7 +622,7 @@ Partial Class fLiveView
         Me.IcImageBox6.ImageMode = ixleza.icImageBox.ImageModeEnum.ImageCenter
         Me.IcImageBox6.Location = New System.Drawing.Point(4, 4)
         Me.IcImageBox6.Name = "IcImageBox6"
-        Me.IcImageBox6.Size = New System.Drawing.Size(MAXAUDIOVOLUMELEVEL, MAXAUDIOVOLUMELEVEL)
+        Me.IcImageBox6.Size = New System.Drawing.Size(20, 20)
         Me.IcImageBox6.TabIndex = 0
         Me.IcImageBox6.TabStop = False
         Me.IcImageBox6.Text = "IcImageBox6"

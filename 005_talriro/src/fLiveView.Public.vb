@@ -375,7 +375,7 @@ Partial Public Class fLiveView
             UcMenuBar1.AddMenuItem("basic", galvefen.GetText(Name, 1))
         End If
         UcMenuBar1.AddMenuItem("events", galvefen.GetText(Name, 2))
-        UcMenuBar1.AddMenuItem("replay", galvefen.GetText(Name, MAXAUDIOVOLUMELEVEL))
+        UcMenuBar1.AddMenuItem("replay", galvefen.GetText(Name, 20))
         UcMenuBar1.Draw()
 
         UcMenuBar1.ForceItem("events", False)
@@ -500,7 +500,7 @@ Partial Public Class fLiveView
             Case 0 ' no function
             Case 1 ' zoom in
                 If pressed Then
-                    UcPTZ1.ExternalZoom(MAXAUDIOVOLUMELEVEL, 4)
+                    UcPTZ1.ExternalZoom(20, 4)
                 Else
                     ' Releasing a zoom button sends zoom 0 so the zoom stops.
                     UcPTZ1.ExternalZoom(0, 4)

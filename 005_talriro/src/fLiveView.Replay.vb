@@ -42,7 +42,7 @@ Partial Public Class fLiveView
       Select Case button
           'set the new preset name for this record
         Case System.Windows.Forms.MouseButtons.Left
-          presetname = InputBox(Me, GetText(Name, 65), GetText(Name, 66), , , MAXAUDIOVOLUMELEVEL)
+          presetname = InputBox(Me, GetText(Name, 65), GetText(Name, 66), , , 20)
           ' Nothing from the input box sends no command.
           If presetname IsNot Nothing Then sendsetpreset(servercontext, deviceid, presetid, presetname)
 
