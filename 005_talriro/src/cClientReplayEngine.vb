@@ -657,7 +657,7 @@ Public Class cClientReplayEngine
         If timestamp > Nothing Then replaylasttimestamp = timestamp
         ' After a directional seek on server storage, the next clock sync asks listeners for the
         ' position through NeedClock; any other command clears that request.
-        Me.istimesyncneeded = If(mode = 1 AndAlso storageproperty = StorageEnum.ServerHDD, True, False)
+        Me.istimesyncneeded = (mode = 1 AndAlso storageproperty = StorageEnum.ServerHDD)
     End Sub
     Private Sub showtimertickhandler(ByVal sender As Object, ByVal e As System.EventArgs)
         Dim replaytime As Date

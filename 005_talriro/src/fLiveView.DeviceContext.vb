@@ -380,7 +380,7 @@ Partial Public Class fLiveView
         device = servers(servercontext).serverdataset.DEVICES.Select("id=" + cConvert.ToString(deviceid))
 
 
-        Dim devicetype As cDeviceType = GetDeviceType(CType(servercontext, Short), deviceid, device(0).devicetypeid, False)
+        Dim devicetype As cDeviceType = GetDeviceType(servercontext, deviceid, device(0).devicetypeid, False)
         ' The talk button is enabled only when the device type and the device both have audiomode
         ' 2 and the device port is 1. The tile is still marked as attached either way.
         If devicetype.audiomode = 2 And device(0).audiomode = 2 And device(0).port = 1 Then
@@ -393,7 +393,7 @@ Partial Public Class fLiveView
         Dim device As cServerDataSet.DEVICESRow()
         device = servers(servercontext).serverdataset.DEVICES.Select("id=" + cConvert.ToString(deviceid))
         Dim devicetype As cDeviceType
-        devicetype = GetDeviceType(CType(servercontext, Short), deviceid, device(0).devicetypeid, False)
+        devicetype = GetDeviceType(servercontext, deviceid, device(0).devicetypeid, False)
         Dim outputnumber As Short
         ' Outputs exist only for devices on port 1. Otherwise outputnumber stays 0 and no panel
         ' opens.

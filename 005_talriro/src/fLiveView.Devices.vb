@@ -130,7 +130,7 @@ Partial Public Class fLiveView
         Dim liveviewer As ATSControls2.ucLiveViewer2
 
         liveviewer = CType(sender, ATSControls2.ucLiveViewer2)
-        viewerindex = CType(CType(liveviewer, Control).Tag, Integer)
+        viewerindex = CType(liveviewer.Tag, Integer)
 
         If recordviewopen Then ' replay mode
             ' A single-viewer layout has no detail mode to toggle. Entering detail needs media

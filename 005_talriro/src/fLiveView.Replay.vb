@@ -248,10 +248,10 @@ Partial Public Class fLiveView
 
     ' An unknown device leaves audio state untouched.
     If UBound(retdevicerows) = -1 Then Return
-    retvalbool2 = CBool(retdevicerows(0).audiomode > 0)
+    retvalbool2 = retdevicerows(0).audiomode > 0
     ' A separate audio device with audiomode 0 takes the receiver path; audiomode above 0 uses the
     ' receiver only for video-and-audio streams.
-    retvalbool = CBool(retdevicerows(0).audiodeviceid > 0 And Not retvalbool2)
+    retvalbool = retdevicerows(0).audiodeviceid > 0 And Not retvalbool2
 
     If Not recordviewopen Then
       If retvalbool Then
@@ -316,7 +316,7 @@ Partial Public Class fLiveView
       Return
     End If
 
-    tryopenaudio(CInt(liveviewindex))
+    tryopenaudio(liveviewindex)
   End Sub
   Private Sub UcPanelButton5_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles UcPanelButton5.Click
     resetaudio(liveviewindex)
@@ -497,7 +497,7 @@ Partial Public Class fLiveView
         liveviewers(i).CloseMedia()
 
         'stop the device info timer
-        CType(liveviewers(i), GALVEFENControls2.ucBaseViewer).HideVideoText2()
+        liveviewers(i).HideVideoText2()
       End If
     Next
 
@@ -610,7 +610,7 @@ Partial Public Class fLiveView
     For i As Integer = 0 To liveviewmode - 1
 
       ' Called for every slot, including empty ones.
-      ret = getlivestream(CInt(i))
+      ret = getlivestream(i)
       If liveviewbaseservers(i) > 0 Then
 
         ' Slots under an automode are resumed rather than reopened; switchviewtoreplay only paused
@@ -658,7 +658,7 @@ Partial Public Class fLiveView
       Else
         index = replayindex
       End If
-      Dim lasttimestamp As Long = CType(liveviewers(index), GALVEFENControls2.ucBaseViewer).GetLastTimestamp
+      Dim lasttimestamp As Long = liveviewers(index).GetLastTimestamp
       ' Zero means no frame has been shown yet, so there is nothing to step from.
       If lasttimestamp = 0 Then Return
       lasttimestamp += direction
@@ -764,7 +764,7 @@ Partial Public Class fLiveView
     Else
       index = replayindex
     End If
-    lasttimestamp = CType(liveviewers(index), GALVEFENControls2.ucBaseViewer).GetLastTimestamp
+    lasttimestamp = liveviewers(index).GetLastTimestamp
     If lasttimestamp = 0 Then Return
     replaytimestamp = lasttimestamp
   End Sub

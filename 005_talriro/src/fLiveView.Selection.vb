@@ -155,7 +155,7 @@ Partial Public Class fLiveView
                             barcolor = Choose((servers(baseserver).recordingstates(basedevice) + 1), barcolorsdefault, barcolorsrecording1, barcolorsrecording2)
                         End If
                     End If
-                    DirectCast(liveviewers(i), atscontrols2.ucBaseViewer).SetCaptionBarBottom1(barcolor)
+                    liveviewers(i).SetCaptionBarBottom1(barcolor)
 
                 End If
             End If
@@ -174,7 +174,7 @@ Partial Public Class fLiveView
                             barcolor = Choose((servers(baseserver).recordingstates(basedevice) + 1), barcolorsdefault, barcolorsrecording1, barcolorsrecording2)
                         End If
                     End If
-                    DirectCast(liveviewers(i), atscontrols2.ucBaseViewer).SetCaptionBarBottom1(barcolor)
+                    liveviewers(i).SetCaptionBarBottom1(barcolor)
 
                 End If
             End If
@@ -725,15 +725,11 @@ Partial Public Class fLiveView
         Dim bname As String
         Dim bookmarkdialog As fBookmark
         Dim filetime As Long
-        Dim bsttime As Date
 
         'maybe not so much is selected
         If Label19.Text.StartsWith("(") = True Then
             Exit Sub
         End If
-
-        'helpers
-        bsttime = loadfirsttime
 
         'preset properties
         If liveviewindex = -1 OrElse liveviewers(liveviewindex).MediaStatus < 1 Then
@@ -754,7 +750,7 @@ Partial Public Class fLiveView
         End If
 
         'get time to book
-        filetime = bsttime.ToUniversalTime.ToFileTimeUtc
+        filetime = loadfirsttime.ToUniversalTime.ToFileTimeUtc
 
         'enter name
         bookmarkdialog = New fBookmark

@@ -45,8 +45,7 @@ Public Class fVideoWallAutoMode
     Private Sub refreshautomode()
         Dim line As String = String.Empty
 
-        Dim counter As Integer = 0
-        For i As Integer = counter To viewidlist.Count - 1
+        For i As Integer = 0 To viewidlist.Count - 1
             observerset = observerdata.RunResult("SELECT name FROM VIDEOWALLVIEWS WHERE id=" & cConvert.ToString(viewidlist.Item(i)))
             If observerset.Read Then
                 line = observerset.Item(0)
