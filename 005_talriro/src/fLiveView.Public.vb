@@ -640,7 +640,7 @@ Partial Public Class fLiveView
 
 
 #Region "replay engine"
-#If False Then ' the old handlers; the live ones are in fLiveView.7/.8
+#If False Then ' the old handlers; the live ones are in fLiveView.DeviceContext.vb (SyncClock) and fLiveView.Replay.vb (NeedClock)
 
 
     Private Sub replayengine_SyncClock(ByVal datetime As Date) Handles replayengine.SyncClock
