@@ -123,7 +123,7 @@ Public Class icDataGrid
 	'      of the data view and to keep the selection drawn.
 	'-------------------------------------------------------------------------------------------------------------
 	Public Overloads Sub SetDataBinding(ByVal dataSource As Object, ByVal dataMember As String)
-		Dim containsresetstyle As Boolean = False, sortedcolumn As String
+		Dim wasdisabled As Boolean = False, sortedcolumn As String
 		Dim lastsortposition As Integer
 		Dim gridcolumnstyle As DataGridColumnStyle
 
@@ -136,7 +136,7 @@ Public Class icDataGrid
 			' The grid is enabled for the binding call and disabled again afterwards, so a
 			' disabled grid stays disabled.
 			Me.Enabled = True
-			containsresetstyle = True
+			wasdisabled = True
 		End If
 
 		'date view provides the sorting
@@ -165,7 +165,7 @@ Public Class icDataGrid
 		End If
 		MyBase.SetDataBinding(dataSource, dataMember)
 
-		If containsresetstyle Then Me.Enabled = False
+		If wasdisabled Then Me.Enabled = False
 
 		' The selection indexes are kept unchanged and marked again on the new binding.
 		refreshselection()
@@ -392,7 +392,7 @@ Public Class icDataGrid
 	'part of atsdatagrid
 	'-------------------------------------------------------------------------------------------------------------
 	Protected Overrides Function ProcessCmdKey(ByRef msg As Message, ByVal keyData As Keys) As Boolean
-		Dim controlisdown As Boolean, view As DataView, eventamount As Integer, unselectresult As Boolean, selectloop As Integer
+		Dim controlisdown As Boolean, view As DataView, reason As Integer, unselectresult As Boolean, selectloop As Integer
 
 		'see if a control key is used
 		controlisdown = (keyData And Keys.Control) = Keys.Control
@@ -404,9 +404,9 @@ Public Class icDataGrid
 				unselectresult = UnselectRows()
 				For selectloop = 0 To view.Count - 1
 					SelectRow(selectloop, False)
-					eventamount = 1
-					If selectloop = 0 AndAlso Not unselectresult Then eventamount = 0
-					RaiseEvent RowSelected(selectloop, eventamount)
+					reason = 1
+					If selectloop = 0 AndAlso Not unselectresult Then reason = 0
+					RaiseEvent RowSelected(selectloop, reason)
 				Next
 				refreshselection()
 			End If

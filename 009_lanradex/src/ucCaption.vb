@@ -97,16 +97,16 @@ Public Class ucCaption
     End Property
 
   Protected Overrides Sub OnPaint(ByVal e As PaintEventArgs)
-    Dim blackrectangle As Rectangle
+    Dim barsquare As Rectangle
     Dim solidbrush As SolidBrush
     Dim font As Font
-    Dim icollect As Integer
-    Dim icollectpos As Integer
-    Dim srightchar As String
-    Dim sleftchar As String
-    Dim sleftcharpos As Integer
+    Dim rightreserve As Integer
+    Dim separatorindex As Integer
+    Dim plaintext As String
+    Dim boldtext As String
+    Dim boldtextwidth As Integer
     Dim stringformat As StringFormat
-    Dim bitmapleft As RectangleF
+    Dim dotrect As RectangleF
     Dim stringbounds As RectangleF
 
     'verify the conditions necessary for this routine to operate - without this the on paint event will loop
@@ -146,54 +146,54 @@ Public Class ucCaption
     'draw icons for traffic switch areas
     'draw caption switch areas
 
-    blackrectangle.Width = 5
-    blackrectangle.Height = 5
+    barsquare.Width = 5
+    barsquare.Height = 5
 
     ' Squares stay 5x5 when the height is exactly 16 or the x factor is not positive.
     If Me.Height > 16 And monitordpixfactor > 0 Then
-      blackrectangle.Width = CInt(5 * monitordpixfactor)
-      blackrectangle.Height = CInt(5 * monitordpiyfactor)
+      barsquare.Width = CInt(5 * monitordpixfactor)
+      barsquare.Height = CInt(5 * monitordpiyfactor)
     End If
 
     ' Right-hand width to hold back: right text plus 2 plus three square widths. For example, 40
     ' px of text with 5 px squares gives 57.
-    icollect = CInt(e.Graphics.MeasureString(captiontextrightproperty, Me.Font).Width + 2 + blackrectangle.Width * 3)
+    rightreserve = CInt(e.Graphics.MeasureString(captiontextrightproperty, Me.Font).Width + 2 + barsquare.Width * 3)
 
     'draw caption text
 
     stringbounds.X = 4
     stringbounds.Y = 2
-    stringbounds.Width = Me.Width - 6 - icollect
+    stringbounds.Width = Me.Width - 6 - rightreserve
     stringbounds.Height = Me.Height - 2
 
     ' Widths are clamped so DrawString never gets a negative rectangle.
     If stringbounds.Width < 0 Then stringbounds.Width = 0
 
-    bitmapleft.X = 2
-    bitmapleft.Y = CSng(Me.Height / 4)
-    bitmapleft.Width = 8 * monitordpixfactor
-    bitmapleft.Height = 8 * monitordpiyfactor
+    dotrect.X = 2
+    dotrect.Y = CSng(Me.Height / 4)
+    dotrect.Width = 8 * monitordpixfactor
+    dotrect.Height = 8 * monitordpiyfactor
 
     If captionstyleproperty = 1 Then
       ' Brushes.Red and Brushes.White are shared, so solidbrush must not be disposed while it
       ' holds them.
       solidbrush = Brushes.Red
-      e.Graphics.FillEllipse(solidbrush, bitmapleft)
-      stringbounds.X = stringbounds.X + (bitmapleft.Width + 2)
-      stringbounds.Width = stringbounds.Width - (bitmapleft.Width + 2)
+      e.Graphics.FillEllipse(solidbrush, dotrect)
+      stringbounds.X = stringbounds.X + (dotrect.Width + 2)
+      stringbounds.Width = stringbounds.Width - (dotrect.Width + 2)
       If stringbounds.Width < 0 Then stringbounds.Width = 0
     End If
 
     ' Splits at the first "|" only. "A|B|C" draws "A" bold and "B|C" plain, and text without a "|"
     ' is all bold.
-    icollectpos = captiontextproperty.IndexOf("|"c)
+    separatorindex = captiontextproperty.IndexOf("|"c)
 
-    If icollectpos > -1 Then
-      sleftchar = captiontextproperty.Substring(0, icollectpos)
-      srightchar = captiontextproperty.Substring(icollectpos + 1)
+    If separatorindex > -1 Then
+      boldtext = captiontextproperty.Substring(0, separatorindex)
+      plaintext = captiontextproperty.Substring(separatorindex + 1)
     Else
-      sleftchar = captiontextproperty
-      srightchar = String.Empty
+      boldtext = captiontextproperty
+      plaintext = String.Empty
     End If
 
     stringformat = New StringFormat
@@ -201,23 +201,23 @@ Public Class ucCaption
 
     solidbrush = Brushes.White
 
-    If sleftchar <> String.Empty Then
+    If boldtext <> String.Empty Then
       font = New Font(Me.Font, FontStyle.Bold)
-      e.Graphics.DrawString(sleftchar, font, solidbrush, stringbounds, stringformat)
-      sleftcharpos = CInt(e.Graphics.MeasureString(sleftchar, font).Width + 4)
-      stringbounds.X = stringbounds.X + sleftcharpos
-      stringbounds.Width = stringbounds.Width - sleftcharpos
+      e.Graphics.DrawString(boldtext, font, solidbrush, stringbounds, stringformat)
+      boldtextwidth = CInt(e.Graphics.MeasureString(boldtext, font).Width + 4)
+      stringbounds.X = stringbounds.X + boldtextwidth
+      stringbounds.Width = stringbounds.Width - boldtextwidth
       If stringbounds.Width < 0 Then stringbounds.Width = 0
       font.Dispose()
     End If
 
-    If srightchar <> String.Empty Then
-      e.Graphics.DrawString(srightchar, Me.Font, solidbrush, stringbounds, stringformat)
+    If plaintext <> String.Empty Then
+      e.Graphics.DrawString(plaintext, Me.Font, solidbrush, stringbounds, stringformat)
     End If
 
     'draw alternate caption text anchored far right
 
-    stringbounds.Width = stringbounds.Width + (icollect - blackrectangle.Width * 3)
+    stringbounds.Width = stringbounds.Width + (rightreserve - barsquare.Width * 3)
     If stringbounds.Width < 0 Then stringbounds.Width = 0
 
     stringformat.Alignment = StringAlignment.Far
@@ -231,25 +231,25 @@ Public Class ucCaption
       solidbrush = New SolidBrush(captionbartop1property)
       ' With 5 px squares and a width of 176, top1 sits at X 170, top2 at X 163 and bottom1 at Y
       ' 9, under top1.
-      blackrectangle.X = Me.Width - blackrectangle.Width - 1
-      blackrectangle.Y = 2
-      e.Graphics.FillRectangle(solidbrush, blackrectangle)
+      barsquare.X = Me.Width - barsquare.Width - 1
+      barsquare.Y = 2
+      e.Graphics.FillRectangle(solidbrush, barsquare)
       solidbrush.Dispose()
     End If
 
     If Not captionbartop2property.IsEmpty Then
       solidbrush = New SolidBrush(captionbartop2property)
-      blackrectangle.X = Me.Width - blackrectangle.Width * 2 - 3
-      blackrectangle.Y = 2
-      e.Graphics.FillRectangle(solidbrush, blackrectangle)
+      barsquare.X = Me.Width - barsquare.Width * 2 - 3
+      barsquare.Y = 2
+      e.Graphics.FillRectangle(solidbrush, barsquare)
       solidbrush.Dispose()
     End If
 
     If Not captionbarbottom1property.IsEmpty Then
       solidbrush = New SolidBrush(captionbarbottom1property)
-      blackrectangle.X = Me.Width - blackrectangle.Width - 1
-      blackrectangle.Y = 2 + blackrectangle.Height + 2
-      e.Graphics.FillRectangle(solidbrush, blackrectangle)
+      barsquare.X = Me.Width - barsquare.Width - 1
+      barsquare.Y = 2 + barsquare.Height + 2
+      e.Graphics.FillRectangle(solidbrush, barsquare)
       solidbrush.Dispose()
     End If
 

@@ -442,7 +442,7 @@ Partial Public Class ucDeviceViewer
                 ' Set for Shift or Ctrl so the matching mouse up raises no DeviceSelected. The
                 ' plain-click branch clears it.
                 dragkeyflag = True
-                Dim highestindex, lowestindex As Integer
+                Dim firstindex, lastindex As Integer
                 If shiftflag Then
                     If blank Then Exit Sub
                     If selectionindices.Count = 0 Then
@@ -453,18 +453,18 @@ Partial Public Class ucDeviceViewer
                         ' the last element the largest. Shift-click extends that range to the
                         ' clicked cell and skips blanks: with {10, 11}, clicking 14 adds 12, 13
                         ' and 14, and clicking inside the range adds nothing.
-                        highestindex = selectionindices(0)
-                        lowestindex = selectionindices(selectionindices.Count - 1)
-                        If index < highestindex Then
-                            For m As Integer = index To highestindex - 1
+                        firstindex = selectionindices(0)
+                        lastindex = selectionindices(selectionindices.Count - 1)
+                        If index < firstindex Then
+                            For m As Integer = index To firstindex - 1
                                 If labels(m).Text <> "" Then
                                     selectionindices.Add(m)
                                     labels(m).ForeColor = Color.Gold
                                 End If
                             Next
                         End If
-                        If index > lowestindex Then
-                            For m As Integer = lowestindex + 1 To index
+                        If index > lastindex Then
+                            For m As Integer = lastindex + 1 To index
                                 If labels(m).Text <> "" Then
                                     selectionindices.Add(m)
                                     labels(m).ForeColor = Color.Gold

@@ -246,72 +246,72 @@ Public Class ucPTZ
 
     Private Sub Label3_Paint(ByVal sender As Object, ByVal e As System.Windows.Forms.PaintEventArgs) Handles Label3.Paint
         If tiltvalue <= 0 Then Exit Sub
-        Dim w As Integer
-        Dim g As LinearGradientBrush
+        Dim h As Integer
+        Dim gradientbrush As LinearGradientBrush
         Dim r As RectangleF
 
         r = New RectangleF(0, 0, Label3.Width, Label3.Height)
-        g = New System.Drawing.Drawing2D.LinearGradientBrush(r, Color.FromArgb(0, 255, 0), Color.Black, 90)
+        gradientbrush = New System.Drawing.Drawing2D.LinearGradientBrush(r, Color.FromArgb(0, 255, 0), Color.Black, 90)
 
         ' Vertical counterpart: black covers the top, so the bar grows upward from the centre.
-        ' Tilt 20 gives w 0, which is a full bar.
-        w = CType(Label3.Height - tiltvalue * pantiltdrawstep, Integer)
+        ' Tilt 20 gives h 0, which is a full bar.
+        h = CType(Label3.Height - tiltvalue * pantiltdrawstep, Integer)
 
-        e.Graphics.FillRectangle(g, 0, 0, Label3.Width, Label3.Height)
-        e.Graphics.FillRectangle(Brushes.Black, 0, 0, Label3.Width, w)
+        e.Graphics.FillRectangle(gradientbrush, 0, 0, Label3.Width, Label3.Height)
+        e.Graphics.FillRectangle(Brushes.Black, 0, 0, Label3.Width, h)
 
-        g.Dispose()
+        gradientbrush.Dispose()
     End Sub
 
     Private Sub Label4_Paint(ByVal sender As Object, ByVal e As System.Windows.Forms.PaintEventArgs) Handles Label4.Paint
         If tiltvalue >= 0 Then Exit Sub
-        Dim w As Integer
-        Dim g As LinearGradientBrush
+        Dim h As Integer
+        Dim gradientbrush As LinearGradientBrush
         Dim r As RectangleF
 
         r = New RectangleF(0, 0, Label4.Width, Label4.Height)
-        g = New System.Drawing.Drawing2D.LinearGradientBrush(r, Color.Black, Color.FromArgb(0, 255, 0), 90)
+        gradientbrush = New System.Drawing.Drawing2D.LinearGradientBrush(r, Color.Black, Color.FromArgb(0, 255, 0), 90)
 
-        w = CType(-tiltvalue * pantiltdrawstep, Integer)
+        h = CType(-tiltvalue * pantiltdrawstep, Integer)
 
-        e.Graphics.FillRectangle(g, 0, 0, Label4.Width, Label4.Height)
-        e.Graphics.FillRectangle(Brushes.Black, 0, w, Label4.Width, Label4.Height - w)
+        e.Graphics.FillRectangle(gradientbrush, 0, 0, Label4.Width, Label4.Height)
+        e.Graphics.FillRectangle(Brushes.Black, 0, h, Label4.Width, Label4.Height - h)
 
-        g.Dispose()
+        gradientbrush.Dispose()
     End Sub
 
     Private Sub Label5_Paint(ByVal sender As Object, ByVal e As System.Windows.Forms.PaintEventArgs) Handles Label5.Paint
         If zoomvalue <= 0 Then Exit Sub
-        Dim w As Integer
-        Dim g As LinearGradientBrush
+        Dim h As Integer
+        Dim gradientbrush As LinearGradientBrush
         Dim r As RectangleF
 
         r = New RectangleF(0, 0, Label5.Width, Label5.Height)
-        g = New System.Drawing.Drawing2D.LinearGradientBrush(r, Color.FromArgb(0, 255, 0), Color.Black, 90)
+        gradientbrush = New System.Drawing.Drawing2D.LinearGradientBrush(r, Color.FromArgb(0, 255, 0), Color.Black, 90)
 
-        w = CType(Label5.Height - zoomvalue * pantiltdrawstep, Integer)
+        h = CType(Label5.Height - zoomvalue * pantiltdrawstep, Integer)
 
-        e.Graphics.FillRectangle(g, 0, 0, Label5.Width, Label5.Height)
-        e.Graphics.FillRectangle(Brushes.Black, 0, 0, Label5.Width, w)
+        e.Graphics.FillRectangle(gradientbrush, 0, 0, Label5.Width, Label5.Height)
+        e.Graphics.FillRectangle(Brushes.Black, 0, 0, Label5.Width, h)
 
-        g.Dispose()
+        gradientbrush.Dispose()
     End Sub
 
     Private Sub Label6_Paint(ByVal sender As Object, ByVal e As System.Windows.Forms.PaintEventArgs) Handles Label6.Paint
         If zoomvalue >= 0 Then Exit Sub
-        Dim w As Integer
-        Dim g As LinearGradientBrush
+        Dim h As Integer
+        Dim gradientbrush As LinearGradientBrush
         Dim r As RectangleF
 
         r = New RectangleF(0, 0, Label6.Width, Label6.Height)
-        g = New System.Drawing.Drawing2D.LinearGradientBrush(r, Color.Black, Color.FromArgb(0, 255, 0), 90)
+        gradientbrush = New System.Drawing.Drawing2D.LinearGradientBrush(r, Color.Black, Color.FromArgb(0, 255, 0), 90)
 
-        w = CType(-zoomvalue * pantiltdrawstep, Integer)
+        h = CType(-zoomvalue * pantiltdrawstep, Integer)
 
-        e.Graphics.FillRectangle(g, 0, 0, Label6.Width, Label6.Height)
-        e.Graphics.FillRectangle(Brushes.Black, 0, w, Label6.Width, Label6.Height - w)
+        e.Graphics.FillRectangle(gradientbrush, 0, 0, Label6.Width, Label6.Height)
+        e.Graphics.FillRectangle(Brushes.Black, 0, h, Label6.Width, Label6.Height - h)
 
-        g.Dispose()
+        gradientbrush.Dispose()
     End Sub
 
     Private Sub Label1_Paint(ByVal sender As Object, ByVal e As System.Windows.Forms.PaintEventArgs) Handles Label1.Paint

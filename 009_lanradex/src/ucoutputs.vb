@@ -155,51 +155,51 @@ Public Class ucOutputs
 
     Private Sub mouseenterhandler(ByVal sender As Object, ByVal e As System.EventArgs)
         Dim ctrl As Label
-        Dim tcnt As Integer
+        Dim slot As Integer
         ctrl = CType(sender, Label)
         ' Tag holds the slot index 0..3, set in the designer.
-        tcnt = CInt(ctrl.Tag)
+        slot = CInt(ctrl.Tag)
         If statusopen = False Then Exit Sub
 
         ' Unconfigured outputs neither highlight nor show a name, so leave never repaints them in
         ' the configured colour.
-        If outputflags(statusoffset + tcnt) = False Then Exit Sub
+        If outputflags(statusoffset + slot) = False Then Exit Sub
 
-        labels(tcnt).BackColor = METALCOLORS.SILVERMETAL
+        labels(slot).BackColor = METALCOLORS.SILVERMETAL
 
-        Label21.Text = outputnames(statusoffset + tcnt)
+        Label21.Text = outputnames(statusoffset + slot)
 
     End Sub
 
     Private Sub mouseleavehandler(ByVal sender As Object, ByVal e As System.EventArgs)
         Dim ctrl As Label
-        Dim tcnt As Integer
+        Dim slot As Integer
         ctrl = CType(sender, Label)
-        tcnt = CInt(ctrl.Tag)
+        slot = CInt(ctrl.Tag)
         If statusopen = False Then Exit Sub
 
-        If outputflags(statusoffset + tcnt) = False Then Exit Sub
+        If outputflags(statusoffset + slot) = False Then Exit Sub
 
-        labels(tcnt).BackColor = METALCOLORS.DARKMETAL
+        labels(slot).BackColor = METALCOLORS.DARKMETAL
         Label21.Text = String.Empty
 
     End Sub
 
     Private Sub mousedownhandler(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs)
         Dim ctrl As Label
-        Dim tcnt As Integer
+        Dim slot As Integer
         ctrl = CType(sender, Label)
-        tcnt = CInt(ctrl.Tag)
+        slot = CInt(ctrl.Tag)
         If statusopen = False Then Exit Sub
 
-        If outputflags(statusoffset + tcnt) = False Then Exit Sub
+        If outputflags(statusoffset + slot) = False Then Exit Sub
 
         If e.Button = Windows.Forms.MouseButtons.Left Then
-            RaiseEvent Activate(statusoffset + tcnt + 1, CInt(NumericUpDown1.Value), True)
+            RaiseEvent Activate(statusoffset + slot + 1, CInt(NumericUpDown1.Value), True)
         End If
 
         If e.Button = Windows.Forms.MouseButtons.Right Then
-            RaiseEvent Activate(statusoffset + tcnt + 1, -1, False)
+            RaiseEvent Activate(statusoffset + slot + 1, -1, False)
         End If
 
     End Sub
