@@ -353,14 +353,13 @@ Partial Public Class cDrawRectangle
         Me.line0.Top = Me.memoryrectangle.Y + Me.cliprectangle.Y
         Me.line0.Width = Me.memoryrectangle.Width
         Me.line1.Left = Me.memoryrectangle.X + Me.cliprectangle.X
-        ' The 2 is the line thickness set from MINSIZE. It puts the bottom and right lines inside
-        ' the rectangle, and it must follow MINSIZE if that changes.
-        Me.line1.Top = Me.memoryrectangle.Y + Me.memoryrectangle.Height - 2 + Me.cliprectangle.Y
+        ' MINSIZE is the line thickness. It puts the bottom and right lines inside the rectangle.
+        Me.line1.Top = Me.memoryrectangle.Y + Me.memoryrectangle.Height - MINSIZE + Me.cliprectangle.Y
         Me.line1.Width = Me.memoryrectangle.Width
         Me.line2.Left = Me.memoryrectangle.X + Me.cliprectangle.X
         Me.line2.Top = Me.memoryrectangle.Y + Me.cliprectangle.Y
         Me.line2.Height = Me.memoryrectangle.Height
-        Me.line3.Left = Me.memoryrectangle.X + Me.memoryrectangle.Width - 2 + Me.cliprectangle.X
+        Me.line3.Left = Me.memoryrectangle.X + Me.memoryrectangle.Width - MINSIZE + Me.cliprectangle.X
         Me.line3.Top = Me.memoryrectangle.Y + Me.cliprectangle.Y
         Me.line3.Height = Me.memoryrectangle.Height
 

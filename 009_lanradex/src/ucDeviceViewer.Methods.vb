@@ -134,14 +134,14 @@ Partial Public Class ucDeviceViewer
 #Region "Methods"
 
     ''' <summary>
-    ''' Fonts are applied after updateviewmode because that call fills labels. The 0 To 127 loops
+    ''' Fonts are applied after updateviewmode because that call fills labels. The 0 To MAXSECTIONDEVICES - 1 loops
     ''' here and in closesectioncore assume 128 cells, two panels of 16 by 4.
     ''' </summary>
     Protected Overrides Sub OnHandleCreated(ByVal e As System.EventArgs)
         MyBase.OnHandleCreated(e)
         updateviewmode()
         Label66.Font = New Font(Font, FontStyle.Bold)
-        For n As Integer = 0 To 127
+        For n As Integer = 0 To MAXSECTIONDEVICES - 1
             labels(n).Font = Label66.Font
         Next
     End Sub
@@ -193,7 +193,7 @@ Partial Public Class ucDeviceViewer
 
         Label66.Text = ""
         Label67.Text = ""
-        For n As Integer = 0 To 127
+        For n As Integer = 0 To MAXSECTIONDEVICES - 1
             labels(n).ForeColor = Color.White
             labels(n).BackColor = Color.Gray
             labels(n).Text = ""

@@ -103,7 +103,7 @@ Public Class ucDynamicLineChart
         ' MaxValue must exceed MinValue, because a zero range makes the y mapping divide by zero.
         valuedifference = maxvalueproperty - minvalueproperty
         ' Leaves BORDERSPACER free at both the top and the bottom.
-        maximalheight = Me.Height - 4 'top + bottom
+        maximalheight = Me.Height - 2 * BORDERSPACER 'top + bottom
 
         ' Run clears the threshold, so TresholdValue has to be set after Run for the line to show.
         tresholdvalueproperty = Integer.MinValue

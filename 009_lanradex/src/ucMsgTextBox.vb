@@ -25,13 +25,13 @@ Public Class ucMsgTextBox
         Set(ByVal value As Integer)
             styleproperty = value
             Select Case styleproperty
-                Case 0
+                Case StyleEnum.NONE
                     IcImageBox1.Image = Nothing
-                Case 1
+                Case StyleEnum.INFORMATION
                     IcImageBox1.Image = My.Resources.messageinformation
-                Case 2
+                Case StyleEnum.WARNING
                     IcImageBox1.Image = My.Resources.messageexclamation
-                Case 3
+                Case StyleEnum.Error_
                     IcImageBox1.Image = My.Resources.messagecritical
             End Select
         End Set
@@ -49,7 +49,7 @@ Public Class ucMsgTextBox
 
     Public Sub Clear()
 
-        Style = 0
+        Style = StyleEnum.NONE
         Label1.Text = String.Empty
         ' Empty text measures as zero lines, so this matches the single-line padding.
         Label1.Padding = New System.Windows.Forms.Padding(0, 4 * monitordpiyfactor, 0, 0)

@@ -135,7 +135,7 @@ Public Class ucPresets
         ' Order must match the Tag values, since the handlers index this array by Tag.
         labels = alabels
         ' create handlers
-        For count As Integer = 0 To 19
+        For count As Integer = 0 To PRESETPAGE - 1
             AddHandler labels(count).MouseEnter, AddressOf mouseenterhandler
             AddHandler labels(count).MouseLeave, AddressOf mouseleavehandler
             AddHandler labels(count).MouseDown, AddressOf mousedownhandler
@@ -143,7 +143,7 @@ Public Class ucPresets
     End Sub
     Private Sub removehandlers()
         ' delete handlers
-        For count As Integer = 0 To 19
+        For count As Integer = 0 To PRESETPAGE - 1
             RemoveHandler labels(count).MouseEnter, AddressOf mouseenterhandler
             RemoveHandler labels(count).MouseLeave, AddressOf mouseleavehandler
             RemoveHandler labels(count).MouseDown, AddressOf mousedownhandler
@@ -239,7 +239,7 @@ Public Class ucPresets
     End Sub
     Private Sub refreshpresets()
         ' traverse array and set labels
-        For count As Integer = 0 To 19
+        For count As Integer = 0 To PRESETPAGE - 1
             labels(count).Text = solrenor.cConvert.ToString(statusoffset + count + 1)
             If presetflags(statusoffset + count) Then
                 labels(count).BackColor = METALCOLORS.DARKMETAL

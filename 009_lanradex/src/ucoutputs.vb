@@ -41,11 +41,11 @@ Public Class ucOutputs
 
     Const DEFAULTPULSETIME As Integer = 5
 
-    Private labels(3) As Label
+    Private labels(LABELCOUNT - 1) As Label
 
-    Private outputnames(7) As String
+    Private outputnames(OUTPUTS - 1) As String
 
-    Private outputflags(7) As Boolean
+    Private outputflags(OUTPUTS - 1) As Boolean
 
     Private statusopen As Boolean
 
@@ -78,8 +78,8 @@ Public Class ucOutputs
         Else
             For cnt = 0 To UBound(names)
                 idx = ids(cnt) - 1
-                If idx >= 0 And idx < 8 Then outputnames(idx) = names(cnt)
-                If idx >= 0 And idx < 8 Then outputflags(idx) = True
+                If idx >= 0 And idx < OUTPUTS Then outputnames(idx) = names(cnt)
+                If idx >= 0 And idx < OUTPUTS Then outputflags(idx) = True
             Next
 
         End If
@@ -100,9 +100,9 @@ Public Class ucOutputs
     Public Sub Close()
         Label21.Text = String.Empty
         'blank outputnames
-        outputnames = New String(7) {}
+        outputnames = New String(OUTPUTS - 1) {}
         'set flags to false
-        outputflags = New Boolean(7) {}
+        outputflags = New Boolean(OUTPUTS - 1) {}
         'set statusoffset to 0
         statusoffset = 0
         statusopen = False
@@ -116,7 +116,7 @@ Public Class ucOutputs
         Dim ctrlwidth, labelwidth As Integer
         'set font
         Dim cnt As Integer
-        For cnt = 0 To 3
+        For cnt = 0 To LABELCOUNT - 1
             labels(cnt).Font = New Font(Me.Font, FontStyle.Bold)
         Next
         ' This is the gap between the two arrows; with the designer layout it is 109 - 0 - 8 =
@@ -126,7 +126,7 @@ Public Class ucOutputs
         labelwidth = CInt(Int((ctrlwidth - IMAGESEPARATION - LABELSEPARATION) / LABELCOUNT))
 
 
-        For cnt = 0 To 3
+        For cnt = 0 To LABELCOUNT - 1
             labels(cnt).Left = IcImageBox1.Left + IcImageBox1.Width + LABELSEPARATION + (LABELSEPARATION + labelwidth) * cnt
             labels(cnt).Width = labelwidth
         Next
@@ -139,7 +139,7 @@ Public Class ucOutputs
 
     Private Sub refreshoutputs()
         Dim cnt As Integer
-        For cnt = 0 To 3
+        For cnt = 0 To LABELCOUNT - 1
             ' Slots show 1-based output numbers, e.g. offset 2 shows 3 to 6.
             labels(cnt).Text = cConvert.ToString(statusoffset + cnt + 1)
             If outputflags(statusoffset + cnt) = True Then
@@ -210,7 +210,7 @@ Public Class ucOutputs
         ' then.
         labels = New Label() {Label1_0, Label1_1, Label1_2, Label1_3}
         Dim cnt As Integer
-        For cnt = 0 To 3
+        For cnt = 0 To LABELCOUNT - 1
             AddHandler labels(cnt).MouseEnter, AddressOf Me.mouseenterhandler
             AddHandler labels(cnt).MouseLeave, AddressOf Me.mouseleavehandler
             AddHandler labels(cnt).MouseDown, AddressOf Me.mousedownhandler
@@ -222,7 +222,7 @@ Public Class ucOutputs
     ''' </summary>
     Private Sub userdispose()
         Dim cnt As Integer
-        For cnt = 0 To 3
+        For cnt = 0 To LABELCOUNT - 1
             RemoveHandler labels(cnt).MouseEnter, AddressOf Me.mouseenterhandler
             RemoveHandler labels(cnt).MouseLeave, AddressOf Me.mouseleavehandler
             RemoveHandler labels(cnt).MouseDown, AddressOf Me.mousedownhandler
