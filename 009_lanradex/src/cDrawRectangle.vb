@@ -179,7 +179,7 @@ Partial Public Class cDrawRectangle
             RemoveHandler Me.lines(index).MouseDown, AddressOf mousedownhandler
             RemoveHandler Me.lines(index).MouseUp, AddressOf mouseuphandler
             RemoveHandler Me.lines(index).MouseMove, AddressOf mousemovehandler
-            Me.container.Controls.Remove(CType(Me.lines(index), Control))
+            Me.container.Controls.Remove(Me.lines(index))
         Next index
     End Sub
 

@@ -61,8 +61,8 @@ Public Class ucPTZ
         MyBase.OnHandleCreated(e)
         Dim x As Integer
         Dim y As Integer
-        x = CInt(CType((Label1.Width - 1) / 2, Double))
-        y = CInt(CType((Label1.Height - 1) / 2, Double))
+        x = CInt((Label1.Width - 1) / 2)
+        y = CInt((Label1.Height - 1) / 2)
         Label10.Left = Label1.Left + x
         Label10.Width = 1
         Label9.Top = Label1.Top + y
