@@ -106,16 +106,16 @@ Public Class fSkin
         End Get
         Set(ByVal value As System.Drawing.Size)
             'do not allow setting minimumsize to values less than
-            Dim circuitbreaker = value
+            Dim clampedsize = value
             ' Each dimension is clamped on its own, so a value below 150 x 100 is raised and never
             ' rejected.
             If value.Width < MINIMUMWIDTH Then
-                circuitbreaker.Width = MINIMUMWIDTH
+                clampedsize.Width = MINIMUMWIDTH
             End If
             If value.Height < MINIMUMHEIGHT Then
-                circuitbreaker.Height = MINIMUMHEIGHT
+                clampedsize.Height = MINIMUMHEIGHT
             End If
-            MyBase.MinimumSize = circuitbreaker
+            MyBase.MinimumSize = clampedsize
         End Set
     End Property
 
@@ -495,15 +495,15 @@ Public Class fSkin
 
                 If clientlocation.Y < drawsbuttonheight Then
                     'within the titlebar, restore/resize buttons vs. titlebar
-                    Dim Xcancel, Xmax, Xmin As Integer
-                    ' Xcancel is the left edge of the minimize slot, Xmax of the maximize slot and
-                    ' Xmin of the close slot, in the same order paintnonclientarea draws them. At
+                    Dim Xminimize, Xmax, Xclose As Integer
+                    ' Xminimize is the left edge of the minimize slot, Xmax of the maximize slot and
+                    ' Xclose of the close slot, in the same order paintnonclientarea draws them. At
                     ' factor 1 and a width of 300: 300 - 6 - 44 - 52 = 198, so minimize is 198 to
                     ' 223, maximize 224 to 249 and close 250 to 293.
-                    Xcancel = Width - drawskinsideborder * 2 - drawclosebuttonwidth - 2 * drawsbuttonwidth
-                    Xmax = Xcancel + drawsbuttonwidth
-                    Xmin = Xmax + drawsbuttonwidth
-                    If (clientlocation.X >= Xcancel) And (clientlocation.X < Xcancel + drawsbuttonwidth) Then
+                    Xminimize = Width - drawskinsideborder * 2 - drawclosebuttonwidth - 2 * drawsbuttonwidth
+                    Xmax = Xminimize + drawsbuttonwidth
+                    Xclose = Xmax + drawsbuttonwidth
+                    If (clientlocation.X >= Xminimize) And (clientlocation.X < Xminimize + drawsbuttonwidth) Then
                         If ControlBox Then
                             ' With neither MinimizeBox nor MaximizeBox, no buttons are painted in
                             ' these slots, so they act as caption.
@@ -529,7 +529,7 @@ Public Class fSkin
                         Else
                             m.Result = New IntPtr(HITTESTEnum.HTCAPTION)
                         End If
-                    ElseIf (clientlocation.X >= Xmin) And (clientlocation.X < Xmin + drawclosebuttonwidth) Then
+                    ElseIf (clientlocation.X >= Xclose) And (clientlocation.X < Xclose + drawclosebuttonwidth) Then
                         If ControlBox Then
                             m.Result = New IntPtr(HITTESTEnum.HTCLOSE)
                         Else
@@ -580,13 +580,13 @@ Public Class fSkin
     Private Sub ncmousemove(ByRef m As Windows.Forms.Message)
         ' For WM_NCMOUSEMOVE, wParam is the hit-test code that nchittest returned, so these flags
         ' tell which skinned button the pointer is over.
-        Dim minimizebuttonexists As Boolean = m.WParam = HITTESTEnum.HTMINBUTTON
-        Dim maximizebuttonexists As Boolean = m.WParam = HITTESTEnum.HTMAXBUTTON
-        Dim closebuttonexists As Boolean = m.WParam = HITTESTEnum.HTCLOSE
+        Dim overminimizebutton As Boolean = m.WParam = HITTESTEnum.HTMINBUTTON
+        Dim overmaximizebutton As Boolean = m.WParam = HITTESTEnum.HTMAXBUTTON
+        Dim overclosebutton As Boolean = m.WParam = HITTESTEnum.HTCLOSE
         Dim handledstatechange As Boolean
         Dim requetfornontclientmouseleave As Boolean
 
-        If minimizebuttonexists = False Then
+        If overminimizebutton = False Then
             If minbuttonhover Then
                 minbuttonpressed = False
                 minbuttonhover = False
@@ -598,7 +598,7 @@ Public Class fSkin
             requetfornontclientmouseleave = True
         End If
 
-        If maximizebuttonexists = False Then
+        If overmaximizebutton = False Then
             If maxbuttonhover Then
                 maxbuttonpressed = False
                 maxbuttonhover = False
@@ -610,7 +610,7 @@ Public Class fSkin
             requetfornontclientmouseleave = True
         End If
 
-        If closebuttonexists = False Then
+        If overclosebutton = False Then
             If closebuttonhover Then
                 closebuttonpressed = False
                 closebuttonhover = False
@@ -886,10 +886,10 @@ Public Class fSkin
 
         ' The bytes are read as UTF-8 with no terminator handling, so a trailing zero byte sent by
         ' the other process becomes part of the string.
-        Dim stringtosend As String = System.Text.Encoding.UTF8.GetString(bytestringarray)
+        Dim receivedtext As String = System.Text.Encoding.UTF8.GetString(bytestringarray)
         ' Handlers run while the sending process is still waiting for its SendMessage call to
         ' return.
-        RaiseEvent CopyData(stringtosend)
+        RaiseEvent CopyData(receivedtext)
 
         Return True
     End Function
@@ -1006,17 +1006,17 @@ Public Class fSkin
 
         Dim attributes As Imaging.ImageAttributes
         Dim activebasecolor As Color
-        Dim buttonrect, buttonrecttotal As Rectangle
+        Dim buttonrect, windowrect As Rectangle
         Dim thiscenterbuttoncolor As Color
-        Dim hdcMem1, hdcMem2 As IntPtr
+        Dim hdcwindow, hdcMem2 As IntPtr
         Dim hbmMem As IntPtr
         Dim xbuttonsupport As Boolean
         Dim g As Graphics
         Dim xButtonX As Integer
         Dim rect As NRECT
         Dim minbuttonrect(), maxbuttonrect() As Rectangle
-        Dim graycolor As SolidBrush
-        Dim baseflagcolor As SolidBrush
+        Dim titletextbrush As SolidBrush
+        Dim buttonbrush As SolidBrush
         Dim textformat As StringFormat
         Dim flagimagewidth As Integer
 
@@ -1029,7 +1029,7 @@ Public Class fSkin
         'create the whole background area solid brush
         Dim windowbrush As SolidBrush = New SolidBrush(activebasecolor)
 
-        graycolor = New SolidBrush(Color.FromArgb(240, 240, 240))
+        titletextbrush = New SolidBrush(Color.FromArgb(240, 240, 240))
 
 
         xbuttonsupport = MinimizeBox Or MaximizeBox
@@ -1040,15 +1040,15 @@ Public Class fSkin
         'get the window rectangle
         If (GetWindowRect(hwnd, rect) = 0) Then Exit Sub
 
-        'set buttonrecttotal rectangle (0 based) that paints the whole background amd draws repositione the xbuttons in the titlebar
-        buttonrecttotal = New Rectangle(0, 0, rect.right - rect.left, rect.bottom - rect.top)
+        'set windowrect rectangle (0 based) that paints the whole background amd draws repositione the xbuttons in the titlebar
+        windowrect = New Rectangle(0, 0, rect.right - rect.left, rect.bottom - rect.top)
 
         'Get window drawing HDC for painting and create a compatible HDC to draw the new non-client area
-        hdcMem1 = GetWindowDC(hwnd)
-        hdcMem2 = CreateCompatibleDC(hdcMem1)
+        hdcwindow = GetWindowDC(hwnd)
+        hdcMem2 = CreateCompatibleDC(hdcwindow)
 
         'create a compatible bitmap in a memory HDC
-        hbmMem = CreateCompatibleBitmap(hdcMem1, buttonrecttotal.Width, buttonrecttotal.Height)
+        hbmMem = CreateCompatibleBitmap(hdcwindow, windowrect.Width, windowrect.Height)
 
         'select the new bitmap into the memory HDC so we draw into it
         SelectObject(hdcMem2, hbmMem)
@@ -1064,10 +1064,10 @@ Public Class fSkin
 
         'fill in the window but leave now room for the menu bar shadow
         'borderrectangletop&left
-        g.FillRectangle(windowbrush, 0, 0, buttonrecttotal.Width, drawskintopborder) 'formtoprectangle
-        g.FillRectangle(windowbrush, 0, 0, drawskinsideborder, buttonrecttotal.Height) 'formleftsiderectangle
-        g.FillRectangle(windowbrush, buttonrecttotal.Width - drawskinsideborder, 0, drawskinsideborder, buttonrecttotal.Height) 'formrightsiderectangle
-        g.FillRectangle(windowbrush, 0, buttonrecttotal.Height - drawskinbottomborder, buttonrecttotal.Width, drawskinbottomborder) 'formbottomrectangel
+        g.FillRectangle(windowbrush, 0, 0, windowrect.Width, drawskintopborder) 'formtoprectangle
+        g.FillRectangle(windowbrush, 0, 0, drawskinsideborder, windowrect.Height) 'formleftsiderectangle
+        g.FillRectangle(windowbrush, windowrect.Width - drawskinsideborder, 0, drawskinsideborder, windowrect.Height) 'formrightsiderectangle
+        g.FillRectangle(windowbrush, 0, windowrect.Height - drawskinbottomborder, windowrect.Width, drawskinbottomborder) 'formbottomrectangel
 
         'flag button
         flagimagewidth = (My.Resources.formicon.Width * drawskintopborder / My.Resources.formicon.Height)
@@ -1077,7 +1077,7 @@ Public Class fSkin
         'setup text anchor on formicon
         textformat = New StringFormat With {.Alignment = StringAlignment.Near, .LineAlignment = StringAlignment.Center}
         'painttext
-        g.DrawString(Text, Font, graycolor, flagimagewidth + 8 * monitordpixfactor, drawskintopborder / 2, textformat)
+        g.DrawString(Text, Font, titletextbrush, flagimagewidth + 8 * monitordpixfactor, drawskintopborder / 2, textformat)
 
         'minimiza buttonZ
         thiscenterbuttoncolor = activebasecolor
@@ -1098,7 +1098,7 @@ Public Class fSkin
 
         ' Same layout as nchittest: minimize, maximize, then close, ending drawskinsideborder
         ' short of the right border strip.
-        xButtonX = buttonrecttotal.Width - (drawskinsideborder * 2) - drawclosebuttonwidth - 2 * drawsbuttonwidth
+        xButtonX = windowrect.Width - (drawskinsideborder * 2) - drawclosebuttonwidth - 2 * drawsbuttonwidth
         buttonrect = New Rectangle(xButtonX, 0, drawsbuttonwidth, drawsbuttonheight)
 
         'get the minima rectangle vs. background
@@ -1106,9 +1106,9 @@ Public Class fSkin
 
         'fill the minimize button rectangle
         If Not thiscenterbuttoncolor.IsEmpty Then
-            baseflagcolor = New SolidBrush(thiscenterbuttoncolor)
-            g.FillRectangle(baseflagcolor, buttonrect)
-            baseflagcolor.Dispose()
+            buttonbrush = New SolidBrush(thiscenterbuttoncolor)
+            g.FillRectangle(buttonbrush, buttonrect)
+            buttonbrush.Dispose()
 
             'minima foreground symbol
             If MinimizeBox Then
@@ -1143,9 +1143,9 @@ Public Class fSkin
 
         'fill the maximimize button rectangle
         If Not thiscenterbuttoncolor.IsEmpty Then
-            baseflagcolor = New SolidBrush(thiscenterbuttoncolor)
-            g.FillRectangle(baseflagcolor, buttonrect)
-            baseflagcolor.Dispose()
+            buttonbrush = New SolidBrush(thiscenterbuttoncolor)
+            g.FillRectangle(buttonbrush, buttonrect)
+            buttonbrush.Dispose()
 
             'maxima forgound symbol
             If MaximizeBox Then
@@ -1187,25 +1187,25 @@ Public Class fSkin
         End If
 
         'three bit blocks and one for text
-        'draw the toprectangle relative to coordinates from hdcMem1 at 0,0 to hdcMem1 0.0, and with size buttonrecttotal.Width x drawskintopborder - top
-        BitBlt(hdcMem1, 0, 0, buttonrecttotal.Width, drawskintopborder, hdcMem2, 0, 0, SRCCOPY)
+        'draw the toprectangle relative to coordinates from hdcwindow at 0,0 to hdcwindow 0.0, and with size windowrect.Width x drawskintopborder - top
+        BitBlt(hdcwindow, 0, 0, windowrect.Width, drawskintopborder, hdcMem2, 0, 0, SRCCOPY)
 
         'draw the left side rectangle
-        BitBlt(hdcMem1, 0, 0, drawskinsideborder, buttonrecttotal.Height, hdcMem2, 0, 0, SRCCOPY)
+        BitBlt(hdcwindow, 0, 0, drawskinsideborder, windowrect.Height, hdcMem2, 0, 0, SRCCOPY)
 
         'draw the right side rectangle
-        BitBlt(hdcMem1, buttonrecttotal.Width - drawskinsideborder, 0, drawskinsideborder, buttonrecttotal.Height, hdcMem2, buttonrecttotal.Width - drawskinsideborder, 0, SRCCOPY)
+        BitBlt(hdcwindow, windowrect.Width - drawskinsideborder, 0, drawskinsideborder, windowrect.Height, hdcMem2, windowrect.Width - drawskinsideborder, 0, SRCCOPY)
 
         'draw the bottom rectangle
-        BitBlt(hdcMem1, 0, buttonrecttotal.Height - drawskinbottomborder, buttonrecttotal.Width, drawskinbottomborder, hdcMem2, 0, buttonrecttotal.Height - drawskinbottomborder, SRCCOPY)
+        BitBlt(hdcwindow, 0, windowrect.Height - drawskinbottomborder, windowrect.Width, drawskinbottomborder, hdcMem2, 0, windowrect.Height - drawskinbottomborder, SRCCOPY)
 
         'dipose brush
         g.Dispose()
         DeleteObject(hbmMem)
         DeleteDC(hdcMem2)
-        ReleaseDC(hwnd, hdcMem1)
+        ReleaseDC(hwnd, hdcwindow)
         windowbrush.Dispose()
-        graycolor.Dispose()
+        titletextbrush.Dispose()
         textformat.Dispose()
 
     End Sub
@@ -1288,17 +1288,17 @@ Public Class fSkin
         Dim x, xdotwidth As Integer
         Dim d As Point
         Dim rs() As Rectangle
-        Dim halfheightpixel As Integer
+        Dim symbolwidth As Integer
 
         ' Converts the vertical symbol height into horizontal pixels, used only to centre the X.
         ' At factor 1 with a height of 8 and a 44-wide button, x is (44 - 8) / 2 - 1.5 = 16.5,
         ' which the Integer assignment rounds to 16.
-        halfheightpixel = monitordpixfactor * symbolheight / monitordpiyfactor
+        symbolwidth = monitordpixfactor * symbolheight / monitordpiyfactor
 
         xdotwidth = Int(3 * monitordpixfactor + 0.2)
 
         'left leg of x
-        x = (buttonarea.Width - halfheightpixel) / 2 - xdotwidth / 2
+        x = (buttonarea.Width - symbolwidth) / 2 - xdotwidth / 2
 
         ' There is one slice, one pixel high, per row. symbolheight must be at least 1, or rs(0)
         ' is out of range.

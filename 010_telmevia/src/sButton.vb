@@ -110,34 +110,34 @@ Public Class sButton
     End Sub
 
     Protected Overrides Sub OnPaint(ByVal pevent As System.Windows.Forms.PaintEventArgs)
-        Dim nativecbr As System.Drawing.Rectangle
+        Dim iconrect As System.Drawing.Rectangle
         Dim stringf As New StringFormat
         Dim brushx As SolidBrush
-        Dim cbl As ImageAttributes
-        Dim ie As Pen
-        Dim ataff As ImageAttributes
-        Dim screenr As Rectangle
+        Dim frameattributes As ImageAttributes
+        Dim focuspen As Pen
+        Dim iconattributes As ImageAttributes
+        Dim textrect As Rectangle
         Dim x As Integer
         Dim y As Integer
-        Dim myr As Integer
-        Dim foreb As Integer
-        Dim ingy As Integer
-        Dim cxo As Integer
+        Dim lookindex As Integer
+        Dim iconx As Integer
+        Dim icony As Integer
+        Dim centeredtextx As Integer
         Dim penx As Pen
         Dim colx As System.Drawing.Color
         Dim br As SolidBrush
 
-        ataff = New ImageAttributes
+        iconattributes = New ImageAttributes
         ' Without loaded images the control paints nothing at all.
         If ImageList1.Images.Count = 0 Then Exit Sub
         ' The look is chosen by priority: Frozen beats Checked, and Checked beats hover or press.
-        myr = buttonstatus
-        If checkedproperty Then myr = 2
-        If frozenproperty Then myr = 0
+        lookindex = buttonstatus
+        If checkedproperty Then lookindex = 2
+        If frozenproperty Then lookindex = 0
         ' Each state paints a 3 x 2 pixel bevel block in every corner and two shaded rows along
         ' the top and bottom edges. x runs from 3 to Width - 4, so the lines meet the corner
         ' blocks without overlapping them.
-        Select Case myr
+        Select Case lookindex
             Case 0
                 brushx = New SolidBrush(Color.FromArgb(105, 105, 105))
                 pevent.Graphics.FillRectangle(brushx, 0, 0, 1, 1)
@@ -395,70 +395,70 @@ Public Class sButton
                 penx.Dispose()
         End Select
         pevent.Graphics.InterpolationMode = Drawing2D.InterpolationMode.Bilinear
-        cbl = New ImageAttributes
+        frameattributes = New ImageAttributes
         ' Mirrored tiling stops bilinear stretching from fading the image borders toward
         ' transparent samples taken outside the source.
-        cbl.SetWrapMode(Drawing2D.WrapMode.TileFlipXY)
+        frameattributes.SetWrapMode(Drawing2D.WrapMode.TileFlipXY)
         ' The end caps fill rows 2 to Height - 3. With the default height of 24 they are 20 pixels
         ' tall, which matches the 3 x 20 image list size.
-        pevent.Graphics.DrawImage(ImageList1.Images.Item(myr), New System.Drawing.Rectangle(0, 2, 3, Me.Height - 4), 0, 0, ImageList1.Images(myr).Width, ImageList1.Images(myr).Height, GraphicsUnit.Pixel, cbl)
-        pevent.Graphics.DrawImage(ImageList2.Images.Item(myr), New System.Drawing.Rectangle(Me.Width - 3, 2, 3, Me.Height - 4), 0, 0, ImageList2.Images(myr).Width, ImageList2.Images(myr).Height, GraphicsUnit.Pixel, cbl)
+        pevent.Graphics.DrawImage(ImageList1.Images.Item(lookindex), New System.Drawing.Rectangle(0, 2, 3, Me.Height - 4), 0, 0, ImageList1.Images(lookindex).Width, ImageList1.Images(lookindex).Height, GraphicsUnit.Pixel, frameattributes)
+        pevent.Graphics.DrawImage(ImageList2.Images.Item(lookindex), New System.Drawing.Rectangle(Me.Width - 3, 2, 3, Me.Height - 4), 0, 0, ImageList2.Images(lookindex).Width, ImageList2.Images(lookindex).Height, GraphicsUnit.Pixel, frameattributes)
         ' The centre is split into two strips of (Height - 4) / 2. With height 24 the top strip
         ' starts at y 2 and the bottom strip at y 12, each 10 pixels tall, which matches the 200 x
         ' 10 image list size.
-        pevent.Graphics.DrawImage(ImageList3.Images.Item(myr), New System.Drawing.Rectangle(3, 2, Me.Width - 6, (Me.Height - 4) / 2), 0, 0, ImageList3.Images(myr).Width, ImageList3.Images(myr).Height, GraphicsUnit.Pixel, cbl)
-        pevent.Graphics.DrawImage(ImageList4.Images.Item(myr), New System.Drawing.Rectangle(3, Me.Height / 2, Me.Width - 6, (Me.Height - 4) / 2), 0, 0, ImageList4.Images(myr).Width, ImageList4.Images(myr).Height, GraphicsUnit.Pixel, cbl)
-        cbl.Dispose()
+        pevent.Graphics.DrawImage(ImageList3.Images.Item(lookindex), New System.Drawing.Rectangle(3, 2, Me.Width - 6, (Me.Height - 4) / 2), 0, 0, ImageList3.Images(lookindex).Width, ImageList3.Images(lookindex).Height, GraphicsUnit.Pixel, frameattributes)
+        pevent.Graphics.DrawImage(ImageList4.Images.Item(lookindex), New System.Drawing.Rectangle(3, Me.Height / 2, Me.Width - 6, (Me.Height - 4) / 2), 0, 0, ImageList4.Images(lookindex).Width, ImageList4.Images(lookindex).Height, GraphicsUnit.Pixel, frameattributes)
+        frameattributes.Dispose()
         ' Disabled buttons draw their text in DarkGray whatever ForeColor is set to.
         If Me.Enabled Then br = New SolidBrush(Me.ForeColor) Else colx = Color.DarkGray : br = New SolidBrush(colx)
         If Me.Image IsNot Nothing Then
             If Me.Text <> String.Empty Then
-                foreb = 5
+                iconx = 5
             Else
                 ' Without text the icon is centred. With width 72 and a 16 pixel icon it starts at
                 ' x 28.
-                foreb = (Me.Width - drawimagewidth) / 2
+                iconx = (Me.Width - drawimagewidth) / 2
             End If
-            ingy = (Me.Height - drawimageheight) / 2
+            icony = (Me.Height - drawimageheight) / 2
         End If
-        screenr.X = 0
-        screenr.Y = 0
-        screenr.Width = Me.Width
-        screenr.Height = Me.Height
+        textrect.X = 0
+        textrect.Y = 0
+        textrect.Width = Me.Width
+        textrect.Height = Me.Height
         ' In the pressed look the icon and text move one pixel right and down, which gives the
         ' sunken effect.
-        If myr = 2 Then foreb += 1 : ingy += 1 : screenr.X += 1 : screenr.Y += 1
+        If lookindex = 2 Then iconx += 1 : icony += 1 : textrect.X += 1 : textrect.Y += 1
         stringf.Alignment = StringAlignment.Center
         stringf.LineAlignment = StringAlignment.Center
         If Me.Image IsNot Nothing Then
             pevent.Graphics.InterpolationMode = Drawing2D.InterpolationMode.HighQualityBicubic
-            nativecbr = New Rectangle(foreb, ingy, drawimagewidth, drawimageheight)
+            iconrect = New Rectangle(iconx, icony, drawimagewidth, drawimageheight)
             ' Icon pixels of exactly DimGray become transparent. This is the same colour as the
             ' default BackColor.
-            ataff.SetColorKey(Color.DimGray, Color.DimGray)
-            pevent.Graphics.DrawImage(Me.Image, nativecbr, 0, 0, Me.Image.Width, Me.Image.Height, GraphicsUnit.Pixel, ataff)
-            ' cxo is where the text would start if centred in the whole button. With width 72 and
+            iconattributes.SetColorKey(Color.DimGray, Color.DimGray)
+            pevent.Graphics.DrawImage(Me.Image, iconrect, 0, 0, Me.Image.Width, Me.Image.Height, GraphicsUnit.Pixel, iconattributes)
+            ' centeredtextx is where the text would start if centred in the whole button. With width 72 and
             ' text 50 pixels wide that is 11.
-            cxo = screenr.X + CInt((screenr.Width - pevent.Graphics.MeasureString(Me.Text, Me.Font).Width) / 2)
+            centeredtextx = textrect.X + CInt((textrect.Width - pevent.Graphics.MeasureString(Me.Text, Me.Font).Width) / 2)
             pevent.Graphics.InterpolationMode = Drawing2D.InterpolationMode.Bilinear
             ' If centred text would start within 2 pixels of the icon's right edge, it is left
             ' aligned just right of the icon instead. In the example the icon spans 5 to 21, so
             ' the text moves to x 21.
-            If cxo < foreb + drawimagewidth + 2 Then screenr.X = foreb + drawimagewidth : stringf.Alignment = StringAlignment.Near
+            If centeredtextx < iconx + drawimagewidth + 2 Then textrect.X = iconx + drawimagewidth : stringf.Alignment = StringAlignment.Near
         End If
-        pevent.Graphics.DrawString(Me.Text, Me.Font, br, screenr, stringf)
+        pevent.Graphics.DrawString(Me.Text, Me.Font, br, textrect, stringf)
         ' A frozen button never shows the focus rectangle.
         If Me.Focused And Not frozenproperty Then
-            ie = New Pen(Color.Gainsboro)
-            ie.DashStyle = Drawing2D.DashStyle.Dot
+            focuspen = New Pen(Color.Gainsboro)
+            focuspen.DashStyle = Drawing2D.DashStyle.Dot
             ' The focus rectangle is inset by an eighth of the height. For height 24 that is 3,
             ' which gives a 65 x 17 rectangle on a 72 wide button.
             x = Me.Height / 8
             y = Me.Height / 8
-            pevent.Graphics.DrawRectangle(ie, x, y, Me.Width - 2 * x - 1, Me.Height - 2 * y - 1)
-            ie.Dispose()
+            pevent.Graphics.DrawRectangle(focuspen, x, y, Me.Width - 2 * x - 1, Me.Height - 2 * y - 1)
+            focuspen.Dispose()
         End If
-        ataff.Dispose()
+        iconattributes.Dispose()
         br.Dispose()
         stringf.Dispose()
     End Sub

@@ -14,9 +14,9 @@ Public Class sPanel
     End Sub
     Protected Overrides Sub OnPaint(ByVal e As System.Windows.Forms.PaintEventArgs)
         MyBase.OnPaint(e)
-        Dim bitmap As New SolidBrush(METALCOLORS.DIMMETAL)
-        e.Graphics.FillRectangle(bitmap, 0, 0, Me.Width, Me.Height)
-        bitmap.Dispose()
+        Dim brush As New SolidBrush(METALCOLORS.DIMMETAL)
+        e.Graphics.FillRectangle(brush, 0, 0, Me.Width, Me.Height)
+        brush.Dispose()
         Dim pen As New Pen(METALCOLORS.METAL)
         e.Graphics.DrawRectangle(pen, 0, 0, Me.Width - 1, Me.Height - 1)
         pen.Dispose()

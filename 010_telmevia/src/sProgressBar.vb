@@ -81,12 +81,12 @@ Public Class sProgressBar
         If monitordpixfactor > 0 Then barheight *= monitordpiyfactor
         ' The bar is vertically centred. With Height 8 and a 4 px bar, bartop is 2.
         Dim bartop As Integer = (Me.Height - barheight) / 2
-        Dim bitmap As New SolidBrush(Me.BackColor)
-        e.Graphics.FillRectangle(bitmap, 0, 0, Me.Width, Me.Height)
-        bitmap.Dispose()
-        bitmap = New SolidBrush(Me.fillcolor)
-        e.Graphics.FillRectangle(bitmap, 0, bartop, Me.Width, barheight)
-        bitmap.Dispose()
+        Dim brush As New SolidBrush(Me.BackColor)
+        e.Graphics.FillRectangle(brush, 0, 0, Me.Width, Me.Height)
+        brush.Dispose()
+        brush = New SolidBrush(Me.fillcolor)
+        e.Graphics.FillRectangle(brush, 0, bartop, Me.Width, barheight)
+        brush.Dispose()
         Dim pen As New Pen(Me.darkcolor)
         e.Graphics.DrawLine(pen, 0, bartop - 1, Me.Width - 1, bartop - 1)
         e.Graphics.DrawLine(pen, 0, bartop - 1, 0, bartop + barheight)
@@ -98,9 +98,9 @@ Public Class sProgressBar
         ' The division is floating-point, then rounded to even. For example, value 25 of 0 to 100
         ' on a 188 px control gives 0.25 * 186 = 46.5, which becomes 46.
         Dim markerwidth As Integer = (Me.valueproperty - Me.minimumproperty) / (Me.maximumproperty - Me.minimumproperty) * (Me.Width - 2)
-        bitmap = New SolidBrush(Me.activecolor)
-        e.Graphics.FillRectangle(bitmap, 1, bartop, markerwidth, barheight)
-        bitmap.Dispose()
+        brush = New SolidBrush(Me.activecolor)
+        e.Graphics.FillRectangle(brush, 1, bartop, markerwidth, barheight)
+        brush.Dispose()
     End Sub
     ''' <summary>
     ''' Reports the value under the pointer but does not move the bar. Listeners set Value
