@@ -93,11 +93,11 @@ Public Class sButton
     ''' styles change Checked first.
     ''' </summary>
     Public Sub PerformClick()
-        If checkboxstyleproperty = 0 Then
+        If checkboxstyleproperty = sButtonCheckStyle.Skin Then
             OnClick(New EventArgs)
             Exit Sub
         End If
-        If checkboxstyleproperty = 1 Then checkedproperty = Not checkedproperty
+        If checkboxstyleproperty = sButtonCheckStyle.CheckBox Then checkedproperty = Not checkedproperty
         ' Style 2 is a one-way switch: once checked, further activations return here with no
         ' event. Only setting Checked to False from code re-arms it.
         If checkboxstyleproperty = 2 Then If checkedproperty = True Then Exit Sub Else checkedproperty = Not checkedproperty
@@ -495,7 +495,7 @@ Public Class sButton
         buttonstatus = 2
         ' Checked is flipped before the base handler runs, so MouseDown and Click handlers already
         ' see the new value.
-        If checkboxstyleproperty = 1 Then checkedproperty = Not checkedproperty
+        If checkboxstyleproperty = sButtonCheckStyle.CheckBox Then checkedproperty = Not checkedproperty
         ' A checked style-2 button exits before the base handler, so no MouseDown event and no
         ' Click are raised. buttonstatus is still set to 2 above.
         If checkboxstyleproperty = 2 Then If checkedproperty = True Then Exit Sub Else checkedproperty = Not checkedproperty
