@@ -747,7 +747,7 @@ Public Class fSnapshot
         filename = infoform.TextBox1.Text
         certificate = infoform.includecertificate
         includecert = Not certificate Is Nothing
-        ' A checked CheckBox1 leaves timestamp2 at 0 for signing; the date stamp drawn on the
+        ' A checked CheckBox1 leaves signtimestamp at 0 for signing; the date stamp drawn on the
         ' image still uses the shot time.
         usetimestamp = Not infoform.CheckBox1.Checked
         datetimelocation = infoform.includedate
@@ -763,13 +763,13 @@ Public Class fSnapshot
         End Select
         infoform.Dispose()
         'save to file...
-        Dim timestamp2 As Long
+        Dim signtimestamp As Long
         If shotviewers(activeindex).basepath = String.Empty Or shotviewers(activeindex).snapshotdata Is Nothing Then
             returncode = -1
             GoTo outofhere
         End If
         If usetimestamp Then
-            timestamp2 = shotviewers(activeindex).timestamp
+            signtimestamp = shotviewers(activeindex).timestamp
         End If
         Dim timestamp = shotviewers(activeindex).timestamp
         Dim ajpegwriter As New cJPEGWriter(shotviewers(activeindex).basepath)
@@ -783,7 +783,7 @@ Public Class fSnapshot
         End If
         ' Signing runs only after the file was written with return code 0.
         If returncode = 0 And includecert Then
-            returncode = ajpegwriter.Sign(filename, certificate, includeoption, timestamp2)
+            returncode = ajpegwriter.Sign(filename, certificate, includeoption, signtimestamp)
         End If
 outofhere:
         ' 0 is success; -1, -2 and -3 each map to their own error text, and any other code shows
@@ -857,7 +857,7 @@ outofhere:
         Dim mysqlresults As cASQLResultSet
         Dim deletedcount As Integer
         Dim snapshotid As Integer
-        Dim querycondition As String
+        Dim query As String
         If TreeView1.SelectedNode Is Nothing Then Return
         If nodetoremove.Level = 0 Then
             MsgBox2(Me, GetText(Me.Name, 34), MsgBoxStyle.Critical, "NORTEVIO Security", 0)
@@ -877,8 +877,8 @@ outofhere:
                 enddate = startdate.AddDays(1)
         End Select
 
-        querycondition = "SELECT id FROM snapshots WHERE shotdate>=" & cConvert.ToString(ASQLSaveDate(startdate)) & " AND shotdate<" & cConvert.ToString(ASQLSaveDate(enddate))
-        mysqlresults = observerdata.RunResult(querycondition)
+        query = "SELECT id FROM snapshots WHERE shotdate>=" & cConvert.ToString(ASQLSaveDate(startdate)) & " AND shotdate<" & cConvert.ToString(ASQLSaveDate(enddate))
+        mysqlresults = observerdata.RunResult(query)
         ' Iterates its own result set because deletesnapshot replaces the shared observerset on
         ' every call.
         While mysqlresults.Read
