@@ -85,15 +85,12 @@ Public Class fShotExport
         If mastercloseflag Then
             Exit Sub
         End If
-        Dim value As String
 
         If SaveFileDialog1.ShowDialog(Me) <> Windows.Forms.DialogResult.OK Then
             Exit Sub
         End If
 
-        value = SaveFileDialog1.FileName
-
-        TextBox1.Text = value
+        TextBox1.Text = SaveFileDialog1.FileName
 
 
     End Sub

@@ -231,11 +231,9 @@ Public Class fSnapshot
     ''' condition is appended without a separator, so it must start with a space or be empty.
     ''' </summary>
     Private Function gettotalitems(ByVal condition As String) As Integer
-        Dim totalitems As Integer
         observerset = observerdata.RunResult("SELECT COUNT(*) FROM SNAPSHOTS" & condition)
         observerset.Read()
-        totalitems = ToInteger(observerset.Item(0))
-        Return totalitems
+        Return ToInteger(observerset.Item(0))
     End Function
 
     Private Sub resetpage()
@@ -695,13 +693,11 @@ Public Class fSnapshot
         Dim yearvalue As Integer
         Dim monthvalue As Integer
         Dim dayvalue As Integer
-        Dim vdate As Date
         vbytearray = System.BitConverter.GetBytes(key)
         yearvalue = System.BitConverter.ToInt16(vbytearray, 2)
         monthvalue = vbytearray(1)
         dayvalue = vbytearray(0)
-        vdate = New Date(yearvalue, monthvalue, dayvalue)
-        Return vdate
+        Return New Date(yearvalue, monthvalue, dayvalue)
     End Function
 
     Private Sub TreeView1_AfterSelect(sender As Object, e As TreeViewEventArgs) Handles TreeView1.AfterSelect
