@@ -27,7 +27,7 @@ Public Class fMap
     Private Const HOVERSIZE As Integer = 10
 
     ''' <summary>
-    ''' Viewer loops use 0 To 4 literally and must follow this value.
+    ''' Viewer loops run 0 To MAXVIEW - 1.
     ''' </summary>
     Private Const MAXVIEW As Integer = 5
 
@@ -244,7 +244,7 @@ Public Class fMap
         ' Already the shown level: nothing is reset and True is returned. Unlike a click in the
         ' tree, this method never raises MapLevelChanged.
         If node.Checked Then Return True
-        For i As Integer = 0 To 4
+        For i As Integer = 0 To MAXVIEW - 1
             closeliveviewer(i)
         Next i
         If checkednode IsNot Nothing Then
@@ -383,7 +383,7 @@ Public Class fMap
         GetControlArray(Panel3, functionbuttons, "UcPanelButton1")
         ' Covers 0..MAXFUNCTIONS-1; empty slots stay Nothing. Option buttons switch tools through
         ' CheckedChanged, the others act once on Click.
-        For i As Integer = 0 To 49
+        For i As Integer = 0 To MAXFUNCTIONS - 1
             If Not functionbuttons(i) Is Nothing Then
                 If functionbuttons(i).CheckBoxStyle Then
                     AddHandler functionbuttons(i).CheckedChanged, AddressOf functioncheckedchangedhandler
@@ -401,7 +401,7 @@ Public Class fMap
     End Sub
 
     Private Sub closefunctions()
-        For i As Integer = 0 To 49
+        For i As Integer = 0 To MAXFUNCTIONS - 1
             If Not functionbuttons(i) Is Nothing Then
                 If functionbuttons(i).CheckBoxStyle Then
                     RemoveHandler functionbuttons(i).CheckedChanged, AddressOf functioncheckedchangedhandler
@@ -488,7 +488,7 @@ Public Class fMap
         ' Index 0 is the last layer drawn. Viewers are moved once per redraw to follow their map
         ' points, keeping the LAUNCHPAN offset they were opened with.
         If e.index <> 0 Then Exit Sub
-        For i As Integer = 0 To 4
+        For i As Integer = 0 To MAXVIEW - 1
             If liveviewers(i).Visible Then
                 dispoint = New Point
                 dispoint.X = liveviewmappoints(i).X
@@ -978,7 +978,7 @@ Public Class fMap
             maplevel.visible = True
             checkednode = e.Node
             ' Open viewers belong to the old level's devices, so they close on every level change.
-            For i As Integer = 0 To 4
+            For i As Integer = 0 To MAXVIEW - 1
                 closeliveviewer(i)
             Next i
             updateextent(maplevel)
@@ -1224,7 +1224,7 @@ Public Class fMap
 
     Private Sub openliveviewer(ByVal serverid As Short, ByVal deviceid As Short, ByVal mappoint As System.Drawing.PointF, ByVal x As Integer, ByVal y As Integer)
         Dim selectindex As Integer = -1
-        For i As Integer = 0 To 4
+        For i As Integer = 0 To MAXVIEW - 1
             If liveviewservers(i) = serverid And liveviewdevices(i) = deviceid Then
                 selectindex = i
                 Exit For
@@ -1235,9 +1235,9 @@ Public Class fMap
         If selectindex = -1 Then
             selectindex = activeview
             activeview += 1
-            If activeview = 5 Then activeview = 0
+            If activeview = MAXVIEW Then activeview = 0
         End If
-        liveviewers(selectindex).Location = New System.Drawing.Point(x + 10, y + 10)
+        liveviewers(selectindex).Location = New System.Drawing.Point(x + LAUNCHPAN, y + LAUNCHPAN)
         liveviewers(selectindex).BringToFront()
         liveviewers(selectindex).Visible = True
         ' Close then Open restarts the viewer before the stream is requested, also when it already
@@ -1282,7 +1282,7 @@ Public Class fMap
     Private Sub UcPanelButton2_CheckedChanged(ByVal sender As Object) Handles UcPanelButton2.CheckedChanged
         If activefunction = -1 Then Exit Sub
         If Not UcPanelButton2.Checked Then
-            For i As Integer = 0 To 4
+            For i As Integer = 0 To MAXVIEW - 1
                 closeliveviewer(i)
             Next i
         End If
@@ -1617,7 +1617,7 @@ Public Class fMap
 
     Private Sub resetmap()
 
-        For i As Integer = 0 To 4
+        For i As Integer = 0 To MAXVIEW - 1
             closeliveviewer(i)
         Next i
         maplevels.Clear()
