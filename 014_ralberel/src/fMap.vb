@@ -364,17 +364,17 @@ Public Class fMap
     ''' passed ByVal; afterwards width and height are not negative.
     ''' </summary>
     Private Sub checkrectangle(ByVal rec As Rectangle)
-        Dim dblDummy As Double
+        Dim swap As Double
 
         If rec.Width < 0 Then
-            dblDummy = rec.Left
+            swap = rec.Left
             rec.Left = rec.Right
-            rec.Right = dblDummy
+            rec.Right = swap
         End If
         If rec.Height < 0 Then
-            dblDummy = rec.Top
+            swap = rec.Top
             rec.Top = rec.Bottom
-            rec.Bottom = dblDummy
+            rec.Bottom = swap
         End If
 
     End Sub
@@ -520,7 +520,7 @@ Public Class fMap
         Dim checkellipse As Ellipse
         Dim checkrect As Rectangle
         Dim coorpoint As Point
-        Dim countevents, count, color As Integer
+        Dim countevents, count, levelid As Integer
 
         If Not mapdataflag Then Exit Sub
 
@@ -590,12 +590,11 @@ Public Class fMap
 
                 Case 10
                     If checkednode IsNot Nothing Then
-                        ' color holds the level id of the checked node here. Placement is
-                        ' one-shot: afterwards the pan tool is restored and buttons 10 and 11 are
-                        ' disabled.
-                        color = cConvert.ToInteger(checkednode.Name)
+                        ' Placement is one-shot: afterwards the pan tool is restored and buttons
+                        ' 10 and 11 are disabled.
+                        levelid = cConvert.ToInteger(checkednode.Name)
                         coorpoint = Me.AxMap1.ToMapPoint(e.x, e.y)
-                        RaiseEvent SymbolLocated(color, coorpoint.X, coorpoint.Y)
+                        RaiseEvent SymbolLocated(levelid, coorpoint.X, coorpoint.Y)
                     End If
 
                     UcPanelButton1_0.Checked = True
@@ -782,15 +781,15 @@ Public Class fMap
     End Sub
 
     Private Sub functionaddraster()
-        Dim proceed As Boolean
+        Dim insertbefore As Boolean
         MsgBox2(getcontainerform, GetText(Me.Name, 12), vbInformation, "NORTEVIO Security", vbOKOnly)
-        Dim froot As New fNewLevel
+        Dim levelform As New fNewLevel
         Dim maplevelname As String = String.Empty
-        If froot.ShowDialog(Me) = Windows.Forms.DialogResult.OK Then
-            maplevelname = froot.resultname
-            proceed = froot.resultbefore
+        If levelform.ShowDialog(Me) = Windows.Forms.DialogResult.OK Then
+            maplevelname = levelform.resultname
+            insertbefore = levelform.resultbefore
         End If
-        froot.Dispose()
+        levelform.Dispose()
         If maplevelname = String.Empty Then Exit Sub
         If mastercloseflag Then Exit Sub
         If OpenFileDialog1.ShowDialog(Me) <> Windows.Forms.DialogResult.OK Then Exit Sub
@@ -814,7 +813,7 @@ Public Class fMap
         mynewkey = 100
         If checkednode IsNot Nothing Then
             mynewkey = cConvert.ToInteger(checkednode.Name)
-            mynewkey += IIf(proceed, -1, 1)
+            mynewkey += IIf(insertbefore, -1, 1)
             If mynewkey < 100 Then mynewkey = 100
         End If
         observerdata.EnsureAtomicStart()
@@ -1146,14 +1145,14 @@ Public Class fMap
     ''' </summary>
     Private Function getcolorindex(ByVal ticks As Long) As Integer
         Dim currenticks As Long = Date.UtcNow.Ticks
-        Dim theminutes As Long = 600000000L
+        Dim ticksperminute As Long = 600000000L
         Dim usedticks As Long = currenticks - ticks
         ' Ticks are 100 ns units, so 600,000,000 is one minute, and the thresholds add up.
         ' Example: mapeventtime1..3 of 5, 10 and 15 give colour 0 under 5 minutes, 1 under 15, 2
         ' under 30 and -1 after that. Event ticks must come from UtcNow for the age to be right.
-        If usedticks < atslocal.mapeventtime1 * theminutes Then Return 0
-        If usedticks < (atslocal.mapeventtime1 + atslocal.mapeventtime2) * theminutes Then Return 1
-        If usedticks < (atslocal.mapeventtime1 + atslocal.mapeventtime2 + atslocal.mapeventtime3) * theminutes Then Return 2
+        If usedticks < atslocal.mapeventtime1 * ticksperminute Then Return 0
+        If usedticks < (atslocal.mapeventtime1 + atslocal.mapeventtime2) * ticksperminute Then Return 1
+        If usedticks < (atslocal.mapeventtime1 + atslocal.mapeventtime2 + atslocal.mapeventtime3) * ticksperminute Then Return 2
         Return -1
     End Function
 
@@ -1359,7 +1358,7 @@ Public Class fMap
     ''' Builds the layers of both maps and the tree from maplevels; loadmap must run first.
     ''' </summary>
     Private Sub initmap()
-        Dim dataset, emptylayer As String
+        Dim levelkey, emptylayer As String
         Dim datalayer As GeoDataset
         Dim imagelayer1, imagelayer2 As ImageLayer
         Dim maplayer1, maplayer2 As MapLayer
@@ -1582,18 +1581,18 @@ Public Class fMap
         'Treeview aanvullen met maplayers
 
         For i As Integer = 0 To maplevels.Count - 1
-            dataset = cConvert.ToString(maplevels(i).id)
+            levelkey = cConvert.ToString(maplevels(i).id)
             For j As Integer = 0 To maplevels(i).maplayers.Count - 1
                 If maplevels(i).maplayers(j).type = "VECTOR" Then
                     emptylayer = " (V)"
                 Else
                     emptylayer = " (R)"
                 End If
-                Me.TreeView1.Nodes(dataset).Nodes.Insert(0, maplevels(i).maplayers(j).name, maplevels(i).maplayers(j).usertext + emptylayer)
+                Me.TreeView1.Nodes(levelkey).Nodes.Insert(0, maplevels(i).maplayers(j).name, maplevels(i).maplayers(j).usertext + emptylayer)
                 'vink ook maplayers aan
                 If maplevels(i).maplayers(j).visible Then
                     ' Layer nodes are checked in code, so AfterCheck ignores these changes.
-                    Me.TreeView1.Nodes(dataset).Nodes(0).Checked = True
+                    Me.TreeView1.Nodes(levelkey).Nodes(0).Checked = True
                 End If
             Next j
         Next i
