@@ -1167,7 +1167,6 @@ Public Class fMap
     End Sub
 
     Private Sub tiptimer_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tiptimer.Tick
-        Dim alias1 As String
         Dim serverid, deviceid As Short
         Dim splitvalue() As String
         Dim viewpoint As System.Drawing.PointF
@@ -1199,8 +1198,7 @@ Public Class fMap
                     serverid = cConvert.ToShort(splitvalue(2))
                     deviceid = cConvert.ToShort(splitvalue(3))
                     ' Server numbers from the tag are passed minus one here and to OpenMedia.
-                    alias1 = GetDeviceTextSimple(CShort(serverid - 1), deviceid)
-                    tooltiplabel.Text = alias1
+                    tooltiplabel.Text = GetDeviceTextSimple(CShort(serverid - 1), deviceid)
 
                     ' Screen coordinates are relative to AxMap1, which sits at the top left of
                     ' Panel1, so Panel1's position turns them into form coordinates.
