@@ -268,37 +268,37 @@ Public Class fPrint
                 e.Graphics.FillRectangle(brushlightgray, New Rectangle(e.MarginBounds.Left, ypos, e.MarginBounds.Width, height))
             End If
             'column for Z
-            Dim rectf As New SizeF(columnwidths(0), height) 'lengte rechten ruimte kolommen
-            Dim droiteRface As New RectangleF(New PointF(e.MarginBounds.Left, ypos + 1), rectf)
-            e.Graphics.DrawString(devicereportrecordlist(i).id, fontgrootSub, Brushes.Black, droiteRface)
+            Dim cellsize As New SizeF(columnwidths(0), height) 'lengte rechten ruimte kolommen
+            Dim cellrect As New RectangleF(New PointF(e.MarginBounds.Left, ypos + 1), cellsize)
+            e.Graphics.DrawString(devicereportrecordlist(i).id, fontgrootSub, Brushes.Black, cellrect)
             'column for A1
-            rectf = New SizeF(columnwidths(1), height) 'lengte (naam)linkse ruimte kolommen (A)
-            droiteRface = New RectangleF(New PointF(e.MarginBounds.Left + columnwidths(0), ypos + 1), rectf)
-            e.Graphics.DrawString(devicereportrecordlist(i).name, fontgrootSub, Brushes.Black, droiteRface)
+            cellsize = New SizeF(columnwidths(1), height) 'lengte (naam)linkse ruimte kolommen (A)
+            cellrect = New RectangleF(New PointF(e.MarginBounds.Left + columnwidths(0), ypos + 1), cellsize)
+            e.Graphics.DrawString(devicereportrecordlist(i).name, fontgrootSub, Brushes.Black, cellrect)
             'column for A2
-            rectf = New SizeF(columnwidths(1), height) 'lengte rechten ruimte kolommen
-            droiteRface = New RectangleF(New PointF(e.MarginBounds.Left + columnwidths(0) + columnwidths(1), ypos + 1), rectf)
-            e.Graphics.DrawString(devicereportrecordlist(i).type, fontgrootSub, Brushes.Black, droiteRface)
+            cellsize = New SizeF(columnwidths(1), height) 'lengte rechten ruimte kolommen
+            cellrect = New RectangleF(New PointF(e.MarginBounds.Left + columnwidths(0) + columnwidths(1), ypos + 1), cellsize)
+            e.Graphics.DrawString(devicereportrecordlist(i).type, fontgrootSub, Brushes.Black, cellrect)
             'column for B1
-            rectf = New SizeF(columnwidths(1), height) 'lengte rechten ruimte kolommen
-            droiteRface = New RectangleF(New PointF(e.MarginBounds.Left + columnwidths(0) + columnwidths(1) + columnwidths(2), ypos + 1), rectf)
-            e.Graphics.DrawString(devicereportrecordlist(i).address, fontgrootSub, Brushes.Black, droiteRface)
+            cellsize = New SizeF(columnwidths(1), height) 'lengte rechten ruimte kolommen
+            cellrect = New RectangleF(New PointF(e.MarginBounds.Left + columnwidths(0) + columnwidths(1) + columnwidths(2), ypos + 1), cellsize)
+            e.Graphics.DrawString(devicereportrecordlist(i).address, fontgrootSub, Brushes.Black, cellrect)
             'column for B2
-            rectf = New SizeF(columnwidths(1), height) 'lengte rechten ruimte kolommen
-            droiteRface = New RectangleF(New PointF(e.MarginBounds.Left + columnwidths(0) + columnwidths(1) + columnwidths(2) + columnwidths(3), ypos + 1), rectf)
-            e.Graphics.DrawString(devicereportrecordlist(i).port, fontgrootSub, Brushes.Black, droiteRface)
+            cellsize = New SizeF(columnwidths(1), height) 'lengte rechten ruimte kolommen
+            cellrect = New RectangleF(New PointF(e.MarginBounds.Left + columnwidths(0) + columnwidths(1) + columnwidths(2) + columnwidths(3), ypos + 1), cellsize)
+            e.Graphics.DrawString(devicereportrecordlist(i).port, fontgrootSub, Brushes.Black, cellrect)
             'column for C1 
-            rectf = New SizeF(columnwidths(1), height) 'lengte rechten ruimte kolommen
-            droiteRface = New RectangleF(New PointF(e.MarginBounds.Left + columnwidths(0) + columnwidths(1) + columnwidths(2) + columnwidths(3) + columnwidths(4), ypos + 1), rectf)
-            e.Graphics.DrawString(devicereportrecordlist(i).user, fontgrootSub, Brushes.Black, droiteRface)
+            cellsize = New SizeF(columnwidths(1), height) 'lengte rechten ruimte kolommen
+            cellrect = New RectangleF(New PointF(e.MarginBounds.Left + columnwidths(0) + columnwidths(1) + columnwidths(2) + columnwidths(3) + columnwidths(4), ypos + 1), cellsize)
+            e.Graphics.DrawString(devicereportrecordlist(i).user, fontgrootSub, Brushes.Black, cellrect)
             'column for C2 
-            rectf = New SizeF(columnwidths(1), height) 'lengte rechten ruimte kolommen
-            droiteRface = New RectangleF(New PointF(e.MarginBounds.Left + columnwidths(0) + columnwidths(1) + columnwidths(2) + columnwidths(3) + columnwidths(4) + columnwidths(5), ypos + 1), rectf)
-            e.Graphics.DrawString(devicereportrecordlist(i).ptz, fontgrootSub, Brushes.Black, droiteRface)
+            cellsize = New SizeF(columnwidths(1), height) 'lengte rechten ruimte kolommen
+            cellrect = New RectangleF(New PointF(e.MarginBounds.Left + columnwidths(0) + columnwidths(1) + columnwidths(2) + columnwidths(3) + columnwidths(4) + columnwidths(5), ypos + 1), cellsize)
+            e.Graphics.DrawString(devicereportrecordlist(i).ptz, fontgrootSub, Brushes.Black, cellrect)
             'column for D  
-            rectf = New SizeF(columnwidths(1), height) 'lengte rechten ruimte kolommen
-            droiteRface = New RectangleF(New PointF(e.MarginBounds.Left + columnwidths(0) + columnwidths(1) + columnwidths(2) + columnwidths(3) + columnwidths(4) + columnwidths(5) + columnwidths(6), ypos + 1), rectf)
-            e.Graphics.DrawString(devicereportrecordlist(i).rule, fontgrootSub, Brushes.Black, droiteRface)
+            cellsize = New SizeF(columnwidths(1), height) 'lengte rechten ruimte kolommen
+            cellrect = New RectangleF(New PointF(e.MarginBounds.Left + columnwidths(0) + columnwidths(1) + columnwidths(2) + columnwidths(3) + columnwidths(4) + columnwidths(5) + columnwidths(6), ypos + 1), cellsize)
+            e.Graphics.DrawString(devicereportrecordlist(i).rule, fontgrootSub, Brushes.Black, cellrect)
 
             ypos = ypos + height
             statusoffset = statusoffset + 1
@@ -411,26 +411,26 @@ Public Class fPrint
                 e.Graphics.FillRectangle(brushlightgray, New Rectangle(e.MarginBounds.Left, ypos, e.MarginBounds.Width, height))
             End If
             'column for date/time
-            Dim rectf As New SizeF(columnwidths(0), height)
-            Dim droiteRface As New RectangleF(New PointF(e.MarginBounds.Left, ypos + 1), rectf)
-            e.Graphics.DrawString(alarmreportrecordlist(i).alarmtime, fontgrootSub, Brushes.Black, droiteRface)
+            Dim cellsize As New SizeF(columnwidths(0), height)
+            Dim cellrect As New RectangleF(New PointF(e.MarginBounds.Left, ypos + 1), cellsize)
+            e.Graphics.DrawString(alarmreportrecordlist(i).alarmtime, fontgrootSub, Brushes.Black, cellrect)
             'column for device
-            rectf = New SizeF(columnwidths(1), height)
-            droiteRface = New RectangleF(New PointF(e.MarginBounds.Left + columnwidths(0), ypos + 1), rectf)
-            e.Graphics.DrawString(alarmreportrecordlist(i).alarmdevice, fontgrootSub, Brushes.Black, droiteRface)
+            cellsize = New SizeF(columnwidths(1), height)
+            cellrect = New RectangleF(New PointF(e.MarginBounds.Left + columnwidths(0), ypos + 1), cellsize)
+            e.Graphics.DrawString(alarmreportrecordlist(i).alarmdevice, fontgrootSub, Brushes.Black, cellrect)
             'column for source
-            rectf = New SizeF(columnwidths(2), height)
-            droiteRface = New RectangleF(New PointF(e.MarginBounds.Left + columnwidths(0) + columnwidths(1), ypos + 1), rectf)
-            e.Graphics.DrawString(alarmreportrecordlist(i).alarmsource, fontgrootSub, Brushes.Black, droiteRface)
+            cellsize = New SizeF(columnwidths(2), height)
+            cellrect = New RectangleF(New PointF(e.MarginBounds.Left + columnwidths(0) + columnwidths(1), ypos + 1), cellsize)
+            e.Graphics.DrawString(alarmreportrecordlist(i).alarmsource, fontgrootSub, Brushes.Black, cellrect)
             'column for data
-            rectf = New SizeF(columnwidths(3), height)
-            droiteRface = New RectangleF(New PointF(e.MarginBounds.Left + columnwidths(0) + columnwidths(1) + columnwidths(2), ypos + 1), rectf)
-            e.Graphics.DrawString(alarmreportrecordlist(i).alarmdata, fontgrootSub, Brushes.Black, droiteRface)
+            cellsize = New SizeF(columnwidths(3), height)
+            cellrect = New RectangleF(New PointF(e.MarginBounds.Left + columnwidths(0) + columnwidths(1) + columnwidths(2), ypos + 1), cellsize)
+            e.Graphics.DrawString(alarmreportrecordlist(i).alarmdata, fontgrootSub, Brushes.Black, cellrect)
             'column comment
-            rectf = New SizeF(columnwidths(4), height)
-            droiteRface = New RectangleF(New PointF(e.MarginBounds.Left + columnwidths(0) + columnwidths(1) + columnwidths(2) + columnwidths(3), ypos + 1), rectf)
+            cellsize = New SizeF(columnwidths(4), height)
+            cellrect = New RectangleF(New PointF(e.MarginBounds.Left + columnwidths(0) + columnwidths(1) + columnwidths(2) + columnwidths(3), ypos + 1), cellsize)
             ' Only the latest comment fits on the row; see getalarmcommentshort.
-            e.Graphics.DrawString(getalarmcommentshort(alarmreportrecordlist(i).alarmcomment), fontgrootSub, Brushes.Black, droiteRface)
+            e.Graphics.DrawString(getalarmcommentshort(alarmreportrecordlist(i).alarmcomment), fontgrootSub, Brushes.Black, cellrect)
             'prepare for next alarm
             ypos = ypos + height
             statusoffset = statusoffset + 1
