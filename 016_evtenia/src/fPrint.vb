@@ -644,8 +644,6 @@ Public Class fPrint
     Private Function getalarmcommentshort(ByVal comment As String) As String
         If comment = "" Then Return ""
 
-        Dim founditem As String
-
         'get last comment
         Dim alarmcomments() As String = comment.Split(New String() {"<ateascomment>"}, StringSplitOptions.RemoveEmptyEntries)
         Dim alarmcomment() As String = alarmcomments(UBound(alarmcomments)).Split(New Char() {"|"c}, 4)
@@ -653,9 +651,7 @@ Public Class fPrint
         Dim userid As Integer = ToInteger(alarmcomment(2))
         Dim timestamp As Date = Date.FromFileTimeUtc(alarmtime).ToLocalTime
         ' No year is shown because the report covers a single day.
-        founditem = Format(timestamp, "d.M HH:mm:ss") & " (" & GetUserName(userid) & "): " & alarmcomment(3)
-
-        Return founditem
+        Return Format(timestamp, "d.M HH:mm:ss") & " (" & GetUserName(userid) & "): " & alarmcomment(3)
     End Function
 
 #Region "Print Status"
