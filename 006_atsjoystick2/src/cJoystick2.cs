@@ -267,7 +267,7 @@ namespace atsjoystick2
 					{
 						// This is 10000 - 200 = 9800, so the last 2% of travel already reads as
 						// full deflection.
-						_op.Saturation = 10000 - SATURATION;
+						_op.Saturation = FULLRANGE - SATURATION;
 					}
 					catch
 					{
