@@ -33,7 +33,7 @@ namespace atsdecode
         public byte[] DecodeAudioSample(byte[] sampledata, int samplesize)
         {
             //The sample must hold the 28 byte header and lie within the buffer
-            if (sampledata == null || samplesize < 28 || samplesize > sampledata.Length)
+            if (sampledata == null || samplesize < cSample.HEADERSIZE || samplesize > sampledata.Length)
             {
                 return null;
             }
@@ -51,7 +51,7 @@ namespace atsdecode
             }
             if (samplesize != audiosamplesize)//for ADTS
             {
-                if (!((int)tempaudiosubtype >= 20 & (int)tempaudiosubtype <= 36))
+                if (!((int)tempaudiosubtype >= (int)AudioSubTypeEnum.AAC2AudioPayload & (int)tempaudiosubtype <= (int)AudioSubTypeEnum.AAC2AudioPayload_pc_m_rf))
                 {
                     processstart = true;
                 }
@@ -79,7 +79,7 @@ namespace atsdecode
             decodedsounddata = null;
 
             //Sound output
-            coreplayer.RenderMPEGAudioSample(audiotag, sampledata, samplesize - 28, 28, frametimemsec, 0, 1);
+            coreplayer.RenderMPEGAudioSample(audiotag, sampledata, samplesize - cSample.HEADERSIZE, cSample.HEADERSIZE, frametimemsec, 0, 1);
 
             //Prevent sample from being pin out by GC
             GC.KeepAlive(sampledata);
@@ -146,7 +146,7 @@ namespace atsdecode
             int headersize;
             if (soundmode != 255)
             {
-                headersize = audiosamplesize - 28;
+                headersize = audiosamplesize - cSample.HEADERSIZE;
             }
             else  // isADTS
             {

@@ -78,7 +78,7 @@ namespace atsdecode
             Buffer.BlockCopy(BitConverter.GetBytes(dataoffset), 0, decodedbitmap, 10, 4);
 
             //Information from event arguments
-            Marshal.Copy(pbitmapinfo, decodedbitmap, 14, 40);
+            Marshal.Copy(pbitmapinfo, decodedbitmap, cShared.BITMAPFILEHEADERSIZE, cShared.BITMAPINFOHEADERSIZE);
             Marshal.Copy(pbitmapdata, decodedbitmap, dataoffset, bitmapdatalength);
         }
     }

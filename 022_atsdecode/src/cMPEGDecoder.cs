@@ -54,18 +54,18 @@ namespace atsdecode
 
             //Inspection of processing continuation
             //When mpegstatusex!=1, processing is continued only at Key.
-            if (actualmediatypeid == VideoTypeEnum.MPEG2 && mpegstatusex == 0 && samplesubtype != 11)
+            if (actualmediatypeid == VideoTypeEnum.MPEG2 && mpegstatusex == 0 && samplesubtype != (short)VideoSubTypeEnum.MPEG4INTRAFRAME)
             {
                 return null;
             }
-            if (actualmediatypeid == VideoTypeEnum.H264 && mpegstatusex == 0 && samplesubtype != 21)
+            if (actualmediatypeid == VideoTypeEnum.H264 && mpegstatusex == 0 && samplesubtype != (short)VideoSubTypeEnum.H264INTRAFRAMENORMAL)
             {
                 return null;
             }
 
             //Content of the case of the Key
-            if ((actualmediatypeid == VideoTypeEnum.MPEG2 & samplesubtype == 11) |
-                (actualmediatypeid == VideoTypeEnum.H264 & samplesubtype == 21))
+            if ((actualmediatypeid == VideoTypeEnum.MPEG2 & samplesubtype == (short)VideoSubTypeEnum.MPEG4INTRAFRAME) |
+                (actualmediatypeid == VideoTypeEnum.H264 & samplesubtype == (short)VideoSubTypeEnum.H264INTRAFRAMENORMAL))
             {
                 int mediatypeseries = 0;
                 int mediatypelength = 0;
@@ -261,7 +261,7 @@ namespace atsdecode
             Buffer.BlockCopy(BitConverter.GetBytes(dataoffset), 0, decodedbitmap, 10, 4);
 
             //Information Stock from Event Arguments
-            Marshal.Copy(pbitmapinfo, decodedbitmap, 14, 40);
+            Marshal.Copy(pbitmapinfo, decodedbitmap, cShared.BITMAPFILEHEADERSIZE, cShared.BITMAPINFOHEADERSIZE);
             Marshal.Copy(pbitmapdata, decodedbitmap, dataoffset, bitmapdatalength);
         }
 
@@ -279,7 +279,7 @@ namespace atsdecode
 
             mediatypelength = BitConverter.ToInt16(sampledata, headeroffset + 2);
             if (mediatypelength <= 0 |
-                 mediatypelength >= samplesize - 28 - 2 - 2 //Because there is a possibility that maximum exists, a return value is not performed at equal.
+                 mediatypelength >= samplesize - cSample.HEADERSIZE - 2 - 2 //Because there is a possibility that maximum exists, a return value is not performed at equal.
                  )
             {
                 //MediaType length is incorrect
@@ -288,7 +288,7 @@ namespace atsdecode
 
             configheaderlength = BitConverter.ToInt16(sampledata, headeroffset + 2 + 2 + mediatypelength);
             if (configheaderlength <= 0 |
-                 configheaderlength >= samplesize - 28 - 2 - 2 - mediatypelength //Because there is a possibility that maximum exists, a return value is not performed at equal.
+                 configheaderlength >= samplesize - cSample.HEADERSIZE - 2 - 2 - mediatypelength //Because there is a possibility that maximum exists, a return value is not performed at equal.
                  )
             {
                 //ConfigHeader length is incorrect
