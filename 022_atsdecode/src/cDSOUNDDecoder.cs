@@ -39,8 +39,8 @@ namespace atsdecode
             }
 
             AudioSubTypeEnum tempaudiosubtype = (AudioSubTypeEnum)sampledata[2];
-            Int16 audiotag = BitConverter.ToInt16(sampledata, 26);
-            Int64 frametimemsec = BitConverter.ToInt64(sampledata, 6);
+            Int16 sampleflags = BitConverter.ToInt16(sampledata, 26);
+            Int64 absolutetimestamp = BitConverter.ToInt64(sampledata, 6);
 
             //Process start flag
             bool processstart = false;
@@ -79,7 +79,7 @@ namespace atsdecode
             decodedsounddata = null;
 
             //Sound output
-            coreplayer.RenderMPEGAudioSample(audiotag, sampledata, samplesize - cSample.HEADERSIZE, cSample.HEADERSIZE, frametimemsec, 0, 1);
+            coreplayer.RenderMPEGAudioSample(sampleflags, sampledata, samplesize - cSample.HEADERSIZE, cSample.HEADERSIZE, absolutetimestamp, 0, 1);
 
             //Prevent sample from being pin out by GC
             GC.KeepAlive(sampledata);
@@ -88,21 +88,21 @@ namespace atsdecode
 
         private void opencore()
         {
-            int soundmode;
+            int formattag;
 
             switch (audiosubtype)
             {
                 case AudioSubTypeEnum.MPEG1AudioPayload:
-                    soundmode = 495;
+                    formattag = 495;
                     break;
                 case AudioSubTypeEnum.LPCMAudioPayload:
-                    soundmode = 496;
+                    formattag = 496;
                     break;
                 case AudioSubTypeEnum.AC3AudioPayload:
-                    soundmode = 751;
+                    formattag = 751;
                     break;
                 case AudioSubTypeEnum.AC3AudioSyncFrame:
-                    soundmode = 1007;
+                    formattag = 1007;
                     break;
                 case AudioSubTypeEnum.AAC2AudioPayload://ADTS
 
@@ -125,10 +125,10 @@ namespace atsdecode
                 case AudioSubTypeEnum.AAC2AudioPayload_pc_m_a2:
                 case AudioSubTypeEnum.AAC2AudioPayload_pc_m_a3:
                 case AudioSubTypeEnum.AAC2AudioPayload_pc_m_rf:
-                    soundmode = 255;
+                    formattag = 255;
                     break;
                 case AudioSubTypeEnum.LATMAACAudioPayload:
-                    soundmode = 10005;
+                    formattag = 10005;
                     break;
                 case AudioSubTypeEnum.MPEG1AudioPesPayload:
                 case AudioSubTypeEnum.MPEG1AudioOutputPesPayload:
@@ -142,23 +142,23 @@ namespace atsdecode
                     return;
             }
 
-            //Header size
-            int headersize;
-            if (soundmode != 255)
+            //Data size
+            int datasize;
+            if (formattag != 255)
             {
-                headersize = audiosamplesize - cSample.HEADERSIZE;
+                datasize = audiosamplesize - cSample.HEADERSIZE;
             }
             else  // isADTS
             {
-                headersize = 0;
+                datasize = 0;
             }
 
             //Open
-            int audiostatus;
-            audiostatus = coreplayer.Open(soundmode, (int)audiosubtype, headersize, 1);
+            int openresult;
+            openresult = coreplayer.Open(formattag, (int)audiosubtype, datasize, 1);
 
             //Decision of open result
-            this.audiostatus = (audiostatus == 0);
+            this.audiostatus = (openresult == 0);
         }
 
         private void closecore()
@@ -176,13 +176,13 @@ namespace atsdecode
                 return;
             }
 
-            IntPtr pCMediaSample;
+            IntPtr prawdata;
 
-            pCMediaSample = new IntPtr(rawdata);
+            prawdata = new IntPtr(rawdata);
 
             decodedsounddata = new byte[rawdatasize];
 
-            Marshal.Copy(pCMediaSample, decodedsounddata, 0, rawdatasize);
+            Marshal.Copy(prawdata, decodedsounddata, 0, rawdatasize);
         }
     }
 }

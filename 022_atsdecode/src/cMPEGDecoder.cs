@@ -127,25 +127,25 @@ namespace atsdecode
 
             decodedbitmap = null;
 
-            int mpegvieweristatus;
+            int mpegviewerstatus;
 
             //Output to Screen
             try
             {
-                mpegvieweristatus = coreviewer.RenderMPEGVideoSample(	sampleflags,
+                mpegviewerstatus = coreviewer.RenderMPEGVideoSample(	sampleflags,
                                                                                 sampledata, samplesize - currentdatapos,
                                                                                 currentdatapos, 0, 0, 1);
             }
             catch (Exception)
             {
                 resetdecoder();
-                mpegvieweristatus = -1;
+                mpegviewerstatus = -1;
             }
 
             //Prevent sample from being pin out by GC
             GC.KeepAlive(sampledata);
             //Error
-            if (mpegvieweristatus < 0)
+            if (mpegviewerstatus < 0)
             {
                 mpegstatusex = 0;
             }
@@ -186,7 +186,7 @@ namespace atsdecode
             int nativewidth=0;
             int nativeheight=0;
 
-            int mpegvieweristatus;
+            int mpegviewerstatus;
 
 
             switch (actualmediatypeseries)
@@ -210,12 +210,12 @@ namespace atsdecode
                     break;
             }
 
-            mpegvieweristatus = coreviewer.Open((int)actualmediatypeid, 0, shortmediatype, shortmediatypelength,
+            mpegviewerstatus = coreviewer.Open((int)actualmediatypeid, 0, shortmediatype, shortmediatypelength,
                                                        0, 0, ref nativewidth, ref nativeheight);
 
             GC.KeepAlive(shortmediatype);
 
-            if (mpegvieweristatus < 0)
+            if (mpegviewerstatus < 0)
             {
                 return;
             }
