@@ -85,7 +85,7 @@ namespace melnevel
             width = 0;
             height = 0;
 
-            buffer = new Byte[28];
+            buffer = new Byte[cSample.HEADERSIZE];
 
 			// Only one preload may be pending. Export clears the flag, so each Preload pairs with
 			// at most one Export.
@@ -124,14 +124,14 @@ namespace melnevel
             try
             {
                 mediastream.Seek(position, System.IO.SeekOrigin.Begin);
-                result = mediastream.Read(buffer, 0, 28);
+                result = mediastream.Read(buffer, 0, cSample.HEADERSIZE);
             }
             catch (Exception)
             {
                 result = 0;
             }
 
-            if (result < 28)
+            if (result < cSample.HEADERSIZE)
             {
                 safefileclose(mediastream);
                 return -1;
@@ -151,14 +151,14 @@ namespace melnevel
             {
                 // specialdatasize is the stored size of the whole sample, including its 28-byte
                 // header. This is also the step to the next header.
-                result = mediastream.Read(header.samplebuffer, 28, (header.specialdatasize - 28));
+                result = mediastream.Read(header.samplebuffer, cSample.HEADERSIZE, (header.specialdatasize - cSample.HEADERSIZE));
             }
             catch (Exception)
             {
                 result = 0;
             }
 
-            if (result < (header.specialdatasize - 28))
+            if (result < (header.specialdatasize - cSample.HEADERSIZE))
             {
                 safefileclose(mediastream);
                 return -1;
@@ -206,8 +206,8 @@ namespace melnevel
                 plainmediasamplelength = header.specialdatasize;
             }
 
-            mpeg4decoder = new cMPEGDecoder(2);
-            h264decoder = new cMPEGDecoder(3);
+            mpeg4decoder = new cMPEGDecoder((int)VideoTypeEnum.MPEG2);
+            h264decoder = new cMPEGDecoder((int)VideoTypeEnum.H264);
 			Byte[] decmediasamplebuffer = null;
 
             if (header.mediasubtype == (Int16)VideoSubTypeEnum.INTRAFRAMERAW)
@@ -216,11 +216,11 @@ namespace melnevel
             }
             else if (header.mediasubtype >= (Int16)VideoSubTypeEnum.MPEG4INTRAFRAME && header.mediasubtype <= (Int16)VideoSubTypeEnum.MPEG4SPECIALINTRAFRAMEREDEYE)
             {
-                decmediasamplebuffer = mpeg4decoder.DecodeMPEGSample(28, header.mediasubtype, header.flags, plainmediasamplebuffer, plainmediasamplelength, 0, ref width, ref height);
+                decmediasamplebuffer = mpeg4decoder.DecodeMPEGSample(cSample.HEADERSIZE, header.mediasubtype, header.flags, plainmediasamplebuffer, plainmediasamplelength, 0, ref width, ref height);
             }
             else if (header.mediasubtype >= (Int16)VideoSubTypeEnum.H264INTRAFRAMENORMAL && header.mediasubtype <= (Int16)VideoSubTypeEnum.H264INTRAFRAMESPECIALJPEG)
             {
-                decmediasamplebuffer = h264decoder.DecodeMPEGSample(28, header.mediasubtype, header.flags, plainmediasamplebuffer, plainmediasamplelength, 0, ref width, ref height);
+                decmediasamplebuffer = h264decoder.DecodeMPEGSample(cSample.HEADERSIZE, header.mediasubtype, header.flags, plainmediasamplebuffer, plainmediasamplelength, 0, ref width, ref height);
             }
 
             if (decmediasamplebuffer == null)
@@ -235,7 +235,7 @@ namespace melnevel
             {
                 // Raw intra frames hold an encoded image after the 28-byte header, so the header
                 // is skipped.
-                localstream = new System.IO.MemoryStream(decmediasamplebuffer, 28, plainmediasamplelength - 28);
+                localstream = new System.IO.MemoryStream(decmediasamplebuffer, cSample.HEADERSIZE, plainmediasamplelength - cSample.HEADERSIZE);
             }
             else
             {
@@ -320,14 +320,14 @@ namespace melnevel
 				try
 				{
 					mediastream.Seek(position, System.IO.SeekOrigin.Begin);
-					result = mediastream.Read(buffer, 0, 28);
+					result = mediastream.Read(buffer, 0, cSample.HEADERSIZE);
 				}
 				catch (Exception)
 				{
 					result = 0;
 				}
 
-				if (result < 28)
+				if (result < cSample.HEADERSIZE)
 				{
 					safefileclose(mediastream);
 					mpeg4decoder.Close();
@@ -347,14 +347,14 @@ namespace melnevel
 
 				try
 				{
-					result = mediastream.Read(header.samplebuffer, 28, (header.specialdatasize - 28));
+					result = mediastream.Read(header.samplebuffer, cSample.HEADERSIZE, (header.specialdatasize - cSample.HEADERSIZE));
 				}
 				catch (Exception)
 				{
 					result = 0;
 				}
 
-				if (result < (header.specialdatasize - 28))
+				if (result < (header.specialdatasize - cSample.HEADERSIZE))
 				{
 					safefileclose(mediastream);
 					mpeg4decoder.Close();
@@ -642,7 +642,7 @@ namespace melnevel
             width = 0;
             height = 0;
 
-            buffer = new Byte[28];
+            buffer = new Byte[cSample.HEADERSIZE];
             position = this.firstvideoposition;
 
             try
@@ -667,14 +667,14 @@ namespace melnevel
                 try
                 {
                     mediastream.Seek(position, System.IO.SeekOrigin.Begin);
-                    result = mediastream.Read(buffer, 0, 28);
+                    result = mediastream.Read(buffer, 0, cSample.HEADERSIZE);
                 }
                 catch (Exception)
                 {
                     result = 0;
                 }
 
-                if (result < 28)
+                if (result < cSample.HEADERSIZE)
                 {
                     result2 = -2;
                     return;
@@ -708,14 +708,14 @@ namespace melnevel
                     {
                         try
                         {
-                            result = mediastream.Read(sampleheader.samplebuffer, 28, (sampleheader.specialdatasize - 28));
+                            result = mediastream.Read(sampleheader.samplebuffer, cSample.HEADERSIZE, (sampleheader.specialdatasize - cSample.HEADERSIZE));
                         }
                         catch (Exception)
                         {
                             result = 0;
                         }
 
-                        if (result < (sampleheader.specialdatasize - 28))
+                        if (result < (sampleheader.specialdatasize - cSample.HEADERSIZE))
                         {
                             result2 = -2;
                             return;
@@ -776,11 +776,11 @@ namespace melnevel
                         }
                         else if (sampleheader.mediasubtype >= (Int16)VideoSubTypeEnum.MPEG4INTRAFRAME && sampleheader.mediasubtype <= (Int16)VideoSubTypeEnum.MPEG4SPECIALINTRAFRAMEREDEYE)
                         {
-                            decmediasamplebuffer = mpeg4decoder.DecodeMPEGSample(28, sampleheader.mediasubtype, sampleheader.flags, plainmediasamplebuffer, plainmediasamplelength, 0, ref width, ref height);
+                            decmediasamplebuffer = mpeg4decoder.DecodeMPEGSample(cSample.HEADERSIZE, sampleheader.mediasubtype, sampleheader.flags, plainmediasamplebuffer, plainmediasamplelength, 0, ref width, ref height);
                         }
                         else if (sampleheader.mediasubtype >= (Int16)VideoSubTypeEnum.H264INTRAFRAMENORMAL && sampleheader.mediasubtype <= (Int16)VideoSubTypeEnum.H264INTRAFRAMESPECIALJPEG)
                         {
-                            decmediasamplebuffer = h264decoder.DecodeMPEGSample(28, sampleheader.mediasubtype, sampleheader.flags, plainmediasamplebuffer, plainmediasamplelength, 0, ref width, ref height);
+                            decmediasamplebuffer = h264decoder.DecodeMPEGSample(cSample.HEADERSIZE, sampleheader.mediasubtype, sampleheader.flags, plainmediasamplebuffer, plainmediasamplelength, 0, ref width, ref height);
                         }
 
                         if (decmediasamplebuffer == null)
@@ -791,7 +791,7 @@ namespace melnevel
 
                         if (sampleheader.mediasubtype == (Int16)VideoSubTypeEnum.INTRAFRAMERAW)
                         {
-                            localstream = new System.IO.MemoryStream(decmediasamplebuffer, 28, plainmediasamplelength - 28);
+                            localstream = new System.IO.MemoryStream(decmediasamplebuffer, cSample.HEADERSIZE, plainmediasamplelength - cSample.HEADERSIZE);
                         }
                         else
                         {
@@ -867,14 +867,14 @@ namespace melnevel
                             try
                             {
                                 mediastream.Seek(position, System.IO.SeekOrigin.Begin);
-                                result = mediastream.Read(buffer, 0, 28);
+                                result = mediastream.Read(buffer, 0, cSample.HEADERSIZE);
                             }
                             catch (Exception)
                             {
                                 result = 0;
                             }
 
-                            if (result < 28)
+                            if (result < cSample.HEADERSIZE)
                             {
                                 result2 = -2;
                                 break;
@@ -903,14 +903,14 @@ namespace melnevel
                                     case 1:
                                         try
                                         {
-                                            result = mediastream.Read(sampleheader.samplebuffer, 28, (sampleheader.specialdatasize - 28));
+                                            result = mediastream.Read(sampleheader.samplebuffer, cSample.HEADERSIZE, (sampleheader.specialdatasize - cSample.HEADERSIZE));
                                         }
                                         catch (Exception)
                                         {
                                             result = 0;
                                         }
 
-                                        if (result < (sampleheader.specialdatasize - 28))
+                                        if (result < (sampleheader.specialdatasize - cSample.HEADERSIZE))
                                         {
                                             result2 = -2;
                                             break;
@@ -1092,14 +1092,14 @@ namespace melnevel
                                         {
                                             try
                                             {
-                                                result = mediastream.Read(sampleheader.samplebuffer, 28, (sampleheader.specialdatasize - 28));
+                                                result = mediastream.Read(sampleheader.samplebuffer, cSample.HEADERSIZE, (sampleheader.specialdatasize - cSample.HEADERSIZE));
                                             }
                                             catch (Exception)
                                             {
                                                 result = 0;
                                             }
 
-                                            if (result < (sampleheader.specialdatasize - 28))
+                                            if (result < (sampleheader.specialdatasize - cSample.HEADERSIZE))
                                             {
                                                 result2 = -2;
                                             }
@@ -1253,14 +1253,14 @@ namespace melnevel
                             {
                                 try
                                 {
-                                    result = mediastream.Read(sampleheader.samplebuffer, 28, (sampleheader.specialdatasize - 28));
+                                    result = mediastream.Read(sampleheader.samplebuffer, cSample.HEADERSIZE, (sampleheader.specialdatasize - cSample.HEADERSIZE));
                                 }
                                 catch (Exception)
                                 {
                                     result = 0;
                                 }
 
-                                if (result < (sampleheader.specialdatasize - 28))
+                                if (result < (sampleheader.specialdatasize - cSample.HEADERSIZE))
                                 {
                                     result2 = -2;
                                     break;
@@ -1292,11 +1292,11 @@ namespace melnevel
 
                                 if (sampleheader.mediasubtype >= (Int16)VideoSubTypeEnum.MPEG4INTRAFRAME && sampleheader.mediasubtype <= (Int16)VideoSubTypeEnum.MPEG4SPECIALINTRAFRAMEREDEYE)
                                 {
-                                    decmediasamplebuffer = mpeg4decoder.DecodeMPEGSample(28, sampleheader.mediasubtype, sampleheader.flags, plainmediasamplebuffer, plainmediasamplelength, 0, ref width, ref height);
+                                    decmediasamplebuffer = mpeg4decoder.DecodeMPEGSample(cSample.HEADERSIZE, sampleheader.mediasubtype, sampleheader.flags, plainmediasamplebuffer, plainmediasamplelength, 0, ref width, ref height);
                                 }
                                 else if (sampleheader.mediasubtype >= (Int16)VideoSubTypeEnum.H264INTRAFRAMENORMAL && sampleheader.mediasubtype <= (Int16)VideoSubTypeEnum.H264INTRAFRAMESPECIALJPEG)
                                 {
-                                    decmediasamplebuffer = h264decoder.DecodeMPEGSample(28, sampleheader.mediasubtype, sampleheader.flags, plainmediasamplebuffer, plainmediasamplelength, 0, ref width, ref height);
+                                    decmediasamplebuffer = h264decoder.DecodeMPEGSample(cSample.HEADERSIZE, sampleheader.mediasubtype, sampleheader.flags, plainmediasamplebuffer, plainmediasamplelength, 0, ref width, ref height);
                                 }
                             }
 

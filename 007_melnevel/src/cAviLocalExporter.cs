@@ -98,7 +98,7 @@ namespace melnevel
 			int dummy2 = 0;
 
 			readbuffer = new byte[8];
-			headerbuffer = new byte[28];
+			headerbuffer = new byte[cSample.HEADERSIZE];
 
 			bitmapinfoheader = new cAvi.BITMAPINFOHEADER();
 			bitmapinf = new cAvi.BITMAPINFO();
@@ -143,11 +143,11 @@ namespace melnevel
 				mediastream.Seek(rawoffset, SeekOrigin.Begin);
 				// Each sample begins with a 28-byte header. specialdatasize counts that header
 				// plus the payload, so the payload read is specialdatasize - 28 bytes.
-				result = mediastream.Read(headerbuffer, 0, 28);
+				result = mediastream.Read(headerbuffer, 0, cSample.HEADERSIZE);
 			}
 			catch (Exception)
 			{result = 0;}
-			if (result < 28)
+			if (result < cSample.HEADERSIZE)
 			{safefileclose(mediastream); safefileclose(indexstream); return -1;}
 
 			srcsample = cSample.FromHeader(headerbuffer, true, 1);
@@ -155,38 +155,38 @@ namespace melnevel
 			{safefileclose(mediastream); safefileclose(indexstream); return -1;}
 
 			try
-			{result = mediastream.Read(srcsample.samplebuffer, 28, srcsample.specialdatasize - 28);}
+			{result = mediastream.Read(srcsample.samplebuffer, cSample.HEADERSIZE, srcsample.specialdatasize - cSample.HEADERSIZE);}
 			catch (Exception)
 			{result = 0;}
-			if (result < srcsample.specialdatasize - 28)
+			if (result < srcsample.specialdatasize - cSample.HEADERSIZE)
 			{safefileclose(mediastream); safefileclose(indexstream); return -1;}
 
 			// The first exported sample has to be an unencrypted video key frame, because delta
 			// frames cannot be decoded without a preceding key frame.
-			if (srcsample.mediatype != 0)
+			if (srcsample.mediatype != (short)MediaTypeEnum.VIDEOTYPE)
 			{safefileclose(mediastream); safefileclose(indexstream); return -1;}
 			if (cCommon.IsKeyFrame((VideoSubTypeEnum)srcsample.mediasubtype) == false)
 			{safefileclose(mediastream); safefileclose(indexstream); return -1;}
 			if (srcsample.isencrypted == true)
 			{safefileclose(mediastream); safefileclose(indexstream); return -1;}
 
-			mpeg4decoder = new cMPEGDecoder(2);
-			h264decoder = new cMPEGDecoder(3);
+			mpeg4decoder = new cMPEGDecoder((int)VideoTypeEnum.MPEG2);
+			h264decoder = new cMPEGDecoder((int)VideoTypeEnum.H264);
 
 			sampleraw = null;
 			if (srcsample.mediasubtype == (short)VideoSubTypeEnum.MSMJPEG)
 				sampleraw = srcsample.samplebuffer;
 			else if (srcsample.mediasubtype >= (short)VideoSubTypeEnum.MPEG4CIF && srcsample.mediasubtype <= (short)VideoSubTypeEnum.MPEG4VGA)
-				sampleraw = mpeg4decoder.DecodeMPEGSample(28, srcsample.mediasubtype, srcsample.flags, srcsample.samplebuffer, srcsample.specialdatasize, 0, ref dummy1, ref dummy2);
+				sampleraw = mpeg4decoder.DecodeMPEGSample(cSample.HEADERSIZE, srcsample.mediasubtype, srcsample.flags, srcsample.samplebuffer, srcsample.specialdatasize, 0, ref dummy1, ref dummy2);
 			else if (srcsample.mediasubtype >= (short)VideoSubTypeEnum.H264CIF && srcsample.mediasubtype <= (short)VideoSubTypeEnum.H264VGA)
-				sampleraw = h264decoder.DecodeMPEGSample(28, srcsample.mediasubtype, srcsample.flags, srcsample.samplebuffer, srcsample.specialdatasize, 0, ref dummy1, ref dummy2);
+				sampleraw = h264decoder.DecodeMPEGSample(cSample.HEADERSIZE, srcsample.mediasubtype, srcsample.flags, srcsample.samplebuffer, srcsample.specialdatasize, 0, ref dummy1, ref dummy2);
 			if (sampleraw == null)
 			{safefileclose(mediastream); safefileclose(indexstream); mpeg4decoder.Close(); h264decoder.Close(); return -1;}
 
 			// An MJPEG sample holds the JPEG directly after the 28-byte header. The MPEG decoders
 			// return a complete image buffer instead.
 			if (srcsample.mediasubtype == (short)VideoSubTypeEnum.MSMJPEG)
-				decodestreamex = new MemoryStream(sampleraw, 28, srcsample.specialdatasize - 28);
+				decodestreamex = new MemoryStream(sampleraw, cSample.HEADERSIZE, srcsample.specialdatasize - cSample.HEADERSIZE);
 			else
 				decodestreamex = new MemoryStream(sampleraw);
 
@@ -255,11 +255,11 @@ namespace melnevel
 				try
 				{
 					mediastream.Seek(rawoffset, SeekOrigin.Begin);
-					result = mediastream.Read(headerbuffer, 0, 28);
+					result = mediastream.Read(headerbuffer, 0, cSample.HEADERSIZE);
 				}
 				catch (Exception)
 				{result = 0;}
-				if (result < 28)
+				if (result < cSample.HEADERSIZE)
 				{safefileclose(mediastream); safefileclose(indexstream); mpeg4decoder.Close(); h264decoder.Close(); return -1;}
 
 				srcsample = cSample.FromHeader(headerbuffer, true, 1);
@@ -269,13 +269,13 @@ namespace melnevel
 				{safefileclose(mediastream); safefileclose(indexstream); mpeg4decoder.Close(); h264decoder.Close(); return -1;}
 
 				try
-				{result = mediastream.Read(srcsample.samplebuffer, 28, srcsample.specialdatasize - 28);}
+				{result = mediastream.Read(srcsample.samplebuffer, cSample.HEADERSIZE, srcsample.specialdatasize - cSample.HEADERSIZE);}
 				catch (Exception)
 				{result = 0;}
-				if (result < srcsample.specialdatasize - 28)
+				if (result < srcsample.specialdatasize - cSample.HEADERSIZE)
 				{safefileclose(mediastream); safefileclose(indexstream); mpeg4decoder.Close(); h264decoder.Close(); return -1;}
 
-				if (srcsample.mediatype != 1)
+				if (srcsample.mediatype != (short)MediaTypeEnum.AUDIOTYPE)
 				{safefileclose(mediastream); safefileclose(indexstream); mpeg4decoder.Close(); h264decoder.Close(); return -1;}
 
 				firstaudiosubtype = (AudioSubTypeEnum)srcsample.mediasubtype;
@@ -474,7 +474,7 @@ namespace melnevel
 			cAvi.NumericEventArgs args = new cAvi.NumericEventArgs();
 
 			readbuffer = new byte[8];
-			headerbuffer = new byte[28];
+			headerbuffer = new byte[cSample.HEADERSIZE];
 			oldprogress = -1;
 			progress = 0;
 			audioa = null;
@@ -499,11 +499,11 @@ namespace melnevel
 				try
 				{
 					mediastream.Seek(position, SeekOrigin.Begin);
-					result = mediastream.Read(headerbuffer, 0, 28);
+					result = mediastream.Read(headerbuffer, 0, cSample.HEADERSIZE);
 				}
 				catch (Exception)
 				{result = 0;}
-				if (result < 28)
+				if (result < cSample.HEADERSIZE)
 					result2 = -2;
 			}
 
@@ -536,12 +536,12 @@ namespace melnevel
 					// frametime and the sample times compare directly.
 					if (frametime >= (absolutetime - destime))
 					{
-						audioraw = new byte[sample.specialdatasize - 28];
+						audioraw = new byte[sample.specialdatasize - cSample.HEADERSIZE];
 						try
-						{result = mediastream.Read(audioraw, 0, sample.specialdatasize - 28);}
+						{result = mediastream.Read(audioraw, 0, sample.specialdatasize - cSample.HEADERSIZE);}
 						catch (Exception)
 						{result = 0;}
-						if (result < sample.specialdatasize - 28)
+						if (result < sample.specialdatasize - cSample.HEADERSIZE)
 						{result2 = -2; break;}
 						if (decodedbmp != null)
 						{decodedbmp.Dispose(); decodedbmp = null;}
@@ -551,9 +551,9 @@ namespace melnevel
 						if (sample.mediasubtype == (short)VideoSubTypeEnum.MSMJPEG)
 							videoraw = audioraw;
 						else if (sample.mediasubtype >= (short)VideoSubTypeEnum.MPEG4CIF && sample.mediasubtype <= (short)VideoSubTypeEnum.MPEG4VGA)
-							videoraw = mpeg4decoder.DecodeMPEGSample(0, sample.mediasubtype, sample.flags, audioraw, sample.specialdatasize - 28, 0, ref dummy1, ref dummy2);
+							videoraw = mpeg4decoder.DecodeMPEGSample(0, sample.mediasubtype, sample.flags, audioraw, sample.specialdatasize - cSample.HEADERSIZE, 0, ref dummy1, ref dummy2);
 						else if (sample.mediasubtype >= (short)VideoSubTypeEnum.H264CIF && sample.mediasubtype <= (short)VideoSubTypeEnum.H264VGA)
-							videoraw = h264decoder.DecodeMPEGSample(0, sample.mediasubtype, sample.flags, audioraw, sample.specialdatasize - 28, 0, ref dummy1, ref dummy2);
+							videoraw = h264decoder.DecodeMPEGSample(0, sample.mediasubtype, sample.flags, audioraw, sample.specialdatasize - cSample.HEADERSIZE, 0, ref dummy1, ref dummy2);
 						if (videoraw == null)
 						{result2 = -2; break;}
 						decodestreamex = new MemoryStream(videoraw);
@@ -615,11 +615,11 @@ namespace melnevel
 							try
 							{
 								mediastream.Seek(position, SeekOrigin.Begin);
-								result = mediastream.Read(headerbuffer, 0, 28);
+								result = mediastream.Read(headerbuffer, 0, cSample.HEADERSIZE);
 							}
 							catch (Exception)
 							{result = 0;}
-							if (result < 28)
+							if (result < cSample.HEADERSIZE)
 							{result2 = -2; break;}
 
 							sample = cSample.FromHeader(headerbuffer, false, 1);
@@ -629,16 +629,16 @@ namespace melnevel
 							{result2 = -2; break;}
 							absolutetimestamp = sample.absolutetimestamp;
 							relativetimestamp = sample.relativetimestamp;
-							if (sample.mediatype == 1 && sample.mediasubtype == (short)firstaudiosubtype && firstaudiosamplerate > 0)
+							if (sample.mediatype == (short)MediaTypeEnum.AUDIOTYPE && sample.mediasubtype == (short)firstaudiosubtype && firstaudiosamplerate > 0)
 							{
 								if (includeaudio == 1)
 								{
 									audiopcmdata = new byte[sample.specialdatasize];
 									try
-									{result = mediastream.Read(audiopcmdata, 28, sample.specialdatasize - 28);}
+									{result = mediastream.Read(audiopcmdata, cSample.HEADERSIZE, sample.specialdatasize - cSample.HEADERSIZE);}
 									catch (Exception)
 									{result = 0;}
-									if (result < sample.specialdatasize - 28)
+									if (result < sample.specialdatasize - cSample.HEADERSIZE)
 										result2 = -2;
 									else
 									{
@@ -669,7 +669,7 @@ namespace melnevel
 												audioframecounterex++;
 											}
 										}
-										Buffer.BlockCopy(headerbuffer, 0, audiopcmdata, 0, 28);
+										Buffer.BlockCopy(headerbuffer, 0, audiopcmdata, 0, cSample.HEADERSIZE);
 										// Subtypes from ADPCM8000 upward go through the
 										// DirectSound decoder. The length of the first decoded
 										// block fixes audiopcmdatasize, and later blocks of a
@@ -759,10 +759,10 @@ namespace melnevel
 									{
 										audiopcmdata = new byte[sample.specialdatasize];
 										try
-										{result = mediastream.Read(audiopcmdata, 28, sample.specialdatasize - 28);}
+										{result = mediastream.Read(audiopcmdata, cSample.HEADERSIZE, sample.specialdatasize - cSample.HEADERSIZE);}
 										catch (Exception)
 										{result = 0;}
-										if (result < sample.specialdatasize - 28)
+										if (result < sample.specialdatasize - cSample.HEADERSIZE)
 											result2 = -2;
 										else
 										{
@@ -780,7 +780,7 @@ namespace melnevel
 												for (int x = 0; x < tempinterval; x++)
 													writeaudiosample(audioa, audiopcmdatasize);
 											}
-											Buffer.BlockCopy(headerbuffer, 0, audiopcmdata, 0, 28);
+											Buffer.BlockCopy(headerbuffer, 0, audiopcmdata, 0, cSample.HEADERSIZE);
 											if (sample.mediasubtype >= (short)AudioSubTypeEnum.ADPCM8000)
 											{
 												temp = -1;
@@ -844,20 +844,20 @@ namespace melnevel
 							// Video samples that are passed over are still fed to the MPEG-4 and
 							// H.264 decoders so that their reference state stays current for the
 							// next frame shown. MJPEG frames stand alone and are simply skipped.
-							if ((running == true) && (sample.mediatype == 0) && (sample.mediasubtype > (short)VideoSubTypeEnum.MSMJPEG))
+							if ((running == true) && (sample.mediatype == (short)MediaTypeEnum.VIDEOTYPE) && (sample.mediasubtype > (short)VideoSubTypeEnum.MSMJPEG))
 							{
-								audiopcmdata = new byte[sample.specialdatasize - 28];
+								audiopcmdata = new byte[sample.specialdatasize - cSample.HEADERSIZE];
 								try
-								{result = mediastream.Read(audiopcmdata, 0, sample.specialdatasize - 28);}
+								{result = mediastream.Read(audiopcmdata, 0, sample.specialdatasize - cSample.HEADERSIZE);}
 								catch (Exception)
 								{result = 0;}
-								if (result < sample.specialdatasize - 28)
+								if (result < sample.specialdatasize - cSample.HEADERSIZE)
 								{result2 = -2; break;}
 
 								if (sample.mediasubtype >= (short)VideoSubTypeEnum.MPEG4CIF && sample.mediasubtype <= (short)VideoSubTypeEnum.MPEG4VGA)
-									videoraw = mpeg4decoder.DecodeMPEGSample(0, sample.mediasubtype, sample.flags, audiopcmdata, sample.specialdatasize - 28, 0, ref dummy1, ref dummy2);
+									videoraw = mpeg4decoder.DecodeMPEGSample(0, sample.mediasubtype, sample.flags, audiopcmdata, sample.specialdatasize - cSample.HEADERSIZE, 0, ref dummy1, ref dummy2);
 								if (sample.mediasubtype >= (short)VideoSubTypeEnum.H264CIF && sample.mediasubtype <= (short)VideoSubTypeEnum.H264VGA)
-									videoraw = h264decoder.DecodeMPEGSample(0, sample.mediasubtype, sample.flags, audiopcmdata, sample.specialdatasize - 28, 0, ref dummy1, ref dummy2);
+									videoraw = h264decoder.DecodeMPEGSample(0, sample.mediasubtype, sample.flags, audiopcmdata, sample.specialdatasize - cSample.HEADERSIZE, 0, ref dummy1, ref dummy2);
 							}
 
 							videoindexem++;
@@ -874,7 +874,7 @@ namespace melnevel
 								OnProgress(args);
 							}
 						}
-						while (running == true || sample.mediatype == 1);
+						while (running == true || sample.mediatype == (short)MediaTypeEnum.AUDIOTYPE);
 
 						if (result2 != 0)
 							break;
