@@ -628,7 +628,7 @@ namespace melnevel
             Bitmap image;
             Int32 result2;
             Int32 audioresult;
-            Boolean endofstream;
+            Boolean samplebehindclock;
             Boolean break_detected;
             Int32 width;
             Int32 height;
@@ -843,7 +843,7 @@ namespace melnevel
                         // the top-down GDI+ image vertically before its bits are written.
                         image.RotateFlip(RotateFlipType.Rotate180FlipX);
 
-                        Int64 x;
+                        Int64 gapticks;
 
                         do
                         {
@@ -948,12 +948,12 @@ namespace melnevel
                                             // 480-byte block is 30
                                             // ms = 300000 ticks, so a 950000-tick gap gives 3
                                             // silent blocks.
-                                            x = sampletimestampabsolute - sampletimestampfirst - ((Int64)audioframecounterex * audiopcmdatasize * 5000000 / firstaudiosamplerate);
+                                            gapticks = sampletimestampabsolute - sampletimestampfirst - ((Int64)audioframecounterex * audiopcmdatasize * 5000000 / firstaudiosamplerate);
                                             // Integer division drops a partial block, so silence
                                             // is only inserted for whole missing blocks. A
                                             // negative gap gives zero or fewer fillers, and the
                                             // loop below then writes nothing.
-                                            Int32 fillerframecount = (Int32)(x / ((Int64)audiopcmdatasize * 5000000 / firstaudiosamplerate));
+                                            Int32 fillerframecount = (Int32)(gapticks / ((Int64)audiopcmdatasize * 5000000 / firstaudiosamplerate));
 
                                             // The filler reuses the decode buffer, zeroed, as a
                                             // silent block. It is allocated here if no block has
@@ -1135,8 +1135,8 @@ namespace melnevel
                                                     // block of audiopcmdatasize bytes counts as
                                                     // audiopcmdatasize / 2 samples at firstaudiosamplerate.
                                                     // At 8000 Hz a 960-byte block counts as 60 ms = 600000 ticks.
-                                                    x = sampletimestampabsolute - sampletimestampfirst - (Int64)audioframecounterex * audiopcmdatasize * (Int64)5000000 / firstaudiosamplerate;
-                                                    Int32 fillerframecount = (Int32)(x / ((Int64)audiopcmdatasize * 5000000 / firstaudiosamplerate));
+                                                    gapticks = sampletimestampabsolute - sampletimestampfirst - (Int64)audioframecounterex * audiopcmdatasize * (Int64)5000000 / firstaudiosamplerate;
+                                                    Int32 fillerframecount = (Int32)(gapticks / ((Int64)audiopcmdatasize * 5000000 / firstaudiosamplerate));
 
                                                     if (fillerframecount > 0)
                                                     {
@@ -1244,12 +1244,12 @@ namespace melnevel
                             // A sample stamped earlier than the output clock belongs to time
                             // already covered by written frames. The inner loop skips it and keeps
                             // reading until it finds a video sample at or after the clock.
-                            endofstream = (sampletimestampabsolute - sampletimestampfirst < localsamplestamp);
+                            samplebehindclock = (sampletimestampabsolute - sampletimestampfirst < localsamplestamp);
 
                             // Skipped non-raw video samples are still decoded so the MPEG-4/H.264
                             // decoder keeps its reference state for later frames. The decoded
                             // output is discarded.
-                            if (endofstream == true && sampleheader.mediatype == (Int16)MediaTypeEnum.VIDEOTYPE && sampleheader.mediasubtype > (Int16)VideoSubTypeEnum.INTRAFRAMERAW)
+                            if (samplebehindclock == true && sampleheader.mediatype == (Int16)MediaTypeEnum.VIDEOTYPE && sampleheader.mediasubtype > (Int16)VideoSubTypeEnum.INTRAFRAMERAW)
                             {
                                 try
                                 {
@@ -1320,7 +1320,7 @@ namespace melnevel
                                 numericeventargs.number = prevprogress;
                                 OnProgress(numericeventargs);
                             }
-                        } while (endofstream == true || sampleheader.mediatype == (Int16)MediaTypeEnum.AUDIOTYPE);
+                        } while (samplebehindclock == true || sampleheader.mediatype == (Int16)MediaTypeEnum.AUDIOTYPE);
 
                         if (result2 != 0)
                         {
@@ -1671,7 +1671,7 @@ namespace melnevel
         private void renderdatetime(Bitmap image, Int64 timestamp, Int32 location, Color forecolor)
         {
             DateTime dt, ldt;
-            String logo;
+            String datetimestamp;
 
             // The timestamp is read as a Windows FILETIME (100 ns ticks since 1601, UTC) and shown
             // in local time.
@@ -1680,8 +1680,8 @@ namespace melnevel
 
             // Day and month are not zero-padded; hours, minutes and seconds are. Example: 5.3.2020
             // 07:04:09.
-            logo = "" + ldt.Day + "." + ldt.Month + "." + ldt.Year + " ";
-            logo += ldt.Hour.ToString().PadLeft(2, '0') + ":" + ldt.Minute.ToString().PadLeft(2, '0') + ":" + ldt.Second.ToString().PadLeft(2, '0');
+            datetimestamp = "" + ldt.Day + "." + ldt.Month + "." + ldt.Year + " ";
+            datetimestamp += ldt.Hour.ToString().PadLeft(2, '0') + ":" + ldt.Minute.ToString().PadLeft(2, '0') + ":" + ldt.Second.ToString().PadLeft(2, '0');
             Graphics imagegraphics = Graphics.FromImage(image);
             // High-quality smoothing affects the stamp's text only; masks use HighSpeed since they
             // are axis-aligned fills.
@@ -1699,7 +1699,7 @@ namespace melnevel
                     case 0:
                         // Right-aligned with a 20 px margin. It is clamped to 0 when the text is
                         // wider than the image.
-                        datex = image.Width - (Int32)imagegraphics.MeasureString(logo, font).Width - 20;
+                        datex = image.Width - (Int32)imagegraphics.MeasureString(datetimestamp, font).Width - 20;
                         if (datex < 0)
                         {
                             datex = 0;
@@ -1708,7 +1708,7 @@ namespace melnevel
                         break;
 
                     case 1:
-                        datex = image.Width - (Int32)imagegraphics.MeasureString(logo, font).Width - 20;
+                        datex = image.Width - (Int32)imagegraphics.MeasureString(datetimestamp, font).Width - 20;
                         if (datex < 0)
                         {
                             datex = 0;
@@ -1738,7 +1738,7 @@ namespace melnevel
                 }
             }
 
-            imagegraphics.DrawString(logo, font, foregroundbrush, datex, datey);
+            imagegraphics.DrawString(datetimestamp, font, foregroundbrush, datex, datey);
 
             font.Dispose();
             foregroundbrush.Dispose();

@@ -460,15 +460,16 @@ namespace melnevel
 			long destime;
 			double frametime;
 			byte[] audiopcmdata;
-			byte[] audioa;
-			byte[] audioraw;
+			byte[] audioblock;
+			byte[] videobody;
 			byte[] videoraw;
 			MemoryStream decodestreamex;
 			Bitmap decodedbmp;
 			long tempspan;
-			long tempinterval;
-			bool running;
-			int videoindexem;
+			long fillerframecount;
+			bool breakdetected;
+			bool skipsample;
+			int currentindex;
 			int dummy1 = 0;
 			int dummy2 = 0;
 			cAvi.NumericEventArgs args = new cAvi.NumericEventArgs();
@@ -477,15 +478,15 @@ namespace melnevel
 			headerbuffer = new byte[cSample.HEADERSIZE];
 			oldprogress = -1;
 			progress = 0;
-			audioa = null;
+			audioblock = null;
 			decodestreamex = null;
 			decodedbmp = null;
 			result2 = 0;
-			videoindexem = firstvideoindex;
+			currentindex = firstvideoindex;
 
 			try
 			{
-				indexstream.Seek(videoindexem * 8, SeekOrigin.Begin);
+				indexstream.Seek(currentindex * 8, SeekOrigin.Begin);
 				result = indexstream.Read(readbuffer, 0, 8);
 			}
 			catch (Exception)
@@ -536,9 +537,9 @@ namespace melnevel
 					// frametime and the sample times compare directly.
 					if (frametime >= (absolutetime - destime))
 					{
-						audioraw = new byte[sample.specialdatasize - cSample.HEADERSIZE];
+						videobody = new byte[sample.specialdatasize - cSample.HEADERSIZE];
 						try
-						{result = mediastream.Read(audioraw, 0, sample.specialdatasize - cSample.HEADERSIZE);}
+						{result = mediastream.Read(videobody, 0, sample.specialdatasize - cSample.HEADERSIZE);}
 						catch (Exception)
 						{result = 0;}
 						if (result < sample.specialdatasize - cSample.HEADERSIZE)
@@ -549,11 +550,11 @@ namespace melnevel
 						{decodestreamex.Close(); decodestreamex = null;}
 						videoraw = null;
 						if (sample.mediasubtype == (short)VideoSubTypeEnum.MSMJPEG)
-							videoraw = audioraw;
+							videoraw = videobody;
 						else if (sample.mediasubtype >= (short)VideoSubTypeEnum.MPEG4CIF && sample.mediasubtype <= (short)VideoSubTypeEnum.MPEG4VGA)
-							videoraw = mpeg4decoder.DecodeMPEGSample(0, sample.mediasubtype, sample.flags, audioraw, sample.specialdatasize - cSample.HEADERSIZE, 0, ref dummy1, ref dummy2);
+							videoraw = mpeg4decoder.DecodeMPEGSample(0, sample.mediasubtype, sample.flags, videobody, sample.specialdatasize - cSample.HEADERSIZE, 0, ref dummy1, ref dummy2);
 						else if (sample.mediasubtype >= (short)VideoSubTypeEnum.H264CIF && sample.mediasubtype <= (short)VideoSubTypeEnum.H264VGA)
-							videoraw = h264decoder.DecodeMPEGSample(0, sample.mediasubtype, sample.flags, audioraw, sample.specialdatasize - cSample.HEADERSIZE, 0, ref dummy1, ref dummy2);
+							videoraw = h264decoder.DecodeMPEGSample(0, sample.mediasubtype, sample.flags, videobody, sample.specialdatasize - cSample.HEADERSIZE, 0, ref dummy1, ref dummy2);
 						if (videoraw == null)
 						{result2 = -2; break;}
 						decodestreamex = new MemoryStream(videoraw);
@@ -590,16 +591,16 @@ namespace melnevel
 						// and never end the loop.
 						do
 						{
-							running = breakhandle.WaitOne(0, false);
-							if (running == true)
+							breakdetected = breakhandle.WaitOne(0, false);
+							if (breakdetected == true)
 							{result2 = -1; break;}
 
-							// The last index entry has already been consumed. Pushing videoindexem
+							// The last index entry has already been consumed. Pushing currentindex
 							// past lastindex makes the outer loop finish once the current bitmap
 							// is written.
-							if (videoindexem >= lastindex)
+							if (currentindex >= lastindex)
 							{
-								videoindexem++;
+								currentindex++;
 								result2 = 0;
 								break;
 							}
@@ -652,20 +653,20 @@ namespace melnevel
 											// 16-bit samples. For example, at 8 kHz 480 bytes gives 240
 											// samples, or 30 ms, which is 300000 ticks.
 											tempspan = absolutetimestamp - destime - (long)audioframecounterex * (long)(audiopcmdatasize / 2 / (firstaudiosamplerate / 1000)) * 10000L;
-											tempinterval = tempspan / ((long)(audiopcmdatasize / 2 / (firstaudiosamplerate / 1000)) * 10000L);
-											if (tempinterval > 0)
+											fillerframecount = tempspan / ((long)(audiopcmdatasize / 2 / (firstaudiosamplerate / 1000)) * 10000L);
+											if (fillerframecount > 0)
 											{
 												// The previous decoded block is cleared to zeros and
 												// reused as the silence block. The decoders below
-												// then allocate or overwrite audioa again.
-												if (audioa == null)
-													audioa = new byte[audiopcmdatasize];
+												// then allocate or overwrite audioblock again.
+												if (audioblock == null)
+													audioblock = new byte[audiopcmdatasize];
 												for (int x = 0; x < audiopcmdatasize; x++)
-													audioa[x] = 0;
+													audioblock[x] = 0;
 											}
-											for (int x = 0; x < tempinterval; x++)
+											for (int x = 0; x < fillerframecount; x++)
 											{
-												temp2 = cAvi.AVIStreamWrite(audiostreamhandle, audioframecounterex, 1, audioa, audiopcmdatasize, 0, 0, 0);
+												temp2 = cAvi.AVIStreamWrite(audiostreamhandle, audioframecounterex, 1, audioblock, audiopcmdatasize, 0, 0, 0);
 												audioframecounterex++;
 											}
 										}
@@ -678,15 +679,15 @@ namespace melnevel
 										if (sample.mediasubtype >= (short)AudioSubTypeEnum.ADPCM8000)
 										{
 											temp = -1;
-											audioa = audiodsounddecoder.DecodeAudioSample(audiopcmdata, sample.specialdatasize);
-											if (audioa != null)
+											audioblock = audiodsounddecoder.DecodeAudioSample(audiopcmdata, sample.specialdatasize);
+											if (audioblock != null)
 											{
 												if (audiopcmdatasize == 0)
 												{
-													audiopcmdatasize = audioa.Length;
+													audiopcmdatasize = audioblock.Length;
 													temp = 0;
 												}
-												else if (audiopcmdatasize == audioa.Length)
+												else if (audiopcmdatasize == audioblock.Length)
 													temp = 0;
 											}
 
@@ -716,20 +717,20 @@ namespace melnevel
 												{
 													audiowavedecoder.OpenCodecs(sample.mediasubtype, UNSYNCAUDIOSAMPLEDATASIZE);
 													audiopcmdatasize = temp2;
-													audioa = new byte[audiopcmdatasize];
+													audioblock = new byte[audiopcmdatasize];
 													temp = 1;
 												}
 											}
 											else if (audiopcmdatasize == temp2)
 												temp = 1;
 											// temp 1 means the block should be decoded into
-											// audioa. DecodeAudioSample2's result then decides,
+											// audioblock. DecodeAudioSample2's result then decides,
 											// through temp == 0, whether the block is written.
 											if (temp == 1)
 											{
-												if (audioa == null)
-													audioa = new byte[audiopcmdatasize];
-												temp = audiowavedecoder.DecodeAudioSample2(audiopcmdata, sample.specialdatasize, audioa);
+												if (audioblock == null)
+													audioblock = new byte[audiopcmdatasize];
+												temp = audiowavedecoder.DecodeAudioSample2(audiopcmdata, sample.specialdatasize, audioblock);
 												// audiopcmdata has to stay reachable until the
 												// decode call returns.
 												GC.KeepAlive(audiopcmdata);
@@ -737,7 +738,7 @@ namespace melnevel
 										}
 										if (temp == 0)
 										{
-											temp = cAvi.AVIStreamWrite(audiostreamhandle, audioframecounterex, 1, audioa, audiopcmdatasize, 0, 0, 0);
+											temp = cAvi.AVIStreamWrite(audiostreamhandle, audioframecounterex, 1, audioblock, audiopcmdatasize, 0, 0, 0);
 											audioframecounterex++;
 										}
 									}
@@ -769,30 +770,30 @@ namespace melnevel
 											if (audiopcmdatasize > 0)
 											{
 												tempspan = absolutetimestamp - destime - (long)audioframecounterex * (long)(audiopcmdatasize / 2 / (firstaudiosamplerate / 1000)) * 10000L;
-												tempinterval = tempspan / ((long)(audiopcmdatasize / 2 / (firstaudiosamplerate / 1000)) * 10000L);
-												if (tempinterval > 0)
+												fillerframecount = tempspan / ((long)(audiopcmdatasize / 2 / (firstaudiosamplerate / 1000)) * 10000L);
+												if (fillerframecount > 0)
 												{
-													if (audioa == null)
-														audioa = new byte[audiopcmdatasize];
+													if (audioblock == null)
+														audioblock = new byte[audiopcmdatasize];
 													for (int x = 0; x < audiopcmdatasize; x++)
-														audioa[x] = 0;
+														audioblock[x] = 0;
 												}
-												for (int x = 0; x < tempinterval; x++)
-													writeaudiosample(audioa, audiopcmdatasize);
+												for (int x = 0; x < fillerframecount; x++)
+													writeaudiosample(audioblock, audiopcmdatasize);
 											}
 											Buffer.BlockCopy(headerbuffer, 0, audiopcmdata, 0, cSample.HEADERSIZE);
 											if (sample.mediasubtype >= (short)AudioSubTypeEnum.ADPCM8000)
 											{
 												temp = -1;
-												audioa = audiodsounddecoder.DecodeAudioSample(audiopcmdata, sample.specialdatasize);
-												if (audioa != null)
+												audioblock = audiodsounddecoder.DecodeAudioSample(audiopcmdata, sample.specialdatasize);
+												if (audioblock != null)
 												{
 													if (audiopcmdatasize == 0)
 													{
-														audiopcmdatasize = audioa.Length;
+														audiopcmdatasize = audioblock.Length;
 														temp = 0;
 													}
-													else if (audiopcmdatasize == audioa.Length)
+													else if (audiopcmdatasize == audioblock.Length)
 														temp = 0;
 												}
 
@@ -819,7 +820,7 @@ namespace melnevel
 													{
 														audiowavedecoder.OpenCodecs(sample.mediasubtype, UNSYNCAUDIOSAMPLEDATASIZE);
 														audiopcmdatasize = temp2;
-														audioa = new byte[audiopcmdatasize];
+														audioblock = new byte[audiopcmdatasize];
 														temp = 1;
 													}
 												}
@@ -827,24 +828,24 @@ namespace melnevel
 													temp = 1;
 												if (temp == 1)
 												{
-													if (audioa == null)
-														audioa = new byte[audiopcmdatasize];
-													temp = audiowavedecoder.DecodeAudioSample2(audiopcmdata, sample.specialdatasize, audioa);
+													if (audioblock == null)
+														audioblock = new byte[audiopcmdatasize];
+													temp = audiowavedecoder.DecodeAudioSample2(audiopcmdata, sample.specialdatasize, audioblock);
 													GC.KeepAlive(audiopcmdata);
 												}
 											}
 											if (temp == 0)
-												writeaudiosample(audioa, audiopcmdatasize);
+												writeaudiosample(audioblock, audiopcmdatasize);
 										}
 									}
 								}
 							}
 
-							running = ((absolutetimestamp - destime) < frametime);
+							skipsample = ((absolutetimestamp - destime) < frametime);
 							// Video samples that are passed over are still fed to the MPEG-4 and
 							// H.264 decoders so that their reference state stays current for the
 							// next frame shown. MJPEG frames stand alone and are simply skipped.
-							if ((running == true) && (sample.mediatype == (short)MediaTypeEnum.VIDEOTYPE) && (sample.mediasubtype > (short)VideoSubTypeEnum.MSMJPEG))
+							if ((skipsample == true) && (sample.mediatype == (short)MediaTypeEnum.VIDEOTYPE) && (sample.mediasubtype > (short)VideoSubTypeEnum.MSMJPEG))
 							{
 								audiopcmdata = new byte[sample.specialdatasize - cSample.HEADERSIZE];
 								try
@@ -860,11 +861,11 @@ namespace melnevel
 									videoraw = h264decoder.DecodeMPEGSample(0, sample.mediasubtype, sample.flags, audiopcmdata, sample.specialdatasize - cSample.HEADERSIZE, 0, ref dummy1, ref dummy2);
 							}
 
-							videoindexem++;
+							currentindex++;
 							// Progress is the share of index entries consumed. For example, with
 							// entries 100 to 199, after 50 entries the value is 50. It is capped
 							// at 100 and only raised, so each percent is reported once.
-							progress = (int)Math.Round((double)(videoindexem - firstvideoindex) / (lastindex - firstvideoindex + 1) * 100.0);
+							progress = (int)Math.Round((double)(currentindex - firstvideoindex) / (lastindex - firstvideoindex + 1) * 100.0);
 							if (progress > 100)
 								progress = 100;
 							if (progress > oldprogress)
@@ -874,7 +875,7 @@ namespace melnevel
 								OnProgress(args);
 							}
 						}
-						while (running == true || sample.mediatype == (short)MediaTypeEnum.AUDIOTYPE);
+						while (skipsample == true || sample.mediatype == (short)MediaTypeEnum.AUDIOTYPE);
 
 						if (result2 != 0)
 							break;
@@ -890,7 +891,7 @@ namespace melnevel
 					{result2 = -2; break;}
 					frametime += frameratelag;
 				}
-				while (videoindexem <= lastindex);
+				while (currentindex <= lastindex);
 			}
 
 			if (decodedbmp != null)
@@ -1134,8 +1135,8 @@ namespace melnevel
 		{
 			// The timestamp is a Windows FILETIME in UTC and is displayed in local time, for
 			// example "5.3.2021 08:04:09".
-			DateTime relativetime = DateTime.FromFileTimeUtc(timestamp);
-			DateTime localtime = relativetime.ToLocalTime();
+			DateTime utctime = DateTime.FromFileTimeUtc(timestamp);
+			DateTime localtime = utctime.ToLocalTime();
 			string datetimestamp =
 				localtime.Day.ToString() + "." +
 				localtime.Month.ToString() + "." +
