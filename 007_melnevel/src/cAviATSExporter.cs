@@ -141,7 +141,7 @@ namespace melnevel
             // same buffer after those 28 bytes.
             header = cSample.FromHeader(buffer, true, 1);
 
-            if (((Object)header) == null)
+            if (header == null)
             {
                 safefileclose(mediastream);
                 return -1;
@@ -182,7 +182,7 @@ namespace melnevel
 
             if (header.isencrypted)
             {
-				if (((Object)decryptor) == null)
+				if (decryptor == null)
 				{
 					safefileclose(mediastream);
 					return -1;
@@ -337,7 +337,7 @@ namespace melnevel
 
 				header = cSample.FromHeader(buffer, true, 1);
 
-				if (((Object)header) == null)
+				if (header == null)
 				{
 					safefileclose(mediastream);
 					mpeg4decoder.Close();
@@ -445,7 +445,7 @@ namespace melnevel
 
             // One output frame period in 100 ns ticks, the unit of the sample timestamps. At 25
             // fps this is 10000000 / 25 = 400000 ticks.
-            this.frameratelag = 10000000.00 / (Int32)framerate;
+            this.frameratelag = 10000000.00 / framerate;
 
             Int32 result = createavifile(output);
 
@@ -682,7 +682,7 @@ namespace melnevel
 
                 sampleheader = cSample.FromHeader(buffer, true, 1);
 
-                if (((Object)sampleheader) == null)
+                if (sampleheader == null)
                 {
                     result2 = -2;
                     return;
@@ -729,7 +729,7 @@ namespace melnevel
                             position = position + sampleheader.specialdatasize;
                         }
 
-                        if (((Object)image) != null)
+                        if (image != null)
                         {
                             image.Dispose();
                             image = null;
@@ -746,7 +746,7 @@ namespace melnevel
 
                         if (sampleheader.isencrypted)
                         {
-                            if (((Object)decryptor) == null)
+                            if (decryptor == null)
                             {
                                 result2 = -2;
                                 return;
@@ -882,7 +882,7 @@ namespace melnevel
 
                             sampleheader = cSample.FromHeader(buffer, true, 1);
 
-                            if (((Object)sampleheader) == null)
+                            if (sampleheader == null)
                             {
                                 result2 = -2;
                                 break;
@@ -918,7 +918,7 @@ namespace melnevel
 
                                         if (sampleheader.isencrypted)
                                         {
-                                            if (((Object)decryptor) == null)
+                                            if (decryptor == null)
                                             {
                                                 result2 = -2;
                                                 break;
@@ -1107,7 +1107,7 @@ namespace melnevel
                                             {
                                                 if (sampleheader.isencrypted)
                                                 {
-                                                    if (((Object)decryptor) == null)
+                                                    if (decryptor == null)
                                                     {
                                                         result2 = -2;
                                                         break;
@@ -1268,7 +1268,7 @@ namespace melnevel
 
                                 if (sampleheader.isencrypted)
                                 {
-                                    if (((Object)decryptor) == null)
+                                    if (decryptor == null)
                                     {
                                         result2 = -2;
                                         break;
@@ -1346,7 +1346,7 @@ namespace melnevel
             }
             finally
             {
-                if (((Object)image) != null)
+                if (image != null)
                 {
                     image.Dispose();
                     image = null;
@@ -1494,21 +1494,21 @@ namespace melnevel
 
             try
             {
-                audiostream.Write(BitConverter.GetBytes((Int32)1179011410), 0, 4);
+                audiostream.Write(BitConverter.GetBytes(1179011410), 0, 4);
                 // RIFF size placeholder, patched at close with file length minus 8.
                 audiostream.Write(BitConverter.GetBytes(0), 0, 4);
-                audiostream.Write(BitConverter.GetBytes((Int32)1163280727), 0, 4);
-                audiostream.Write(BitConverter.GetBytes((Int32)544501094), 0, 4);
+                audiostream.Write(BitConverter.GetBytes(1163280727), 0, 4);
+                audiostream.Write(BitConverter.GetBytes(544501094), 0, 4);
                 audiostream.Write(BitConverter.GetBytes(16), 0, 4);
                 audiostream.Write(BitConverter.GetBytes((Int16)1), 0, 2);
                 audiostream.Write(BitConverter.GetBytes((Int16)1), 0, 2);
                 // Format fields: PCM, 1 channel, 16 bits. Byte rate is rate × 2 and block align is
                 // 2.
-                audiostream.Write(BitConverter.GetBytes((Int32)firstaudiosamplerate), 0, 4);
+                audiostream.Write(BitConverter.GetBytes(firstaudiosamplerate), 0, 4);
                 audiostream.Write(BitConverter.GetBytes(firstaudiosamplerate * 2), 0, 4);
                 audiostream.Write(BitConverter.GetBytes((Int16)2), 0, 2);
                 audiostream.Write(BitConverter.GetBytes((Int16)16), 0, 2);
-                audiostream.Write(BitConverter.GetBytes((Int32)1635017060), 0, 4);
+                audiostream.Write(BitConverter.GetBytes(1635017060), 0, 4);
                 // Offset of the data-size field, left 0 here and patched in closeavifile once the
                 // total is known.
                 audiodataoffset = (Int32)audiostream.Position;
@@ -1557,7 +1557,7 @@ namespace melnevel
             }
 
             cAvi.BITMAPINFOHEADER bmpheader = new cAvi.BITMAPINFOHEADER();
-            bmpheader.biSize = (Int32)Marshal.SizeOf(bmpheader); //40
+            bmpheader.biSize = Marshal.SizeOf(bmpheader); //40
             bmpheader.biWidth = this.firstwidth;
             bmpheader.biHeight = this.firstheight;
             bmpheader.biPlanes = 1;

@@ -194,8 +194,8 @@ namespace melnevel
 			{decodedbmp = new Bitmap(decodestreamex);}
 			catch (Exception)
 			{safefileclose(mediastream); safefileclose(indexstream); decodestreamex.Close(); mpeg4decoder.Close(); h264decoder.Close(); return -1;}
-			firstwidth = (int)decodedbmp.Width;
-			firstheight = (int)decodedbmp.Height;
+			firstwidth = decodedbmp.Width;
+			firstheight = decodedbmp.Height;
 			firstformat = decodedbmp.PixelFormat;
 			firstframesize = 0;
 			// Only 24- and 32-bit formats can go into the AVI. 8-bit indexed images are widened to
@@ -342,7 +342,7 @@ namespace melnevel
 			safefiledelete(audiooutput);
 
 			// One output frame period in 100 ns ticks. For example, 25 fps gives 400000 ticks.
-			frameratelag = 10000000.0 / (double)framerate;
+			frameratelag = 10000000.0 / framerate;
 
 			int result;
 			result = createavifile(output);
@@ -1005,22 +1005,22 @@ namespace melnevel
 				// These write a RIFF/WAVE header for 16-bit mono PCM with a 16-byte fmt chunk. The
 				// RIFF size and data size are left as 0 and patched in closeavifile.
 				audiostream.Write(BitConverter.GetBytes(0x46464952), 0, 4);
-				audiostream.Write(BitConverter.GetBytes((int)0), 0, 4);
+				audiostream.Write(BitConverter.GetBytes(0), 0, 4);
 
 				audiostream.Write(BitConverter.GetBytes(0x45564157), 0, 4);
 				audiostream.Write(BitConverter.GetBytes(0x20746D66), 0, 4);
 				audiostream.Write(BitConverter.GetBytes(16), 0, 4);
 				audiostream.Write(BitConverter.GetBytes((Int16)1), 0, 2);
 				audiostream.Write(BitConverter.GetBytes((Int16)1), 0, 2);
-				audiostream.Write(BitConverter.GetBytes((int)(firstaudiosamplerate)), 0, 4);
-				audiostream.Write(BitConverter.GetBytes((int)(firstaudiosamplerate * 2)), 0, 4);
+				audiostream.Write(BitConverter.GetBytes(firstaudiosamplerate), 0, 4);
+				audiostream.Write(BitConverter.GetBytes(firstaudiosamplerate * 2), 0, 4);
 				audiostream.Write(BitConverter.GetBytes((Int16)2), 0, 2);
 				audiostream.Write(BitConverter.GetBytes((Int16)16), 0, 2);
 				audiostream.Write(BitConverter.GetBytes(0x61746164), 0, 4);
 				// The data chunk's size field sits here, and closeavifile writes the final byte
 				// count at this offset.
 				audiodataoffset = (int)audiostream.Position;
-				audiostream.Write(BitConverter.GetBytes((int)0), 0, 4);
+				audiostream.Write(BitConverter.GetBytes(0), 0, 4);
 				result = 0;
 			}
 			catch(Exception)
@@ -1144,7 +1144,7 @@ namespace melnevel
 			datetimestamp += (localtime.Hour.ToString().PadLeft(2, '0') + ":"
 				+ localtime.Minute.ToString().PadLeft(2, '0') + ":"
 				+ localtime.Second.ToString().PadLeft(2, '0'));
-			Graphics imagegraphics = Graphics.FromImage((Image)image);
+			Graphics imagegraphics = Graphics.FromImage(image);
 			imagegraphics.SmoothingMode = System.Drawing.Drawing2D.SmoothingMode.HighQuality;
 			Brush graphicsbrush = new SolidBrush(forecolor);
 			Font graphicsfont = new Font("Arial", datesize, FontStyle.Bold);
@@ -1190,15 +1190,15 @@ namespace melnevel
 		private Bitmap convert8bppbitmap(Bitmap bmp)
 		{
 			Bitmap newbmp = new Bitmap(bmp.Width, bmp.Height, PixelFormat.Format24bppRgb);
-			Graphics g = Graphics.FromImage((Image)newbmp);
-			g.DrawImage((Image)bmp, 0, 0);
+			Graphics g = Graphics.FromImage(newbmp);
+			g.DrawImage(bmp, 0, 0);
 			g.Dispose();
 			return newbmp;
 		}
 
 		private void rendermasks(Bitmap image, RectangleF[] masks)
 		{
-			Graphics imagegraphics = Graphics.FromImage((Image)image);
+			Graphics imagegraphics = Graphics.FromImage(image);
 			imagegraphics.SmoothingMode = System.Drawing.Drawing2D.SmoothingMode.HighSpeed;
 			Rectangle mask;
 			foreach (RectangleF item in masks)
