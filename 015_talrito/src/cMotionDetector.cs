@@ -525,14 +525,14 @@ namespace talrito
             if (orientation == 1)
                 my = 29 - my;
 
-            int bi_ = (my * 40 + mx);
+            int cell = (my * 40 + mx);
 
-            int bi = bi_ / 8;
+            int byteindex = cell / 8;
             // Bits are read most significant first. Example: cell 9 is in byte 1, shifted by 6.
-            int bd = 7 - (bi_ - (bi * 8));
+            int bitshift = 7 - (cell - (byteindex * 8));
 
-            byte b = *(motionmaskptr + bi);
-            b >>= bd;
+            byte b = *(motionmaskptr + byteindex);
+            b >>= bitshift;
 
             return (b & 1) == 1;
         }
@@ -551,7 +551,7 @@ namespace talrito
         {
             // The exponent runs from 0.5 up. Example: sensitivity 60 gives 1.1, and the difference
             // is scaled by 1.2 before the cap at 255.
-            double l = 0.5 + ((double)sensitivity * 1 / 100);
+            double exponent = 0.5 + ((double)sensitivity * 1 / 100);
             double x = (double)difference * (double)sensitivity * 2 / 100;
 
             if (x > 255)
@@ -559,7 +559,7 @@ namespace talrito
 
             // 90525 is 355*255. A capped x of 255 therefore gives 355 after the division below,
             // and x of 0 gives 0.
-            x = Math.Pow(Math.Pow(90525, l) - Math.Pow(355 * (255 - x), l), 1.0 / l);
+            x = Math.Pow(Math.Pow(90525, exponent) - Math.Pow(355 * (255 - x), exponent), 1.0 / exponent);
             x /= 255;
 
             return (int)Math.Round(x);
