@@ -377,18 +377,18 @@ namespace talrito
                     {
                         r = 0;
                         g = 255;
-                        b = (byte)((uint)255 - ((uint)((uint)pixel - 64) << 2));
+                        b = (byte)((uint)255 - (((uint)pixel - 64) << 2));
                     }
                     else if (pixel < 192)
                     {
-                        r = (byte)((uint)((uint)pixel - 128) << 2);
+                        r = (byte)(((uint)pixel - 128) << 2);
                         g = 255;
                         b = 0;
                     }
                     else
                     {
                         r = 255;
-                        g = (byte)((uint)255 - ((uint)((uint)pixel - 192) << 2));
+                        g = (byte)((uint)255 - (((uint)pixel - 192) << 2));
                         b = 0;
                     }
                     break;
