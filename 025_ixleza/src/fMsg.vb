@@ -77,8 +77,7 @@ Partial Public Module ats
 
         ' The button captions: texts 1-7 of class fMsg in the language in use, else English.
         Friend Shared Function ButtonText(ByVal value As MsgBoxResult) As String
-            Dim id As Integer = CInt(value)
-            Dim text As String = GetText("fMsg", id)
+            Dim text As String = GetText("fMsg", CInt(value))
             If text <> "" Then Return text
             If value = MsgBoxResult.Ok Then Return "OK"
             Return value.ToString()
@@ -112,12 +111,12 @@ Partial Public Module ats
             For index As Integer = Buttons.Count - 1 To 0 Step -1
                 Panel1.Controls.Add(Buttons(index))
             Next
-            Dim text As Size = Label1.GetPreferredSize(New Size(420, 0))
+            Dim textsize As Size = Label1.GetPreferredSize(New Size(420, 0))
             Label1.AutoSize = False
-            Label1.Size = text
+            Label1.Size = textsize
             Dim buttonswidth As Integer = Buttons.Sum(Function(b) Math.Max(b.GetPreferredSize(Size.Empty).Width, 80) + 8) + 24
-            Dim width As Integer = Math.Max(Label1.Left + text.Width + 24, buttonswidth)
-            Dim height As Integer = Math.Max(Label1.Top + text.Height, IcImageBox1.Bottom) + 16 + Panel1.Height
+            Dim width As Integer = Math.Max(Label1.Left + textsize.Width + 24, buttonswidth)
+            Dim height As Integer = Math.Max(Label1.Top + textsize.Height, IcImageBox1.Bottom) + 16 + Panel1.Height
             ClientSize = New Size(Math.Max(width, 240), height)
         End Sub
 
