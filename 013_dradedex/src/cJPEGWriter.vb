@@ -39,7 +39,8 @@ Public Class cJPEGWriter
         Dim filebytes() As Byte
         Dim filelen As Integer
         Dim filepos As Integer
-        Dim comtype As Int32
+        Dim comoffset As Int32
+        Dim segmentsize As Int32
         Dim comlen As UInt16
         Dim comcontentlen As Integer
         Dim sha1prov As SHA1CryptoServiceProvider
@@ -82,19 +83,19 @@ Public Class cJPEGWriter
 
         ' find any APPn comments in the file, so that these are not included in the hashed data (above)
         Do
-            errcode = solrenoron.cSolreNorent.Read(datatosign, filelen, comtype, comcontentlen, filepos)
+            errcode = solrenoron.cSolreNorent.Read(datatosign, filelen, comoffset, comcontentlen, filepos)
             If errcode < 0 Then
                 Return -2
             End If
-            If comtype > -1 Then
+            If comoffset > -1 Then
                 totalbyteswritten -= comcontentlen
                 filelen -= comcontentlen
                 filebytes = datatosign
                 ReDim datatosign(totalbyteswritten - 1)
-                System.Buffer.BlockCopy(filebytes, 0, datatosign, 0, comtype)
-                System.Buffer.BlockCopy(filebytes, comtype + comcontentlen, datatosign, comtype, totalbyteswritten - comtype)
+                System.Buffer.BlockCopy(filebytes, 0, datatosign, 0, comoffset)
+                System.Buffer.BlockCopy(filebytes, comoffset + comcontentlen, datatosign, comoffset, totalbyteswritten - comoffset)
             End If
-        Loop Until comtype = -1
+        Loop Until comoffset = -1
 
         If filepos = -1 Then
             Return -2
@@ -122,11 +123,11 @@ Public Class cJPEGWriter
 
         signaturebyteslen = signaturebytes.Length
         targettimestampedimage = datatosign
-        comtype = 16 + signaturebyteslen
+        segmentsize = 16 + signaturebyteslen
         writepos = totalbyteswritten
-        totalbyteswritten += (comtype - 8)
+        totalbyteswritten += (segmentsize - 8)
 
-        If comtype - 2 > 64000 Then
+        If segmentsize - 2 > 64000 Then
             Return -2
         End If
 
@@ -136,7 +137,7 @@ Public Class cJPEGWriter
         System.Buffer.BlockCopy(targettimestampedimage, 0, datatosign, 0, filepos)
         datatosign(filepos) = &HFF
         datatosign(filepos + 1) = &HFE
-        comlen = CUShort(comtype - 2)
+        comlen = CUShort(segmentsize - 2)
         datatosign(filepos + 2) = CByte(comlen >> 8)
         datatosign(filepos + 3) = CByte(comlen And &HFF)
 
