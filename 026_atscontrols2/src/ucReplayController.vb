@@ -60,8 +60,8 @@ Public Class ucReplayController
     Private Function cellbounds() As Rectangle()
         Dim top As Integer = Height \ 2, w As Integer = Width \ 5, half As Integer = Width \ 2, third As Integer = half \ 3
         Dim r(Cells.Span) As Rectangle
-        For i As Integer = 0 To 4
-            r(i) = New Rectangle(i * w, 0, If(i = 4, Width - 4 * w, w), top)
+        For i As Integer = Cells.SkipBack To Cells.SkipForward
+            r(i) = New Rectangle(i * w, 0, If(i = Cells.SkipForward, Width - 4 * w, w), top)
         Next
         r(Cells.Slower) = New Rectangle(0, top, third, Height - top)
         r(Cells.Speed) = New Rectangle(third, top, half - 2 * third, Height - top)
