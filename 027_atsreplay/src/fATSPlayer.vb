@@ -52,8 +52,8 @@ Public Class fATSPlayer
             End If
             decryptor = New cCrypt(cHash.DoubleHashString("SALT_PLACEHOLDER" + password))
         End If
-        mpeg4decoder = New cMPEGDecoder(2)
-        h264decoder = New cMPEGDecoder(3)
+        mpeg4decoder = New cMPEGDecoder(VideoTypeEnum.MPEG2)
+        h264decoder = New cMPEGDecoder(VideoTypeEnum.H264)
         firsttimestamp = pending.absolutetimestamp
         playclock = Stopwatch.StartNew()
         showdue()
