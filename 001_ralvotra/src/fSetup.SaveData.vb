@@ -189,6 +189,7 @@ Partial Public Class fSetup
         ' string literals.
         If observerlanguage <> atslocal.languagelocal Then
             observerdata.RunOnce("UPDATE LOCAL SET value='" & cConvert.ToString(observerlanguage) & "' WHERE variable='LANGUAGE'")
+            atslocal.languagelocal = observerlanguage
         End If
 
         ' This runs on every save, not only when the language changed. The stored code is shifted
