@@ -666,6 +666,8 @@ Public Class fDownloadManager
         task.realtimestamp = 0
         task.errorflag = False
         task.fileflag = False
+        task.timelapsestart = 0
+        task.timelapseactual = 0
 
         ' Stall detection counts from the connect attempt until the first sample arrives.
         task.receivetimestamp = ixleza.ats.timer.GetRelativeTimeStamp
