@@ -462,6 +462,9 @@ Partial Public Class fObserver
     Private Sub handlemotiondetectionremove(ByVal servercontext As Short, ByVal deviceid As Short, ByVal windowid As Integer)
         Dim motions() As solrenoron.cServerDataSet.MOTIONWINDOWSRow
         motions = servers(servercontext).serverdataset.MOTIONWINDOWS.Select("deviceid=" & cConvert.ToString(deviceid) & " AND windowid=" & cConvert.ToString(windowid))
+        If UBound(motions) = -1 Then
+            Exit Sub
+        End If
         servers(servercontext).serverdataset.MOTIONWINDOWS.RemoveMOTIONWINDOWSRow(motions(0))
     End Sub
 
