@@ -330,7 +330,7 @@ Partial Public Class fObserver
 
     Private Sub handlemediastoremap(ByVal servercontext As Short, ByVal mapstring As String)
         ' mapstring is a comma list of "device id=media store id" pairs, for example "4=2,7=1".
-        Dim elements() As String = mapstring.Split(New Char() {","c})
+        Dim elements() As String = mapstring.Split(New Char() {","c}, StringSplitOptions.RemoveEmptyEntries)
         For n As Integer = 0 To UBound(elements)
             Dim elements2() As String = elements(n).Split(New Char() {"="c})
             Dim rows() As cServerDataSet.DEVICESRow = ats.servers(servercontext).serverdataset.DEVICES.Select("id=" & elements2(0))
