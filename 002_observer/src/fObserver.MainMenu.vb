@@ -361,6 +361,10 @@ Partial Public Class fObserver
 
             Case "madminusers"
                 permission = ats.admin.adminsection(4) = "1"c
+                If permission = False Then
+                    ats.MsgBox2(Me, ats.GetText(Me.Name, 60), MsgBoxStyle.Critical, "NORTEVIO Security", 0)
+                    Exit Sub
+                End If
 
             Case "madminexternal"
                 permission = (ats.admin.adminsection(5) = "1"c)
