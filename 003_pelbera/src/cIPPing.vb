@@ -44,6 +44,7 @@ Public Class cIPPing
         If pingport = 0 Then pingport = 80
         If usessl > 0 Then pingport = usessl
 
+        pingtimer.Dispose()
         pingtimer = New Threading.Timer(AddressOf ipping, Nothing, Threading.Timeout.Infinite, Threading.Timeout.Infinite)
     End Sub
 
