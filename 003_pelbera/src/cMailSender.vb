@@ -115,9 +115,14 @@ Public Class cMailSender
         Dim message As MailMessage
         Dim mailsmtp As SmtpClient
         Dim ex As Exception
+        Dim sent As Boolean = False
 
         'create mail message
-        message = New MailMessage(mailparams.addressfrom, mailparams.addressto)
+        Try
+            message = New MailMessage(mailparams.addressfrom, mailparams.addressto)
+        Catch ex
+            Exit Sub
+        End Try
 
         'set message properties
         message.Subject = mailparams.subject
@@ -162,8 +167,10 @@ Public Class cMailSender
         Try
             ' Send errors are swallowed, and the mail leaves the queue either way with no retry.
             mailsmtp.Send(message)
+            sent = True
         Catch ex
         End Try
+        mailsmtp.Dispose()
 
         'dispose all attachments
         If Not message.Attachments Is Nothing Then
@@ -176,7 +183,7 @@ Public Class cMailSender
         message.Dispose()
 
         'delete stored attachments
-        If (mailparams.attachments <> "") And mailparams.autodelete = True Then
+        If (mailparams.attachments <> "") And mailparams.autodelete = True And sent Then
             Try
                 Directory.Delete(mailparams.attachments, True)
             Catch ex

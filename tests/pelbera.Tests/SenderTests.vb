@@ -130,4 +130,31 @@ Public Class SenderTests
         End Try
     End Sub
 
+    <Fact>
+    Public Sub MailSenderGoesOnPastMailsItCannotSend()
+        Dim images = Path.Combine(Path.GetTempPath(), Guid.NewGuid().ToString("N"))
+        Directory.CreateDirectory(images)
+        File.WriteAllBytes(Path.Combine(images, "1.jpg"), {1, 2, 3})
+        Dim l As New TcpListener(IPAddress.Loopback, 25)
+        l.Start()
+        Dim mails As New BlockingCollection(Of String)
+        ServeOneMail(l, mails)
+        Dim mailer As New cMailSender
+        Try
+            ' a sender address that is not one, then a server that refuses the connection
+            mailer.QueueEmail("guard@example.org", "Alarm", "x", "127.0.0.1", "not an address", "", "", "", False)
+            mailer.QueueEmail("guard@example.org", "Alarm", "x", "127.0.0.2", "observer@example.org", "", "", images, True)
+            mailer.QueueEmail("guard@example.org", "Alarm", "<b>Camera 3</b>", "127.0.0.1", "observer@example.org", "", "", "", False)
+            Dim mail As String = Nothing
+            Assert.True(mails.TryTake(mail, 20000))
+            Assert.Contains("MAIL FROM:<observer@example.org>", mail)
+            ' the mail that was not sent keeps its images
+            Assert.True(File.Exists(Path.Combine(images, "1.jpg")))
+        Finally
+            mailer.Close()
+            l.Stop()
+            Directory.Delete(images, True)
+        End Try
+    End Sub
+
 End Class
