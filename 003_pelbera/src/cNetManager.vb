@@ -28,6 +28,7 @@ Public Class cNetManager
         ' created stay open.
         initialized = False
         If Not mediatimer Is Nothing Then mediatimer.Close()
+        mediatimer = Nothing
     End Sub
 
     Public Function CreateTCPSender(ByVal sendsocket As Net.Sockets.Socket, ByVal synchronous As Boolean, ByVal connectionid As Long, ByVal disconnectedinvoker As cMediaSender.DisconnectedMethodInvoker) As cMediaSender
