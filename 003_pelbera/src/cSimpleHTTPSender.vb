@@ -125,11 +125,16 @@ Public MustInherit Class cSimpleHTTPSender
         Dim remotepoint As New IPEndPoint(dnsip, httpport)
 
         'do a custom get operation here
+        If Threading.Interlocked.CompareExchange(closecounter, 0, 0) <> 0 Then GoTo fail
         If customgetoperation(remotepoint) < 0 Then Return -1
 
         'do the post operation
 
         httppostsocket = New Socket(AddressFamily.InterNetwork, SocketType.Stream, ProtocolType.Tcp)
+        If Threading.Interlocked.CompareExchange(closecounter, 0, 0) <> 0 Then
+            closesocket(httppostsocket)
+            GoTo fail
+        End If
 
         Try
             httppostsocket.SendTimeout = 60000
