@@ -51,6 +51,22 @@ Public Class cTCPClientSender
         closehandle.Reset()
         ' Cleared so that closecore can run again for this connection.
         closecounter = 0
+        bytessent = 0
+
+        ' A previous connection stopped the send thread, so it is started again here.
+        If threadhandle.WaitOne(0, False) Then
+            sendthread.Join()
+            threadhandle.Reset()
+            ' Samples left from the previous connection are dropped.
+            queuehandle.WaitOne()
+            samplecount = 0
+            firstsample = 0
+            lastsample = -1
+            sendhandle.Reset()
+            queuehandle.Set()
+            sendthread = New Thread(AddressOf sendthreadwork)
+            sendthread.Start()
+        End If
 
         receivesocket = New Socket(AddressFamily.InterNetwork, SocketType.Stream, ProtocolType.Tcp)
 

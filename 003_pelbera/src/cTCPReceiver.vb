@@ -60,6 +60,7 @@ Friend Class cTCPReceiver
         connectingproperty = 1
         closehandle.Reset()
         closecounter = 0
+        controlsent = 0
         isheader = True
         offset = 0
         receivesocket = New Socket(AddressFamily.InterNetwork, SocketType.Stream, ProtocolType.Tcp)
