@@ -165,6 +165,7 @@ Public Class cTCPPortForwarder
                 insocket.BeginReceive(state.inbuffer, 0, cForwardState.BUFFERSIZE, SocketFlags.None, AddressOf inreceivehandler, state)
             Catch ex As Exception
                 insocket.Close()
+                outsocket.Close()
                 forwardhandle.Set()
                 GoTo nextaccept
             End Try
