@@ -129,7 +129,11 @@ Friend Class cUDPReceiver
         End Try
 
         If bytestotal <= HEADERSIZE Or bytestotal > PACKETSIZE2 Then
-            closehandle.Set()
+            Try
+                receivesocket.BeginReceiveFrom(packet, 0, PACKETSIZE2, SocketFlags.None, tempremotepoint, AddressOf receivecallback, receivesocket)
+            Catch ex As Exception
+                closehandle.Set()
+            End Try
             Exit Sub
         End If
 
@@ -258,7 +262,7 @@ Friend Class cUDPReceiver
         receiverrealtimestamp *= 10000
         If receiverrealtimestamp < referencereceiverlasttimestamp Then
             referenceoverflow += 1
-            receiverrealtimestamp += MAXDWORD
+            receiverrealtimestamp += MAXDWORD * 10000
         End If
         referencereceiverlasttimestamp = receiverrealtimestamp
 

@@ -97,6 +97,38 @@ Public Class TransportTests
     End Sub
 
     <Fact>
+    Public Sub UDPReceiverGoesOnAfterAShortDatagram()
+        Dim port = FreePort()
+        Dim timer As New dalbemex.cTimer(0)
+        Dim manager As New cNetManager
+        manager.Open(timer, True)
+        Dim receiver = manager.CreateUDPReceiver(New IPEndPoint(IPAddress.Loopback, port), New IPEndPoint(IPAddress.Parse("239.255.0.1"), port))
+        Dim connected As New ManualResetEvent(False)
+        Dim samples As New BlockingCollection(Of cSample)
+        receiver.RegisterEventHandlers(Sub(id, userdata) connected.Set(), Sub(sample, userdata) samples.Add(sample), Nothing, Nothing)
+        Dim socket As New Socket(AddressFamily.InterNetwork, SocketType.Dgram, ProtocolType.Udp)
+        socket.Connect(IPAddress.Loopback, port)
+        Dim sender = manager.CreateUDPSender(socket)
+        sender.SetBufferLevel(10, 10)
+        Try
+            receiver.Connect(0)
+            Assert.True(connected.WaitOne(5000))
+            ' five bytes are shorter than a packet header and are passed over
+            socket.Send(New Byte(4) {})
+            Dim video = MakeSample(MediaTypeEnum.Video, VideoSubTypeEnum.INTRAFRAMERAW, 40, 2000)
+            Assert.Equal(0, sender.SendSample(video))
+            Dim got As cSample = Nothing
+            Assert.True(samples.TryTake(got, 5000))
+            Assert.Equal(video.specialdatasize, got.specialdatasize)
+        Finally
+            sender.Close()
+            receiver.Close()
+            manager.Close()
+            timer.Close()
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub ServerReceiverRechunksTheStream()
         Dim l As New TcpListener(IPAddress.Loopback, 0)
         l.Start()
