@@ -290,6 +290,9 @@ Partial Public Class fLiveView
     Private Sub addeventtotable(ByVal eventsourceid As Integer, ByVal time As Date, ByVal significancy As Integer, ByVal usermessage As String, _
         ByVal data As String, ByVal eventid As String, ByVal extendedhandling As Integer)
 
+        ' An event already in the list is neither inserted again nor passed to the map or view.
+        If eventitemdictionary.ContainsKey(eventid) Then Exit Sub
+
         addeventitemtolist(0, eventsourceid, time, significancy, usermessage, data, eventid, extendedhandling)
 
         ' The newest item is at index 0, so trimming and scrolling work from the top down.
