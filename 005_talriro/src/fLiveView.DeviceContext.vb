@@ -227,6 +227,7 @@ Partial Public Class fLiveView
                 nicIP = New System.Net.IPEndPoint(System.Net.IPAddress.Any, servers(audioservercontext).wanport)
                 tcpClientIP = New System.Net.IPEndPoint(System.Net.IPAddress.Parse(serverip), servers(audioservercontext).wanport)
             Case Else
+                audiowaverecorder.Close()
                 Exit Sub
         End Select
         audiosender = New cTCPClientSender(nicIP, tcpClientIP)
@@ -411,7 +412,7 @@ Partial Public Class fLiveView
                 outputs(index1) = outputtext & " " & cConvert.ToString(index1 + 1)
                 'check if name present
                 row = servers(servercontext).serverdataset.SYMBOLICNAMES.Select("deviceid=" + cConvert.ToString(deviceid) + " AND group='OUTPUT' AND nameid=" + cConvert.ToString(index1 + 1))
-                If row(0).name <> "" Then
+                If UBound(row) > -1 AndAlso row(0).name <> "" Then
                     outputs(index1) = row(0).name
                 End If
             Next

@@ -111,4 +111,14 @@ Public Class ViewsTests
         Assert.Equal("output 2 pulsed for 5 s", system.standin.GetDeviceEvents(1, 1).Single().usermessage)
     End Sub
 
+    <Fact>
+    Public Sub OutputsOpenWhenAnOutputHasNoSymbolicName()
+        system.openview(form)
+        Dim names = servers(0).serverdataset.SYMBOLICNAMES
+        names.RemoveSYMBOLICNAMESRow(CType(names.Select("deviceid=1 AND nameid=2")(0), cServerDataSet.SYMBOLICNAMESRow))
+        userclick(viewer(form, 1))
+        Input.Press(named(Of Label)(named(Of lanradex.ucoutputs)(form, "UcOutputs1"), "Label1_1"), 2, 2)
+        Assert.Contains("output 2 pulsed for 5 s", StandInSystem.expect(system.adminanswers, "eventex", "event"))
+    End Sub
+
 End Class
