@@ -205,7 +205,7 @@ Partial Public Class cDrawRectangle
         End Select
         ' The converted result is stored back, so a later SetAbsoluteRange with update rescales
         ' the dragged rectangle rather than the last one set.
-        sourcerectangle = GetRectangle
+        If Me.rangetype <> 0 Then sourcerectangle = GetRectangle
     End Function
 
     Public Function Contains(ByVal x As Integer, ByVal y As Integer) As Boolean
@@ -223,9 +223,9 @@ Partial Public Class cDrawRectangle
         newy = Me.memoryrectangle.Y + dy
         ' Keeps the rectangle inside the clipping area without changing its size. It redraws only
         ' when the position actually changed.
-        If newx < Me.cliprectangle.X Then newx = Me.cliprectangle.X
+        If newx < 0 Then newx = 0
         If newx + Me.memoryrectangle.Width > Me.cliprectangle.Width Then newx = Me.cliprectangle.Width - Me.memoryrectangle.Width
-        If newy < Me.cliprectangle.Y Then newy = Me.cliprectangle.Y
+        If newy < 0 Then newy = 0
         If newy + Me.memoryrectangle.Height > Me.cliprectangle.Height Then newy = Me.cliprectangle.Height - Me.memoryrectangle.Height
 
         If newx <> Me.memoryrectangle.X Or newy <> Me.memoryrectangle.Y Then
@@ -287,7 +287,7 @@ Partial Public Class cDrawRectangle
             Case 0
                 moveorigin.X = Me.memoryrectangle.X
                 moveorigin.Y = Me.memoryrectangle.Y + e.Y - Me.drawy
-                If moveorigin.Y < Me.cliprectangle.Y Then moveorigin.Y = Me.cliprectangle.Y
+                If moveorigin.Y < 0 Then moveorigin.Y = 0
                 movewidth = Me.memoryrectangle.Width
                 ' Top edge: the bottom stays fixed. Example: Y 10 and Height 20 dragged to Y 29
                 ' give height 1, so Y becomes 28 and Height 2.
@@ -308,7 +308,7 @@ Partial Public Class cDrawRectangle
             Case 2
                 moveorigin.X = Me.memoryrectangle.X + e.X - Me.drawx
                 moveorigin.Y = Me.memoryrectangle.Y
-                If moveorigin.X < Me.cliprectangle.X Then moveorigin.X = Me.cliprectangle.X
+                If moveorigin.X < 0 Then moveorigin.X = 0
                 ' Left edge: the right side stays fixed, as for the top edge.
                 movewidth = Me.memoryrectangle.Width + Me.memoryrectangle.X - moveorigin.X
                 moveheight = Me.memoryrectangle.Height
