@@ -167,7 +167,11 @@ Public Class icDataGrid
 
 		If wasdisabled Then Me.Enabled = False
 
-		' The selection indexes are kept unchanged and marked again on the new binding.
+		' Indexes past the end of the new binding are dropped; the rest stay selected.
+		Dim rowcount As Integer = 0
+		If Not dataSource Is Nothing Then rowcount = CType(dataSource, DataView).Count
+		selectedrowsproperty.RemoveAll(Function(row As Integer) row >= rowcount)
+		If selectedrowproperty >= rowcount Then selectedrowproperty = -1
 		refreshselection()
 	End Sub
 
@@ -410,9 +414,10 @@ Public Class icDataGrid
 				Next
 				refreshselection()
 			End If
+			Return True
 		End If
-		' True reports every command key as handled, so none reaches the base ProcessCmdKey.
-		Return True
+		' Other command keys go on to the base ProcessCmdKey.
+		Return MyBase.ProcessCmdKey(msg, keyData)
 	End Function
 
 	'-------------------------------------------------------------------------------------------------------------
@@ -479,7 +484,7 @@ Public Class icDataGrid
 		End If
 
 		'loop through all tablestyles to create all custom colors and widths
-		startposition = RowHeaderWidth
+		startposition = RowHeaderWidth - HorizScrollBar.Value
 		stringformat = New StringFormat
 		stringformat.Alignment = StringAlignment.Near
 		stringformat.LineAlignment = StringAlignment.Center
@@ -492,6 +497,7 @@ Public Class icDataGrid
 		pe.Graphics.InterpolationMode = Drawing2D.InterpolationMode.HighQualityBicubic
 
 		If columnheaderheight > 0 Then
+			pe.Graphics.SetClip(New Rectangle(RowHeaderWidth, 0, Width - RowHeaderWidth, columnheaderheight), Drawing2D.CombineMode.Intersect)
 			For iterator = 0 To Me.TableStyles(0).GridColumnStyles.Count - 1
 
 				'get the relevant information of each column
@@ -525,6 +531,7 @@ Public Class icDataGrid
 					' which is 6.
 					pe.Graphics.DrawImage(tempimage, New Rectangle(startposition - imagesize.Width - 3, CInt((columnheaderheight - imagesize.Height) / 2), imagesize.Width, imagesize.Height), _
 					 0, 0, tempimage.Width, tempimage.Height, GraphicsUnit.Pixel, attributes)
+					tempimage.Dispose()
 				End If
 			Next iterator
 
