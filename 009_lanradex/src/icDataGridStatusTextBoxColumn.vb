@@ -28,7 +28,8 @@ Public Class icDataGridStatusTextBoxColumn
         MyBase.Paint(g, bounds, source, rowNum, backBrush, foreBrush, alignToRight)
         ' A value of 0 or less means no marker. A value n selects statusbrushes(n - 1), so
         ' SetColors needs one brush per status value.
-        index = CInt(Me.DataGridTableStyle.DataGrid(rowNum, Me.statuscolumnproperty))
+        Dim statusvalue As Object = Me.DataGridTableStyle.DataGrid(rowNum, Me.statuscolumnproperty)
+        If IsDBNull(statusvalue) Then index = 0 Else index = CInt(statusvalue)
         If index > 0 Then
             ' The 5 pixel square is scaled by the DPI factors; at 1.5, CInt gives 8. With cell
             ' Right 200 and width 8, X is 191, leaving a 1 pixel margin.
