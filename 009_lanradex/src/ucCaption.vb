@@ -129,7 +129,9 @@ Public Class ucCaption
     e.Graphics.InterpolationMode = InterpolationMode.Bilinear
     ' Drawn before the size checks so even a tiny control gets its background. Stretching to Width
     ' + 200 puts the image's right part past the edge, so only its left part shows.
-    e.Graphics.DrawImage(ImageList1.Images.Item(0), 0, 0, Me.Width + 200, Me.Height)
+    Using captionimage As Image = ImageList1.Images.Item(0)
+      e.Graphics.DrawImage(captionimage, 0, 0, Me.Width + 200, Me.Height)
+    End Using
 
     'exit out if paint area is too small to bother with
 
