@@ -198,7 +198,7 @@ Public Class ucIPBox
 
         ' set textbox.tag =1 if the max number of digits are reached
 
-        box.Tag = IIf(newtext.Length = 3, 1, 0)
+        box.Tag = IIf(newtext.Length = 3 AndAlso e.KeyChar <> vbBack, 1, 0)
 
     End Sub
 
