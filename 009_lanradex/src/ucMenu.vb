@@ -131,6 +131,9 @@ Public Class ucMenu
         End If
 
         ClearRootItem(itemname)
+        Dim rootitem As ucMenu.cMenuItem = rootmenu.Item(itemname)
+        RemoveHandler rootitem.control.ItemClick, AddressOf menuitemclickhandler
+        disposelist.Add(rootitem.control)
 
         ' Clearing first unhooks and queues the children's controls before the root entry goes
         ' away.
@@ -198,7 +201,7 @@ Public Class ucMenu
         Dim submenuitem As ucMenu.cMenuItem
 
         For c As Integer = 0 To rootmenu.Count - 1
-            ClearRootItem(1)
+            ClearRootItem(c + 1)
         Next
         ' Index 1 is always taken because each Remove shifts the remaining roots down.
         For c As Integer = 0 To rootmenu.Count - 1
