@@ -41,6 +41,11 @@ Public Class ucPieChart
         chartvalues = values
         chartcolors = colors
         startangle = angle
+        If chartbrushes IsNot Nothing Then
+            For Each oldbrush As SolidBrush In chartbrushes
+                If oldbrush IsNot Nothing Then oldbrush.Dispose()
+            Next
+        End If
         ReDim chartbrushes(UBound(colors))
 
         Dim cnt As Integer
@@ -73,8 +78,9 @@ Public Class ucPieChart
 
         e.Graphics.SmoothingMode = System.Drawing.Drawing2D.SmoothingMode.AntiAlias
 
-        ' Values 1 and 3 give 90 degrees. If both values are zero the result is NaN, which CInt
-        ' cannot convert.
+        ' Values 1 and 3 give 90 degrees. If both values are zero nothing is drawn, since the
+        ' division would give NaN, which CInt cannot convert.
+        If chartvalues(0) + chartvalues(1) = 0 Then Exit Sub
         Dim splitangle As Integer = CInt(chartvalues(0) / (chartvalues(0) + chartvalues(1)) * 360)
 
         Dim splitcomplementary As Integer = 360 - splitangle
