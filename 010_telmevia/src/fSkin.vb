@@ -1051,7 +1051,7 @@ Public Class fSkin
         hbmMem = CreateCompatibleBitmap(hdcwindow, windowrect.Width, windowrect.Height)
 
         'select the new bitmap into the memory HDC so we draw into it
-        SelectObject(hdcMem2, hbmMem)
+        Dim hbmOld As IntPtr = SelectObject(hdcMem2, hbmMem)
         SetStretchBltMode(hdcMem2, COLORONCOLOR)
 
         'Create a graphics object from the DC we want to draw the non-client area in
@@ -1201,6 +1201,7 @@ Public Class fSkin
 
         'dipose brush
         g.Dispose()
+        SelectObject(hdcMem2, hbmOld)
         DeleteObject(hbmMem)
         DeleteDC(hdcMem2)
         ReleaseDC(hwnd, hdcwindow)
