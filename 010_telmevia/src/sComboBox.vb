@@ -64,7 +64,7 @@ Public Class sComboBox
 
         ' Index is -1 when there is no item to draw, and then only the background is painted.
         If e.Index > -1 Then
-            txt = CStr(Items.Item(e.Index))
+            txt = GetItemText(Items.Item(e.Index))
             e.Graphics.DrawString(txt, Me.Font, sbr, e.Bounds.X, e.Bounds.Y)
         End If
 

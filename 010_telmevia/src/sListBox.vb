@@ -112,7 +112,7 @@ Public Class sListBox
 
             txtformat.LineAlignment = StringAlignment.Center
 
-            txt = CStr(Me.Items.Item(e.Index))
+            txt = GetItemText(Me.Items.Item(e.Index))
             e.Graphics.DrawString(txt, Me.Font, br, e.Bounds.X, e.Bounds.Y + e.Bounds.Height / 2, txtformat)
 
             'custom draw
