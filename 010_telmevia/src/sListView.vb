@@ -227,6 +227,7 @@ Public Class sListView
     Public Sub CustomSort(ByVal column As Integer, Optional ByVal ascending As Boolean = True)
         If Not Me.customsortingproperty Then Return
         If column = -1 Then
+            Me.sortcolumn = -1
             Me.ListViewItemSorter = Nothing
             Return
         End If
