@@ -47,6 +47,7 @@ Public Class sProgressBar
             ' 50, setting Maximum to 40 makes Minimum 39.
             If Value <= Me.minimumproperty Then Me.minimumproperty = Value - 1
             Me.maximumproperty = Value
+            If Me.valueproperty > Value Then Me.valueproperty = Value
             Me.Refresh()
         End Set
     End Property
@@ -59,6 +60,7 @@ Public Class sProgressBar
             ' 100, setting Minimum to 100 makes Maximum 101.
             If Value >= Me.maximumproperty Then Me.maximumproperty = Value + 1
             Me.minimumproperty = Value
+            If Me.valueproperty < Value Then Me.valueproperty = Value
             Me.Refresh()
         End Set
     End Property
