@@ -194,6 +194,7 @@ Public Class sSlider
         ' fill ends.
         e.Graphics.DrawImage(buttonimage, New Rectangle(mouseoffset, (Me.Height - imagesize.Height) / 2, imagesize.Width, imagesize.Height), 0, 0, buttonimage.Width, buttonimage.Height, GraphicsUnit.Pixel, imgAttr)
         imgAttr.Dispose()
+        buttonimage.Dispose()
     End Sub
     Protected Overrides Sub OnMouseEnter(ByVal e As EventArgs)
         MyBase.OnMouseEnter(e)
