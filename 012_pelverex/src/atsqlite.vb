@@ -236,12 +236,15 @@ Public Class cASQLData
         End If
         Dim res As cASQLResultSet
         ' This is the read path, so no transaction is started or counted here.
-        If updatepreparedquerycore(key, params) Then
-            res = runresultcore(key, customoffset, customlimit, callback)
-        Else
-            res = cASQLResultSet.Error()
-        End If
-        internalsafehandle.Set()
+        Try
+            If updatepreparedquerycore(key, params) Then
+                res = runresultcore(key, customoffset, customlimit, callback)
+            Else
+                res = cASQLResultSet.Error()
+            End If
+        Finally
+            internalsafehandle.Set()
+        End Try
         Return res
     End Function
     Public Function RunResult2(key As Integer, customoffset As Long, customlimit As Long, callback As DataCallback2, ParamArray params() As Object) As cASQLResultSet
@@ -251,12 +254,15 @@ Public Class cASQLData
             Return cASQLResultSet.Error()
         End If
         Dim res As cASQLResultSet
-        If updatepreparedquerycore(key, params) Then
-            res = runresultcore(key, customoffset, customlimit, callback)
-        Else
-            res = cASQLResultSet.Error()
-        End If
-        internalsafehandle.Set()
+        Try
+            If updatepreparedquerycore(key, params) Then
+                res = runresultcore(key, customoffset, customlimit, callback)
+            Else
+                res = cASQLResultSet.Error()
+            End If
+        Finally
+            internalsafehandle.Set()
+        End Try
         Return res
     End Function
     Public Function RunResult(query As String, customoffset As Long, customlimit As Long, callback As DataCallback) As cASQLResultSet
@@ -266,8 +272,11 @@ Public Class cASQLData
             Return cASQLResultSet.Error()
         End If
         Dim res As cASQLResultSet
-        res = runresultcore(query, customoffset, customlimit, callback)
-        internalsafehandle.Set()
+        Try
+            res = runresultcore(query, customoffset, customlimit, callback)
+        Finally
+            internalsafehandle.Set()
+        End Try
         Return res
     End Function
     Public Function RunResult2(query As String, customoffset As Long, customlimit As Long, callback As DataCallback2) As cASQLResultSet
@@ -277,8 +286,11 @@ Public Class cASQLData
             Return cASQLResultSet.Error()
         End If
         Dim res As cASQLResultSet
-        res = runresultcore(query, customoffset, customlimit, callback)
-        internalsafehandle.Set()
+        Try
+            res = runresultcore(query, customoffset, customlimit, callback)
+        Finally
+            internalsafehandle.Set()
+        End Try
         Return res
     End Function
     Public Function RunResult(query As String) As cASQLResultSet
@@ -318,7 +330,7 @@ Public Class cASQLData
         If statements.Count > 0 Then
             ' Statements are finalized without removal because removing entries during For Each
             ' would break the enumeration; the dictionary is cleared after the loop.
-            For Each st As KeyValuePair(Of Integer, IntPtr) In statements
+            For Each st As KeyValuePair(Of Integer, IntPtr) In New List(Of KeyValuePair(Of Integer, IntPtr))(statements)
                 unpreparequerycore(st.Key, False)
             Next
             statements.Clear()
@@ -353,7 +365,7 @@ Public Class cASQLData
         Dim res As Integer
         Dim statement As IntPtr = statements(key)
         res = sqlite3_finalize(statement)
-        If remove Then statements.Remove(key)
+        If remove Then statements.Remove(key) Else statements(key) = IntPtr.Zero
         Return (res = SQLITEOK)
     End Function
     Private Function updatepreparedquerycore(key As Integer, params As Object()) As Boolean
@@ -612,17 +624,25 @@ Public Class cASQLData
         If Not preparequerycore(-1, query) Then
             Return cASQLResultSet.Error()
         End If
-        Dim res As cASQLResultSet = runresultcore(-1, customoffset, customlimit, callback)
-        ' Passing True drops the key so the next one-off query can use -1 again.
-        unpreparequerycore(-1, True)
+        Dim res As cASQLResultSet
+        Try
+            res = runresultcore(-1, customoffset, customlimit, callback)
+        Finally
+            ' Passing True drops the key so the next one-off query can use -1 again.
+            unpreparequerycore(-1, True)
+        End Try
         Return res
     End Function
     Private Function runresultcore(query As String, customoffset As Long, customlimit As Long, callback As DataCallback2) As cASQLResultSet
         If Not preparequerycore(-1, query) Then
             Return cASQLResultSet.Error()
         End If
-        Dim res As cASQLResultSet = runresultcore(-1, customoffset, customlimit, callback)
-        unpreparequerycore(-1, True)
+        Dim res As cASQLResultSet
+        Try
+            res = runresultcore(-1, customoffset, customlimit, callback)
+        Finally
+            unpreparequerycore(-1, True)
+        End Try
         Return res
     End Function
 

@@ -31,4 +31,20 @@ Public Class DatabaseTests
         IO.File.Delete(path)
     End Sub
 
+    <Fact>
+    Public Sub CallbackThatThrowsLeavesDatabaseUsable()
+        Dim path = IO.Path.Combine(IO.Path.GetTempPath(), "pelverex" & Guid.NewGuid.ToString("N") & ".db")
+        Dim db As New cASQLData
+        Assert.True(db.Open(path))
+        Assert.True(db.RunOnce("CREATE TABLE T (value INTEGER)"))
+        Assert.True(db.RunOnce("INSERT INTO T VALUES (7)"))
+        Assert.Throws(Of InvalidOperationException)(Function() db.RunResult("SELECT value FROM T", 0, 0, Sub(row) Throw New InvalidOperationException()))
+        ' the lock and the one-off statement are let go, so the next query runs
+        Dim nextquery = Threading.Tasks.Task.Run(Function() db.RunResult("SELECT value FROM T"))
+        Assert.True(nextquery.Wait(5000))
+        Assert.Equal(1, nextquery.Result.RowCount)
+        Assert.True(db.Close())
+        IO.File.Delete(path)
+    End Sub
+
 End Class
