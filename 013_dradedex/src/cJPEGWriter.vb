@@ -158,7 +158,11 @@ Public Class cJPEGWriter
             Return -1
         End Try
 
-        safefileclose(filestream)
+        Try
+            filestream.Close()
+        Catch ex As Exception
+            Return -1
+        End Try
 
         Return 0
 
