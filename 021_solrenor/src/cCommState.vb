@@ -10,6 +10,7 @@ Friend Class cCommState
     Public commandsender As cSocketSender
     Public commanddata(BUFFERSIZE - 1) As Byte
     Public commandtext As String = ""
+    Public commanddecoder As System.Text.Decoder = System.Text.Encoding.UTF8.GetDecoder()
 
     Public userstring As String
     Public userid1 As Integer

@@ -472,7 +472,7 @@ Public Class cCommander
             values(i) = unescapevalue(values(i))
         Next
 
-        If (values(0) <> protocolsolution) Or (values(1) <> protocolsegment) Then Return
+        If (UBound(values) < 1) OrElse (values(0) <> protocolsolution) OrElse (values(1) <> protocolsegment) Then Return
 
         RaiseEvent Command(Me, values, state.context, protocolcontext)
 
@@ -767,7 +767,9 @@ Public Class cCommander
             End If
 
             FastRotateBytesRight(state.commanddata, cpoint, count - cpoint)
-            state.commandtext &= System.Text.Encoding.UTF8.GetString(state.commanddata, cpoint, count - cpoint)
+            ' The state's decoder keeps a character split across two receives for the next one.
+            Dim chars(state.commanddecoder.GetCharCount(state.commanddata, cpoint, count - cpoint)) As Char
+            state.commandtext &= New String(chars, 0, state.commanddecoder.GetChars(state.commanddata, cpoint, count - cpoint, chars, 0))
 
             receivehandle.WaitOne()
 

@@ -85,6 +85,33 @@ Public Class CommanderTests
     End Sub
 
     <Fact>
+    Public Sub LongMultibyteCommandArrivesWhole()
+        Dim port = FreePort()
+        Dim srv As New Server(port)
+        Dim status As Integer
+        Dim client = Connect(port, deskey, status)
+        Dim fromserver As New Concurrent.BlockingCollection(Of String())
+        AddHandler client.Command, Sub(sender, values, c, s) fromserver.Add(values)
+        Try
+            Assert.Equal(0, status)
+            ' 300000 bytes of three-byte characters span several receives, which split characters
+            Dim text = New String(ChrW(&H20AC), 100000)
+            Assert.Equal(0, client.SendCommand({"name", text}, 0))
+            Dim got() As String = Nothing
+            Assert.True(srv.received.TryTake(got, 10000))
+            Assert.Equal({"ats", "observer", "name", text}, got)
+
+            srv.commander.SendCommand({"name", text}, srv.clientcontext)
+            Assert.True(fromserver.TryTake(got, 10000))
+            Assert.Equal({"ats", "observer", "name", text}, got)
+        Finally
+            client.Close()
+            srv.commander.Close()
+            srv.listener.Close()
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub WrongHandshakeKeyIsRefused()
         Dim port = FreePort()
         Dim srv As New Server(port)
