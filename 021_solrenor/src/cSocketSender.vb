@@ -219,7 +219,7 @@ Public Class cSocketSender
         asynctotal += e.BytesTransferred
 
         'First Deal With Byte Count Being Sent
-        If asynctotal < asynccount Then
+        If e.BytesTransferred < asynccount Then
 
             'WE HAVE NOT SENT EVERYTHING
 
