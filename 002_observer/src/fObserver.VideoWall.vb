@@ -637,10 +637,10 @@ Partial Public Class fObserver
             Dim newversion As cVersion = cVersion.FromString(elements(0))
             If newversion Is Nothing Then Return
             Dim localversion As cVersion = cVersion.FromString(ats.atssystem.version)
-            Dim autoupdatechecked As Boolean = False
-            ' autoupdatechecked is set only when the server version is older than the local one.
+            Dim localisnewer As Boolean = False
+            ' localisnewer is set only when the server version is older than the local one.
             If newversion.CompareTo(localversion) = -1 Then
-                autoupdatechecked = True
+                localisnewer = True
             End If
             Dim downloadurl As String = elements(1)
             Dim newerversion As Boolean
@@ -655,12 +655,12 @@ Partial Public Class fObserver
 
             If Me.versiondialogopen Then
                 'display results
-                Me.versiondialog.VersionCallback(Me.versionloadresult, newversion.ToString, downloadurl, newerversion, autoupdatechecked)
+                Me.versiondialog.VersionCallback(Me.versionloadresult, newversion.ToString, downloadurl, newerversion, localisnewer)
             ElseIf newerversion = True Then
                 'display new version message
                 Me.versiondialogopen = True
                 Me.versiondialog = New fVersion
-                Me.versiondialog.VersionCallback(Me.versionloadresult, newversion.ToString, downloadurl, newerversion, autoupdatechecked)
+                Me.versiondialog.VersionCallback(Me.versionloadresult, newversion.ToString, downloadurl, newerversion, localisnewer)
                 ats.CenterParentAdjusted(Me, Me.versiondialog)
                 Dim result As DialogResult = Me.versiondialog.ShowDialog(Me)
                 Dim disableautocheck As Boolean = Me.versiondialog.CheckBox1.Checked
