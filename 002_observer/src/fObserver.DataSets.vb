@@ -15,7 +15,7 @@ Partial Public Class fObserver
 		Dim port As Integer
 
 		Dim serveridlist As New List(Of Short)
-		Dim serverid As Short
+		Dim servercontext As Short
 		Dim userserverid As Short
 		Dim administratoruserprofilerows() As cAdministratorDataSet.USERPROFILESRow
 		Dim administratoruserrows() As cAdministratorDataSet.USERSRow
@@ -88,25 +88,25 @@ Partial Public Class fObserver
 			Array.Sort(ats.serverids)
 
 			'connect to all servers
-			For useridlistcounter As Integer = 0 To UBound(ats.serverids)
+			For serveridindex As Integer = 0 To UBound(ats.serverids)
 				' serverids holds one-based ids, and this converts to the zero-based slot.
-				serverid = ats.serverids(useridlistcounter) - 1
+				servercontext = ats.serverids(serveridindex) - 1
 
-				openservercommander(serverid)
+				openservercommander(servercontext)
 
 				' LOCAL and DEFAULT connect over the LAN address with the system port, and REMOTE
 				' over the WAN address and port. Any other profile opens a commander but never
 				' connects.
-				Select Case ats.servers(serverid).profile
+				Select Case ats.servers(servercontext).profile
 					Case "LOCAL", "DEFAULT"
-						ats.commanders(serverid).SetConnectionParams(3, ats.connectiondeskey, ats.connectiondesiv, ats.connectionaeskey, ats.connectionaesiv)
-						ats.commanders(serverid).Connect(ats.servers(serverid).lanaddress, ats.atssystem.serverport, "")
+						ats.commanders(servercontext).SetConnectionParams(3, ats.connectiondeskey, ats.connectiondesiv, ats.connectionaeskey, ats.connectionaesiv)
+						ats.commanders(servercontext).Connect(ats.servers(servercontext).lanaddress, ats.atssystem.serverport, "")
 
 					Case "REMOTE"
-						ats.commanders(serverid).SetConnectionParams(3, ats.connectiondeskey, ats.connectiondesiv, ats.connectionaeskey, ats.connectionaesiv)
-						ats.commanders(serverid).Connect(ats.servers(serverid).wanaddress2, ats.servers(serverid).wanport, "")
+						ats.commanders(servercontext).SetConnectionParams(3, ats.connectiondeskey, ats.connectiondesiv, ats.connectionaeskey, ats.connectionaesiv)
+						ats.commanders(servercontext).Connect(ats.servers(servercontext).wanaddress2, ats.servers(servercontext).wanport, "")
 				End Select
-			Next useridlistcounter
+			Next serveridindex
 		End If
 
 		'general actions after get administrator dataset
@@ -275,7 +275,7 @@ Partial Public Class fObserver
 	Private Sub autoupdatelocalconfiguration()
 		Dim hostkey As Microsoft.Win32.RegistryKey = Nothing
 		Dim err As Exception
-		Dim result As Boolean
+		Dim failed As Boolean
 		Dim appname As String
 		Dim value As String
 
@@ -292,9 +292,9 @@ Partial Public Class fObserver
 				hostkey = Microsoft.Win32.Registry.LocalMachine.OpenSubKey("SOFTWARE\Microsoft\Windows\CurrentVersion\Run", True)
 			Catch ex As Exception
 				err = ex
-				result = True
+				failed = True
 			End Try
-			If Not result Then
+			If Not failed Then
 				Try
 					' Quoting keeps a path containing spaces a single executable name.
 					value = """" + ats.exepath + """"
@@ -302,7 +302,7 @@ Partial Public Class fObserver
 					ats.atslocal.autostart = 1
 				Catch ex As Exception
 					err = ex
-					result = True
+					failed = True
 				End Try
 			End If
 			If hostkey IsNot Nothing Then
