@@ -639,15 +639,15 @@ Public Class fDownloadManager
     Private Sub startdownloadtask(task As cDownloadState)
 
         Dim endpoint As IPEndPoint
-        Dim servername As String
+        Dim profile As String
 
-        servername = ixleza.ats.servers(task.servercontext).profile
+        profile = ixleza.ats.servers(task.servercontext).profile
         ' An unknown server profile leaves the endpoint as Nothing.
-        If servername = "LOCAL" OrElse servername = "DEFAULT" Then
+        If profile = "LOCAL" OrElse profile = "DEFAULT" Then
             endpoint = New IPEndPoint(
                 IPAddress.Parse(ixleza.ats.servers(task.servercontext).lanaddress),
                 ixleza.ats.atssystem.serverport)
-        ElseIf servername = "REMOTE" Then
+        ElseIf profile = "REMOTE" Then
             endpoint = New IPEndPoint(
                 IPAddress.Parse(ixleza.ats.servers(task.servercontext).wanaddress2),
                 ixleza.ats.servers(task.servercontext).wanport)
@@ -914,7 +914,7 @@ Public Class fDownloadManager
         Dim serverstring As String
         Dim devicestring As String
         Dim targetstring As String
-        Dim tmperror As Boolean
+        Dim movefailed As Boolean
         Dim sqlstring As String
 
         Do While ixleza.ats.observerset.Read
@@ -946,11 +946,11 @@ Public Class fDownloadManager
             IO.File.Move(task.filename + LOCALDAT, ixleza.ats.recordpath + targetstring + LOCALDAT)
             IO.File.Move(task.filename + LOCALDAX, ixleza.ats.recordpath + targetstring + LOCALDAX)
         Catch ex As Exception
-            tmperror = True
+            movefailed = True
         End Try
 
         ' If either move fails, the temp files are deleted and no scene row is written.
-        If tmperror Then
+        If movefailed Then
             Try
                 IO.File.Delete(task.filename + LOCALDAT)
             Catch ex As Exception
@@ -1276,7 +1276,7 @@ Public Class fDownloadManager
 
         Dim index As Integer
         Dim key As Long
-        Dim listindices As New List(Of ListViewItem)
+        Dim deleteitems As New List(Of ListViewItem)
         Dim deleteindex As Integer
         Dim deletetask As cDownloadState
 
@@ -1291,11 +1291,11 @@ Public Class fDownloadManager
             completemediadownload(deletetask, 0)
             downloadtasks1.Remove(key)
             removetaskbyreference(downloadtasks2(deletetask.servercontext), deletetask)
-            listindices.Add(SListView1.Items(deleteindex))
+            deleteitems.Add(SListView1.Items(deleteindex))
         Next
 
-        For index = 0 To listindices.Count - 1
-            SListView1.Items.Remove(listindices(index))
+        For index = 0 To deleteitems.Count - 1
+            SListView1.Items.Remove(deleteitems(index))
         Next
 
     End Sub
@@ -1422,21 +1422,21 @@ Public Class fDownloadManager
     ''' </summary>
     Private Sub Timer2_Tick(sender As Object, e As EventArgs) Handles Timer2.Tick
         If SComboBox1.SelectedIndex = -1 Then Return
-        Dim servercontext As Integer
+        Dim comboindex As Integer
         Dim devicemarker As String
         If SComboBox2.SelectedIndex > -1 Then
             devicemarker = CStr(SComboBox2.SelectedItem)
         Else
             devicemarker = String.Empty
         End If
-        servercontext = SComboBox1.SelectedIndex
+        comboindex = SComboBox1.SelectedIndex
         ' RE-INDEX LOCAL AUTH
         SComboBox1.SelectedIndex = -1
-        SComboBox1.SelectedIndex = servercontext
+        SComboBox1.SelectedIndex = comboindex
         If devicemarker <> String.Empty Then
-            servercontext = SComboBox2.FindStringExact(devicemarker)
-            If servercontext > -1 Then
-                SComboBox2.SelectedIndex = servercontext
+            comboindex = SComboBox2.FindStringExact(devicemarker)
+            If comboindex > -1 Then
+                SComboBox2.SelectedIndex = comboindex
             End If
         End If
     End Sub
