@@ -10,9 +10,9 @@ Partial Public Class fObserver
     ''' </summary>
     Private Sub servercommandhandler2(ByVal sender As solrenor.cCommander, ByVal values() As String, ByVal clientcontext As Short, ByVal servercontext As Short)
 
-        Dim a, b As String
-        Dim sTmp, sServerName As String
-        Dim intTmp As Integer
+        Dim control, b As String
+        Dim streamtoken, serverxml As String
+        Dim virtualstream As Integer
 
         ' Messages from a commander that is no longer connected are discarded before any field
         ' is read.
@@ -38,13 +38,13 @@ Partial Public Class fObserver
 
                             Case "server"
                                 ' get the name and version of the current server api
-                                sServerName = values(5)
-                                ' a stays an empty string when the message has no index 6.
-                                a = ""
+                                serverxml = values(5)
+                                ' control stays an empty string when the message has no index 6.
+                                control = ""
                                 b = ""
-                                If UBound(values) >= 6 Then a = values(6)
+                                If UBound(values) >= 6 Then control = values(6)
                                 If UBound(values) >= 7 Then b = values(7)
-                                handledatasetgetserver(servercontext, sServerName, a)
+                                handledatasetgetserver(servercontext, serverxml, control)
 
                         End Select
 
@@ -154,16 +154,16 @@ Partial Public Class fObserver
                                 bitratepriority = solrenor.cConvert.ToInteger(values(16))
                                 rotation = solrenor.cConvert.ToInteger(values(17))
                                 customstream = solrenor.cConvert.ToInteger(values(18))
-                                ' intTmp and sTmp are the method-level scratch variables. Here
+                                ' virtualstream and streamtoken are declared at method level. Here
                                 ' they carry fields 19 and 20 unconverted by name straight to
                                 ' the handler.
-                                intTmp = solrenor.cConvert.ToInteger(values(19))
-                                sTmp = values(20)
+                                virtualstream = solrenor.cConvert.ToInteger(values(19))
+                                streamtoken = values(20)
                                 buffer = 0
                                 ' buffer is optional, and a message ending at index 20
                                 ' yields 0.
                                 If UBound(values) >= 21 Then buffer = solrenor.cConvert.ToInteger(values(21))
-                                handledeviceupdatevideostream(servercontext, mode, deviceids, mediatypeid, resolutionid, framerate, primaryframerate, secondaryframerate, compression, profile, bitrate, maxbitrate, bitratepriority, rotation, customstream, intTmp, sTmp, buffer)
+                                handledeviceupdatevideostream(servercontext, mode, deviceids, mediatypeid, resolutionid, framerate, primaryframerate, secondaryframerate, compression, profile, bitrate, maxbitrate, bitratepriority, rotation, customstream, virtualstream, streamtoken, buffer)
 
                             Case "configuration"
 
