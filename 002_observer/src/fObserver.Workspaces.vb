@@ -345,11 +345,11 @@ Partial Public Class fObserver
         Dim impersonator As New cImpersonator()
         Dim downloadform As fDownload
         Dim files(-1) As String
-        Dim filecount As Integer
+        Dim fileindex As Integer
         Dim update As cUpdateState
         Dim updatethread As cParametrizedThread
         Dim res As DialogResult
-        Dim gotadmin As Boolean
+        Dim noadmin As Boolean
         Dim httpfile As String
         Dim updatefile As String
 
@@ -358,15 +358,15 @@ Partial Public Class fObserver
         If ats.IsAdministrator = False Then
             adminflag = True
             If Not impersonator.Impersonate(ats.atslocal.updateuser, ats.atslocal.updatepassword, ats.atslocal.updatedomain) Then
-                gotadmin = True
+                noadmin = True
             Else
                 If Not impersonator.IsAdministrator Then
-                    gotadmin = True
+                    noadmin = True
                 End If
                 impersonator.Unimpersonate()
             End If
 
-            If gotadmin = True Then 'can't get administrator rights to update observer
+            If noadmin = True Then 'can't get administrator rights to update observer
                 If ats.MsgBox2(Me, ats.GetText(Me.Name, 48), vbInformation Or vbYesNo, "NORTEVIO Security", CType(0, MsgBoxResult)) = MsgBoxResult.No Then
                     Return False
                 End If
@@ -387,12 +387,12 @@ Partial Public Class fObserver
         Catch ex As Exception
         End Try
 
-        For filecount = 0 To UBound(files)
+        For fileindex = 0 To UBound(files)
             Try
-                File.Delete(files(filecount))
+                File.Delete(files(fileindex))
             Catch ex As Exception
             End Try
-        Next filecount
+        Next fileindex
 
         httpfile = "http://" & ats.atssystem.administrator
 
