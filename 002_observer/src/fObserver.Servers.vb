@@ -308,7 +308,7 @@ Partial Public Class fObserver
         Dim splitpermissions() As String
         Dim splitptzpriorities() As String
         Dim splitrecordlimits() As String
-        Dim match1 As Boolean
+        Dim affectscurrentuser As Boolean
         Dim adminrows() As cAdministratorDataSet.USERSRow
         Dim dynamicgroupid As Integer
 
@@ -350,7 +350,7 @@ Partial Public Class fObserver
         If userid <= 1000000 Then
             'user
             If ixleza.ats.admin.userid = userid And ixleza.ats.admin.userinternalid = userinternalid Then
-                match1 = True
+                affectscurrentuser = True
             End If
         Else
             'group
@@ -369,13 +369,13 @@ Partial Public Class fObserver
             ' With no cached admin row, dynamicgroupid stays 0. No group id can match that, since
             ' group ids start above 1000000.
             If dynamicgroupid = userid - 1000000 Then
-                match1 = True
+                affectscurrentuser = True
             End If
         End If
 
         ' Only changes that hit the logged-in user or their group refresh the interface; others
         ' update the cached dataset only.
-        If match1 Then
+        If affectscurrentuser Then
             refreshbasicpermissions()
             ixleza.ats.autoptzlocks.RevalidateAll()
             refreshviewers()
@@ -392,7 +392,7 @@ Partial Public Class fObserver
     End Sub
 
     Private Sub handlemhelpoffline()
-        Dim hresult As Boolean
+        Dim startfailed As Boolean
         Dim path As String
 
         path = ""
@@ -410,13 +410,13 @@ Partial Public Class fObserver
         Else
             Try
                 ' Process.Start opens the file through its shell association; any failure only
-                ' sets hresult.
+                ' sets startfailed.
                 Process.Start(path)
             Catch ex As Exception
-                hresult = True
+                startfailed = True
             End Try
 
-            If hresult Then
+            If startfailed Then
                 Dim textstring As String = ixleza.ats.GetText(Me.Name, 37)
                 ' The extra text 38 is added only for a PDF.
                 If path.EndsWith("pdf") Then
