@@ -359,18 +359,18 @@ Partial Public Class fObserver
     End Sub
 
     Private Sub handleclusterremove(ByVal id As Integer)
-        Dim elements1() As cAdministratorDataSet.SERVERSRow = ats.administratordataset.SERVERS.Select("clusterid=" & cConvert.ToString(id))
+        Dim serverrows() As cAdministratorDataSet.SERVERSRow = ats.administratordataset.SERVERS.Select("clusterid=" & cConvert.ToString(id))
         ' Servers in the cluster are detached first by setting clusterid and both parameters to 0.
         ' The cluster row is removed only after that.
-        For n As Integer = 0 To UBound(elements1)
-            elements1(n).clusterid = 0
-            elements1(n).clusterparam1 = 0
-            elements1(n).clusterparam2 = 0
-            elements1(n).AcceptChanges()
+        For n As Integer = 0 To UBound(serverrows)
+            serverrows(n).clusterid = 0
+            serverrows(n).clusterparam1 = 0
+            serverrows(n).clusterparam2 = 0
+            serverrows(n).AcceptChanges()
         Next
-        Dim elements2() As cAdministratorDataSet.CLUSTERRow = ats.administratordataset.CLUSTER.Select("id=" & cConvert.ToString(id))
-        If UBound(elements2) > -1 Then
-            ats.administratordataset.CLUSTER.RemoveCLUSTERRow(elements2(0))
+        Dim clusterrows() As cAdministratorDataSet.CLUSTERRow = ats.administratordataset.CLUSTER.Select("id=" & cConvert.ToString(id))
+        If UBound(clusterrows) > -1 Then
+            ats.administratordataset.CLUSTER.RemoveCLUSTERRow(clusterrows(0))
         End If
     End Sub
 
