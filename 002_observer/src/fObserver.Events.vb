@@ -57,40 +57,40 @@ Partial Public Class fObserver
     ''' rows leaves the tables unchanged.
     ''' </summary>
     Private Sub handleeventdeviceremove(ByVal eventsourceid As Integer)
-        Dim dr() As solrenoron.cAdministratorDataSet.EVENTDEVICESRow
+        Dim eventdevicerows() As solrenoron.cAdministratorDataSet.EVENTDEVICESRow
         Dim k As Integer
-        Dim dr1() As solrenoron.cAdministratorDataSet.EVENTPTZRow
+        Dim eventptzrows() As solrenoron.cAdministratorDataSet.EVENTPTZRow
         Dim j As Integer
-        Dim dr2() As solrenoron.cAdministratorDataSet.EVENTOUTPUTRow
+        Dim eventoutputrows() As solrenoron.cAdministratorDataSet.EVENTOUTPUTRow
         Dim l As Integer
-        Dim dr3() As solrenoron.cAdministratorDataSet.EVENTMAILRow
+        Dim eventmailrows() As solrenoron.cAdministratorDataSet.EVENTMAILRow
         Dim i As Integer
-        Dim dr4() As solrenoron.cAdministratorDataSet.EVENTURLRow
+        Dim eventurlrows() As solrenoron.cAdministratorDataSet.EVENTURLRow
         Dim m As Integer
 
-        dr = administratordataset.EVENTDEVICES.Select("eventsourceid=" & cConvert.ToString(eventsourceid))
-        For k = 0 To UBound(dr)
-            administratordataset.EVENTDEVICES.RemoveEVENTDEVICESRow(dr(k))
+        eventdevicerows = administratordataset.EVENTDEVICES.Select("eventsourceid=" & cConvert.ToString(eventsourceid))
+        For k = 0 To UBound(eventdevicerows)
+            administratordataset.EVENTDEVICES.RemoveEVENTDEVICESRow(eventdevicerows(k))
         Next
 
-        dr1 = administratordataset.EVENTPTZ.Select("eventsourceid=" & cConvert.ToString(eventsourceid))
-        For j = 0 To UBound(dr1)
-            administratordataset.EVENTPTZ.RemoveEVENTPTZRow(dr1(j))
+        eventptzrows = administratordataset.EVENTPTZ.Select("eventsourceid=" & cConvert.ToString(eventsourceid))
+        For j = 0 To UBound(eventptzrows)
+            administratordataset.EVENTPTZ.RemoveEVENTPTZRow(eventptzrows(j))
         Next
 
-        dr2 = administratordataset.EVENTOUTPUT.Select("eventsourceid=" & cConvert.ToString(eventsourceid))
-        For l = 0 To UBound(dr2)
-            administratordataset.EVENTOUTPUT.RemoveEVENTOUTPUTRow(dr2(l))
+        eventoutputrows = administratordataset.EVENTOUTPUT.Select("eventsourceid=" & cConvert.ToString(eventsourceid))
+        For l = 0 To UBound(eventoutputrows)
+            administratordataset.EVENTOUTPUT.RemoveEVENTOUTPUTRow(eventoutputrows(l))
         Next
 
-        dr3 = administratordataset.EVENTMAIL.Select("eventsourceid=" & cConvert.ToString(eventsourceid))
-        For i = 0 To UBound(dr3)
-            administratordataset.EVENTMAIL.RemoveEVENTMAILRow(dr3(i))
+        eventmailrows = administratordataset.EVENTMAIL.Select("eventsourceid=" & cConvert.ToString(eventsourceid))
+        For i = 0 To UBound(eventmailrows)
+            administratordataset.EVENTMAIL.RemoveEVENTMAILRow(eventmailrows(i))
         Next
 
-        dr4 = administratordataset.EVENTURL.Select("eventsourceid=" & cConvert.ToString(eventsourceid))
-        For m = 0 To UBound(dr4)
-            administratordataset.EVENTURL.RemoveEVENTURLRow(dr4(m))
+        eventurlrows = administratordataset.EVENTURL.Select("eventsourceid=" & cConvert.ToString(eventsourceid))
+        For m = 0 To UBound(eventurlrows)
+            administratordataset.EVENTURL.RemoveEVENTURLRow(eventurlrows(m))
         Next
 
     End Sub
@@ -365,10 +365,10 @@ Partial Public Class fObserver
     Private Function acceptevent(ByVal eventsourceid As Integer) As Boolean
         Dim devicesource As solrenoron.DeviceSource
         Dim deviceid As Short
-        Dim dr4() As solrenoron.cAdministratorDataSet.EVENTDEVICESRow
+        Dim eventdevicerows() As solrenoron.cAdministratorDataSet.EVENTDEVICESRow
         Dim rejectsource As Boolean
         Dim dictionary As Dictionary(Of Short, Object)
-        Dim serverid As Short
+        Dim servercontext As Short
         Dim clientid As Short
         Dim timesourceid As Integer
 
@@ -379,37 +379,37 @@ Partial Public Class fObserver
             solrenoron.cCommon.ParseDeviceEventSource(eventsourceid, clientid, deviceid, devicesource)
             ' The client id in the source is 1-based, while ats.servers and ats.commanders are
             ' indexed from 0. So client 1 maps to server index 0.
-            serverid = clientid - 1
+            servercontext = clientid - 1
 
-            If ats.commanders(serverid) Is Nothing Then Exit Function '0 event from device of a server that is not open
-            If ats.servers(serverid) Is Nothing Then Exit Function '0 event from device of a server that is not open
-            If ats.servers(serverid).online = False Then Exit Function '0 event from device of an offline server
+            If ats.commanders(servercontext) Is Nothing Then Exit Function '0 event from device of a server that is not open
+            If ats.servers(servercontext) Is Nothing Then Exit Function '0 event from device of a server that is not open
+            If ats.servers(servercontext).online = False Then Exit Function '0 event from device of an offline server
 
             ' Device events also need the server to be open and online, and Live permission on
             ' that exact camera.
-            If ats.GetCameraPermission(False, serverid, deviceid, ats.CameraPermissions.Live) = False Then Exit Function '0 event from unpermitted camera
+            If ats.GetCameraPermission(False, servercontext, deviceid, ats.CameraPermissions.Live) = False Then Exit Function '0 event from unpermitted camera
 
         ElseIf solrenoron.cCommon.IsEventSourceExternal(eventsourceid) = True Then
 
             If ats.GetCommonPermission(ats.CommonPermissions.Live) = False Then Exit Function
 
             '+ Is there a device from a restricted server?
-            dr4 = administratordataset.EVENTDEVICES.Select("eventsourceid=" & cConvert.ToString(eventsourceid))
+            eventdevicerows = administratordataset.EVENTDEVICES.Select("eventsourceid=" & cConvert.ToString(eventsourceid))
             ' An external event is accepted when it has no device rows, or when at least one of
             ' its devices is visible. A device is visible if its server has no restriction
             ' entries, or if its device id is in the server's restriction dictionary.
-            If UBound(dr4) > -1 Then
+            If UBound(eventdevicerows) > -1 Then
 
                 rejectsource = True
-                For i2 As Integer = 0 To UBound(dr4)
+                For i2 As Integer = 0 To UBound(eventdevicerows)
 
                     ' EVENTDEVICES stores 1-based server ids, so subtracting 1 gives the same
                     ' 0-based index used above.
-                    dictionary = ats.GetRestrictionDictionary(False, CType((dr4(i2).serverid - 1), Short), New ats.CameraPermissions() {})
+                    dictionary = ats.GetRestrictionDictionary(False, CType((eventdevicerows(i2).serverid - 1), Short), New ats.CameraPermissions() {})
                     '2 no restricted cameras (only restricted server) (exactly same as for normal event above)
                     '2 pre Metro:  cameras of this server restricted only
                     '2 Metro:      only restricted cameras (irrespective of server)
-                    If dictionary.Count = 0 Or dictionary.ContainsKey(CType(dr4(i2).deviceid, Short)) Then
+                    If dictionary.Count = 0 Or dictionary.ContainsKey(CType(eventdevicerows(i2).deviceid, Short)) Then
                         rejectsource = False : Exit For
                     End If
 
@@ -424,22 +424,22 @@ Partial Public Class fObserver
             ' A time source only needs an open commander. Unlike external sources, no common Live
             ' permission is checked before the device test.
             solrenoron.cCommon.ParseTimeEventSource(eventsourceid, clientid, timesourceid)
-            serverid = clientid - 1
+            servercontext = clientid - 1
 
-            If ats.commanders(serverid) Is Nothing Then Exit Function '0 event from device of a server that is not open
+            If ats.commanders(servercontext) Is Nothing Then Exit Function '0 event from device of a server that is not open
 
             '+ Is there a device from a restricted server?
-            dr4 = administratordataset.EVENTDEVICES.Select("eventsourceid=" & cConvert.ToString(eventsourceid))
-            If UBound(dr4) > -1 Then
+            eventdevicerows = administratordataset.EVENTDEVICES.Select("eventsourceid=" & cConvert.ToString(eventsourceid))
+            If UBound(eventdevicerows) > -1 Then
 
                 rejectsource = True
-                For i2 As Integer = 0 To UBound(dr4)
+                For i2 As Integer = 0 To UBound(eventdevicerows)
 
-                    dictionary = ats.GetRestrictionDictionary(False, CType((dr4(i2).serverid - 1), Short), New ats.CameraPermissions() {})
+                    dictionary = ats.GetRestrictionDictionary(False, CType((eventdevicerows(i2).serverid - 1), Short), New ats.CameraPermissions() {})
                     '2 no restricted cameras (only restricted server) (exactly same as for normal event above)
                     '2 pre Metro:  cameras of this server restricted only
                     '2 Metro:      only restricted cameras (irrespective of server)
-                    If dictionary.Count = 0 Or dictionary.ContainsKey(CType(dr4(i2).deviceid, Short)) Then
+                    If dictionary.Count = 0 Or dictionary.ContainsKey(CType(eventdevicerows(i2).deviceid, Short)) Then
                         rejectsource = False : Exit For
                     End If
 
