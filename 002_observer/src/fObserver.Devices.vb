@@ -227,11 +227,11 @@ Partial Public Class fObserver
 			End If
 		End If
 
-		Dim devicerows3() As cServerDataSet.DEVICESRow
-		devicerows3 = CType(ats.servers(servercontext).serverdataset.DEVICES.Select("id IN (" & deviceids & ")"), cServerDataSet.DEVICESRow())
-		For i As Integer = 0 To UBound(devicerows3)
+		Dim devicerows() As cServerDataSet.DEVICESRow
+		devicerows = CType(ats.servers(servercontext).serverdataset.DEVICES.Select("id IN (" & deviceids & ")"), cServerDataSet.DEVICESRow())
+		For i As Integer = 0 To UBound(devicerows)
 
-			Dim device As cServerDataSet.DEVICESRow = devicerows3(i)
+			Dim device As cServerDataSet.DEVICESRow = devicerows(i)
 			If devicename <> "##NA" Then device.name = devicename
 			' CShort throws OverflowException for values outside -32768..32767. For example, 40000
 			' aborts the loop after earlier rows were already changed.
@@ -390,11 +390,11 @@ Partial Public Class fObserver
 			devicerecordingrule_eventid(i).AcceptChanges()
 		Next
 
-		Dim recordigrule() As cServerDataSet.RECORDINGRULESRow
+		Dim recordingrulerows() As cServerDataSet.RECORDINGRULESRow
 		' The rule row is removed only after all references are cleared. A missing id makes
-		' recordigrule(0) throw IndexOutOfRangeException.
-		recordigrule = CType(ats.servers(servercontext).serverdataset.RECORDINGRULES.Select("id=" & cConvert.ToString(recordingruleid)), cServerDataSet.RECORDINGRULESRow())
-		ats.servers(servercontext).serverdataset.RECORDINGRULES.RemoveRECORDINGRULESRow(recordigrule(0))
+		' recordingrulerows(0) throw IndexOutOfRangeException.
+		recordingrulerows = CType(ats.servers(servercontext).serverdataset.RECORDINGRULES.Select("id=" & cConvert.ToString(recordingruleid)), cServerDataSet.RECORDINGRULESRow())
+		ats.servers(servercontext).serverdataset.RECORDINGRULES.RemoveRECORDINGRULESRow(recordingrulerows(0))
 
 	End Sub
 
