@@ -8,18 +8,18 @@ Partial Public Class fObserver
 	Inherits telmevia.fSkin
 
 	Private Sub handledynamicprofileremove(ByVal servercontext As Short, ByVal deviceid As Short, ByVal token As String)
-		Dim da() As solrenoron.cServerDataSet.DYNAMICPROFILERow
+		Dim dynamicprofilerows() As solrenoron.cServerDataSet.DYNAMICPROFILERow
 
 		' The filter must match the token exactly, so case sensitivity is turned on only for this
 		' Select and turned off again right after.
 		servers(servercontext).serverdataset.CaseSensitive = True
 		' Single quotes in the token are doubled so it stays one string literal inside the
 		' DataTable filter expression.
-		da = DirectCast(servers(servercontext).serverdataset.DYNAMICPROFILE.Select("deviceid=" & cConvert.ToString(deviceid) & " AND token='" & token.Replace("'", "''") & "'"), solrenoron.cServerDataSet.DYNAMICPROFILERow())
+		dynamicprofilerows = DirectCast(servers(servercontext).serverdataset.DYNAMICPROFILE.Select("deviceid=" & cConvert.ToString(deviceid) & " AND token='" & token.Replace("'", "''") & "'"), solrenoron.cServerDataSet.DYNAMICPROFILERow())
 		servers(servercontext).serverdataset.CaseSensitive = False
 		' Every matching row is removed. With no match, UBound is -1 and the loop does not run.
-		For i As Integer = 0 To UBound(da)
-			servers(servercontext).serverdataset.DYNAMICPROFILE.RemoveDYNAMICPROFILERow(da(i))
+		For i As Integer = 0 To UBound(dynamicprofilerows)
+			servers(servercontext).serverdataset.DYNAMICPROFILE.RemoveDYNAMICPROFILERow(dynamicprofilerows(i))
 		Next
 	End Sub
 
