@@ -16,12 +16,12 @@ Partial Public Class fObserver
 #End Region
 #Region "None Events"
     Private Sub handleobjectelementremove(ByVal objectid As Integer, ByVal elementid As Integer)
-        Dim eventdeviceid As Integer
+        Dim eventsourceid As Integer
         Dim dynamicrow() As cAdministratorDataSet.DYNAMICSCHEDULERow
         Dim eventoutputrow() As cAdministratorDataSet.EVENTOUTPUTRow
 
         ' The event source is looked up before any row is removed.
-        eventdeviceid = cCommon.GetExternalEventSource(objectid, elementid)
+        eventsourceid = cCommon.GetExternalEventSource(objectid, elementid)
         Dim row() As cAdministratorDataSet.OBJECTELEMENTSRow = _
         DirectCast(ats.administratordataset.OBJECTELEMENTS.Select("objectid=" & cConvert.ToString(objectid) & " AND elementid=" & cConvert.ToString(elementid)), _
         cAdministratorDataSet.OBJECTELEMENTSRow())
@@ -33,7 +33,7 @@ Partial Public Class fObserver
         ' Only the first dynamic schedule row is removed, and having none is allowed.
         If UBound(dynamicrow) > -1 Then ats.administratordataset.DYNAMICSCHEDULE.RemoveDYNAMICSCHEDULERow(dynamicrow(0))
 
-        handleeventdeviceremove(eventdeviceid)
+        handleeventdeviceremove(eventsourceid)
 
         eventoutputrow = DirectCast(ats.administratordataset.EVENTOUTPUT.Select("objectid=" & cConvert.ToString(objectid) & " AND elementid=" & cConvert.ToString(elementid)), cAdministratorDataSet.EVENTOUTPUTRow())
         ' With no matches UBound returns -1, so the loop body never runs.
