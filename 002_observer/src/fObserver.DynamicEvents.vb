@@ -350,13 +350,13 @@ Partial Public Class fObserver
         ' the end and the daylight delta. A delta of 60 gives a one hour offset.
         daylightinfoitems = daylightinfodata.Split(",")
         For Each daylightinfoitem As String In daylightinfoitems
-            Dim daylightinfo1() As String = daylightinfoitem.Split(":")
-            Dim year As Integer = cConvert.ToInteger(daylightinfo1(0))
-            Dim daylightinfo2() As String = daylightinfo1(1).Split(".")
-            Dim daylightinfo3() As String = daylightinfo1(2).Split(".")
-            Dim starttime As New Date(year, cConvert.ToInteger(daylightinfo2(0)), cConvert.ToInteger(daylightinfo2(1)), cConvert.ToInteger(daylightinfo2(2)), cConvert.ToInteger(daylightinfo2(3)), 0, DateTimeKind.Local)
-            Dim endtime As New Date(year, cConvert.ToInteger(daylightinfo3(0)), cConvert.ToInteger(daylightinfo3(1)), cConvert.ToInteger(daylightinfo3(2)), cConvert.ToInteger(daylightinfo3(3)), 0, DateTimeKind.Local)
-            Dim delta As TimeSpan = System.TimeSpan.FromMinutes(cConvert.ToInteger(daylightinfo1(3)))
+            Dim itemfields() As String = daylightinfoitem.Split(":")
+            Dim year As Integer = cConvert.ToInteger(itemfields(0))
+            Dim startparts() As String = itemfields(1).Split(".")
+            Dim endparts() As String = itemfields(2).Split(".")
+            Dim starttime As New Date(year, cConvert.ToInteger(startparts(0)), cConvert.ToInteger(startparts(1)), cConvert.ToInteger(startparts(2)), cConvert.ToInteger(startparts(3)), 0, DateTimeKind.Local)
+            Dim endtime As New Date(year, cConvert.ToInteger(endparts(0)), cConvert.ToInteger(endparts(1)), cConvert.ToInteger(endparts(2)), cConvert.ToInteger(endparts(3)), 0, DateTimeKind.Local)
+            Dim delta As TimeSpan = System.TimeSpan.FromMinutes(cConvert.ToInteger(itemfields(3)))
             ' A repeated year makes Dictionary.Add throw. A malformed item throws while indexing
             ' or building the date.
             daylightinfo.Add(year, New DaylightTime(starttime, endtime, delta))
