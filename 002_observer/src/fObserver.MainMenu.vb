@@ -80,7 +80,7 @@ Partial Public Class fObserver
     End Sub
     Private Sub closeobjects()
         Dim context As Short
-        Dim temp(3) As String
+        Dim command(3) As String
 
 
         shutdownmutex.ReleaseWait()
@@ -97,11 +97,11 @@ Partial Public Class fObserver
             ' Logout is sent only for a logged-in user, where userid > 0. The 200 ms pause comes
             ' before the main commander is closed.
             If ats.admin.userid > 0 Then      'Logout
-                temp(0) = "user"
-                temp(1) = "logout"
-                temp(2) = SOLRENOR.cConvert.ToString(ats.admin.userid)
-                temp(3) = SOLRENOR.cConvert.ToString(ats.admin.userinternalid)
-                ats.commander.SendCommand(temp, 0, False, 0, False)
+                command(0) = "user"
+                command(1) = "logout"
+                command(2) = SOLRENOR.cConvert.ToString(ats.admin.userid)
+                command(3) = SOLRENOR.cConvert.ToString(ats.admin.userinternalid)
+                ats.commander.SendCommand(command, 0, False, 0, False)
                 Threading.Thread.Sleep(200)
             End If
 
@@ -314,7 +314,7 @@ Partial Public Class fObserver
     End Sub
     Private Sub handlemadmin(ByVal itemname As String)
         Dim permission As Boolean
-        Dim temp(1) As String
+        Dim command(1) As String
 
 
         ' Checks run in order: group, then administrator connection, then the section flag.
@@ -394,12 +394,12 @@ Partial Public Class fObserver
                 Exit Sub
             End If
 
-            temp(0) = "system"
-            temp(1) = "lock"
+            command(0) = "system"
+            command(1) = "lock"
 
             ' A return of -1 from SendCommand is treated as a failed send, and no lock wait is
             ' started.
-            If ats.commander.SendCommand(temp, 0, False, 0, False) = -1 Then
+            If ats.commander.SendCommand(command, 0, False, 0, False) = -1 Then
                 ats.MsgBox2(Me, ats.GetText("common", 1), MsgBoxStyle.Critical, "NORTEVIO Security", 0)
                 Exit Sub
             End If
