@@ -161,7 +161,7 @@ Partial Public Class fObserver
     Private Sub closewindows(ByVal main As Boolean)
 
         Dim modal As Form
-        Dim flag As Boolean
+        Dim chainended As Boolean
 
         Dim modallist As New List(Of Form)
 
@@ -194,9 +194,9 @@ Partial Public Class fObserver
 
                 ' Stops at the first owner that is missing or not modal, so non-modal owners and
                 ' the main form are never closed here.
-                flag = Not (modal IsNot Nothing AndAlso modal.Modal)
+                chainended = Not (modal IsNot Nothing AndAlso modal.Modal)
 
-            Loop Until flag
+            Loop Until chainended
 
         Next
 
