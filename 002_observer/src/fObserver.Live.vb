@@ -130,15 +130,15 @@ Partial Public Class fObserver
     'API
     Private Sub handleptzlockall(ByVal servercontext As Short, ByVal lockdata As String)
         Dim locks() As String = lockdata.Split(","c)
-        Dim devicecount As Integer
+        Dim lockindex As Integer
         Dim deviceid As Short
         Dim userinternalid As Integer
         'clear the dictionary
         ats.servers(servercontext).ptzlocks.Clear()
         If lockdata <> "EMPTY" Then 'a call to empty ptz locks for opening without registered devices
-            For devicecount = 0 To ((UBound(locks) + 1) / 2) - 1
-                deviceid = cConvert.ToShort(locks(devicecount * 2))
-                userinternalid = cConvert.ToInteger(locks(devicecount * 2 + 1))
+            For lockindex = 0 To ((UBound(locks) + 1) / 2) - 1
+                deviceid = cConvert.ToShort(locks(lockindex * 2))
+                userinternalid = cConvert.ToInteger(locks(lockindex * 2 + 1))
                 ats.servers(servercontext).ptzlocks.Add(deviceid, userinternalid)
             Next
         End If
@@ -223,29 +223,29 @@ Partial Public Class fObserver
         Dim eventsourceid As Integer
         eventsourceid = GetTimeEventSource(serverid, timeid)
         eventsources = ats.administratordataset.EVENTDEVICES.Select("eventsourceid=" & cConvert.ToString(eventsourceid))
-        Dim count As Integer
-        For count = 0 To UBound(eventsources)
-            ats.administratordataset.EVENTDEVICES.RemoveEVENTDEVICESRow(eventsources(count))
+        Dim index As Integer
+        For index = 0 To UBound(eventsources)
+            ats.administratordataset.EVENTDEVICES.RemoveEVENTDEVICESRow(eventsources(index))
         Next
         Dim eventsourceptz() As cAdministratorDataSet.EVENTPTZRow
         eventsourceptz = ats.administratordataset.EVENTPTZ.Select("eventsourceid=" & cConvert.ToString(eventsourceid))
-        For count = 0 To UBound(eventsourceptz)
-            ats.administratordataset.EVENTPTZ.RemoveEVENTPTZRow(eventsourceptz(count))
+        For index = 0 To UBound(eventsourceptz)
+            ats.administratordataset.EVENTPTZ.RemoveEVENTPTZRow(eventsourceptz(index))
         Next
         Dim eventsourceoutput() As cAdministratorDataSet.EVENTOUTPUTRow
         eventsourceoutput = ats.administratordataset.EVENTOUTPUT.Select("eventsourceid=" & cConvert.ToString(eventsourceid))
-        For count = 0 To UBound(eventsourceoutput)
-            ats.administratordataset.EVENTOUTPUT.RemoveEVENTOUTPUTRow(eventsourceoutput(count))
+        For index = 0 To UBound(eventsourceoutput)
+            ats.administratordataset.EVENTOUTPUT.RemoveEVENTOUTPUTRow(eventsourceoutput(index))
         Next
         Dim eventsourcemail() As cAdministratorDataSet.EVENTMAILRow
         eventsourcemail = ats.administratordataset.EVENTMAIL.Select("eventsourceid=" & cConvert.ToString(eventsourceid))
-        For count = 0 To UBound(eventsourcemail)
-            ats.administratordataset.EVENTMAIL.RemoveEVENTMAILRow(eventsourcemail(count))
+        For index = 0 To UBound(eventsourcemail)
+            ats.administratordataset.EVENTMAIL.RemoveEVENTMAILRow(eventsourcemail(index))
         Next
         Dim eventsourceurl() As cAdministratorDataSet.EVENTURLRow
         eventsourceurl = ats.administratordataset.EVENTURL.Select("eventsourceid=" & cConvert.ToString(eventsourceid))
-        For count = 0 To UBound(eventsourceurl)
-            ats.administratordataset.EVENTURL.RemoveEVENTURLRow(eventsourceurl(count))
+        For index = 0 To UBound(eventsourceurl)
+            ats.administratordataset.EVENTURL.RemoveEVENTURLRow(eventsourceurl(index))
         Next
     End Sub
 
@@ -411,10 +411,10 @@ Partial Public Class fObserver
         ats.administratorofflinelogin = False
 
         'this will eventually logoff
-        Dim servercount As Integer
-        For servercount = 0 To UBound(ats.serverids)
+        Dim serveridindex As Integer
+        For serveridindex = 0 To UBound(ats.serverids)
             Dim serverid As Short
-            serverid = ats.serverids(servercount)
+            serverid = ats.serverids(serveridindex)
 
             If ats.servers(serverid - 1).profile <> "NO" Then closeservercommander(serverid - 1)
         Next
@@ -561,18 +561,18 @@ Partial Public Class fObserver
         Dim olddynamicprofile() As DYNAMICPROFILERow
         Dim tokensarray() As String = ASplit(0, tokens)
         Dim namesarray() As String = ASplit(0, names)
-        Dim count As Integer
+        Dim index As Integer
         olddynamicprofile = ats.servers(servercontext).serverdataset.DYNAMICPROFILE.Select("deviceid=" & cConvert.ToString(deviceid))
-        For count = 0 To UBound(olddynamicprofile)
-            ats.servers(servercontext).serverdataset.DYNAMICPROFILE.RemoveDYNAMICPROFILERow(olddynamicprofile(count))
+        For index = 0 To UBound(olddynamicprofile)
+            ats.servers(servercontext).serverdataset.DYNAMICPROFILE.RemoveDYNAMICPROFILERow(olddynamicprofile(index))
         Next
-        For count = 0 To UBound(tokensarray)
+        For index = 0 To UBound(tokensarray)
             newrow = ats.servers(servercontext).serverdataset.DYNAMICPROFILE.NewDYNAMICPROFILERow
             With newrow
                 .deviceid = deviceid
-                .profileid = count + 1
-                .token = tokensarray(count)
-                .name = namesarray(count)
+                .profileid = index + 1
+                .token = tokensarray(index)
+                .name = namesarray(index)
                 .removed = 0
             End With
             ats.servers(servercontext).serverdataset.DYNAMICPROFILE.AddDYNAMICPROFILERow(newrow)
