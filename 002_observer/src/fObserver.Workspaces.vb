@@ -204,7 +204,7 @@ Partial Public Class fObserver
 
     Private Sub workspacetimer_Tick(sender As Object, e As EventArgs) Handles workspacetimer.Tick
         Dim params(1) As String, id As Integer
-        Dim count As Integer
+        Dim monitor As Integer
 
         workspacetimer.Enabled = False
 
@@ -225,8 +225,8 @@ Partial Public Class fObserver
             params(1) = "refresh"
             ats.commander.SendCommand(params, 0, False, 0, False)
         Else
-            For count = 1 To 8
-                placemonitor(count)
+            For monitor = 1 To 8
+                placemonitor(monitor)
             Next
             videowalltimer.Enabled = True
         End If
