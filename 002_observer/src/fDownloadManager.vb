@@ -569,7 +569,6 @@ Public Class fDownloadManager
     Private Sub reschedulefailedtasks(list As SortedList(Of DateTime, cDownloadState))
 
         Dim deletelist As New List(Of DateTime)
-        Dim changeflag As Boolean
         Dim rescheduletasks As New List(Of cDownloadState)
         Dim nowtimestamp As Long
         Dim t As KeyValuePair(Of DateTime, cDownloadState)
@@ -614,8 +613,7 @@ Public Class fDownloadManager
             SListView1.RefreshItemText(rescheduletasks(index).key, 8, "0.0 (0)")
         Next
 
-        changeflag = deletelist.Count > 0
-        If changeflag Then
+        If deletelist.Count > 0 Then
             SListView1.Sort()
         End If
 
