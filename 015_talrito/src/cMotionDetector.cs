@@ -395,9 +395,9 @@ namespace talrito
             }
         }
 
-        private unsafe void applygrayscalefilter(byte[] buffer1, byte[] buffer2, int offset, int width, int height, int channels)
+        private unsafe void applygrayscalefilter(byte[] source, byte[] dest, int offset, int width, int height, int channels)
         {
-            fixed (byte* f = buffer1, t = buffer2)
+            fixed (byte* f = source, t = dest)
             {
                 byte* pf = f + offset;
                 byte* pt = t;
@@ -419,7 +419,7 @@ namespace talrito
             }
         }
 
-        private unsafe void applypixellatefilter(byte[] buffer1, byte[] buffer2, int videowidth, int videoheight, int blockwidth, int blockheight)
+        private unsafe void applypixellatefilter(byte[] source, byte[] dest, int videowidth, int videoheight, int blockwidth, int blockheight)
         {
             int w;
             int h;
@@ -431,7 +431,7 @@ namespace talrito
 
             int ti = 0;
 
-            fixed (byte* f = buffer1, t = buffer2)
+            fixed (byte* f = source, t = dest)
             {
                 for (yb = 0; yb < blockheight; yb++)
                 {
