@@ -511,7 +511,7 @@ namespace talrito
             long stride = ((long)width * channels + DIBALIGN) & ~(long)DIBALIGN;
             // The last row needs no padding. Example: 10x4 pixels with 3 channels at offset 54
             // gives 54 + 32*3 + 30 = 180.
-            return (long)offset + stride * (height - 1) + (long)width * channels;
+            return offset + stride * (height - 1) + (long)width * channels;
         }
 
         private unsafe bool isblockpixelmasked(int row, int column, byte* motionmaskptr, int orientation)
@@ -541,7 +541,7 @@ namespace talrito
         {
             // Maps the active share p% onto a quarter circle, sqrt(10000 - (p-100)^2). Example: 0
             // gives 0, 50 gives 87, 100 gives 100.
-            double x = (double)(pixels * 100) / (double)(width * height);
+            double x = (double)(pixels * 100) / (width * height);
             x = 10000 - Math.Pow(x - 100, 2);
             x = Math.Sqrt(x);
             return (int)Math.Round(x);
@@ -552,7 +552,7 @@ namespace talrito
             // The exponent runs from 0.5 up. Example: sensitivity 60 gives 1.1, and the difference
             // is scaled by 1.2 before the cap at 255.
             double exponent = 0.5 + ((double)sensitivity * 1 / 100);
-            double x = (double)difference * (double)sensitivity * 2 / 100;
+            double x = (double)difference * sensitivity * 2 / 100;
 
             if (x > 255)
                 x = 255;
