@@ -43,7 +43,7 @@ namespace talrito
             {
                 long srcstride = ((long)width * channels + DIBALIGN) & ~(long)DIBALIGN;
                 // The same size rule as requiredbitmapsize: the last row needs no padding.
-                long required = (long)pixeloffset + srcstride * (realheight - 1) + (long)width * channels;
+                long required = pixeloffset + srcstride * (realheight - 1) + (long)width * channels;
                 if (required > bitmap.Length)
                     return null;
             }
