@@ -250,9 +250,9 @@ Partial Public Class fSetup
       Exit Sub
     End If
     ' The result is read before Unimpersonate ends the impersonation.
-    Dim r As Boolean = imp.IsAdministrator
+    Dim isadministrator As Boolean = imp.IsAdministrator
     imp.Unimpersonate()
-    If r Then
+    If isadministrator Then
       MsgBox2(Me, GetText(Name, 97), MsgBoxStyle.Information, "NORTEVIO Security")
     Else
       MsgBox2(Me, GetText(Name, 98), MsgBoxStyle.Exclamation, "NORTEVIO Security")

@@ -313,13 +313,13 @@ Partial Public Class fSetup
                 ' The value name carries the version, so each version adds its own entry when
                 ' enabled. Disabling scans every name starting with "NORTEVIO Observer" and
                 ' removes only those pointing at this exepath.
-                Dim lname As String = "NORTEVIO Observer " & ixleza.ats.atssystem.version
+                Dim valuename As String = "NORTEVIO Observer " & ixleza.ats.atssystem.version
                 If autostart = 1 Then
                     Try
                         ' The path is wrapped in double quotes so a path with spaces survives. The
                         ' comparison below trims those quotes before matching without regard to
                         ' case.
-                        runkey.SetValue(lname, Chr(34) & exepath & Chr(34), RegistryValueKind.String)
+                        runkey.SetValue(valuename, Chr(34) & exepath & Chr(34), RegistryValueKind.String)
                         atslocal.autostart = 1
                     Catch ex As Exception
                         setuperror = True
@@ -481,11 +481,11 @@ Partial Public Class fSetup
         If OpenFileDialog1.ShowDialog(Me) <> Windows.Forms.DialogResult.OK Then
             Exit Sub
         End If
-        Dim l As String
-        l = OpenFileDialog1.FileName
+        Dim filename As String
+        filename = OpenFileDialog1.FileName
         ' Paths longer than 250 characters are cut. A cut path will then fail the File.Exists test
         ' and play nothing.
-        TextBox1.Text = l.Substring(0, Math.Min(l.Length, 250))
+        TextBox1.Text = filename.Substring(0, Math.Min(filename.Length, 250))
     End Sub
 
 
@@ -640,10 +640,10 @@ Partial Public Class fSetup
     ' Force autoload workspace 
     Private Sub SButton2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SButton2.Click
         Dim workspaceid As Integer
-        Dim k As Integer
+        Dim selectedindex As Integer
 
-        k = SListBox2.SelectedIndex
-        If k = -1 Then
+        selectedindex = SListBox2.SelectedIndex
+        If selectedindex = -1 Then
             Exit Sub
         End If
         workspaceid = workspaceids(SListBox2.SelectedIndex)
@@ -660,28 +660,28 @@ Partial Public Class fSetup
         observerdata.EnsureAtomicStop()
         refreshworkspaces()
         ' The list is rebuilt by the refresh, so the previous index is selected again.
-        SListBox2.SelectedIndex = k
+        SListBox2.SelectedIndex = selectedindex
     End Sub
 
 
     ' Add
     Private Sub SButton1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SButton1.Click
-        Dim l As String
+        Dim workspacename As String
 
-        l = ixleza.ats.InputBox(Me, GetText(Me.Name, 66), GetText(Me.Name, 67), "NORTEVIO Security", "", 15, Nothing, False, ChrW(0), True)
-        If l Is Nothing Then
+        workspacename = ixleza.ats.InputBox(Me, GetText(Me.Name, 66), GetText(Me.Name, 67), "NORTEVIO Security", "", 15, Nothing, False, ChrW(0), True)
+        If workspacename Is Nothing Then
             Exit Sub
         End If
         ' A trailing AUTOLOAD is stripped so a typed name cannot look like the startup marker. A
         ' name that is only the marker becomes empty and is rejected below.
-        If l.EndsWith(AUTOLOAD) Then
-            l = l.Substring(0, l.Length - AUTOLOAD.Length)
+        If workspacename.EndsWith(AUTOLOAD) Then
+            workspacename = workspacename.Substring(0, workspacename.Length - AUTOLOAD.Length)
         End If
-        If l = "" Then
+        If workspacename = "" Then
             Exit Sub
         End If
         ' The current item count is passed along with the name.
-        RaiseEvent SaveWorkspace(l, SListBox2.Items.Count)
+        RaiseEvent SaveWorkspace(workspacename, SListBox2.Items.Count)
         refreshworkspaces()
     End Sub
 
