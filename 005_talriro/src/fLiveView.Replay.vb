@@ -228,7 +228,7 @@ Partial Public Class fLiveView
     attachedaudio(index) = False
   End Sub
   Private Sub tryopenaudio(ByVal index As Integer)
-    Dim retvalbool, retvalbool2 As Boolean, servercontext, clustercontext, deviceid As Short
+    Dim separateaudiodevice, hasaudiomode As Boolean, servercontext, clustercontext, deviceid As Short
     Dim retdevicerows() As cServerDataSet.DEVICESRow
     Dim retstreamrows() As cServerDataSet.STREAMSRow
 
@@ -248,18 +248,18 @@ Partial Public Class fLiveView
 
     ' An unknown device leaves audio state untouched.
     If UBound(retdevicerows) = -1 Then Return
-    retvalbool2 = retdevicerows(0).audiomode > 0
+    hasaudiomode = retdevicerows(0).audiomode > 0
     ' A separate audio device with audiomode 0 takes the receiver path; audiomode above 0 uses the
     ' receiver only for video-and-audio streams.
-    retvalbool = retdevicerows(0).audiodeviceid > 0 And Not retvalbool2
+    separateaudiodevice = retdevicerows(0).audiodeviceid > 0 And Not hasaudiomode
 
     If Not recordviewopen Then
-      If retvalbool Then
+      If separateaudiodevice Then
         audioreceiver.OpenMedia(CShort(liveviewbaseservers(index) - 1), CShort(liveviewclusterservers(index) - 1), liveviewbasedevices(index))
         audiomodeex = 1
       Else
         If retstreamrows(0).mediatypeid = MediatypeEnum.videoandaudio Then
-          If retvalbool2 Then
+          If hasaudiomode Then
             audioreceiver.OpenMedia(CShort(liveviewbaseservers(index) - 1), CShort(liveviewclusterservers(index) - 1), liveviewbasedevices(index))
             audiomodeex = 1
           End If
@@ -279,17 +279,17 @@ Partial Public Class fLiveView
     attachedaudio(index) = True
   End Sub
   Private Sub updateaudiovolumelevel(ByVal level As Integer)
-    Dim dlevel As Single, nlevel1 As Integer, nlevel2 As Integer
+    Dim dlevel As Single, leftlevel As Integer, rightlevel As Integer
 
     dlevel = level
 
     ' Scales to the 0..65535 range. A level of half MAXAUDIOVOLUMELEVEL gives CInt(32767.5) =
     ' 32768 under banker's rounding. Both channels get the same value.
-    nlevel1 = CInt((dlevel / MAXAUDIOVOLUMELEVEL * UShort.MaxValue))
-    nlevel2 = CInt((dlevel / MAXAUDIOVOLUMELEVEL * UShort.MaxValue))
-    audioreceiver.SetVolume(nlevel1, nlevel2)
-    audiodsoundplayer.SetVolume(nlevel1, nlevel2)
-    audiowaveplayer.SetVolume(nlevel1, nlevel2)
+    leftlevel = CInt((dlevel / MAXAUDIOVOLUMELEVEL * UShort.MaxValue))
+    rightlevel = CInt((dlevel / MAXAUDIOVOLUMELEVEL * UShort.MaxValue))
+    audioreceiver.SetVolume(leftlevel, rightlevel)
+    audiodsoundplayer.SetVolume(leftlevel, rightlevel)
+    audiowaveplayer.SetVolume(leftlevel, rightlevel)
   End Sub
 #End Region
 
@@ -339,14 +339,14 @@ Partial Public Class fLiveView
   End Sub
 
   Private Function iseventviewtotalempty2(ByVal eventsourceid As Integer) As Boolean
-    Dim retcolls() As cAdministratorDataSet.EVENTDEVICESRow
-    retcolls = CType(administratordataset.EVENTDEVICES.Select("eventsourceid=" + SolreNor.cConvert.ToString(eventsourceid) + " AND alarmview=1", "[position]"), cAdministratorDataSet.EVENTDEVICESRow())
+    Dim alarmviewrows() As cAdministratorDataSet.EVENTDEVICESRow
+    alarmviewrows = CType(administratordataset.EVENTDEVICES.Select("eventsourceid=" + SolreNor.cConvert.ToString(eventsourceid) + " AND alarmview=1", "[position]"), cAdministratorDataSet.EVENTDEVICESRow())
     ' True only when the source has no alarm-view rows and is not itself a device.
-    If UBound(retcolls) = -1 And Not cCommon.IsEventSourceDevice(eventsourceid) Then Return True Else Return False
+    If UBound(alarmviewrows) = -1 And Not cCommon.IsEventSourceDevice(eventsourceid) Then Return True Else Return False
   End Function
 
   Private Function getviewmode(ByVal devicecount As Integer) As Integer
-    Dim retu As Integer
+    Dim modeindex As Integer
     Dim modearray() As Integer = {1, 4, 6, 8, 9, 12, 15, 16, 18, 20, 24, 25, 28, 35, 36, 40, 48, 49, 54, 60, _
                                   63, 64, 70, 81, 84, 91, 96, MAXVIEWERS}
 
@@ -354,15 +354,15 @@ Partial Public Class fLiveView
       ' No devices means view mode 0, not the single-viewer layout.
       Return 0
     Else
-      retu = Array.BinarySearch(modearray, devicecount)
-      If retu >= 0 Then
-        Return modearray(retu)
+      modeindex = Array.BinarySearch(modearray, devicecount)
+      If modeindex >= 0 Then
+        Return modearray(modeindex)
       Else
         ' When not found, BinarySearch returns the complement of the insertion index. So 5 gives
         ' Not(-3) = 2 and the layout 6: the smallest layout that holds devicecount. modearray must
         ' stay sorted ascending.
-        retu = Not retu
-        Return modearray(retu)
+        modeindex = Not modeindex
+        Return modearray(modeindex)
       End If
     End If
   End Function
@@ -473,18 +473,18 @@ Partial Public Class fLiveView
   ''' </summary>
   ''' <param name="blockoffset">prevent offset to replay devices</param>
   Private Sub switchviewtoreplay(ByVal blockoffset As Boolean)
-    Dim retcolls As New List(Of Integer)
+    Dim replayslots As New List(Of Integer)
     Dim retdeviceid As Short
     Dim openindex As Integer
     ' Disabled even when the method returns early on view type 0.
     eventtimer.Enabled = False
     If liveviewtype = 0 Then Return
-    Dim val As Integer = liveviewindex
+    Dim selectedviewer As Integer = liveviewindex
     Dim retrecordoffsetcolls() As Integer
 
     ' Deselected during the switch and reselected at the end, so selection follows the reopened
     ' media.
-    If val > -1 Then selectviewer(-1, False)
+    If selectedviewer > -1 Then selectviewer(-1, False)
 
     ReDim retrecordoffsetcolls(liveviewmode - 1)
     ' for each device Break real automode sequence
@@ -529,24 +529,24 @@ Partial Public Class fLiveView
 
         'prepare replay engine for offering replay on this device
         replayengine.PrepareDevice(CShort(liveviewbaseservers(i) - 1), retdeviceid, GetCameraRecordLimit(CShort(liveviewbaseservers(i) - 1), retdeviceid))
-        ' Only base-server slots join replay. Cluster slots are left out of retcolls but are still
+        ' Only base-server slots join replay. Cluster slots are left out of replayslots but are still
         ' switched to record mode below.
-        retcolls.Add(i)
+        replayslots.Add(i)
       End If
       'switch to playback replayer type
       liveviewers(i).SetRecordMode(True)
     Next
 
     'open the playback streams
-    For i As Integer = 0 To retcolls.Count - 1
+    For i As Integer = 0 To replayslots.Count - 1
       ' Streams open only after every device has been prepared in the replay engine in the loop
       ' above.
-      openindex = retcolls(i)
+      openindex = replayslots(i)
       liveviewers(openindex).OpenMedia(CShort(liveviewbaseservers(openindex) - 1), CShort(liveviewclusterservers(openindex) - 1), liveviewbasedevices(openindex), liveviewwindow + 4)
     Next
 
     'reselect previous selected viewer
-    If val > -1 Then selectviewer(val, False)
+    If selectedviewer > -1 Then selectviewer(selectedviewer, False)
 
     ' when nothing is set we round the last replaytime to the nearest second
     If lastreplaytime = Nothing Then
@@ -593,10 +593,10 @@ Partial Public Class fLiveView
     UcPanelButton28.SilentCheck(False)
 
     ' save which viewer was selected
-    Dim val As Integer = liveviewindex
+    Dim selectedviewer As Integer = liveviewindex
 
     ' deselect current viewer
-    If val > -1 Then selectviewer(-1, False)
+    If selectedviewer > -1 Then selectviewer(-1, False)
 
     ' close all viewers for playback
     For i As Integer = 0 To liveviewmode - 1
@@ -606,11 +606,11 @@ Partial Public Class fLiveView
     Next
 
     'reopen the devices for live mode 
-    Dim ret As Integer
+    Dim livestream As Integer
     For i As Integer = 0 To liveviewmode - 1
 
       ' Called for every slot, including empty ones.
-      ret = getlivestream(i)
+      livestream = getlivestream(i)
       If liveviewbaseservers(i) > 0 Then
 
         ' Slots under an automode are resumed rather than reopened; switchviewtoreplay only paused
@@ -618,7 +618,7 @@ Partial Public Class fLiveView
         If automodes(i) Is Nothing Then
           'open live streams
           If liveviewbasedevices2(i) > 0 Then liveviewbasedevices(i) = liveviewbasedevices2(i)
-          liveviewers(i).OpenMedia(CShort(liveviewbaseservers(i) - 1), CShort(liveviewclusterservers(i) - 1), liveviewbasedevices(i), ret)
+          liveviewers(i).OpenMedia(CShort(liveviewbaseservers(i) - 1), CShort(liveviewclusterservers(i) - 1), liveviewbasedevices(i), livestream)
         Else
           automodes(i).Resume()
         End If
@@ -631,7 +631,7 @@ Partial Public Class fLiveView
     Next
 
     'reselect previous selected viewer
-    If val > -1 Then selectviewer(val, False)
+    If selectedviewer > -1 Then selectviewer(selectedviewer, False)
 
     refreshrecordingstates2()
   End Sub
