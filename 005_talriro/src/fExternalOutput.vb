@@ -54,8 +54,8 @@ Public Class fExternalOutput
     Private Sub SListBox1_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles SListBox1.SelectedIndexChanged
         Dim exdevices() As solrenoron.cAdministratorDataSet.OBJECTELEMENTSRow
         Dim objid As Integer
-        Dim lbl As New List(Of String)
-        Dim n As New List(Of Integer)
+        Dim names As New List(Of String)
+        Dim numbers As New List(Of Integer)
         If SListBox1.SelectedIndex = -1 Then Exit Sub
         objid = objectids(SListBox1.SelectedIndex)
         exdevices = CType(ixleza.ats.administratordataset.OBJECTELEMENTS.Select("objectid=" & solrenor.cConvert.ToString(objid) & " AND snmpclass='OUTPUT'", "snmpnumber"), solrenoron.cAdministratorDataSet.OBJECTELEMENTSRow())
@@ -63,23 +63,23 @@ Public Class fExternalOutput
         For i As Integer = 0 To UBound(exdevices)
             ' Names and numbers are added in pairs, so both arrays stay parallel in snmpnumber
             ' order.
-            lbl.Add(exdevices(i).name)
-            n.Add(exdevices(i).snmpnumber)
+            names.Add(exdevices(i).name)
+            numbers.Add(exdevices(i).snmpnumber)
         Next
         'open
-        UcOutputs1.Open(lbl.ToArray, n.ToArray, DEFAULTPULSETIME)
+        UcOutputs1.Open(names.ToArray, numbers.ToArray, DEFAULTPULSETIME)
     End Sub
 
     Private Sub UcOutputs1_Activate(ByVal output As Integer, ByVal pulsetime As Integer, ByVal persistflag As Boolean) Handles UcOutputs1.Activate
-        Dim t(5) As String
-        t(0) = "object"
-        t(1) = "output"
-        t(2) = "pulse"
+        Dim parameters(5) As String
+        parameters(0) = "object"
+        parameters(1) = "output"
+        parameters(2) = "pulse"
         ' The object id comes from whichever device is selected when the output fires.
-        t(3) = solrenor.cConvert.ToString(objectids(SListBox1.SelectedIndex))
-        t(4) = solrenor.cConvert.ToString(output)
-        t(5) = solrenor.cConvert.ToString(pulsetime)
-        ixleza.ats.commander.SendCommand(t, 0, False, 0, False)
+        parameters(3) = solrenor.cConvert.ToString(objectids(SListBox1.SelectedIndex))
+        parameters(4) = solrenor.cConvert.ToString(output)
+        parameters(5) = solrenor.cConvert.ToString(pulsetime)
+        ixleza.ats.commander.SendCommand(parameters, 0, False, 0, False)
     End Sub
 
     Private Sub SButton2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SButton2.Click
