@@ -404,16 +404,16 @@ Partial Public Class fLiveView
         If outputnumber > 0 Then
             Dim outputs(outputnumber - 1) As String
             Dim row() As cServerDataSet.SYMBOLICNAMESRow
-            Dim index1 As Integer
-            For index1 = 0 To outputnumber - 1
+            Dim outputindex As Integer
+            For outputindex = 0 To outputnumber - 1
                 ' Each output first gets a 1-based default name, then a non-empty symbolic name
                 ' from the OUTPUT group replaces it. For example, 3 outputs with no names give
                 ' "outputtext 1" to "outputtext 3".
-                outputs(index1) = outputtext & " " & cConvert.ToString(index1 + 1)
+                outputs(outputindex) = outputtext & " " & cConvert.ToString(outputindex + 1)
                 'check if name present
-                row = servers(servercontext).serverdataset.SYMBOLICNAMES.Select("deviceid=" + cConvert.ToString(deviceid) + " AND group='OUTPUT' AND nameid=" + cConvert.ToString(index1 + 1))
+                row = servers(servercontext).serverdataset.SYMBOLICNAMES.Select("deviceid=" + cConvert.ToString(deviceid) + " AND group='OUTPUT' AND nameid=" + cConvert.ToString(outputindex + 1))
                 If UBound(row) > -1 AndAlso row(0).name <> "" Then
-                    outputs(index1) = row(0).name
+                    outputs(outputindex) = row(0).name
                 End If
             Next
 
