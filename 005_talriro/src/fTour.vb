@@ -22,7 +22,7 @@ Public Class fTour
 
         Dim devicesmatches() As cServerDataSet.DEVICESRow
         Dim tourid As Integer
-        Dim cnt As Integer
+        Dim index As Integer
 
         Me.servercontext = servercontext
         Me.deviceid = deviceid
@@ -40,9 +40,9 @@ Public Class fTour
         ' a device tourid of 0 selects the "no tour" entry.
         If UBound(devicesmatches) > -1 Then
             tourid = devicesmatches(0).tourid
-            For cnt = 0 To UBound(tourids)
-                If tourid = tourids(cnt) Then
-                    SListBox1.SelectedIndex = cnt
+            For index = 0 To UBound(tourids)
+                If tourid = tourids(index) Then
+                    SListBox1.SelectedIndex = index
                     Exit For
                 End If
             Next
@@ -67,7 +67,7 @@ Public Class fTour
 
         Dim tourmatches() As cServerDataSet.TOURSRow
         Dim numtourmatches As Integer
-        Dim cnt As Integer
+        Dim index As Integer
 
         ' Clearing the selection first means any refresh drops the user's current choice.
         SListBox1.SelectedIndex = -1
@@ -80,9 +80,9 @@ Public Class fTour
         ReDim tourids(numtourmatches)
         tourids(0) = 0
         SListBox1.Items.Add(notourtext)
-        For cnt = 0 To numtourmatches - 1
-            tourids(cnt + 1) = tourmatches(cnt).id
-            SListBox1.Items.Add(tourmatches(cnt).name)
+        For index = 0 To numtourmatches - 1
+            tourids(index + 1) = tourmatches(index).id
+            SListBox1.Items.Add(tourmatches(index).name)
         Next
 
     End Sub
