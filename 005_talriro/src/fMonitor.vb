@@ -225,12 +225,12 @@ Public Class fMonitor
         End If
 
         Dim eventsourcename As String
-        Dim eventcaption As DeviceSource
+        Dim devicesource As DeviceSource
         ' A caption is only added once the stream has actually opened.
         If liveviewers(index).MediaStatus > 0 Then
             Dim eventsourcetext As String = liveviewers(index).GetCaptionText()
             If livevieweventsourceids(index) > 0 Then
-                If cCommon.IsEventSourceDevice(livevieweventsourceids(index)) Then cCommon.ParseDeviceEventSource(livevieweventsourceids(index), basecontext, deviceid, eventcaption)
+                If cCommon.IsEventSourceDevice(livevieweventsourceids(index)) Then cCommon.ParseDeviceEventSource(livevieweventsourceids(index), basecontext, deviceid, devicesource)
                 If liveviewbaseservers(index) = basecontext And liveviewbasedevices(index) = deviceid Then
                     eventsourcename = galvefen.GetText2(livevieweventsourceids(index))
                     If eventsourcename <> "" Then eventsourcetext &= " - " & eventsourcename
