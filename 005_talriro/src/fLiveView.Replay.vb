@@ -149,14 +149,12 @@ Partial Public Class fLiveView
 
 #Region "User select liveviewer closing"
   Private Sub UcPanelButton10_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles UcPanelButton10.Click
-    Dim block As Boolean = True
-
     If liveviewindex = -1 Then
       MsgBox2(Me, GetText(Name, 56), MsgBoxStyle.Critical)
       Return
     End If
 
-    If Not GetCommonPermission(CommonPermissions.modify, block) Then
+    If Not GetCommonPermission(CommonPermissions.modify, True) Then
       MsgBox2(Me, noaccesstext, MsgBoxStyle.Critical)
       Return
     End If
@@ -324,10 +322,9 @@ Partial Public Class fLiveView
 #End Region
 
   Private Sub UcPanelButton12_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles UcPanelButton12.Click
-    Dim block As Boolean = True
     Dim organizerform As fOrganizer
 
-    If Not GetCommonPermission(CommonPermissions.modify, block) Then
+    If Not GetCommonPermission(CommonPermissions.modify, True) Then
       MsgBox2(Me, noaccesstext, MsgBoxStyle.Critical)
       Return
     End If
