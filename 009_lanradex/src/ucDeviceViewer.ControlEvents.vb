@@ -32,11 +32,11 @@ Partial Public Class ucDeviceViewer
 #Region "Control Events"
     Private Sub IcImageBox3_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles IcImageBox3.MouseDown
         If servercontext = -1 Then Return
-        Dim ts As Short
+        Dim nextcontext As Short
         ' A result of -1 means there is no server to step to, so nothing is opened.
-        ts = getnextservercontext(-1)
+        nextcontext = getnextservercontext(-1)
 
-        If ts > -1 Then OpenServer(ts, False, False)
+        If nextcontext > -1 Then OpenServer(nextcontext, False, False)
 
     End Sub
 
