@@ -8,7 +8,7 @@ Public Class ucDiskExplorer
     Private Const DRAWANGLE As Integer = 180
     Private drawspacerx As Integer
     Private drawspacery As Integer
-    Private text1, text2, text3, text4 As String
+    Private drivetext, totaltext, usedtext, freetext As String
     Private chartcolors As Color() = {Color.SteelBlue, Color.LightSteelBlue}
     Private piecharts(MAXDRIVES - 1) As ucPieChart
     Private labels(MAXDRIVES - 1) As Label
@@ -25,10 +25,10 @@ Public Class ucDiskExplorer
 
     End Sub
     Public Sub LoadTexts()
-        text1 = ats.GetText("ucDiskExplorer", 1)
-        text2 = ats.GetText("ucDiskExplorer", 2)
-        text3 = ats.GetText("ucDiskExplorer", 3)
-        text4 = ats.GetText("ucDiskExplorer", 4)
+        drivetext = ats.GetText("ucDiskExplorer", 1)
+        totaltext = ats.GetText("ucDiskExplorer", 2)
+        usedtext = ats.GetText("ucDiskExplorer", 3)
+        freetext = ats.GetText("ucDiskExplorer", 4)
         Label28.Text = ats.GetText("ucDiskExplorer", 5)
         Label29.Text = ats.GetText("ucDiskExplorer", 6)
 
@@ -67,7 +67,7 @@ Public Class ucDiskExplorer
                 ' the third shown drive starts at 4*3 + 124*2 = 260.
                 labels(i).Left = drawspacerx * (count + 1) + piecharts(0).Width * count
                 labels(i).Top = piecharts(0).Top + piecharts(0).Height + drawspacery
-                labels(i).Text = text2 + vbCrLf + text3 + vbCrLf + text4
+                labels(i).Text = totaltext + vbCrLf + usedtext + vbCrLf + freetext
                 labels(i).Visible = True
 
                 labels2(i).Left = labels(i).Width + drawspacerx * (count + 1) + piecharts(0).Width * count
@@ -83,7 +83,7 @@ Public Class ucDiskExplorer
                 drawvalues(0) = drives(i).total - drives(i).free
                 drawvalues(1) = drives(i).free
 
-                title = text1 + " " + drives(i).letter
+                title = drivetext + " " + drives(i).letter
 
                 piecharts(i).Left = drawspacerx * (count + 1) + piecharts(0).Width * count
                 piecharts(i).ShowChart(drawvalues, chartcolors, DRAWANGLE, title)
