@@ -12,7 +12,7 @@ Public Class ucDiskExplorer
     Private chartcolors As Color() = {Color.SteelBlue, Color.LightSteelBlue}
     Private piecharts(MAXDRIVES - 1) As ucPieChart
     Private labels(MAXDRIVES - 1) As Label
-    Private labels2(MAXDRIVES - 1) As Label
+    Private valuelabels(MAXDRIVES - 1) As Label
 
 
     Public Sub New()
@@ -38,7 +38,7 @@ Public Class ucDiskExplorer
         For i As Integer = 0 To MAXDRIVES - 1
             piecharts(i).Visible = False
             labels(i).Visible = False
-            labels2(i).Visible = False
+            valuelabels(i).Visible = False
         Next
     End Sub
     Public Sub ShowDisks(ByVal drives As List(Of cDrive))
@@ -70,13 +70,13 @@ Public Class ucDiskExplorer
                 labels(i).Text = totaltext + vbCrLf + usedtext + vbCrLf + freetext
                 labels(i).Visible = True
 
-                labels2(i).Left = labels(i).Width + drawspacerx * (count + 1) + piecharts(0).Width * count
-                labels2(i).Top = labels(i).Top
+                valuelabels(i).Left = labels(i).Width + drawspacerx * (count + 1) + piecharts(0).Width * count
+                valuelabels(i).Top = labels(i).Top
                 ' Sizes are divided by 1024^3, so 536870912000 bytes shows as 500.00.
-                labels2(i).Text = Format((drives(i).total / 1024 ^ 3), "0.00") + vbCrLf
-                labels2(i).Text += Format(drives(i).free / 1024 ^ 3, "0.00") + vbCrLf
-                labels2(i).Text += Format((CDbl(drives(i).free) / CDbl(drives(i).total)) * 100.0, "0.00")
-                labels2(i).Visible = True
+                valuelabels(i).Text = Format((drives(i).total / 1024 ^ 3), "0.00") + vbCrLf
+                valuelabels(i).Text += Format(drives(i).free / 1024 ^ 3, "0.00") + vbCrLf
+                valuelabels(i).Text += Format((CDbl(drives(i).free) / CDbl(drives(i).total)) * 100.0, "0.00")
+                valuelabels(i).Visible = True
 
                 ReDim drawvalues(1)
 
@@ -105,7 +105,7 @@ Public Class ucDiskExplorer
     Private Sub userinitialize()
 
         ats.GetControlArray(Panel1, labels, "Label1")
-        ats.GetControlArray(Panel1, labels2, "Label2")
+        ats.GetControlArray(Panel1, valuelabels, "Label2")
         ats.GetControlArray(Panel1, piecharts, "ucPieChart1")
     End Sub
 End Class
