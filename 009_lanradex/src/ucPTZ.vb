@@ -211,37 +211,37 @@ Public Class ucPTZ
     Private Sub Label7_Paint(ByVal sender As Object, ByVal e As System.Windows.Forms.PaintEventArgs) Handles Label7.Paint
         If panvalue >= 0 Then Exit Sub
         Dim w As Integer
-        Dim g As LinearGradientBrush
+        Dim gradientbrush As LinearGradientBrush
         Dim r As RectangleF
 
         r = New RectangleF(0, 0, Label7.Width, Label7.Height)
-        g = New System.Drawing.Drawing2D.LinearGradientBrush(r, Color.FromArgb(0, 255, 0), Color.Black, 0)
+        gradientbrush = New System.Drawing.Drawing2D.LinearGradientBrush(r, Color.FromArgb(0, 255, 0), Color.Black, 0)
 
         ' Black covers the left part, leaving a green segment that grows leftward from the centre.
         ' At pan -8, w = 51 - 20.4, rounded to 31, so 20 px show.
         w = CType(Label7.Width - Math.Abs(panvalue) * pantiltdrawstep, Integer)
 
-        e.Graphics.FillRectangle(g, 0, 0, Label7.Width, Label7.Height)
+        e.Graphics.FillRectangle(gradientbrush, 0, 0, Label7.Width, Label7.Height)
         e.Graphics.FillRectangle(Brushes.Black, 0, 0, w, Label7.Height)
 
-        g.Dispose()
+        gradientbrush.Dispose()
     End Sub
 
     Private Sub Label8_Paint(ByVal sender As Object, ByVal e As System.Windows.Forms.PaintEventArgs) Handles Label8.Paint
         If panvalue <= 0 Then Exit Sub
         Dim w As Integer
-        Dim g As LinearGradientBrush
+        Dim gradientbrush As LinearGradientBrush
         Dim r As RectangleF
 
         r = New RectangleF(0, 0, Label8.Width, Label8.Height)
-        g = New System.Drawing.Drawing2D.LinearGradientBrush(r, Color.Black, Color.FromArgb(0, 255, 0), 0)
+        gradientbrush = New System.Drawing.Drawing2D.LinearGradientBrush(r, Color.Black, Color.FromArgb(0, 255, 0), 0)
 
         w = CType(panvalue * pantiltdrawstep, Integer)
 
-        e.Graphics.FillRectangle(g, 0, 0, Label8.Width, Label8.Height)
+        e.Graphics.FillRectangle(gradientbrush, 0, 0, Label8.Width, Label8.Height)
         e.Graphics.FillRectangle(Brushes.Black, w, 0, Label8.Width - w, Label8.Height)
 
-        g.Dispose()
+        gradientbrush.Dispose()
     End Sub
 
     Private Sub Label3_Paint(ByVal sender As Object, ByVal e As System.Windows.Forms.PaintEventArgs) Handles Label3.Paint
