@@ -329,16 +329,16 @@ Public Class ucMenu
     ''' siblings. Every click, leaf or not, raises MenuItemClick.
     ''' </summary>
     Private Sub menuitemclickhandler(ByVal menuitem As ucMenu.cMenuItem, ByVal itemname As String)
-        Dim menuitem1 As ucMenu.cMenuItem
+        Dim siblingitem As ucMenu.cMenuItem
         Dim c As Integer
 
         If menuitem.submenu.Count > 0 Then
             menuitem.submenuopen = Not menuitem.submenuopen
             If menuitem.level = 1 And menuitem.submenuopen Then
                 For c = 0 To menuitem.parentitem.submenu.Count - 1
-                    menuitem1 = menuitem.parentitem.submenu.Item(c + 1)
-                    If Not menuitem1 Is menuitem Then
-                        menuitem1.submenuopen = False
+                    siblingitem = menuitem.parentitem.submenu.Item(c + 1)
+                    If Not siblingitem Is menuitem Then
+                        siblingitem.submenuopen = False
                     End If
                 Next
             End If
