@@ -73,7 +73,6 @@ Public Class sListBox
 
 #Region "disegno"
     Private Sub sListBox_DrawItem(ByVal sender As Object, ByVal e As System.Windows.Forms.DrawItemEventArgs) Handles MyBase.DrawItem
-        Dim backselcolor As Color
         Dim txt As String
         Dim br As SolidBrush
         Dim txtformat As New StringFormat()
