@@ -15,7 +15,7 @@ Public Class sListBox
     Private selectionbackcolorproperty As Color = Color.SteelBlue
     Private selectionforecolorproperty As Color = Color.White
     Private suppresseventsproperty As Boolean
-    Private itemflag As Boolean
+    Private itemheightset As Boolean
 
     Public Sub New()
 
@@ -83,8 +83,8 @@ Public Class sListBox
         ' ItemHeight is set only once, on the first DrawItem. If monitordpiyfactor is not
         ' positive, the height is left unchanged. For example, 8.25 pt gives 11 + 2 = 13 px, times
         ' 1.5 is 19.5, which CInt rounds to 20.
-        If Me.itemflag = False Then
-            Me.itemflag = True
+        If Me.itemheightset = False Then
+            Me.itemheightset = True
             If monitordpiyfactor > 0 Then
                 Me.ItemHeight = CInt(((Me.Font.SizeInPoints * 96 / 72) + 2) * monitordpiyfactor)
             End If
