@@ -124,7 +124,6 @@ Public Class sButton
         Dim icony As Integer
         Dim centeredtextx As Integer
         Dim penx As Pen
-        Dim colx As System.Drawing.Color
         Dim br As SolidBrush
 
         iconattributes = New ImageAttributes
@@ -410,7 +409,7 @@ Public Class sButton
         pevent.Graphics.DrawImage(ImageList4.Images.Item(lookindex), New System.Drawing.Rectangle(3, Me.Height / 2, Me.Width - 6, (Me.Height - 4) / 2), 0, 0, ImageList4.Images(lookindex).Width, ImageList4.Images(lookindex).Height, GraphicsUnit.Pixel, frameattributes)
         frameattributes.Dispose()
         ' Disabled buttons draw their text in DarkGray whatever ForeColor is set to.
-        If Me.Enabled Then br = New SolidBrush(Me.ForeColor) Else colx = Color.DarkGray : br = New SolidBrush(colx)
+        If Me.Enabled Then br = New SolidBrush(Me.ForeColor) Else br = New SolidBrush(Color.DarkGray)
         If Me.Image IsNot Nothing Then
             If Me.Text <> String.Empty Then
                 iconx = 5
