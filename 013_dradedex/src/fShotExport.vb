@@ -42,7 +42,6 @@ Public Class fShotExport
     End Sub
 
     Private Sub loadcertificates()
-        Dim value As String
         store = New X509Store(StoreName.My, StoreLocation.CurrentUser)
         Try
             store.Open(OpenFlags.MaxAllowed)
@@ -57,8 +56,7 @@ Public Class fShotExport
         ' Combo index equals collection index; SButton1 and SButton2 index certificates with
         ' SelectedIndex.
         For i As Integer = 0 To certificates.Count - 1
-            value = ExtractCertKey(certificates(i).Subject, "CN") + " (" + ExtractCertKey(certificates(i).Issuer, "CN") + ")"
-            SComboBox1.Items.Add(value)
+            SComboBox1.Items.Add(ExtractCertKey(certificates(i).Subject, "CN") + " (" + ExtractCertKey(certificates(i).Issuer, "CN") + ")")
         Next
         store.Close()
     End Sub
