@@ -94,28 +94,28 @@ Public Class fShotExport
     End Sub
 
     Private Sub SButton2_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles SButton2.Click
-        Dim value As String
-        value = TextBox1.Text
-        value = value.Trim
-        If value = "" Then
+        Dim filename As String
+        filename = TextBox1.Text
+        filename = filename.Trim
+        If filename = "" Then
             TextBox1.Focus()
             Exit Sub
         End If
 
         ' Case-insensitive, so "a.JPEG" is kept as is, while "a.png" becomes "a.png.jpg".
-        If Not value.EndsWith(JPEGEXT, True, Nothing) AndAlso Not value.EndsWith(JPEGEXT2, True, Nothing) Then
-            value = value & JPEGEXT
+        If Not filename.EndsWith(JPEGEXT, True, Nothing) AndAlso Not filename.EndsWith(JPEGEXT2, True, Nothing) Then
+            filename = filename & JPEGEXT
         End If
 
         ' Checked after the extension is added, so the final path is the one tested.
-        If value.StartsWith(snapshotpath, True, Nothing) Then
+        If filename.StartsWith(snapshotpath, True, Nothing) Then
             MsgBox2(Me, GetText(Me.Name, 16), MsgBoxStyle.Critical, "NORTEVIO Security", CType(0, MsgBoxResult)) ' Can not export to NORTEVIO secure folder!
             TextBox1.Focus()
             Exit Sub
         End If
 
         ' Writes the normalised path back so the box shows the path that will be used.
-        TextBox1.Text = value
+        TextBox1.Text = filename
 
         If CheckBox3.Checked Then
             If SComboBox1.SelectedIndex = -1 Then
