@@ -1013,31 +1013,31 @@ Public Class fMap
 
     Private Sub TreeView1_DrawNode(ByVal sender As Object, ByVal e As System.Windows.Forms.DrawTreeNodeEventArgs) Handles TreeView1.DrawNode
 
-        Dim daclip As System.Drawing.Rectangle
-        Dim fo As Font
-        Dim selectedbold As Boolean
+        Dim nodebounds As System.Drawing.Rectangle
+        Dim nodefont As Font
+        Dim boldcreated As Boolean
         Dim sf As StringFormat
 
-        daclip = e.Bounds
+        nodebounds = e.Bounds
         If Not e.Node.IsVisible Then Exit Sub
         ' The fill spans to the TreeView's width so text of a longer label is cleared.
-        daclip.Width = TreeView1.Width - daclip.X - 9
-        daclip.X += 1
-        e.Graphics.FillRectangle(Brushes.WhiteSmoke, daclip)
+        nodebounds.Width = TreeView1.Width - nodebounds.X - 9
+        nodebounds.X += 1
+        e.Graphics.FillRectangle(Brushes.WhiteSmoke, nodebounds)
         sf = New StringFormat
         sf.Alignment = StringAlignment.Near
         sf.LineAlignment = StringAlignment.Center
 
         If e.Node.Level = 0 Then
-            fo = New Font(TreeView1.Font, FontStyle.Bold)
-            selectedbold = True
+            nodefont = New Font(TreeView1.Font, FontStyle.Bold)
+            boldcreated = True
         Else
-            fo = TreeView1.Font
+            nodefont = TreeView1.Font
         End If
 
-        e.Graphics.DrawString(e.Node.Text, fo, Brushes.DimGray, daclip, sf)
+        e.Graphics.DrawString(e.Node.Text, nodefont, Brushes.DimGray, nodebounds, sf)
         ' Only the bold font was created here; the TreeView's own font must not be disposed.
-        If selectedbold Then fo.Dispose()
+        If boldcreated Then nodefont.Dispose()
 
         sf.Dispose()
 
