@@ -131,9 +131,9 @@ Public Class sSlider
         e.Graphics.DrawLine(mypen, indent, y1 + topheight - 1, Me.Width - indent - 1, y1 + topheight - 1)
         mypen.Dispose()
         ' Draw fill between shadow and light lines
-        Dim ab As New SolidBrush(fillcolor)
-        e.Graphics.FillRectangle(ab, indent, y1 + 1, Me.Width - imagesize.Width, topheight - 2)
-        ab.Dispose()
+        Dim fillbrush As New SolidBrush(fillcolor)
+        e.Graphics.FillRectangle(fillbrush, indent, y1 + 1, Me.Width - imagesize.Width, topheight - 2)
+        fillbrush.Dispose()
 
         If maximumproperty = minimumproperty Then Exit Sub
         ' If slider has user defined ticks, draw the ticks if visible
