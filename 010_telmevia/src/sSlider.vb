@@ -108,7 +108,7 @@ Public Class sSlider
         ' The track runs from indent to Width - indent, so the handle's centre lines up with both
         ' ends.
         Dim indent As Integer = imagesize.Width / 2
-        Dim y1 As Integer = (Me.Height - topheight) / 2
+        Dim tracktop As Integer = (Me.Height - topheight) / 2
         Dim mypen As Pen
         Dim pixelfactor As Integer = 3
         If monitordpixfactor > 0 Then
@@ -124,15 +124,15 @@ Public Class sSlider
         End If
         ' Draw shadow
         mypen = New Pen(darkcolor)
-        e.Graphics.DrawLine(mypen, indent, y1, Me.Width - indent - 1, y1)
+        e.Graphics.DrawLine(mypen, indent, tracktop, Me.Width - indent - 1, tracktop)
         mypen.Dispose()
         ' Draw light lines
         mypen = New Pen(lightcolor)
-        e.Graphics.DrawLine(mypen, indent, y1 + topheight - 1, Me.Width - indent - 1, y1 + topheight - 1)
+        e.Graphics.DrawLine(mypen, indent, tracktop + topheight - 1, Me.Width - indent - 1, tracktop + topheight - 1)
         mypen.Dispose()
         ' Draw fill between shadow and light lines
         Dim fillbrush As New SolidBrush(fillcolor)
-        e.Graphics.FillRectangle(fillbrush, indent, y1 + 1, Me.Width - imagesize.Width, topheight - 2)
+        e.Graphics.FillRectangle(fillbrush, indent, tracktop + 1, Me.Width - imagesize.Width, topheight - 2)
         fillbrush.Dispose()
 
         If maximumproperty = minimumproperty Then Exit Sub
@@ -156,19 +156,19 @@ Public Class sSlider
         If mouseoffset > 0 Then
             'Draw segments from Left end of slider to position of slider head
             mypen = New Pen(activecolor1)
-            e.Graphics.DrawLine(mypen, indent, y1 + 1, indent + mouseoffset - 1, y1 + 1)
+            e.Graphics.DrawLine(mypen, indent, tracktop + 1, indent + mouseoffset - 1, tracktop + 1)
             mypen.Dispose()
 
             mypen = New Pen(activecolor2)
             ' Fills the rows between the top highlight row and the bottom row. Topheight 5 gives
             ' one row.
             For n As Integer = 0 To topheight - 4 - 1
-                e.Graphics.DrawLine(mypen, indent, y1 + 2 + n, indent + mouseoffset - 1, y1 + 2 + n)
+                e.Graphics.DrawLine(mypen, indent, tracktop + 2 + n, indent + mouseoffset - 1, tracktop + 2 + n)
             Next
             mypen.Dispose()
 
             mypen = New Pen(activecolor3)
-            e.Graphics.DrawLine(mypen, indent, y1 + topheight - 2, indent + mouseoffset - 1, y1 + topheight - 2)
+            e.Graphics.DrawLine(mypen, indent, tracktop + topheight - 2, indent + mouseoffset - 1, tracktop + topheight - 2)
             mypen.Dispose()
         End If
         Dim buttonimage As Image
