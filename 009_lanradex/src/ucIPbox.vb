@@ -89,18 +89,18 @@ Public Class ucIPBox
     ''' </summary>
     Public Sub SetAddress(ByVal address As String)
 
-        Dim temp As String() = address.Split("."c)
+        Dim groups As String() = address.Split("."c)
 
-        If UBound(temp) <> 3 Then
+        If UBound(groups) <> 3 Then
             TextBox1.Text = String.Empty
             TextBox2.Text = String.Empty
             TextBox3.Text = String.Empty
             TextBox4.Text = String.Empty
         Else
-            TextBox1.Text = temp(0)
-            TextBox2.Text = temp(1)
-            TextBox3.Text = temp(2)
-            TextBox4.Text = temp(3)
+            TextBox1.Text = groups(0)
+            TextBox2.Text = groups(1)
+            TextBox3.Text = groups(2)
+            TextBox4.Text = groups(3)
         End If
 
     End Sub
@@ -262,13 +262,13 @@ Public Class ucIPBox
     Private Function cutzeroes(ByVal s As String) As String
 
         ' "007" becomes "7", and "000" becomes "0".
-        Dim temp As String = s.TrimStart("0"c)
+        Dim trimmed As String = s.TrimStart("0"c)
 
-        If temp = String.Empty Then
-            temp = "0"
+        If trimmed = String.Empty Then
+            trimmed = "0"
         End If
 
-        Return temp
+        Return trimmed
 
     End Function
 
