@@ -98,15 +98,15 @@ Public Class cIPPing
     Private Sub requestcallback(ByVal ar As IAsyncResult)
         Dim success As Boolean
 
-        Dim hostdnse As IPHostEntry
+        Dim hostentry As IPHostEntry
         Try
-            hostdnse = Dns.EndGetHostEntry(ar)
+            hostentry = Dns.EndGetHostEntry(ar)
         Catch ex As Exception
             pingstatus(0)
             Exit Sub
         End Try
         'be sure we got a response
-        If hostdnse.AddressList Is Nothing OrElse UBound(hostdnse.AddressList) = -1 Then
+        If hostentry.AddressList Is Nothing OrElse UBound(hostentry.AddressList) = -1 Then
             'no reply, so abort
             pingstatus(0)
             Exit Sub
@@ -114,7 +114,7 @@ Public Class cIPPing
         'be sure to use ipv4
         Dim address As IPAddress = Nothing
         ' Takes the first IPv4 address, because the socket is created for InterNetwork only.
-        For Each address In hostdnse.AddressList
+        For Each address In hostentry.AddressList
             If address.AddressFamily = Net.Sockets.AddressFamily.InterNetwork Then
                 success = True
                 Exit For

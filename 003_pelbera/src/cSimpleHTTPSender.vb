@@ -222,7 +222,7 @@ fail:
 
         Dim data As Byte()
         Dim number As Integer
-        Dim error1 As Boolean
+        Dim sendfailed As Boolean
         [handles](0) = threadhandle 'index number
         [handles](1) = datahandle
 
@@ -239,14 +239,14 @@ fail:
                 If dataqueue.Count = 0 Then datahandle.Reset()
                 lockhandle.Set()
 
-                error1 = False
+                sendfailed = False
                 Try
                     ' Sends datasize bytes regardless of the array's length.
                     httppostsocket.Send(data, datasize, SocketFlags.None)
                 Catch ex As Exception
-                    error1 = True 'discard the complete fifo
+                    sendfailed = True 'discard the complete fifo
                 End Try
-                If error1 Then Exit While
+                If sendfailed Then Exit While
             End If
         End While
 

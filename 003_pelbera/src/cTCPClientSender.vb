@@ -116,11 +116,11 @@ Public Class cTCPClientSender
 
         ' lastsample is the newest slot and starts at -1, so the first sample lands in slot 0.
         ' Data is stored by reference.
-        Dim temp As Integer = lastsample + 1
-        If temp = FIFOSIZE Then temp = 0
-        If samplebuffer(temp) Is Nothing Then samplebuffer(temp) = New cBytes
-        samplebuffer(temp).bytes = data
-        lastsample = temp
+        Dim nextslot As Integer = lastsample + 1
+        If nextslot = FIFOSIZE Then nextslot = 0
+        If samplebuffer(nextslot) Is Nothing Then samplebuffer(nextslot) = New cBytes
+        samplebuffer(nextslot).bytes = data
+        lastsample = nextslot
         samplecount = samplecount + 1
         sendhandle.Set()
         queuehandle.Set()

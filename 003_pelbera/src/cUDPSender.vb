@@ -85,48 +85,48 @@ Friend Class cUDPSender
         If lastpacketsize > 0 Then totalpackets += 1
 
         totalsize += totalpackets * HEADERSIZE
-        Dim temp(totalsize - 1) As Byte
+        Dim packets(totalsize - 1) As Byte
 
         Dim offset As Int32
         For i As Int32 = 0 To fullpackets - 1
             packetid = i
             offset = packetid * PACKETSIZE
 
-            temp(offset) = PACKETMARKER
+            packets(offset) = PACKETMARKER
 
-            Buffer.BlockCopy(BitConverter.GetBytes(sampleid), 0, temp, offset + 1, 6)
-            Buffer.BlockCopy(BitConverter.GetBytes(PACKETSIZE), 0, temp, offset + 7, 2)
-            Buffer.BlockCopy(BitConverter.GetBytes(packetid), 0, temp, offset + 9, 2)
-            Buffer.BlockCopy(BitConverter.GetBytes(totalpackets), 0, temp, offset + 11, 2)
+            Buffer.BlockCopy(BitConverter.GetBytes(sampleid), 0, packets, offset + 1, 6)
+            Buffer.BlockCopy(BitConverter.GetBytes(PACKETSIZE), 0, packets, offset + 7, 2)
+            Buffer.BlockCopy(BitConverter.GetBytes(packetid), 0, packets, offset + 9, 2)
+            Buffer.BlockCopy(BitConverter.GetBytes(totalpackets), 0, packets, offset + 11, 2)
 
-            temp(offset + 13) = 204
-            temp(offset + 14) = 205
-            temp(offset + 15) = 206
+            packets(offset + 13) = 204
+            packets(offset + 14) = 205
+            packets(offset + 15) = 206
 
-            Buffer.BlockCopy(sample.samplebuffer, i * DATACHUNK, temp, offset + HEADERSIZE, DATACHUNK)
+            Buffer.BlockCopy(sample.samplebuffer, i * DATACHUNK, packets, offset + HEADERSIZE, DATACHUNK)
         Next
 
         If lastpacketsize > 0 Then
             If fullpackets > 0 Then packetid += 1
             offset = packetid * PACKETSIZE
 
-            temp(offset) = PACKETMARKER
+            packets(offset) = PACKETMARKER
 
-            Buffer.BlockCopy(BitConverter.GetBytes(sampleid), 0, temp, offset + 1, 6)
-            Buffer.BlockCopy(BitConverter.GetBytes(lastpacketsize + HEADERSIZE), 0, temp, offset + 7, 2)
-            Buffer.BlockCopy(BitConverter.GetBytes(packetid), 0, temp, offset + 9, 2)
-            Buffer.BlockCopy(BitConverter.GetBytes(totalpackets), 0, temp, offset + 11, 2)
+            Buffer.BlockCopy(BitConverter.GetBytes(sampleid), 0, packets, offset + 1, 6)
+            Buffer.BlockCopy(BitConverter.GetBytes(lastpacketsize + HEADERSIZE), 0, packets, offset + 7, 2)
+            Buffer.BlockCopy(BitConverter.GetBytes(packetid), 0, packets, offset + 9, 2)
+            Buffer.BlockCopy(BitConverter.GetBytes(totalpackets), 0, packets, offset + 11, 2)
 
-            temp(offset + 13) = 204
-            temp(offset + 14) = 205
-            temp(offset + 15) = 206
+            packets(offset + 13) = 204
+            packets(offset + 14) = 205
+            packets(offset + 15) = 206
 
-            Buffer.BlockCopy(sample.samplebuffer, fullpackets * DATACHUNK, temp, offset + HEADERSIZE, lastpacketsize)
+            Buffer.BlockCopy(sample.samplebuffer, fullpackets * DATACHUNK, packets, offset + HEADERSIZE, lastpacketsize)
         End If
 
         sampleid += 1
 
-        Return temp
+        Return packets
     End Function
 
     Private Sub mediainvoker()
