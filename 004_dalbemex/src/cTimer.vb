@@ -135,9 +135,9 @@ Public Class cTimer
 
     Public Function GetQuarterIndex() As Integer
         Dim current As DateTime = Now
-        Dim q As Integer = current.Hour * 60 + current.Minute
+        Dim minuteofday As Integer = current.Hour * 60 + current.Minute
         ' The result is in 0..95. For example, 13:37 is 817 minutes, which gives 54.
-        Return CInt(Int(q / 15))
+        Return CInt(Int(minuteofday / 15))
     End Function
 
     ''' <summary>
@@ -159,11 +159,11 @@ Public Class cTimer
             If (alarmperiod = 1000) Then ' update next month
                 ' Dividing by 31 days never overshoots, so the loop below always finishes the
                 ' catch-up.
-                Dim cmon As Integer = CInt(Int(current.Subtract(alarmdate).TotalDays / 31))
-                update = alarmdate.AddMonths(cmon)
+                Dim months As Integer = CInt(Int(current.Subtract(alarmdate).TotalDays / 31))
+                update = alarmdate.AddMonths(months)
             Else
-                Dim cch As Integer = CInt(Int(current.Subtract(alarmdate).TotalHours / alarmperiod) * alarmperiod)
-                update = alarmdate.AddHours(cch)
+                Dim hours As Integer = CInt(Int(current.Subtract(alarmdate).TotalHours / alarmperiod) * alarmperiod)
+                update = alarmdate.AddHours(hours)
             End If
             Do
                 If (alarmperiod = 1000) Then ' update next month
