@@ -90,12 +90,12 @@ Public Class cTimer
     Public Function GetAbsoluteTimeStamp() As Long
         timerhandle.WaitOne()
         Dim time As Long
-        Dim currenttime As Long = CType(timeGetTime(), Long)
+        Dim currenttime As Long = timeGetTime()
         ' timeGetTime wraps to zero about every 49.7 days, so a reading below the base means
         ' the base is stale and must be reset.
         If (currenttime < starttime) Then
             synchronize()
-            currenttime = CType(timeGetTime(), Long)
+            currenttime = timeGetTime()
         End If
         ' The result is in 100 ns units since 1601 UTC, the FILETIME scale: milliseconds times
         ' 10000.
@@ -109,7 +109,7 @@ Public Class cTimer
         Dim time As Long
         ' The value is in 100 ns units. A reading lower than the last one is taken as a wrap
         ' of the 32-bit counter.
-        time = mediatimeoverflow * MAXDWORD + CType(timeGetTime(), Long)
+        time = mediatimeoverflow * MAXDWORD + timeGetTime()
         time = time * 10000L
         If (time < medialasttime) Then
             mediatimeoverflow += 1
@@ -215,7 +215,7 @@ Public Class cTimer
 
     Private Sub synchronize()
         Dim synctimestamp As Date = Date.UtcNow
-        Dim synctime As Long = CType(timeGetTime(), Long)
+        Dim synctime As Long = timeGetTime()
         startdate = synctimestamp
         starttime = synctime
         startvalue = CType(startdate.ToFileTimeUtc / 10000, Long)
