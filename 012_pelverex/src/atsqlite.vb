@@ -374,7 +374,7 @@ Public Class cASQLData
         If Not statements.ContainsKey(key) Then Return False
         Dim vartextptr As IntPtr
         Dim vartextsize As Integer
-        Dim notafterptr As IntPtr
+        Dim destructor As IntPtr
         Dim pinnedarray As Runtime.InteropServices.GCHandle
         Dim pinnedptr As IntPtr
         Dim res As Integer
@@ -405,17 +405,17 @@ Public Class cASQLData
                 vartextptr = allocutf8(CType(params(paramindex), String), vartextsize)
                 ' -1 is SQLITE_TRANSIENT, which makes SQLite copy the text before bind returns;
                 ' only that copy allows the buffer to be freed on the next line.
-                notafterptr = New IntPtr(-1) ' sqlite3 marker for transient
-                res = sqlite3_bind_text(statement, paramindex + 1, vartextptr, vartextsize, notafterptr)
+                destructor = New IntPtr(-1) ' sqlite3 marker for transient
+                res = sqlite3_bind_text(statement, paramindex + 1, vartextptr, vartextsize, destructor)
                 freeutf8(vartextptr)
             ElseIf TypeOf params(paramindex) Is Byte() Then
-                Dim varbytearraya() As Byte = CType(params(paramindex), Byte())
-                pinnedarray = Runtime.InteropServices.GCHandle.Alloc(varbytearraya, Runtime.InteropServices.GCHandleType.Pinned)
+                Dim blobdata() As Byte = CType(params(paramindex), Byte())
+                pinnedarray = Runtime.InteropServices.GCHandle.Alloc(blobdata, Runtime.InteropServices.GCHandleType.Pinned)
                 pinnedptr = pinnedarray.AddrOfPinnedObject()
                 ' Same transient marker: SQLite takes its own copy, so the pin can be released
                 ' right after binding and the caller's array may change afterwards.
-                notafterptr = New IntPtr(-1) ' sqlite3 marker for transient
-                res = sqlite3_bind_blob(statement, paramindex + 1, pinnedptr, varbytearraya.Length, notafterptr)
+                destructor = New IntPtr(-1) ' sqlite3 marker for transient
+                res = sqlite3_bind_blob(statement, paramindex + 1, pinnedptr, blobdata.Length, destructor)
                 pinnedarray.Free()
             Else
                 ' Any other type, including Nothing, Boolean, Single and Decimal, fails the whole
