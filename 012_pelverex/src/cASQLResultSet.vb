@@ -147,13 +147,13 @@ Public Class cASQLResultSet
 
                 Case 1
 
-                    Dim i1, i2 As UInteger
+                    Dim oldbits, newbits As UInteger
 
                     'Subrecord bit join
-                    i1 = ToUInteger(myrecord(x))
-                    i2 = ToUInteger(record(x))
+                    oldbits = ToUInteger(myrecord(x))
+                    newbits = ToUInteger(record(x))
 
-                    myrecord(x) = cConvert.ToString(i1 Or i2)
+                    myrecord(x) = cConvert.ToString(oldbits Or newbits)
 
                 Case 2
 
@@ -161,12 +161,12 @@ Public Class cASQLResultSet
                     ' characters. For example, blocks "00F0" and "0F01" give "0FF1".
                     For y As Integer = 0 To 14
 
-                        Dim i1, i2 As UInt16
-                        i1 = UInt16.Parse(myrecord(x).Substring((y * 4), 4), Globalization.NumberStyles.AllowHexSpecifier)
-                        i2 = UInt16.Parse(record(x).Substring((y * 4), 4), Globalization.NumberStyles.AllowHexSpecifier)
+                        Dim oldbits, newbits As UInt16
+                        oldbits = UInt16.Parse(myrecord(x).Substring((y * 4), 4), Globalization.NumberStyles.AllowHexSpecifier)
+                        newbits = UInt16.Parse(record(x).Substring((y * 4), 4), Globalization.NumberStyles.AllowHexSpecifier)
 
                         myrecord(x) = myrecord(x).Substring(0, (y * 4)) & _
-                            Hex(i1 Or i2).PadLeft(4, "0"c) & _
+                            Hex(oldbits Or newbits).PadLeft(4, "0"c) & _
                             myrecord(x).Substring(((y + 1) * 4))
 
                     Next
