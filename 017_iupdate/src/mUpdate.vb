@@ -12,21 +12,21 @@ Module mUpdate
 
     <STAThread()> _
     Public Sub Main()
-        Dim commargs As String
+        Dim commandline As String
         Dim splittedarg() As String
-        Dim cst As String
+        Dim product As String
         Dim msipath As String
         Dim pp As Char
         Dim servicein As ServiceProcess.ServiceController
-        Dim supdatemutex As System.Threading.Mutex
+        Dim updatemutex As System.Threading.Mutex
         Dim productinstall As String
-        Dim rslt As Integer
+        Dim result As Integer
         Dim observerflag As Boolean
 
         pp = "|"c
         My.User.InitializeWithWindowsUser()
-        commargs = Command()
-        splittedarg = ASplit(0, commargs)
+        commandline = Command()
+        splittedarg = ASplit(0, commandline)
         If splittedarg Is Nothing Then
             Exit Sub
         End If
@@ -39,15 +39,15 @@ Module mUpdate
             Exit Sub
         End If
 
-        cst = splittedarg(1)
+        product = splittedarg(1)
         msipath = splittedarg(2)
         productinstall = splittedarg(3)
 
-        If (cst <> "SERVER") And (cst <> "OBSERVER") Then
+        If (product <> "SERVER") And (product <> "OBSERVER") Then
             Exit Sub
         End If
 
-        If cst = "OBSERVER" Then
+        If product = "OBSERVER" Then
             observerflag = True
             ' Only the client gets the progress window; Refresh paints it at once because no
             ' message loop runs during the update.
@@ -56,11 +56,11 @@ Module mUpdate
             progressform.Refresh()
         End If
 
-        supdatemutex = solrenoron.cCommon.CreateNeutralMutex(cUpdate.UPDATEMUTEXNAME)
+        updatemutex = solrenoron.cCommon.CreateNeutralMutex(cUpdate.UPDATEMUTEXNAME)
         Try
             ' The global mutex lets only one update run at a time across all sessions; a failed
             ' wait ends the run before anything is removed.
-            supdatemutex.WaitOne()
+            updatemutex.WaitOne()
         Catch ex As Exception
             If observerflag = True Then
                 ' closeflag must be set first, otherwise FormClosing cancels the Close.
@@ -75,24 +75,24 @@ Module mUpdate
         update.FinalizeObservers()
 
         ' odebrání produktu
-        Select Case cst
+        Select Case product
             Case "SERVER"
                 ' The install below runs whatever this removal returns; the result is only logged.
-                rslt = update.RemoveProductByCode(cUpdate.SERVERPRODUCTCODE)
+                result = update.RemoveProductByCode(cUpdate.SERVERPRODUCTCODE)
                 ' Logging is skipped when the source is missing and write errors are swallowed, so
                 ' logging never stops the update.
                 If EventLog.SourceExists("NORTEVIO Server service") Then
                     Try
-                        EventLog.WriteEntry("NORTEVIO Server service", "Uninstall " & cst & " result: " & rslt, EventLogEntryType.Information)
+                        EventLog.WriteEntry("NORTEVIO Server service", "Uninstall " & product & " result: " & result, EventLogEntryType.Information)
                     Catch exr As Exception
                     End Try
                 End If
 
             Case "OBSERVER"
-                rslt = update.RemoveProductByCode(cUpdate.OBSERVERPRODUCTCODEACTUAL)
+                result = update.RemoveProductByCode(cUpdate.OBSERVERPRODUCTCODEACTUAL)
                 If EventLog.SourceExists("NORTEVIO Observer client") Then
                     Try
-                        EventLog.WriteEntry("NORTEVIO Observer client", "Uninstall " & cst & " result: " & rslt, EventLogEntryType.Information)
+                        EventLog.WriteEntry("NORTEVIO Observer client", "Uninstall " & product & " result: " & result, EventLogEntryType.Information)
                     Catch exr As Exception
                     End Try
                 End If
@@ -100,22 +100,22 @@ Module mUpdate
 
 
         'zjištění výchozí cesty produktu a případný zápis výchozí cesty produktu
-        If (cst = "SERVER") And (String.Compare(productinstall, SERVERINSTALLPATH, True) <> 0) Then
+        If (product = "SERVER") And (String.Compare(productinstall, SERVERINSTALLPATH, True) <> 0) Then
             ' Written only when the install path differs, ignoring case, from the default
             ' location.
             update.MSIWriteDefaultPath(msipath, productinstall)
         End If
-        If (cst = "OBSERVER") And (String.Compare(productinstall, OBSERVERINSTALLPATH, True) <> 0) Then
+        If (product = "OBSERVER") And (String.Compare(productinstall, OBSERVERINSTALLPATH, True) <> 0) Then
             update.MSIWriteDefaultPath(msipath, productinstall)
         End If
 
         ' instalace produktu
-        rslt = update.InstallProduct(msipath)
-        Select Case cst
+        result = update.InstallProduct(msipath)
+        Select Case product
             Case "SERVER"
                 If EventLog.SourceExists("NORTEVIO Server service") Then
                     Try
-                        EventLog.WriteEntry("NORTEVIO Server service", "Install " & cst & " result: " & rslt, EventLogEntryType.Information)
+                        EventLog.WriteEntry("NORTEVIO Server service", "Install " & product & " result: " & result, EventLogEntryType.Information)
                     Catch exr As Exception
                     End Try
                 End If
@@ -123,14 +123,14 @@ Module mUpdate
             Case "OBSERVER"
                 If EventLog.SourceExists("NORTEVIO Observer client") Then
                     Try
-                        EventLog.WriteEntry("NORTEVIO Observer client", "Install " & cst & " result: " & rslt, EventLogEntryType.Information)
+                        EventLog.WriteEntry("NORTEVIO Observer client", "Install " & product & " result: " & result, EventLogEntryType.Information)
                     Catch exr As Exception
                     End Try
                 End If
 
         End Select
         ' uvolnění mutexu
-        supdatemutex.ReleaseMutex()
+        updatemutex.ReleaseMutex()
 
         ' spuštění serveru
         servicein = New ServiceProcess.ServiceController()
@@ -149,7 +149,7 @@ Module mUpdate
 
 
         ' spuštění observeru
-        If cst = "OBSERVER" Then
+        If product = "OBSERVER" Then
             Dim observerpath, startpath As String
 
             startpath = Reflection.Assembly.GetExecutingAssembly.Location
