@@ -16,14 +16,12 @@ Module mUpdate
         Dim splittedarg() As String
         Dim product As String
         Dim msipath As String
-        Dim pp As Char
         Dim servicein As ServiceProcess.ServiceController
         Dim updatemutex As System.Threading.Mutex
         Dim productinstall As String
         Dim result As Integer
         Dim observerflag As Boolean
 
-        pp = "|"c
         My.User.InitializeWithWindowsUser()
         commandline = Command()
         splittedarg = ASplit(0, commandline)
