@@ -143,19 +143,19 @@ Public Class cUpdate
 
             'try to aquire mastercloseobserver mutex till timeout
             obterminated = False
-            Dim ob As Boolean = False
+            Dim acquired As Boolean = False
             Try
-                ob = mutexObserver.WaitOne(90000, False)
+                acquired = mutexObserver.WaitOne(90000, False)
             Catch ex As Exception
                 obterminated = True
             End Try
-            If ob Then
+            If acquired Then
                 'got it, release it
                 mutexObserver.ReleaseMutex()
             End If
 
             'timeout elapsed, surely must terminate ob
-            If Not obterminated And Not ob Then
+            If Not obterminated And Not acquired Then
                 procaborted = True
 
                 If EventLog.SourceExists("NORTEVIO Observer client") Then
