@@ -626,7 +626,7 @@ namespace melnevel
             Byte[] audiodecsamplebuffer = null;
             MemoryStream localstream;
             Bitmap image;
-            Int32 result2;
+            Int32 exportresult;
             Int32 audioresult;
             Boolean samplebehindclock;
             Boolean break_detected;
@@ -638,7 +638,7 @@ namespace melnevel
             localprogress = 0;
             localstream = null;
             image = null;
-            result2 = 0;
+            exportresult = 0;
             width = 0;
             height = 0;
 
@@ -653,7 +653,7 @@ namespace melnevel
                 }
                 catch (Exception)
                 {
-                    result2 = -2;
+                    exportresult = -2;
                     return;
                 }
 
@@ -676,7 +676,7 @@ namespace melnevel
 
                 if (result < cSample.HEADERSIZE)
                 {
-                    result2 = -2;
+                    exportresult = -2;
                     return;
                 }
 
@@ -684,7 +684,7 @@ namespace melnevel
 
                 if (sampleheader == null)
                 {
-                    result2 = -2;
+                    exportresult = -2;
                     return;
                 }
 
@@ -717,7 +717,7 @@ namespace melnevel
 
                         if (result < (sampleheader.specialdatasize - cSample.HEADERSIZE))
                         {
-                            result2 = -2;
+                            exportresult = -2;
                             return;
                         }
 
@@ -748,7 +748,7 @@ namespace melnevel
                         {
                             if (decryptor == null)
                             {
-                                result2 = -2;
+                                exportresult = -2;
                                 return;
                             }
 
@@ -756,7 +756,7 @@ namespace melnevel
 
                             if (plainmediasamplebuffer == null)
                             {
-                                result2 = -2;
+                                exportresult = -2;
                                 return;
                             }
 
@@ -785,7 +785,7 @@ namespace melnevel
 
                         if (decmediasamplebuffer == null)
                         {
-                            result2 = -2;
+                            exportresult = -2;
                             return;
                         }
 
@@ -804,7 +804,7 @@ namespace melnevel
                         }
                         catch (Exception)
                         {
-                            result2 = -2;
+                            exportresult = -2;
                             return;
                         }
 
@@ -852,7 +852,7 @@ namespace melnevel
                             break_detected = breakhandle.WaitOne(0, false);
                             if (break_detected == true)
                             {
-                                result2 = -1;
+                                exportresult = -1;
                                 break;
                             }
                             else if (position >= length)
@@ -860,7 +860,7 @@ namespace melnevel
                                 // Pushing position past length also ends the outer loop, whose
                                 // condition is position <= length.
                                 position++;
-                                result2 = 0;
+                                exportresult = 0;
                                 break;
                             }
 
@@ -876,7 +876,7 @@ namespace melnevel
 
                             if (result < cSample.HEADERSIZE)
                             {
-                                result2 = -2;
+                                exportresult = -2;
                                 break;
                             }
 
@@ -884,7 +884,7 @@ namespace melnevel
 
                             if (sampleheader == null)
                             {
-                                result2 = -2;
+                                exportresult = -2;
                                 break;
                             }
 
@@ -912,7 +912,7 @@ namespace melnevel
 
                                         if (result < (sampleheader.specialdatasize - cSample.HEADERSIZE))
                                         {
-                                            result2 = -2;
+                                            exportresult = -2;
                                             break;
                                         }
 
@@ -920,7 +920,7 @@ namespace melnevel
                                         {
                                             if (decryptor == null)
                                             {
-                                                result2 = -2;
+                                                exportresult = -2;
                                                 break;
                                             }
 
@@ -928,7 +928,7 @@ namespace melnevel
 
                                             if (plainmediasamplebuffer == null)
                                             {
-                                                result2 = -2;
+                                                exportresult = -2;
                                                 break;
                                             }
 
@@ -1101,7 +1101,7 @@ namespace melnevel
 
                                             if (result < (sampleheader.specialdatasize - cSample.HEADERSIZE))
                                             {
-                                                result2 = -2;
+                                                exportresult = -2;
                                             }
                                             else
                                             {
@@ -1109,7 +1109,7 @@ namespace melnevel
                                                 {
                                                     if (decryptor == null)
                                                     {
-                                                        result2 = -2;
+                                                        exportresult = -2;
                                                         break;
                                                     }
 
@@ -1117,7 +1117,7 @@ namespace melnevel
 
                                                     if (plainmediasamplebuffer == null)
                                                     {
-                                                        result2 = -2;
+                                                        exportresult = -2;
                                                         break;
                                                     }
 
@@ -1262,7 +1262,7 @@ namespace melnevel
 
                                 if (result < (sampleheader.specialdatasize - cSample.HEADERSIZE))
                                 {
-                                    result2 = -2;
+                                    exportresult = -2;
                                     break;
                                 }
 
@@ -1270,7 +1270,7 @@ namespace melnevel
                                 {
                                     if (decryptor == null)
                                     {
-                                        result2 = -2;
+                                        exportresult = -2;
                                         break;
                                     }
 
@@ -1278,7 +1278,7 @@ namespace melnevel
 
                                     if (plainmediasamplebuffer == null)
                                     {
-                                        result2 = -2;
+                                        exportresult = -2;
                                         break;
                                     }
 
@@ -1322,7 +1322,7 @@ namespace melnevel
                             }
                         } while (samplebehindclock == true || sampleheader.mediatype == (Int16)MediaTypeEnum.AUDIOTYPE);
 
-                        if (result2 != 0)
+                        if (exportresult != 0)
                         {
                             return;
                         }
@@ -1335,14 +1335,14 @@ namespace melnevel
 
                     if (result != 0)
                     {
-                        result2 = -2;
+                        exportresult = -2;
                         return;
                     }
 
                     localsamplestamp = localsamplestamp + frameratelag;
                 } while (position <= length);
 
-                result2 = 0;
+                exportresult = 0;
             }
             finally
             {
@@ -1358,12 +1358,12 @@ namespace melnevel
                     localstream = null;
                 }
 
-                // The finally always closes files and streams, then raises Exported with result2:
+                // The finally always closes files and streams, then raises Exported with exportresult:
                 // 0 finished, -1 cancelled, -2 read/decode/write error.
                 safefileclose(mediastream);
                 closeavifile();
 
-                numericeventargs.number = result2;
+                numericeventargs.number = exportresult;
                 OnExported(numericeventargs);
 
                 // exportrunning is cleared before the event is set, so Close returns only after

@@ -444,7 +444,7 @@ namespace melnevel
 
 		private void exporterthreadwork()
 		{
-			int result, result2;
+			int result, exportresult;
 			int temp;
 			int temp2;
 			byte[] readbuffer;
@@ -481,7 +481,7 @@ namespace melnevel
 			audioblock = null;
 			decodestreamex = null;
 			decodedbmp = null;
-			result2 = 0;
+			exportresult = 0;
 			currentindex = firstvideoindex;
 
 			try
@@ -492,9 +492,9 @@ namespace melnevel
 			catch (Exception)
 			{result = 0;}
 			if (result < 8)
-				result2 = -2;
+				exportresult = -2;
 
-			if (result2 == 0)
+			if (exportresult == 0)
 			{
 				position = BitConverter.ToInt64(readbuffer, 0);
 				try
@@ -505,19 +505,19 @@ namespace melnevel
 				catch (Exception)
 				{result = 0;}
 				if (result < cSample.HEADERSIZE)
-					result2 = -2;
+					exportresult = -2;
 			}
 
-			if (result2 == 0)
+			if (exportresult == 0)
 			{
 				sample = cSample.FromHeader(headerbuffer, false, 1);
 				if (sample == null)
-					result2 = -2;
+					exportresult = -2;
 				else if (sample.isencrypted == true)
-					result2 = -2;
+					exportresult = -2;
 			}
 
-			if (result2 == 0)
+			if (exportresult == 0)
 			{
 				absolutetime = sample.absolutetimestamp;
 				relativetime = sample.relativetimestamp;
@@ -543,7 +543,7 @@ namespace melnevel
 						catch (Exception)
 						{result = 0;}
 						if (result < sample.specialdatasize - cSample.HEADERSIZE)
-						{result2 = -2; break;}
+						{exportresult = -2; break;}
 						if (decodedbmp != null)
 						{decodedbmp.Dispose(); decodedbmp = null;}
 						if (decodestreamex != null)
@@ -556,12 +556,12 @@ namespace melnevel
 						else if (sample.mediasubtype >= (short)VideoSubTypeEnum.H264CIF && sample.mediasubtype <= (short)VideoSubTypeEnum.H264VGA)
 							videoraw = h264decoder.DecodeMPEGSample(0, sample.mediasubtype, sample.flags, videobody, sample.specialdatasize - cSample.HEADERSIZE, 0, ref dummy1, ref dummy2);
 						if (videoraw == null)
-						{result2 = -2; break;}
+						{exportresult = -2; break;}
 						decodestreamex = new MemoryStream(videoraw);
 						try 
 						{decodedbmp = new Bitmap(decodestreamex);}
 						catch (Exception)
-						{result2 = -2; break;}
+						{exportresult = -2; break;}
 						if (decodedbmp.PixelFormat == PixelFormat.Format8bppIndexed)
 						{
 							Bitmap newbmp24 = convert8bppbitmap(decodedbmp);
@@ -593,7 +593,7 @@ namespace melnevel
 						{
 							breakdetected = breakhandle.WaitOne(0, false);
 							if (breakdetected == true)
-							{result2 = -1; break;}
+							{exportresult = -1; break;}
 
 							// The last index entry has already been consumed. Pushing currentindex
 							// past lastindex makes the outer loop finish once the current bitmap
@@ -601,7 +601,7 @@ namespace melnevel
 							if (currentindex >= lastindex)
 							{
 								currentindex++;
-								result2 = 0;
+								exportresult = 0;
 								break;
 							}
 
@@ -610,7 +610,7 @@ namespace melnevel
 							catch (Exception)
 							{result = 0;}
 							if (result < 8)
-							{result2 = -2; break;}
+							{exportresult = -2; break;}
 
 							position = BitConverter.ToInt64(readbuffer, 0);
 							try
@@ -621,13 +621,13 @@ namespace melnevel
 							catch (Exception)
 							{result = 0;}
 							if (result < cSample.HEADERSIZE)
-							{result2 = -2; break;}
+							{exportresult = -2; break;}
 
 							sample = cSample.FromHeader(headerbuffer, false, 1);
 							if (sample == null)
-							{result2 = -2; break;}
+							{exportresult = -2; break;}
 							if (sample.isencrypted == true)
-							{result2 = -2; break;}
+							{exportresult = -2; break;}
 							absolutetimestamp = sample.absolutetimestamp;
 							relativetimestamp = sample.relativetimestamp;
 							if (sample.mediatype == (short)MediaTypeEnum.AUDIOTYPE && sample.mediasubtype == (short)firstaudiosubtype && firstaudiosamplerate > 0)
@@ -640,7 +640,7 @@ namespace melnevel
 									catch (Exception)
 									{result = 0;}
 									if (result < sample.specialdatasize - cSample.HEADERSIZE)
-										result2 = -2;
+										exportresult = -2;
 									else
 									{
 										if (audiopcmdatasize > 0)
@@ -764,7 +764,7 @@ namespace melnevel
 										catch (Exception)
 										{result = 0;}
 										if (result < sample.specialdatasize - cSample.HEADERSIZE)
-											result2 = -2;
+											exportresult = -2;
 										else
 										{
 											if (audiopcmdatasize > 0)
@@ -853,7 +853,7 @@ namespace melnevel
 								catch (Exception)
 								{result = 0;}
 								if (result < sample.specialdatasize - cSample.HEADERSIZE)
-								{result2 = -2; break;}
+								{exportresult = -2; break;}
 
 								if (sample.mediasubtype >= (short)VideoSubTypeEnum.MPEG4CIF && sample.mediasubtype <= (short)VideoSubTypeEnum.MPEG4VGA)
 									videoraw = mpeg4decoder.DecodeMPEGSample(0, sample.mediasubtype, sample.flags, audiopcmdata, sample.specialdatasize - cSample.HEADERSIZE, 0, ref dummy1, ref dummy2);
@@ -877,7 +877,7 @@ namespace melnevel
 						}
 						while (skipsample == true || sample.mediatype == (short)MediaTypeEnum.AUDIOTYPE);
 
-						if (result2 != 0)
+						if (exportresult != 0)
 							break;
 
 						// These times are those of the video sample that ended the inner loop. It
@@ -888,7 +888,7 @@ namespace melnevel
 					}
 					temp = writebitmap(decodedbmp);
 					if (temp != 0)
-					{result2 = -2; break;}
+					{exportresult = -2; break;}
 					frametime += frameratelag;
 				}
 				while (currentindex <= lastindex);
@@ -903,7 +903,7 @@ namespace melnevel
 			safefileclose(indexstream);
 			closeavifile();
 
-			args.number = result2;
+			args.number = exportresult;
 			OnExported(args);
 
 			exportrunning = false;
