@@ -457,7 +457,7 @@ namespace melnevel
 			cSample sample = null;
 			long absolutetime;
 			long relativetime;
-			long destime;
+			long firsttimestamp;
 			double frametime;
 			byte[] audiopcmdata;
 			byte[] audioblock;
@@ -521,7 +521,7 @@ namespace melnevel
 			{
 				absolutetime = sample.absolutetimestamp;
 				relativetime = sample.relativetimestamp;
-				destime = sample.absolutetimestamp;
+				firsttimestamp = sample.absolutetimestamp;
 				absolutetimestamp = 0;
 				relativetimestamp = 0;
 				frametime = 0.0;
@@ -535,7 +535,7 @@ namespace melnevel
 				{
 					// Both sides are in 100 ns ticks measured from the first exported sample, so
 					// frametime and the sample times compare directly.
-					if (frametime >= (absolutetime - destime))
+					if (frametime >= (absolutetime - firsttimestamp))
 					{
 						videobody = new byte[sample.specialdatasize - cSample.HEADERSIZE];
 						try
@@ -652,7 +652,7 @@ namespace melnevel
 											// bytes/2 divided by the samples per millisecond, for
 											// 16-bit samples. For example, at 8 kHz 480 bytes gives 240
 											// samples, or 30 ms, which is 300000 ticks.
-											tempspan = absolutetimestamp - destime - (long)audioframecounterex * (long)(audiopcmdatasize / 2 / (firstaudiosamplerate / 1000)) * 10000L;
+											tempspan = absolutetimestamp - firsttimestamp - (long)audioframecounterex * (long)(audiopcmdatasize / 2 / (firstaudiosamplerate / 1000)) * 10000L;
 											fillerframecount = tempspan / ((long)(audiopcmdatasize / 2 / (firstaudiosamplerate / 1000)) * 10000L);
 											if (fillerframecount > 0)
 											{
@@ -769,7 +769,7 @@ namespace melnevel
 										{
 											if (audiopcmdatasize > 0)
 											{
-												tempspan = absolutetimestamp - destime - (long)audioframecounterex * (long)(audiopcmdatasize / 2 / (firstaudiosamplerate / 1000)) * 10000L;
+												tempspan = absolutetimestamp - firsttimestamp - (long)audioframecounterex * (long)(audiopcmdatasize / 2 / (firstaudiosamplerate / 1000)) * 10000L;
 												fillerframecount = tempspan / ((long)(audiopcmdatasize / 2 / (firstaudiosamplerate / 1000)) * 10000L);
 												if (fillerframecount > 0)
 												{
@@ -841,7 +841,7 @@ namespace melnevel
 								}
 							}
 
-							skipsample = ((absolutetimestamp - destime) < frametime);
+							skipsample = ((absolutetimestamp - firsttimestamp) < frametime);
 							// Video samples that are passed over are still fed to the MPEG-4 and
 							// H.264 decoders so that their reference state stays current for the
 							// next frame shown. MJPEG frames stand alone and are simply skipped.
