@@ -801,21 +801,21 @@ Public Class cCommander
 
     Private Function getstatecontext() As Short
         Dim result As Short = -1
-        Dim ct As cCommState
+        Dim entry As cCommState
         Dim nowutc As DateTime
         Dim chkcontext As Integer
 
         nowutc = Date.UtcNow
 
         For chkcontext = 0 To UBound(stateclients)
-            ct = stateclients(chkcontext)
+            entry = stateclients(chkcontext)
 
-            If (ct Is Nothing) Then
+            If (entry Is Nothing) Then
                 result = chkcontext
 
                 Exit For
             Else
-                If (ct.reuseflag) AndAlso (nowutc >= ct.reusetime) Then
+                If (entry.reuseflag) AndAlso (nowutc >= entry.reusetime) Then
                     result = chkcontext
 
                     Exit For
