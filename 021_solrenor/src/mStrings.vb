@@ -12,7 +12,7 @@ Public Module mStrings
 
         'Variables
         Dim limiter As String = limiters(level)
-        Dim stub As String
+        Dim item As String
         Dim result As System.Text.StringBuilder
 
         Dim count As Integer = UBound(svalues) + 1
@@ -28,15 +28,15 @@ Public Module mStrings
             End If
 
             If svalues(loopindex) IsNot Nothing Then
-                stub = svalues(loopindex)
+                item = svalues(loopindex)
             Else
-                stub = ""
+                item = ""
             End If
 
-            stub = AReplace(stub, ESCAPESTRING, (ESCAPESTRING + ESCAPESTRING), False, False)
-            stub = AReplace(stub, limiter, (ESCAPESTRING + limiter), False, False)
+            item = AReplace(item, ESCAPESTRING, (ESCAPESTRING + ESCAPESTRING), False, False)
+            item = AReplace(item, limiter, (ESCAPESTRING + limiter), False, False)
 
-            result = result.Append(stub)
+            result = result.Append(item)
         Next
 
         If count = 0 Then
@@ -123,13 +123,13 @@ Public Module mStrings
         Dim length As Integer = oldstring.Length
 
         Dim result As String = ""
-        Dim sub1 As String
+        Dim preceding As String
 
         'Keep replacing old strings
         If ignorecase Then position = source.IndexOf(oldstring, lastposition, StringComparison.OrdinalIgnoreCase) Else position = source.IndexOf(oldstring, lastposition, StringComparison.Ordinal)
         Do Until position = -1
-            sub1 = source.Substring(lastposition, (position - lastposition))
-            result = result & sub1 & newstring
+            preceding = source.Substring(lastposition, (position - lastposition))
+            result = result & preceding & newstring
             lastposition = position + length
             If ignorecase Then position = source.IndexOf(oldstring, lastposition, StringComparison.OrdinalIgnoreCase) Else position = source.IndexOf(oldstring, lastposition, StringComparison.Ordinal)
             If onlyonce Then Exit Do
