@@ -213,7 +213,7 @@ Public Class fPrint
         Dim linepen As Pen
         Dim ypos As Single
         Dim height As Single
-        Dim hulpstring As String
+        Dim printtext As String
         Dim columnwidths(7) As Single
         Dim timestamp As Date
         Dim i As Integer
@@ -239,8 +239,8 @@ Public Class fPrint
         brushlightgray = New SolidBrush(Color.FromArgb(232, 232, 232)) 'lightgray
         ypos = ypos + 40
         e.Graphics.FillRectangle(brushlightgray, New Rectangle(e.MarginBounds.Left, ypos, e.MarginBounds.Width, height))
-        hulpstring = GetText(Me.Name, 9) & " - " & devicereportserver
-        e.Graphics.DrawString(hulpstring, fontgrootTitel, Brushes.Black, e.MarginBounds.Left + 5, ypos + 1)
+        printtext = GetText(Me.Name, 9) & " - " & devicereportserver
+        e.Graphics.DrawString(printtext, fontgrootTitel, Brushes.Black, e.MarginBounds.Left + 5, ypos + 1)
 
         'table headers
         height = fontgrootSub.GetHeight(e.Graphics) + 2
@@ -317,10 +317,10 @@ Public Class fPrint
         e.Graphics.DrawString(statuspage & "   Printed: " & timestamp.ToShortDateString & " " & timestamp.ToShortTimeString, fontklein, Brushes.Gray, e.MarginBounds.Left, ylimit - 5)
 
         'print username
-        hulpstring = "Printed by: " & devicereportusername
+        printtext = "Printed by: " & devicereportusername
         ' ypos is reused here as the x position that right-aligns the user name.
-        ypos = e.MarginBounds.Left + e.MarginBounds.Width - e.Graphics.MeasureString(hulpstring, fontklein).Width
-        e.Graphics.DrawString(hulpstring, fontklein, Brushes.Gray, ypos, ylimit - 5)
+        ypos = e.MarginBounds.Left + e.MarginBounds.Width - e.Graphics.MeasureString(printtext, fontklein).Width
+        e.Graphics.DrawString(printtext, fontklein, Brushes.Gray, ypos, ylimit - 5)
 
         'cleanup
         brushlightgray.Dispose()
@@ -362,7 +362,7 @@ Public Class fPrint
         Dim linepen As Pen
         Dim ypos As Single
         Dim height As Single
-        Dim hulpstring As String
+        Dim printtext As String
         Dim columnwidths(4) As Single
         Dim timestamp As Date
         Dim i As Integer
@@ -388,8 +388,8 @@ Public Class fPrint
         brushlightgray = New SolidBrush(Color.FromArgb(232, 232, 232)) 'lightgray
         ypos = ypos + 40
         e.Graphics.FillRectangle(brushlightgray, New Rectangle(e.MarginBounds.Left, ypos, e.MarginBounds.Width, height))
-        hulpstring = GetText(Me.Name, 8) & " - " & alarmreportday.ToShortDateString
-        e.Graphics.DrawString(hulpstring, fontgrootTitel, Brushes.Black, e.MarginBounds.Left + 5, ypos + 1)
+        printtext = GetText(Me.Name, 8) & " - " & alarmreportday.ToShortDateString
+        e.Graphics.DrawString(printtext, fontgrootTitel, Brushes.Black, e.MarginBounds.Left + 5, ypos + 1)
 
         'table headers
         height = fontgrootSub.GetHeight(e.Graphics) + 2
@@ -449,9 +449,9 @@ Public Class fPrint
         e.Graphics.DrawString(statuspage & "   Printed: " & timestamp.ToShortDateString & " " & timestamp.ToShortTimeString, fontklein, Brushes.Gray, e.MarginBounds.Left, ylimit - 5)
 
         'print username
-        hulpstring = "Printed by: " & alarmreportusername
-        ypos = e.MarginBounds.Left + e.MarginBounds.Width - e.Graphics.MeasureString(hulpstring, fontklein).Width
-        e.Graphics.DrawString(hulpstring, fontklein, Brushes.Gray, ypos, ylimit - 5)
+        printtext = "Printed by: " & alarmreportusername
+        ypos = e.MarginBounds.Left + e.MarginBounds.Width - e.Graphics.MeasureString(printtext, fontklein).Width
+        e.Graphics.DrawString(printtext, fontklein, Brushes.Gray, ypos, ylimit - 5)
 
         'cleanup
         brushlightgray.Dispose()
@@ -502,7 +502,7 @@ Public Class fPrint
         Dim ypos As Single
         Dim height As Single
         Dim xpos As Single
-        Dim hulpstring As String
+        Dim printtext As String
         Dim timestamp As Date
         Dim picturewidth As Single
         Dim pictureheight As Single
@@ -539,23 +539,23 @@ Public Class fPrint
         brushlightgray = New SolidBrush(Color.FromArgb(232, 232, 232)) 'lightgray
         ypos = ypos + 40
         e.Graphics.FillRectangle(brushlightgray, New Rectangle(e.MarginBounds.Left, ypos, e.MarginBounds.Width, height))
-        hulpstring = GetText(Me.Name, 2)
-        e.Graphics.DrawString(hulpstring, fontgrootNormaal, Brushes.Black, e.MarginBounds.Left + 5, ypos + 1)
+        printtext = GetText(Me.Name, 2)
+        e.Graphics.DrawString(printtext, fontgrootNormaal, Brushes.Black, e.MarginBounds.Left + 5, ypos + 1)
         ' An id of 0, as set by the short PrepareShotReport overload, hides the value but keeps
         ' the label.
         If shotreportserverid > 0 Then _
         e.Graphics.DrawString(CStr(shotreportserverid) & " - " & shotreportservername, fontgrootGras, Brushes.Black, e.MarginBounds.Left + e.MarginBounds.Width / 4, ypos + 1)
         ypos = ypos + height
-        hulpstring = GetText(Me.Name, 3)
-        e.Graphics.DrawString(hulpstring, fontgrootNormaal, Brushes.Black, e.MarginBounds.Left + 5, ypos + 1)
+        printtext = GetText(Me.Name, 3)
+        e.Graphics.DrawString(printtext, fontgrootNormaal, Brushes.Black, e.MarginBounds.Left + 5, ypos + 1)
         If shotreportdeviceid > 0 Then _
         e.Graphics.DrawString(CStr(shotreportdeviceid) & " - " & shotreportdevicename, fontgrootGras, Brushes.Black, e.MarginBounds.Left + e.MarginBounds.Width / 4, ypos + 1)
 
         'date/time (title bar)
         ypos = ypos + height
         e.Graphics.FillRectangle(brushlightgray, New Rectangle(e.MarginBounds.Left, ypos, e.MarginBounds.Width, height))
-        hulpstring = GetText(Me.Name, 4)
-        e.Graphics.DrawString(hulpstring, fontgrootNormaal, Brushes.Black, e.MarginBounds.Left + 5, ypos + 1)
+        printtext = GetText(Me.Name, 4)
+        e.Graphics.DrawString(printtext, fontgrootNormaal, Brushes.Black, e.MarginBounds.Left + 5, ypos + 1)
         ' The timestamp is a Windows FILETIME in UTC and is shown in local time. A value of 0 or
         ' less hides it.
         If shotreporttimestamp > 0 Then _
@@ -595,14 +595,14 @@ Public Class fPrint
             ypos = e.MarginBounds.Top + e.MarginBounds.Height - fontkleinDatum.GetHeight(e.Graphics)
 
             'note
-            hulpstring = GetText(Me.Name, 5)
-            e.Graphics.DrawString(hulpstring, fontgrootNormaal, Brushes.Black, e.MarginBounds.Left + 5, ypos - 220)
+            printtext = GetText(Me.Name, 5)
+            e.Graphics.DrawString(printtext, fontgrootNormaal, Brushes.Black, e.MarginBounds.Left + 5, ypos - 220)
             formatsize.Width = e.MarginBounds.Width
             ' The note box fills the 220-unit band above the footer, less the two label rows and
             ' the 45 units kept clear of the footer line.
             formatsize.Height = 220 - 2 * height - 45
-            hulpstring = shotreportnote
-            e.Graphics.DrawString(hulpstring, fontklein, Brushes.Black, New RectangleF(New PointF(xpos + 5, ypos - 220 + 2 * height), formatsize))
+            printtext = shotreportnote
+            e.Graphics.DrawString(printtext, fontklein, Brushes.Black, New RectangleF(New PointF(xpos + 5, ypos - 220 + 2 * height), formatsize))
 
             'print gray footer line
             linepen = New Pen(Color.Silver, 1)
@@ -616,9 +616,9 @@ Public Class fPrint
 
             'print username
             'x & y positions must already be the right ones
-            hulpstring = "Printed by: " & shotreportusername
-            xpos = e.MarginBounds.Left + e.MarginBounds.Width - e.Graphics.MeasureString(hulpstring, fontkleinDatum).Width
-            e.Graphics.DrawString(hulpstring, fontkleinDatum, Brushes.Gray, xpos, ypos - 5)
+            printtext = "Printed by: " & shotreportusername
+            xpos = e.MarginBounds.Left + e.MarginBounds.Width - e.Graphics.MeasureString(printtext, fontkleinDatum).Width
+            e.Graphics.DrawString(printtext, fontkleinDatum, Brushes.Gray, xpos, ypos - 5)
         End If
 
         'cleanup
