@@ -9,7 +9,7 @@ Friend Class cUDPReceiver
     Inherits cMediaReceiver
 
     Private Const PACKETMARKER As Byte = 204
-    Private Const PACKETSIZE2 = 8192
+    Private Const PACKETSIZE = 8192
     Private Const HEADERSIZE = 16
     Private Const DATACHUNK = 8176
 
@@ -24,7 +24,7 @@ Friend Class cUDPReceiver
     Private receivesocket As Socket
 
     Private multicastopt As MulticastOption
-    Private packet(PACKETSIZE2 - 1) As Byte
+    Private packet(PACKETSIZE - 1) As Byte
 
     Private samplestore(MAXSAMPLES - 1) As cPacketSample
     Private samplecount As Int16
@@ -89,7 +89,7 @@ Friend Class cUDPReceiver
 
         closehandle.Reset()
         Try
-            receivesocket.BeginReceiveFrom(packet, 0, PACKETSIZE2, SocketFlags.None, tempremotepoint, AddressOf receivecallback, receivesocket)
+            receivesocket.BeginReceiveFrom(packet, 0, PACKETSIZE, SocketFlags.None, tempremotepoint, AddressOf receivecallback, receivesocket)
         Catch ex As Exception
             receivesocket.Close()
             closehandle.Set()
@@ -128,9 +128,9 @@ Friend Class cUDPReceiver
             Exit Sub
         End Try
 
-        If bytestotal <= HEADERSIZE Or bytestotal > PACKETSIZE2 Then
+        If bytestotal <= HEADERSIZE Or bytestotal > PACKETSIZE Then
             Try
-                receivesocket.BeginReceiveFrom(packet, 0, PACKETSIZE2, SocketFlags.None, tempremotepoint, AddressOf receivecallback, receivesocket)
+                receivesocket.BeginReceiveFrom(packet, 0, PACKETSIZE, SocketFlags.None, tempremotepoint, AddressOf receivecallback, receivesocket)
             Catch ex As Exception
                 closehandle.Set()
             End Try
@@ -141,7 +141,7 @@ Friend Class cUDPReceiver
         resetpublishtimer()
 
         Try
-            receivesocket.BeginReceiveFrom(packet, 0, PACKETSIZE2, SocketFlags.None, tempremotepoint, AddressOf receivecallback, receivesocket)
+            receivesocket.BeginReceiveFrom(packet, 0, PACKETSIZE, SocketFlags.None, tempremotepoint, AddressOf receivecallback, receivesocket)
         Catch ex As Exception
             closehandle.Set()
             Exit Sub
@@ -177,7 +177,7 @@ Friend Class cUDPReceiver
         If datasize <= HEADERSIZE Or packetid < 0 Or totalpackets <= 0 Then
             Exit Sub
         End If
-        If datasize > PACKETSIZE2 Then
+        If datasize > PACKETSIZE Then
             Exit Sub
         End If
         If sampleid < sampleactualid Then
