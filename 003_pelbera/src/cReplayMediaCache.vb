@@ -13,7 +13,7 @@ Public Class cReplayMediaCache
     Private Const WAITRESOLUTION As Integer = 4
     Private Const RESETINTERVAL As Integer = 4 * 60000
     Private mediadelay As Long
-    Private mediadelay2 As Long
+    Private holdspan As Long
 
     Private globaltimer As cTimer
     Private resettimer As Threading.Timer
@@ -38,9 +38,9 @@ Public Class cReplayMediaCache
         ' mediadelay is in 100 ns ticks, so a delay of 200 ms gives 2,000,000. It is the tolerance
         ' around the play clock before timing is re-anchored on the head sample.
         mediadelay = TimeSpan.TicksPerMillisecond * delay
-        ' mediadelay2 is only compared with the timestamp span of the queue to decide when to hold
+        ' holdspan is only compared with the timestamp span of the queue to decide when to hold
         ' the sender. For a delay of 200 it is 3,200,000.
-        mediadelay2 = 16000L * delay
+        holdspan = 16000L * delay
         globaltimer = timer
         renderthread = New Thread(AddressOf renderthreadwork)
         renderthread.Start()
@@ -246,9 +246,9 @@ Public Class cReplayMediaCache
                         bufferhandle.Set()
                     End If
                 Else
-                    ' Played back: the sender is held while the queue spans at least mediadelay2
+                    ' Played back: the sender is held while the queue spans at least holdspan
                     ' of timestamps.
-                    If Math.Abs(sampletime - samplequeue.Peek.relativetimestamp) >= mediadelay2 Then '--> sample waiting
+                    If Math.Abs(sampletime - samplequeue.Peek.relativetimestamp) >= holdspan Then '--> sample waiting
                         bufferhandle.Reset()
                     Else
                         bufferhandle.Set()
