@@ -30,7 +30,7 @@ Public Class cIPPing
     Private pingsfailed As Long
 
     Private pingstopflag As Boolean
-    Private pingtimer As New Threading.Timer(AddressOf ipping, Nothing, Threading.Timeout.Infinite, Threading.Timeout.Infinite)
+    Private pingtimer As Threading.Timer
     Private timerhandle As New AutoResetEvent(True)
 
     Public Sub New(ByVal address As String, ByVal usessl As Integer, ByVal deviceid As Short)
@@ -44,7 +44,6 @@ Public Class cIPPing
         If pingport = 0 Then pingport = 80
         If usessl > 0 Then pingport = usessl
 
-        pingtimer.Dispose()
         pingtimer = New Threading.Timer(AddressOf ipping, Nothing, Threading.Timeout.Infinite, Threading.Timeout.Infinite)
     End Sub
 
