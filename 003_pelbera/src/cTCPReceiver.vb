@@ -61,8 +61,12 @@ Friend Class cTCPReceiver
         closehandle.Reset()
         closecounter = 0
         controlsent = 0
+        failed = False
         isheader = True
         offset = 0
+        ' closecore disposed the timer of the last connection.
+        keepalivetimer.Dispose()
+        keepalivetimer = New Timer(AddressOf keepalivecallback, Nothing, KEEPALIVE, KEEPALIVE)
         receivesocket = New Socket(AddressFamily.InterNetwork, SocketType.Stream, ProtocolType.Tcp)
         Try
             receivesocket.BeginConnect(remoteendpoint, AddressOf connectcallback, receivesocket)
@@ -192,7 +196,7 @@ Friend Class cTCPReceiver
     ''' <summary>
     ''' Parses receivebuffer from bytesoffset to bytestotal. isheader, offset and sample persist
     ''' between calls, so a header or body may span several receives. Once a header is rejected,
-    ''' failed stays set and every later call returns False.
+    ''' failed stays set and every later call returns False until the next Connect.
     ''' </summary>
     Private Function handlereceivebuffer(ByVal bytesoffset As Integer, ByVal bytestotal As Integer) As Boolean
         Dim bytes As Integer
@@ -212,7 +216,9 @@ Friend Class cTCPReceiver
                     If cSample.IsZeroHeader(sampleheader) Then
                         ' Пустые данные.
                         firesample(Nothing)
-                        Return True
+                        isheader = True
+                        offset = 0
+                        Continue Do
                     End If
                     sample = cSample.FromHeader(sampleheader, True, 0)
                     If sample Is Nothing Then

@@ -43,8 +43,9 @@ Public Class TransportTests
             Dim audio = MakeSample(MediaTypeEnum.Audio, AudioSubTypeEnum.PCM, 41, 480)
             Assert.Equal(0, sender.SendSample(video))
             Assert.Equal(0, sender.SendSample(audio))
-            ' 28 zero bytes end the stream: the receiver reports Nothing.
+            ' 28 zero bytes end the stream: the receiver reports Nothing, and reads on after it.
             Assert.Equal(0, sender.SendSample(New cSample With {.samplebuffer = New Byte(27) {}}))
+            Assert.Equal(0, sender.SendSample(audio))
 
             For Each sent In {video, audio}
                 Dim got As cSample = Nothing
@@ -56,9 +57,61 @@ Public Class TransportTests
             Dim last As cSample = video
             Assert.True(samples.TryTake(last, 5000))
             Assert.Null(last)
+            Assert.True(samples.TryTake(last, 5000))
+            Assert.Equal(audio.samplebuffer, last.samplebuffer)
         Finally
             receiver.Close()
             If sender IsNot Nothing Then sender.Close()
+            listener.Close()
+            manager.Close()
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub TCPReceiverConnectsAgainAfterARejectedHeader()
+        Dim port = FreePort()
+        Dim manager As New cNetManager
+        manager.Open(Nothing, False)
+        Dim listener As New cMasterListener(port, deskey, deskey, aeskey, aeskey)
+        Dim sockets As New BlockingCollection(Of Socket)
+        AddHandler listener.VerifiedConnection, Sub(socket, group)
+                                                    socket.Send(BitConverter.GetBytes(77L))
+                                                    sockets.Add(socket)
+                                                End Sub
+        listener.Listen()
+        WaitListening(port)
+        Dim receiver = manager.CreateTCPReceiver(New IPEndPoint(IPAddress.Loopback, 0), New IPEndPoint(IPAddress.Loopback, port))
+        Dim samples As New BlockingCollection(Of cSample)
+        Dim statuses As New BlockingCollection(Of Integer)
+        receiver.RegisterEventHandlers(Nothing, Sub(sample, userdata) samples.Add(sample), Sub(id, userdata) statuses.Add(id), Nothing)
+        Dim first As Socket = Nothing
+        Dim second As Socket = Nothing
+        Try
+            receiver.Connect(5)
+            Assert.True(sockets.TryTake(first, 5000))
+            ' A header whose media type is neither video nor audio closes the connection.
+            Dim rejected = MakeSample(MediaTypeEnum.Audio, AudioSubTypeEnum.PCM, 40, 100).samplebuffer
+            rejected(3) = 5
+            first.Send(rejected)
+            Dim status As Integer
+            Assert.True(statuses.TryTake(status, 5000))
+            Assert.Equal(1, status)
+
+            receiver.Connect(5)
+            Assert.True(sockets.TryTake(second, 5000))
+            Dim audio = MakeSample(MediaTypeEnum.Audio, AudioSubTypeEnum.PCM, 41, 480)
+            second.Send(audio.samplebuffer)
+            Dim got As cSample = Nothing
+            Assert.True(samples.TryTake(got, 5000))
+            Assert.Equal(audio.samplebuffer, got.samplebuffer)
+            ' The new connection gets the one-byte keep-alive probe, every 30 s.
+            second.ReceiveTimeout = 40000
+            Dim probe(0) As Byte
+            Assert.Equal(1, second.Receive(probe))
+        Finally
+            receiver.Close()
+            If first IsNot Nothing Then first.Close()
+            If second IsNot Nothing Then second.Close()
             listener.Close()
             manager.Close()
         End Try
