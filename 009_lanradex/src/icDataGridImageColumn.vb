@@ -22,8 +22,8 @@ Public Class icDataGridImageColumn
 
         ' The brushes are passed on: Mono's shorter Paint overloads call this one again.
         MyBase.Paint(g, bounds, source, rowNum, backBrush, foreBrush, alignToRight)
-        Me.value = CStr(Me.GetColumnValueAtRow(source, rowNum))
-        ' Empty text shows no icon. SetImages must supply at least as many images as the longest
+        Me.value = Convert.ToString(Me.GetColumnValueAtRow(source, rowNum))
+        ' Empty text, or a database null, shows no icon. SetImages must supply at least as many images as the longest
         ' value, or the index is out of range.
         If Me.value = String.Empty Then Exit Sub
         count = Me.value.Length

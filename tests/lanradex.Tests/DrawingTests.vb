@@ -136,6 +136,8 @@ Public Class DrawingTests
         table.Rows.Add("Gate", 1, "x")
         table.Rows.Add("Atrium", 0, "xx")
         table.Rows.Add("Yard", 2, "")
+        ' A null flags value draws no icon, like an empty one.
+        table.Rows.Add("Zone", 0, DBNull.Value)
         Dim view As New DataView(table)
         Using grid As New icDataGrid With {.Size = New Size(300, 150), .AllowCustomSorting = True, .MultiSelect = True}, f = Shown(grid)
             Dim namecolumn As New icDataGridStatusTextBoxColumn With {.MappingName = "name", .HeaderText = "Name", .Width = 100, .StatusColumn = 2}
