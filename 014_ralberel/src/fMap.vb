@@ -807,13 +807,14 @@ Public Class fMap
             MsgBox2(getcontainerform, GetText(Me.Name, 17), vbCritical, "NORTEVIO Security", vbOKOnly)
             Exit Sub
         End Try
-        ' The new level goes next to the checked one: one id lower when resultbefore is set, one
-        ' higher otherwise, never below 100. Example: checked level 105 gives 104 or 106; with no
-        ' level checked the new one gets 100.
+        ' The new level goes next to the checked one: it takes the checked id when resultbefore is
+        ' set (the checked level and those above it move up one), one higher otherwise, never below
+        ' 100. Example: checked level 105 gives 105 or 106; with no level checked the new one gets
+        ' 100.
         mynewkey = 100
         If checkednode IsNot Nothing Then
             mynewkey = cConvert.ToInteger(checkednode.Name)
-            mynewkey += IIf(insertbefore, -1, 1)
+            mynewkey += IIf(insertbefore, 0, 1)
             If mynewkey < 100 Then mynewkey = 100
         End If
         observerdata.EnsureAtomicStart()

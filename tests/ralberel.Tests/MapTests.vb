@@ -154,8 +154,8 @@ Public Class MapTests
     End Function
 
     ' Answers the dialogs of adding or removing a level as they come up: the message box with
-    ' result, the new level's name, then the picture in the file dialog.
-    Private Shared Function answer(ByVal map As fMap, ByVal result As MsgBoxResult, Optional ByVal name As String = "", Optional ByVal file As String = "") As Timer
+    ' result, the new level's name and place, then the picture in the file dialog.
+    Private Shared Function answer(ByVal map As fMap, ByVal result As MsgBoxResult, Optional ByVal name As String = "", Optional ByVal file As String = "", Optional ByVal before As Boolean = False) As Timer
         Dim timer As New Timer With {.Interval = 50}
         Dim shown As Integer
         AddHandler timer.Tick,
@@ -166,6 +166,7 @@ Public Class MapTests
                         Return
                     ElseIf TypeOf form Is fNewLevel Then
                         find(Of TextBox)(form, "TextBox1").Text = name
+                        find(Of CheckBox)(form, "CheckBox1").Checked = before
                         find(Of telmevia.sButton)(form, "SButton1").PerformClick()
                         Return
                     End If
@@ -209,8 +210,25 @@ Public Class MapTests
                 Assert.Equal("RASTER", layer.Item(0))
                 Assert.StartsWith("background_", layer.Item(1))
                 Assert.Equal(IO.File.ReadAllBytes(source), IO.File.ReadAllBytes(ats.mappath & layer.Item(1)))
-                IO.File.Delete(ats.mappath & layer.Item(1))
                 Assert.True(find(Of TreeView)(map, "TreeView1").Nodes("101").Checked)
+            End Using
+            ' Before the checked Cellar (101), whose neighbour below is 100: the new level takes
+            ' 101 and the Cellar moves up to 102.
+            Using map = show(), timer = answer(map, MsgBoxResult.Ok, "Attic", source, True)
+                DirectCast(GetType(fMap).GetProperty("OpenFileDialog1", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).GetValue(map), FileDialog).InitialDirectory = folder
+                Input.Click(find(Of atscontrols2.ucPanelButton)(map, "UcPanelButton1_20"))
+                Dim levels = db.RunResult("SELECT id, usertext FROM MAPLEVELS ORDER BY id")
+                Dim names As New List(Of String)
+                While levels.Read
+                    names.Add(levels.Item(0) & " " & levels.Item(1))
+                End While
+                Assert.Equal({"100 Ground floor", "101 Attic", "102 Cellar"}, names)
+                Dim layer = db.RunResult("SELECT name FROM MAPLAYERS WHERE levelid=101")
+                Assert.True(layer.Read)
+                IO.File.Delete(ats.mappath & layer.Item(0))
+                layer = db.RunResult("SELECT name FROM MAPLAYERS WHERE levelid=102")
+                Assert.True(layer.Read)
+                IO.File.Delete(ats.mappath & layer.Item(0))
             End Using
         Finally
             IO.Directory.Delete(folder, True)
