@@ -276,27 +276,27 @@ Public Class fPrint
             cellrect = New RectangleF(New PointF(e.MarginBounds.Left + columnwidths(0), ypos + 1), cellsize)
             e.Graphics.DrawString(devicereportrecordlist(i).name, fontgrootSub, Brushes.Black, cellrect)
             'column for A2
-            cellsize = New SizeF(columnwidths(1), height) 'lengte rechten ruimte kolommen
+            cellsize = New SizeF(columnwidths(2), height) 'lengte rechten ruimte kolommen
             cellrect = New RectangleF(New PointF(e.MarginBounds.Left + columnwidths(0) + columnwidths(1), ypos + 1), cellsize)
             e.Graphics.DrawString(devicereportrecordlist(i).type, fontgrootSub, Brushes.Black, cellrect)
             'column for B1
-            cellsize = New SizeF(columnwidths(1), height) 'lengte rechten ruimte kolommen
+            cellsize = New SizeF(columnwidths(3), height) 'lengte rechten ruimte kolommen
             cellrect = New RectangleF(New PointF(e.MarginBounds.Left + columnwidths(0) + columnwidths(1) + columnwidths(2), ypos + 1), cellsize)
             e.Graphics.DrawString(devicereportrecordlist(i).address, fontgrootSub, Brushes.Black, cellrect)
             'column for B2
-            cellsize = New SizeF(columnwidths(1), height) 'lengte rechten ruimte kolommen
+            cellsize = New SizeF(columnwidths(4), height) 'lengte rechten ruimte kolommen
             cellrect = New RectangleF(New PointF(e.MarginBounds.Left + columnwidths(0) + columnwidths(1) + columnwidths(2) + columnwidths(3), ypos + 1), cellsize)
             e.Graphics.DrawString(devicereportrecordlist(i).port, fontgrootSub, Brushes.Black, cellrect)
             'column for C1 
-            cellsize = New SizeF(columnwidths(1), height) 'lengte rechten ruimte kolommen
+            cellsize = New SizeF(columnwidths(5), height) 'lengte rechten ruimte kolommen
             cellrect = New RectangleF(New PointF(e.MarginBounds.Left + columnwidths(0) + columnwidths(1) + columnwidths(2) + columnwidths(3) + columnwidths(4), ypos + 1), cellsize)
             e.Graphics.DrawString(devicereportrecordlist(i).user, fontgrootSub, Brushes.Black, cellrect)
             'column for C2 
-            cellsize = New SizeF(columnwidths(1), height) 'lengte rechten ruimte kolommen
+            cellsize = New SizeF(columnwidths(6), height) 'lengte rechten ruimte kolommen
             cellrect = New RectangleF(New PointF(e.MarginBounds.Left + columnwidths(0) + columnwidths(1) + columnwidths(2) + columnwidths(3) + columnwidths(4) + columnwidths(5), ypos + 1), cellsize)
             e.Graphics.DrawString(devicereportrecordlist(i).ptz, fontgrootSub, Brushes.Black, cellrect)
             'column for D  
-            cellsize = New SizeF(columnwidths(1), height) 'lengte rechten ruimte kolommen
+            cellsize = New SizeF(columnwidths(7), height) 'lengte rechten ruimte kolommen
             cellrect = New RectangleF(New PointF(e.MarginBounds.Left + columnwidths(0) + columnwidths(1) + columnwidths(2) + columnwidths(3) + columnwidths(4) + columnwidths(5) + columnwidths(6), ypos + 1), cellsize)
             e.Graphics.DrawString(devicereportrecordlist(i).rule, fontgrootSub, Brushes.Black, cellrect)
 

@@ -114,4 +114,28 @@ Public Class PrintTests
         End Using
     End Sub
 
+    <Fact>
+    Public Sub DeviceReportKeepsEachValueInItsColumn()
+        Using db As New LocalDatabase, form As New evtenia.fPrint
+            ' Only the port has text, too long for its narrow column.
+            form.PrepareDeviceReport("admin", "Recorder", New List(Of evtenia.fPrint.cDeviceRecord) From {New evtenia.fPrint.cDeviceRecord With {
+                .id = "", .name = "", .type = "", .address = "", .port = "12345678901234567890", .user = "", .ptz = "", .rule = ""}})
+            ' Printed before the form shows its preview, which would take the record.
+            Dim document = DirectCast(GetType(evtenia.fPrint).GetProperty("PrintDocument1", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).GetValue(form), PrintDocument)
+            Dim margins As Rectangle
+            AddHandler document.PrintPage, Sub(sender, e) margins = e.MarginBounds
+            Dim pages As New PreviewPrintController
+            document.PrintController = pages
+            document.Print()
+            Dim page = DirectCast(pages.GetPreviewPageInfo()(0).Image, Bitmap)
+            ' The columns take 36, 100, 100, 170, 36 (port), 60 (user), ... of 608 parts of the width.
+            Dim portleft = margins.Left + margins.Width * 406 \ 608
+            Dim userleft = margins.Left + margins.Width * 442 \ 608
+            Dim userright = margins.Left + margins.Width * 502 \ 608
+            Dim dark = Function(x As Integer, y As Integer) page.GetPixel(x, y).R < 128
+            Dim row = Enumerable.Range(margins.Top, margins.Height).First(Function(y) Not dark(margins.Left + 2, y) AndAlso Enumerable.Range(portleft + 2, userleft - portleft - 4).Any(Function(x) dark(x, y)))
+            Assert.False(Enumerable.Range(row, 20).Any(Function(y) Enumerable.Range(userleft + 2, userright - userleft - 4).Any(Function(x) dark(x, y))))
+        End Using
+    End Sub
+
 End Class
