@@ -277,6 +277,13 @@ donefunction:
             Exit Sub
         End Try
 
+        ' Redirects are not followed, so a redirect's answer is no installer.
+        If response.StatusCode <> HttpStatusCode.OK Then
+            response.Close()
+            RaiseEvent Downloaded(-2)
+            Exit Sub
+        End If
+
         Dim failed As Boolean = False
 
         Try

@@ -21,6 +21,8 @@ Public Class DownloadTests
                                         Dim ctx = listener.GetContext()
                                         If ctx.Request.Url.AbsolutePath = "/update.msi" Then
                                             ctx.Response.OutputStream.Write(content, 0, content.Length)
+                                        ElseIf ctx.Request.Url.AbsolutePath = "/moved.msi" Then
+                                            ctx.Response.Redirect("/update.msi")
                                         Else
                                             ctx.Response.StatusCode = 404
                                         End If
@@ -59,6 +61,9 @@ Public Class DownloadTests
             Assert.Equal(content, IO.File.ReadAllBytes(path))
             Assert.Equal(content.Length, update.DownloadedTotal)
             Assert.Equal(-2, Download(prefix & "missing.msi", path & ".2", New cUpdate))
+            ' Redirects are not followed: the answer to one is no installer.
+            Assert.Equal(-2, Download(prefix & "moved.msi", path & ".3", New cUpdate))
+            Assert.False(IO.File.Exists(path & ".3"))
         Finally
             listener.Stop()
             IO.File.Delete(path)
