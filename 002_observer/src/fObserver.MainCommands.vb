@@ -588,10 +588,10 @@ Partial Public Class fObserver
 
                     Case "closeresult"
 
-                        ' eventex closeresult <eventid>
+                        ' eventex closeresult <eventid> <context> <result>
                         Dim eventid As String = values(4)
                         Dim context As Integer = solrenor.cConvert.ToInteger(values(5))
-                        Dim result As String = values(5)
+                        Dim result As String = values(6)
 
                         handleeventexcloseresult(eventid, context, result)
 
