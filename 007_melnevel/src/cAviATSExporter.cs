@@ -973,7 +973,7 @@ namespace melnevel
 
                                             for (Int32 d = 0; d < fillerframecount; d++)
                                             {
-                                                audioresult = cAvi.AVIStreamWrite(audiostreamhandle, audioframecounterex, 1, audiodecsamplebuffer, audiopcmdatasize, 0, 0, 0);
+                                                audioresult = cAvi.AVIStreamWrite(audiostreamhandle, audioframecounterex * (audiopcmdatasize / 2), audiopcmdatasize / 2, audiodecsamplebuffer, audiopcmdatasize, 0, 0, 0);
                                                 audioframecounterex++;
                                             }
                                         }
@@ -1064,7 +1064,7 @@ namespace melnevel
 
                                         if (audioresult == 0)
                                         {
-                                            audioresult = cAvi.AVIStreamWrite(audiostreamhandle, this.audioframecounterex, 1, audiodecsamplebuffer, audiopcmdatasize, 0, 0, 0);
+                                            audioresult = cAvi.AVIStreamWrite(audiostreamhandle, this.audioframecounterex * (audiopcmdatasize / 2), audiopcmdatasize / 2, audiodecsamplebuffer, audiopcmdatasize, 0, 0, 0);
                                             this.audioframecounterex++;
                                         }
 

@@ -666,7 +666,7 @@ namespace melnevel
 											}
 											for (int x = 0; x < fillerframecount; x++)
 											{
-												temp2 = cAvi.AVIStreamWrite(audiostreamhandle, audioframecounterex, 1, audioblock, audiopcmdatasize, 0, 0, 0);
+												temp2 = cAvi.AVIStreamWrite(audiostreamhandle, audioframecounterex * (audiopcmdatasize / 2), audiopcmdatasize / 2, audioblock, audiopcmdatasize, 0, 0, 0);
 												audioframecounterex++;
 											}
 										}
@@ -738,7 +738,7 @@ namespace melnevel
 										}
 										if (temp == 0)
 										{
-											temp = cAvi.AVIStreamWrite(audiostreamhandle, audioframecounterex, 1, audioblock, audiopcmdatasize, 0, 0, 0);
+											temp = cAvi.AVIStreamWrite(audiostreamhandle, audioframecounterex * (audiopcmdatasize / 2), audiopcmdatasize / 2, audioblock, audiopcmdatasize, 0, 0, 0);
 											audioframecounterex++;
 										}
 									}
