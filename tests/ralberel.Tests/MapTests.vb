@@ -156,6 +156,9 @@ Public Class MapTests
     ' Answers the dialogs of adding or removing a level as they come up: the message box with
     ' result, the new level's name and place, then the picture in the file dialog.
     Private Shared Function answer(ByVal map As fMap, ByVal result As MsgBoxResult, Optional ByVal name As String = "", Optional ByVal file As String = "", Optional ByVal before As Boolean = False) As Timer
+        Dim dialog = DirectCast(GetType(fMap).GetProperty("OpenFileDialog1", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).GetValue(map), FileDialog)
+        ' Mono's dialog opens on ~/Desktop and refuses any file while that folder is missing.
+        If file <> "" Then dialog.InitialDirectory = IO.Path.GetDirectoryName(file)
         Dim timer As New Timer With {.Interval = 50}
         Dim shown As Integer
         AddHandler timer.Tick,
@@ -171,7 +174,6 @@ Public Class MapTests
                         Return
                     End If
                 Next
-                Dim dialog = DirectCast(GetType(fMap).GetProperty("OpenFileDialog1", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).GetValue(map), FileDialog)
                 Dim fields = Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic
                 Dim dialogform = DirectCast(GetType(FileDialog).GetField("form", fields).GetValue(dialog), Form)
                 If dialogform Is Nothing OrElse Not dialogform.Visible Then Return
@@ -197,8 +199,6 @@ Public Class MapTests
             Using map = show(), timer = answer(map, MsgBoxResult.Ok, "Cellar", source)
                 Dim changed As Integer
                 AddHandler map.MapLevelChanged, Sub(id) changed = id
-                ' Mono's dialog opens on ~/Desktop and refuses any file while that folder is missing.
-                DirectCast(GetType(fMap).GetProperty("OpenFileDialog1", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).GetValue(map), FileDialog).InitialDirectory = folder
                 Input.Click(find(Of atscontrols2.ucPanelButton)(map, "UcPanelButton1_20"))
                 ' Next to the checked level 100, after it.
                 Assert.Equal(101, changed)
@@ -215,7 +215,6 @@ Public Class MapTests
             ' Before the checked Cellar (101), whose neighbour below is 100: the new level takes
             ' 101 and the Cellar moves up to 102.
             Using map = show(), timer = answer(map, MsgBoxResult.Ok, "Attic", source, True)
-                DirectCast(GetType(fMap).GetProperty("OpenFileDialog1", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).GetValue(map), FileDialog).InitialDirectory = folder
                 Input.Click(find(Of atscontrols2.ucPanelButton)(map, "UcPanelButton1_20"))
                 Dim levels = db.RunResult("SELECT id, usertext FROM MAPLEVELS ORDER BY id")
                 Dim names As New List(Of String)
@@ -223,12 +222,14 @@ Public Class MapTests
                     names.Add(levels.Item(0) & " " & levels.Item(1))
                 End While
                 Assert.Equal({"100 Ground floor", "101 Attic", "102 Cellar"}, names)
-                Dim layer = db.RunResult("SELECT name FROM MAPLAYERS WHERE levelid=101")
-                Assert.True(layer.Read)
-                IO.File.Delete(ats.mappath & layer.Item(0))
-                layer = db.RunResult("SELECT name FROM MAPLAYERS WHERE levelid=102")
-                Assert.True(layer.Read)
-                IO.File.Delete(ats.mappath & layer.Item(0))
+                ' The pictures of both added levels.
+                Dim layers = db.RunResult("SELECT name FROM MAPLAYERS WHERE levelid IN (101,102)")
+                Dim pictures As Integer
+                While layers.Read
+                    IO.File.Delete(ats.mappath & layers.Item(0))
+                    pictures += 1
+                End While
+                Assert.Equal(2, pictures)
             End Using
         Finally
             IO.Directory.Delete(folder, True)
